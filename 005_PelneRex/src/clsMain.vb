@@ -1,0 +1,109 @@
+Public Class clsMain
+    Implements NorvivexDlls
+
+
+    Public Function Main(Optional ByVal param1 As Object = Nothing, Optional ByVal param2 As Object = Nothing, Optional ByVal param3 As Object = Nothing, Optional ByVal param4 As Object = Nothing, Optional ByVal param5 As Object = Nothing) As Object Implements NorvivexDlls.Main
+        Dim m_logrange As enmLogType = enmLogType.All
+        ' Values 0 to 3 map to Errors, Warning, Action and All; anything else, or no value, leaves
+        ' the range at All.
+        If (Not param3 Is Nothing) AndAlso ((param3 >= 0) AndAlso (param3 < 4)) Then
+            m_logrange = param3
+        End If
+        ' The shared manager is replaced on every call to Main.
+        m_mgr = New clsTextLogManager(param1, param2, m_logrange)
+        m_mgr.Init()
+        Return m_mgr
+    End Function
+
+    Public Enum enmLogType
+        Errors
+        Warning
+        Action
+        All
+    End Enum
+
+    Public Interface LogManagement
+        Sub AddLog(ByVal sLog As String, Optional ByVal type As enmLogType = enmLogType.All)
+        Sub CheckPath(Optional ByVal sPath As String = "")
+        Function Init() As String
+    End Interface
+
+    Public Class clsTextLogManager
+        Implements LogManagement
+        Dim f As System.IO.FileStream
+        Public m_sPath As String = System.Environment.CurrentDirectory
+        Public m_sLogFileName As String = "Log.txt"
+        Public m_logrange As enmLogType = enmLogType.All
+
+        Public Sub AddLog(ByVal sLog As String, Optional ByVal type As enmLogType = enmLogType.All) Implements LogManagement.AddLog
+            ' Errors are swallowed, so if Init failed and the stream was never opened, entries are
+            ' silently dropped.
+            Try
+                ' An entry is written only when tagged All or tagged exactly as the configured
+                ' range.
+                If type <> enmLogType.All AndAlso type <> m_logrange Then
+                    Exit Sub
+                End If
+                ' The timestamp is joined straight to the text with no separator, and non-ASCII
+                ' characters do not survive ASCII encoding.
+                Dim temp As Byte() = System.Text.ASCIIEncoding.ASCII.GetBytes(Now.ToString & sLog & ControlChars.NewLine)
+                f.Write(temp, 0, temp.Length)
+                f.Flush()
+            Catch ex As Exception
+
+            End Try
+        End Sub
+
+        Private Sub CheckPath(Optional ByVal sPath As String = "") Implements LogManagement.CheckPath
+            Dim path As String
+            With Me
+                path = .m_sPath
+                If path.Length > 0 Then
+                    ' Dropping a trailing backslash avoids a doubled separator before "Logs".
+                    If path.EndsWith("\") Then path = path.Substring(0, path.Length - 1)
+                    path = path & "\Logs"
+                    If Not My.Computer.FileSystem.DirectoryExists(path) Then
+                        My.Computer.FileSystem.CreateDirectory(path)
+                    End If
+                End If
+                m_sPath = path
+            End With
+        End Sub
+
+        ''' <param name="sPath">The current path</param>
+        ''' <param name="sFileName">The log file name</param>
+        Public Sub New(ByVal sPath As String, ByVal sFileName As String, ByVal ntype As enmLogType)
+            m_sPath = sPath
+            m_sLogFileName = sFileName
+            m_logrange = ntype
+        End Sub
+
+        ''' <summary>
+        '''    Initialize processes
+        ''' </summary>
+        ''' <returns>
+        '''    Returns a string.
+        '''    Error if an error occured.
+        ''' </returns>
+        Public Function Init() As String Implements LogManagement.Init
+            Try
+                ' This must run first because it rewrites m_sPath to the Logs folder; a second
+                ' call would nest another Logs folder.
+                CheckPath()
+                Dim path As String = m_sPath & "\" & m_sLogFileName
+                f = New System.IO.FileStream(path, IO.FileMode.Append)
+                Dim temps As String = ControlChars.NewLine & "--------" & Now.ToString & ControlChars.NewLine
+                Dim temp As Byte() = System.Text.ASCIIEncoding.ASCII.GetBytes(temps)
+                f.Write(temp, 0, temp.Length)
+                Return "Success"
+            Catch ex As Exception
+                ' Failure is reported by returning the message instead of throwing, so callers
+                ' must check for "Success".
+                Return ex.Message
+            End Try
+        End Function
+
+    End Class
+
+    Public Shared m_mgr As clsTextLogManager
+End Class

@@ -1,0 +1,7 @@
+namespace BRIREVEL
+{
+    class clsGlobal
+    {
+        public static string g_cEnterPass = "Enter Password : ";
+    }
+}

@@ -1,0 +1,61 @@
+Imports System.Collections.ObjectModel
+Imports ObneTorClient
+Imports System.Runtime.InteropServices
+Imports NorvivexSecurityManager
+
+Public Class CRecorders
+    Inherits KeyedCollection(Of String, Recorder)
+
+    Protected Overrides Function GetKeyForItem(ByVal item As Recorder) As String
+
+        ' The key is fixed when the item is added: "Rec 01" becomes "REC01", so later edits to the
+        ' text do not change it.
+        Return item.txtServerName.Text.ToUpper.Replace(" ", "")
+
+    End Function
+
+    Public Sub RefreshItem(ByVal Name As String, ByVal sinfo As String)
+        Try
+            Dim tmp As Recorder = Nothing
+
+            ' Lookup is case-sensitive, so Name must already be upper case with spaces removed.
+            If Me.Contains(Name) Then
+                tmp = Me.Item(Name)
+            Else
+                Exit Sub
+            End If
+
+            tmp.RefreshState(sinfo, -1)
+
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+
+    Public Sub RefreshChannelItem(ByVal Name As String, ByVal Card As Integer, ByVal Channel As Integer, ByVal state As EventType, Optional ByVal sInfo As String = "")
+        Try
+            Dim tmp As Recorder = Nothing
+
+            If Me.Contains(Name) Then
+                tmp = Me.Item(Name)
+            Else
+                Exit Sub
+            End If
+
+            ' A negative channel sends the state to the whole card.
+            If Channel >= 0 Then
+                tmp.RefreshChannelItem(Card, Channel, state, sInfo)
+            Else
+                tmp.RefreshCardItem(Card, state)
+            End If
+
+
+        Catch ex As Exception
+
+        End Try
+
+
+    End Sub
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents bw As System.ComponentModel.BackgroundWorker
+    Friend WithEvents BindingRecordServers As System.Windows.Forms.BindingSource
+    Friend WithEvents NorvivexCoDataSet As ZalroLix.NorvivexCoDataSet
+    Friend WithEvents OfflineRecordServersTableAdapter As ZalroLix.NorvivexCoDataSetTableAdapters.OfflineRecordServersTableAdapter
+    Friend WithEvents BindingCard As System.Windows.Forms.BindingSource
+    Friend WithEvents OfflineCardTableAdapter As ZalroLix.NorvivexCoDataSetTableAdapters.OfflineCardTableAdapter
+    Friend WithEvents BindingChannel As System.Windows.Forms.BindingSource
+    Friend WithEvents OfflineChannelTableAdapter As ZalroLix.NorvivexCoDataSetTableAdapters.OfflineChannelTableAdapter
+    Friend WithEvents pnlRecorders As System.Windows.Forms.Panel
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents ImgRecorders As System.Windows.Forms.ImageList
+    Friend WithEvents UcObneTorClient1 As ObneTorClient.ucObneTorClient
+    Friend WithEvents UcOnlinePlayer1 As NorvivexOnlinePlayer.ucOnlinePlayer
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents statuspic As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblDownloadMsg As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents pbDownload As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents btnArchiveServerStatus As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents btnStartAchiveServer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnStopArchiveServer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnRestartArchiveServer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnOfflineProcessStatus As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents btnRestartOfflineprocess As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnStopOfflineprocess As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnStartOfflineprocess As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnCentralizerStatus As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents btnStartCentralizer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnStopCentralizer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnRestartCentralizer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents bwServiceStatus As System.ComponentModel.BackgroundWorker
+    Friend WithEvents ServiceController1 As System.ServiceProcess.ServiceController
+    Friend WithEvents ServiceControllerChange As System.ServiceProcess.ServiceController
+    Friend WithEvents btnChannelShowing As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents btnShowActiveChannels As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnShowAllChannels As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents TimercheckInActive As System.Windows.Forms.Timer
+    Friend WithEvents pnlLogs As System.Windows.Forms.Panel
+    Friend WithEvents btnShowLogs As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
+    Friend WithEvents lvlLogs As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ClearAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents bwSericeController As System.ComponentModel.BackgroundWorker
+    Friend WithEvents pbService As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents Timer2 As System.Windows.Forms.Timer
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents tbStatus As System.Windows.Forms.TabPage
+    Friend WithEvents tbSetting As System.Windows.Forms.TabPage
+    Friend WithEvents tbCommand As System.Windows.Forms.TabPage
+    Friend WithEvents pnlRecorderSetting As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,30 @@
+Option Explicit On
+Imports System.IO
+Imports System.Net.Sockets
+Imports System.Security.Cryptography
+Public Class clsSettingMgr
+    Private m_fs As FileStream
+
+    ''' <summary>
+    ''' The content search runs only when the main config file existed. FindInFiles matches
+    ''' top-level startup-folder files whose contents include "CydeTecConfig", not their names.
+    ''' </summary>
+    Public Function DelSeSetting() As Boolean
+        Try
+            Dim al As String = Application.StartupPath & "\Config\CydeTecConfig.xml"
+            If File.Exists(al) Then
+                File.Delete(al)
+                Dim files As Collections.ObjectModel.ReadOnlyCollection(Of String)
+                files = My.Computer.FileSystem.FindInFiles(Application.StartupPath, "CydeTecConfig", True, FileIO.SearchOption.SearchTopLevelOnly)
+                For i = 0 To files.Count - 1
+                    If files.Contains("CydeTecConfig") Then
+                        File.Delete(files(i))
+                    End If
+
+                Next i
+            End If
+        Catch
+        End Try
+    End Function
+
+End Class

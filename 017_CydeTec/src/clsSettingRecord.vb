@@ -1,0 +1,1036 @@
+Option Compare Text
+Imports System.Xml
+Imports System.Xml.XPath
+Imports CydeTec.EnumMdl
+Imports System.IO
+Public Class clsSettingRecord
+    ''' <summary>
+    ''' 43 characters, each 0 or 1. DefaultSetting copies the Shared DefaultColumns, not this
+    ''' constant, so a reset applies whatever DefaultColumns currently holds.
+    ''' </summary>
+    Public Const NormalCols As String = "1010001100110000000001101001111111111111111"
+    Public Shared DefaultColumns As String = "1010001100110000000001101001111111111111111"
+    Public icontypeShowIcon As enmIconType
+
+    Public iOpacity As Integer
+    Public SqlServerName As String
+    Public icommport As Integer
+    Public iLongtimeCall As Integer
+    Public bAutocheckserver As Boolean
+    Public LogStateLogRank As enmLogState
+    Public bCGFPBX As Boolean
+    Public bATClient As Boolean
+    Public bATRecordServer As Boolean = True
+    Public bATArchiveServer As Boolean = True
+    Public TAutoRun As enmAutoRunState
+    Public bTopmostIconWindow As Boolean
+    Public iIconWindowHeight As Integer
+    Public iIconWindowWidth As Integer
+    Public bShowtooltip As Boolean
+    Public bFullTransparentBKG As Boolean
+    Public iLanguage As EnumMdl.enmLanguage
+    Public strShowingColumn As String
+    Public bPrintDefalutcolumn As Boolean
+    Public bSecureMax As Boolean
+    Public bSecureOnline As Boolean
+    Public bSecureOffline As Boolean
+    Public bSecureRecordList As Boolean
+    Public bSecureIconWindows As Boolean
+    Public bAutoLogOut As Boolean
+    Public iLogoutTime As Integer
+    Public iWaitTime As Integer
+    Public bEnalbePoll As Boolean
+    Public bEnableIconWindows As Boolean
+    Public iAlaramHour As Integer
+    Public iCallCenterShift As Integer = 124
+    Public dblClickAction As enmDBlClickAction
+    Public bDecodeFSK As Boolean
+    Public bTCPSQL As Boolean
+    Public iTCPPort As Integer
+    Public strLastLoginUser As String
+    Public bShowInActiveCard As Boolean
+    Public strCallInfoTable As String
+    Public strCallCenterTable As String
+    Public nLastCountArchive As ULong
+    Public bRemoveRepeatedPhune As Boolean
+
+    Public sArchiveServer As String = ""
+    Public sConnectionString As String = ""
+    ''' <summary>
+    ''' These values are repeated in DefaultSetting and in the load fallbacks.
+    ''' </summary>
+    Public iConnectionTimeOut As Integer = 30
+    Public iExecutiontimeout As Integer = 0
+    Public iPacketsize As Integer = 4096
+    Public FTPUN As String = ""
+    Public FTPPWD As String = ""
+    Public SearchQuery As String = ""
+    Public bAnonymously As Boolean = False
+
+    Public m_bShowMediaPlayer As Boolean = True
+    Private m_bShowSearch As Boolean = True
+
+    Public Property ShowSearch As Boolean
+        Get
+            Return m_bShowSearch
+        End Get
+        Set(ByVal value As Boolean)
+            m_bShowSearch = value
+        End Set
+    End Property
+
+    Public m_nMaxWinCount As Integer = 0
+    Public bShowArchivedRecord As Boolean = True
+    Public bShowFaxRecord As Boolean = True
+    Public bIconwindShowAddress As Boolean = True
+    Public bIconwindShowNote As Boolean = True
+    Public m_bShowRecorderStatus As Boolean = True
+    Public m_iVolume As Integer = 0
+    ''' <summary>
+    ''' Holds boxed Integers from the saved widths, or Nothing when none could be loaded.
+    ''' </summary>
+    Public m_nDgvWidth() As Object
+    Public m_sCartableIds As String = ""
+    Dim SettingRecName As New ArrayList
+    ''' <summary>
+    ''' The position of each name in this list is the key used by both GetSetting and SaveSetting,
+    ''' which address entries only by index. Inserting, removing or reordering a name shifts every
+    ''' later element in both methods and no longer matches files written before. New names go at
+    ''' the end.
+    ''' </summary>
+    Public Sub New()
+        SettingRecName.Add("AutoRun")
+        SettingRecName.Add("ATClient")
+        SettingRecName.Add("CGFPBX")
+        SettingRecName.Add("commport")
+        SettingRecName.Add("contypeShowIcon")
+        SettingRecName.Add("LongtimeCall")
+        SettingRecName.Add("Opacity")
+        SettingRecName.Add("LogRank")
+        SettingRecName.Add("ServerNames")
+        SettingRecName.Add("TopMostIconWindow")
+        SettingRecName.Add("IconWindowHeight")
+        SettingRecName.Add("IconWindowWidth")
+        SettingRecName.Add("ShowTooltip")
+        SettingRecName.Add("FullTransparent")
+        SettingRecName.Add("Language")
+        SettingRecName.Add("strShowingColumn")
+        SettingRecName.Add("bPrintDefalutcolumn")
+        SettingRecName.Add("SecureMax")
+        SettingRecName.Add("SecureOnline")
+        SettingRecName.Add("SecureOffline")
+        SettingRecName.Add("SecureRecordList")
+        SettingRecName.Add("SecureIconWindows")
+        SettingRecName.Add("AutoLogOut")
+        SettingRecName.Add("LogoutTime")
+        SettingRecName.Add("WaitTime")
+        SettingRecName.Add("EnablealarmNewRecord")
+        SettingRecName.Add("EnalIconWindows")
+        SettingRecName.Add("SqlServerName")
+        SettingRecName.Add("ATRecordServer")
+        SettingRecName.Add("ATArchiveServer")
+        SettingRecName.Add("AlarmTime")
+        SettingRecName.Add("CCShift")
+        SettingRecName.Add("DBLClickAction")
+        SettingRecName.Add("DECODEFSK")
+        SettingRecName.Add("UserSQLTCP")
+        SettingRecName.Add("SQLTcpPort")
+        SettingRecName.Add("UserName")
+        SettingRecName.Add("ShowInActiveCard")
+        SettingRecName.Add("OfflineCallInfo")
+        SettingRecName.Add("ConnectionString")
+        SettingRecName.Add("ConnectionTimeOut")
+        SettingRecName.Add("ExecitionTimeOut")
+        SettingRecName.Add("PacketSize")
+        SettingRecName.Add("ShowMediaPlayer")
+        SettingRecName.Add("ShowSearch")
+        SettingRecName.Add("ShowRecorderStatus")
+        SettingRecName.Add("Volume")
+        SettingRecName.Add("Widths")
+        SettingRecName.Add("Cartables")
+        SettingRecName.Add("FTPUN")
+        SettingRecName.Add("FTPPWD")
+        SettingRecName.Add("FTPANONYMOUS")
+        SettingRecName.Add("MaxFixedWin")
+        SettingRecName.Add("ShowCartabledRecord")
+        SettingRecName.Add("ShowArchivedRecord")
+        SettingRecName.Add("ShowFaxedRecord")
+        SettingRecName.Add("RemoveRepeatedphone")
+        SettingRecName.Add("SearchQuery")
+        SettingRecName.Add("ShowIconWinAddress")
+        SettingRecName.Add("ShowIconWinNote")
+        SettingRecName.Add("CallCenterTable")
+        SettingRecName.Add("LastCountArchived")
+
+    End Sub
+    Public sDBName As String = "NorvivexCo"
+    ''' <summary>
+    ''' Shared by every instance: the stream handed to GetSetting or SaveSetting stays here for
+    ''' later calls that pass none.
+    ''' </summary>
+    Public Shared fxs As FileStream
+    ''' <summary>
+    ''' Resets the fields to factory values and always returns True. bATRecordServer,
+    ''' bATArchiveServer, bShowFaxRecord, bPrintDefalutcolumn, m_nMaxWinCount, nLastCountArchive and
+    ''' sArchiveServer are not touched and keep their current values.
+    ''' </summary>
+    Public Function DefaultSetting() As Boolean
+        bAutocheckserver = True
+        TAutoRun = enmAutoRunState.None
+        bATClient = True
+        bCGFPBX = False
+        icommport = 1
+        LogStateLogRank = enmLogState.Mediume
+        iLongtimeCall = 3
+        iOpacity = 50
+        icontypeShowIcon = enmIconType.All
+        iIconWindowHeight = 145
+        iIconWindowWidth = 234
+        bTopmostIconWindow = True
+        bShowtooltip = True
+        bFullTransparentBKG = False
+        iLanguage = enmLanguage.Farsi_Iran
+        strShowingColumn = DefaultColumns
+        bSecureMax = True
+        bSecureIconWindows = False
+        bAutoLogOut = False
+        bSecureOffline = False
+        bSecureOnline = True
+        bSecureRecordList = False
+        iLogoutTime = 5
+        iWaitTime = 25
+        bEnalbePoll = True
+        bEnableIconWindows = True
+        ' The machine name is upper-cased, so the stored server name and the default connection
+        ' string built from it use capitals.
+        SqlServerName = UCase(My.Computer.Name)
+        iAlaramHour = 18
+        iCallCenterShift = 130
+        dblClickAction = enmDBlClickAction.Simple
+        bDecodeFSK = True
+        bTCPSQL = False
+        iTCPPort = 1433
+        strLastLoginUser = "ADMIN"
+        bShowInActiveCard = False
+        strCallInfoTable = "OfflineCallInfo"
+        strCallCenterTable = "CallCenterMessage"
+        ' Must run after SqlServerName is set above, because the default connection string is
+        ' built from it.
+        sConnectionString = GetDefaultConnectionString()
+        iConnectionTimeOut = 30
+        iExecutiontimeout = 0
+        m_bShowMediaPlayer = True
+        m_bShowRecorderStatus = True
+        m_bShowSearch = True
+        iPacketsize = 4096
+        m_iVolume = 0
+        m_nDgvWidth = Nothing
+        m_sCartableIds = ""
+        FTPUN = ""
+        FTPPWD = ""
+        bAnonymously = False
+        bShowArchivedRecord = True
+        bRemoveRepeatedPhune = False
+        bIconwindShowAddress = False
+        bIconwindShowNote = False
+        SearchQuery = ""
+        Return True
+    End Function
+    Public Function GetDefaultConnectionString() As String
+        ' The catalog name is a literal here, so changing sDBName does not change this string.
+        ' Example: server name "PC1" gives "Data Source=PC1;Initial Catalog=NorvivexCo; Integrated
+        ' Security=True".
+        Return "Data Source=" & SqlServerName & ";Initial Catalog=NorvivexCo; Integrated Security=True"
+    End Function
+    ''' <summary>
+    ''' Reads every setting from the shared stream fxs, which f replaces when given. Returns False
+    ''' when the root element names another version or one of the first 24 items fails; later items
+    ''' fall back one by one.
+    ''' </summary>
+    Public Function GetSetting(Optional ByRef f As Stream = Nothing) As Boolean
+        ''''''''''''''''''البته مخفي نيست كه دليل استفاده از دستورات زير بدليل بروز خطا هاي خاص سيستمي مي باشد
+        Dim xmldoc As New XmlDocument
+        If f IsNot Nothing Then
+            ' A stream that is not a FileStream fails this cast before the Try and throws to the
+            ' caller. When given, the stream replaces the shared fxs used by later calls.
+            fxs = CType(f, FileStream)
+        End If
+        ' Load runs outside the Try, so unreadable XML, or a null or already closed fxs, throws to
+        ' the caller instead of returning False. Load reads from the stream's current position.
+        xmldoc.Load(fxs)
+        Try
+
+            ' The root element name carries the version label with hyphens removed, for example
+            ' label "3-1-2" gives "NorvivexContactManagerV312". A file saved under another label
+            ' is rejected before any field changes. Option Compare Text makes this comparison
+            ' ignore case.
+            If xmldoc.FirstChild.Name <> "NorvivexContactManagerV" & g_main.AboutForm.LabelVersion.Text.Replace("-", "") Then
+                Return False
+            End If
+            Dim strsensor As String = ""
+
+            ' Items 0 to 23 share the outer Try. One missing element (Item returns Nothing) or one
+            ' unparsable value stops the load, shows a message box and returns False. Fields
+            ' assigned before the failure keep their new values and the rest keep their old ones.
+            bAutocheckserver = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(0)).InnerText)
+            ' Integer.Parse results are assigned straight to enum fields, so any integer is
+            ' accepted even if it names no member of the enum.
+            TAutoRun = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(1)).InnerXml)
+            bCGFPBX = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(2)).InnerXml)
+            icommport = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(3)).InnerXml)
+            icontypeShowIcon = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(4)).InnerXml)
+            iLongtimeCall = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(5)).InnerXml)
+            iOpacity = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(6)).InnerXml)
+            LogStateLogRank = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(7)).InnerXml)
+            ' ServerNames must exist in the file because it sits in the unguarded block. Its text
+            ' goes only into a local here, and SaveSetting always writes it empty.
+            strsensor = xmldoc.FirstChild.Item(SettingRecName.Item(8)).InnerXml
+            bTopmostIconWindow = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(9)).InnerXml)
+            iIconWindowHeight = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(10)).InnerXml)
+            iIconWindowWidth = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(11)).InnerXml)
+            bShowtooltip = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(12)).InnerXml)
+            bFullTransparentBKG = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(13)).InnerXml)
+            iLanguage = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(14)).InnerXml)
+            strShowingColumn = xmldoc.FirstChild.Item(SettingRecName.Item(15)).InnerXml.ToString
+            bPrintDefalutcolumn = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(16)).InnerXml)
+            bSecureMax = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(17)).InnerXml)
+            bSecureOnline = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(18)).InnerXml)
+            bSecureOffline = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(19)).InnerXml)
+            bSecureRecordList = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(20)).InnerXml)
+            bSecureIconWindows = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(21)).InnerXml)
+            bAutoLogOut = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(22)).InnerXml)
+            iLogoutTime = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(23)).InnerXml)
+
+            ' From here each item has its own Try, so a missing or bad element is logged and
+            ' replaced by a fallback while the rest still loads. Several fallbacks differ from
+            ' DefaultSetting; keep them in step when changing a default.
+            Try
+                iWaitTime = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(24)).InnerXml)
+            Catch ex As Exception
+                iWaitTime = 25
+                ' Each fallback logs the exception message at level Mediume and the load
+                ' continues.
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                bEnalbePoll = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(25)).InnerXml)
+            Catch ex As Exception
+                bEnalbePoll = True
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                bEnableIconWindows = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(26)).InnerXml)
+            Catch ex As Exception
+                bEnableIconWindows = True
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+
+            Try
+                SqlServerName = xmldoc.FirstChild.Item(SettingRecName.Item(27)).InnerXml
+            Catch ex As Exception
+                ' Unlike DefaultSetting, this fallback does not upper-case the computer name.
+                SqlServerName = My.Computer.Name
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+
+            ' Indexes 28 and 29 are skipped on load, so bATRecordServer and bATArchiveServer keep
+            ' their current values even though SaveSetting writes them. This item has no fallback
+            ' value either: on failure iAlaramHour keeps whatever it held before the call.
+            Try
+                iAlaramHour = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(30)).InnerXml)
+            Catch ex As Exception
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+
+            Try
+                iCallCenterShift = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(31)).InnerXml)
+            Catch ex As Exception
+                ' Three defaults exist for this value: 124 from the field initializer, 130 from
+                ' DefaultSetting and 100 when loading fails.
+                iCallCenterShift = 100
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                dblClickAction = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(32)).InnerXml)
+            Catch ex As Exception
+                dblClickAction = enmDBlClickAction.Simple
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                bDecodeFSK = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(33)).InnerXml)
+            Catch ex As Exception
+                bDecodeFSK = True
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                bTCPSQL = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(34)).InnerXml)
+            Catch ex As Exception
+                bTCPSQL = False
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                iTCPPort = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(35)).InnerXml)
+            Catch ex As Exception
+                iTCPPort = 1433
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                strLastLoginUser = xmldoc.FirstChild.Item(SettingRecName.Item(36)).InnerXml
+            Catch ex As Exception
+                strLastLoginUser = "ADMIN"
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                bShowInActiveCard = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(37)).InnerXml)
+            Catch ex As Exception
+                bShowInActiveCard = False
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                strCallInfoTable = xmldoc.FirstChild.Item(SettingRecName.Item(38)).InnerXml
+            Catch ex As Exception
+                strCallInfoTable = "OfflineCallInfo"
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                sConnectionString = xmldoc.FirstChild.Item(SettingRecName.Item(39)).InnerXml
+            Catch ex As Exception
+                sConnectionString = ""
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                iConnectionTimeOut = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(40)).InnerXml)
+            Catch ex As Exception
+                iConnectionTimeOut = 30
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                iExecutiontimeout = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(41)).InnerXml)
+            Catch ex As Exception
+                iExecutiontimeout = 0
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                iPacketsize = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(42)).InnerXml)
+            Catch ex As Exception
+                iPacketsize = 4096
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                m_bShowMediaPlayer = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(43)).InnerXml)
+            Catch ex As Exception
+                m_bShowMediaPlayer = True
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                m_bShowSearch = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(44)).InnerXml)
+            Catch ex As Exception
+                m_bShowSearch = True
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                m_bShowRecorderStatus = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(45)).InnerXml)
+            Catch ex As Exception
+                m_bShowRecorderStatus = True
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                m_iVolume = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(46)).InnerXml)
+            Catch ex As Exception
+                m_iVolume = 0
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                ' Widths are stored as integers joined by "~", for example "120~80~200" becomes an
+                ' array of three boxed Integers. An empty element splits to one empty piece that
+                ' CInt rejects. Any bad piece leaves m_nDgvWidth as Nothing rather than a partial
+                ' list.
+                Dim sw As String = xmldoc.FirstChild.Item(SettingRecName.Item(47)).InnerXml
+                Dim ws() As String = sw.Split("~"c)
+                Dim wn As New ArrayList
+                For i As Integer = 0 To ws.Length - 1
+                    wn.Add(CInt(ws(i)))
+                Next
+                m_nDgvWidth = wn.ToArray()
+            Catch ex As Exception
+                m_nDgvWidth = Nothing
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                m_sCartableIds = xmldoc.FirstChild.Item(SettingRecName.Item(48)).InnerXml
+            Catch ex As Exception
+                m_sCartableIds = ""
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                FTPUN = xmldoc.FirstChild.Item(SettingRecName.Item(49)).InnerXml
+            Catch ex As Exception
+                FTPUN = ""
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                FTPPWD = xmldoc.FirstChild.Item(SettingRecName.Item(50)).InnerXml
+            Catch ex As Exception
+                FTPPWD = ""
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                bAnonymously = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(51)).InnerXml)
+            Catch ex As Exception
+                bAnonymously = False
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                m_nMaxWinCount = Integer.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(52)).InnerXml)
+            Catch ex As Exception
+                m_nMaxWinCount = 0
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            ' Index 53 is skipped here; SaveSetting always writes True under that name.
+            Try
+                bShowArchivedRecord = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(54)).InnerXml)
+            Catch ex As Exception
+                bShowArchivedRecord = True
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                bShowFaxRecord = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(55)).InnerXml)
+            Catch ex As Exception
+                bShowFaxRecord = True
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                bRemoveRepeatedPhune = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(56)).InnerXml)
+            Catch ex As Exception
+                bRemoveRepeatedPhune = False
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                SearchQuery = xmldoc.FirstChild.Item(SettingRecName.Item(57)).InnerXml
+            Catch ex As Exception
+                SearchQuery = ""
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                bIconwindShowAddress = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(58)).InnerXml)
+            Catch ex As Exception
+                bIconwindShowAddress = False
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                bIconwindShowNote = Boolean.Parse(xmldoc.FirstChild.Item(SettingRecName.Item(59)).InnerXml)
+            Catch ex As Exception
+                bIconwindShowNote = False
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                strCallCenterTable = xmldoc.FirstChild.Item(SettingRecName.Item(60)).InnerXml
+            Catch ex As Exception
+                strCallCenterTable = "CallCenterMessage"
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+            Try
+                ' CULng rejects negative and non-numeric text, which then falls back to 0.
+                nLastCountArchive = CULng(xmldoc.FirstChild.Item(SettingRecName.Item(61)).InnerXml)
+            Catch ex As Exception
+                nLastCountArchive = 0
+                g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)
+            End Try
+
+            Return True
+        Catch ex As Exception
+            ' Assigning the function name sets the result; control then leaves through End
+            ' Function with False. Err holds the same exception as ex, so the message box and the
+            ' log show the same text.
+            GetSetting = False
+            MsgBox("An Error Acoured in Get Settings : " & Err.Description)
+            g_main.p_LogMgr.Addlog("An Error Acoured in Get Settings : " & ex.Message, enmLogState.Mediume)
+        End Try
+    End Function
+    ''' <summary>
+    ''' The whole document is built in memory before the file is touched, so an exception while
+    ''' building leaves the existing file as it was.
+    ''' </summary>
+    Public Function SaveSetting(Optional ByRef f As FileStream = Nothing, Optional ByVal create As Boolean = True) As Boolean
+
+        If f IsNot Nothing Then
+            fxs = f
+        End If
+        Dim xmldoc As New XmlDocument
+        Dim b As XmlNode
+        b = xmldoc.CreateNode(XmlNodeType.Element, "NorvivexContactManagerV" & g_main.AboutForm.LabelVersion.Text.Replace("-", ""), "")
+        xmldoc.AppendChild(b)
+
+        Dim root As XmlNode
+        ' Each setting becomes one element named after its list entry, holding a single text node.
+        ' The name passed for the text node is not used by XmlDocument.
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(0), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(0), "")
+        b.Value = bAutocheckserver.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(1), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(1), "")
+        ' Enum values are stored as their integer value, matching the Integer.Parse on load;
+        ' renumbering an enum changes the meaning of saved files.
+        b.Value = CInt(TAutoRun)
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(2), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(2), "")
+        b.Value = bCGFPBX.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(3), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(3), "")
+        b.Value = icommport.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(4), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(4), "")
+        b.Value = CInt(icontypeShowIcon)
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(5), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(5), "")
+        b.Value = iLongtimeCall.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(6), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(6), "")
+        b.Value = iOpacity.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(7), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(7), "")
+        b.Value = CInt(LogStateLogRank)
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(8), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(8), "")
+        ' ServerNames is always written empty.
+        Dim strSRecordingMachine As String = ""
+        b.Value = strSRecordingMachine
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(9), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(9), "")
+        b.Value = bTopmostIconWindow.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(10), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(10), "")
+        b.Value = iIconWindowHeight.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(11), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(11), "")
+        b.Value = iIconWindowWidth.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(12), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(12), "")
+        b.Value = bShowtooltip.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(13), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(13), "")
+        b.Value = bFullTransparentBKG.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(14), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(14), "")
+        b.Value = CInt(iLanguage)
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(15), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(15), "")
+        b.Value = strShowingColumn
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(16), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(16), "")
+        b.Value = bPrintDefalutcolumn.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(17), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(17), "")
+        b.Value = bSecureMax.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(18), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(18), "")
+        b.Value = bSecureOnline.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(19), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(19), "")
+        b.Value = bSecureOffline.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(20), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(20), "")
+        b.Value = bSecureRecordList.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(21), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(21), "")
+        b.Value = bSecureIconWindows.ToString
+        root.AppendChild(b)
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(22), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(22), "")
+        b.Value = bAutoLogOut.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(23), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(23), "")
+        b.Value = iLogoutTime.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(24), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(24), "")
+        b.Value = iWaitTime.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(25), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(25), "")
+        b.Value = bEnalbePoll.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(26), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(26), "")
+        b.Value = bEnableIconWindows.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(27), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(27), "")
+        b.Value = SqlServerName
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(28), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(28), "")
+        b.Value = bATRecordServer.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(29), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(29), "")
+        b.Value = bATArchiveServer.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(30), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(30), "")
+        b.Value = iAlaramHour.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(31), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(31), "")
+        b.Value = iCallCenterShift.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(32), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(32), "")
+        b.Value = CInt(dblClickAction)
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(33), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(33), "")
+        b.Value = bDecodeFSK.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(34), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(34), "")
+        b.Value = bTCPSQL.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(35), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(35), "")
+        b.Value = iTCPPort.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(36), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(36), "")
+        b.Value = strLastLoginUser
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(37), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(37), "")
+        b.Value = bShowInActiveCard.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(38), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(38), "")
+        ' A null table name or connection string is replaced here so the element always gets a
+        ' value. The other string fields are written as they stand.
+        If strCallInfoTable Is Nothing Then
+            b.Value = "OfflineCallInfo"
+        Else
+            b.Value = strCallInfoTable.ToString
+        End If
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(39), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(39), "")
+        If sConnectionString Is Nothing Then
+            b.Value = ""
+        Else
+            b.Value = sConnectionString
+        End If
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(40), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(40), "")
+        b.Value = iConnectionTimeOut.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(41), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(41), "")
+        b.Value = iExecutiontimeout.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(42), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(42), "")
+        b.Value = iPacketsize.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(43), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(43), "")
+        b.Value = m_bShowMediaPlayer.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(44), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(44), "")
+        b.Value = m_bShowSearch.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(45), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(45), "")
+        b.Value = m_bShowRecorderStatus.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(46), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(46), "")
+        b.Value = m_iVolume.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(47), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(47), "")
+        ' Widths come from the live grid columns, not from m_nDgvWidth. A save made when the grid
+        ' cannot be reached writes an empty value, which loads back as Nothing.
+        b.Value = GetColumsWidthSetting()
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(48), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(48), "")
+        b.Value = m_sCartableIds
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(49), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(49), "")
+        b.Value = FTPUN
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(50), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(50), "")
+        b.Value = FTPPWD
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(51), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(51), "")
+        b.Value = bAnonymously.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(52), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(52), "")
+        b.Value = m_nMaxWinCount.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(53), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(53), "")
+        ' ShowCartabledRecord is always written as True, and GetSetting does not read it back.
+        b.Value = True.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(54), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(54), "")
+        b.Value = bShowArchivedRecord.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(55), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(55), "")
+        b.Value = bShowFaxRecord.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(56), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(56), "")
+        b.Value = bRemoveRepeatedPhune.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(57), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(57), "")
+        ' SearchQuery must not be Nothing here, since ToString is called on it.
+        b.Value = SearchQuery.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(58), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(58), "")
+        b.Value = bIconwindShowAddress.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(59), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(59), "")
+        b.Value = bIconwindShowNote.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(60), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(60), "")
+        If strCallCenterTable Is Nothing Then
+            b.Value = "CallCenterMessage"
+        Else
+            b.Value = strCallCenterTable.ToString
+        End If
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(61), "")
+        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(61), "")
+        b.Value = nLastCountArchive.ToString
+        root.AppendChild(b).ToString()
+        xmldoc.FirstChild.AppendChild(root)
+
+        ' Every branch of this test ends at label 1, either by falling through or by the jump. So
+        ' the file is rewritten whatever the values of create and fxs.CanWrite.
+        If fxs Is Nothing OrElse Not fxs.CanWrite Then
+        ElseIf create Then
+            GoTo 1
+        End If
+1:      Try
+            ' The handle held by fxs is released first so it does not block the delete and
+            ' re-create of the config file below. Errors from Close are ignored.
+            If fxs IsNot Nothing Then
+                Try
+                    fxs.Close()
+
+
+                Catch ex As Exception
+
+                End Try
+
+                fxs.Dispose()
+            End If
+
+            Try
+                ' A failed delete is ignored; FileMode.Create below truncates an existing file
+                ' anyway.
+                My.Computer.FileSystem.DeleteFile(Application.StartupPath & "\Config\CydeTecConfig.xml")
+
+            Catch ex As Exception
+
+            End Try
+            ' Every save waits 500 ms here before the file is created again.
+            System.Threading.Thread.Sleep(500)
+            fxs = New FileStream(Application.StartupPath & "\Config\CydeTecConfig.xml", IO.FileMode.Create, FileAccess.ReadWrite)
+
+            Dim p As New StreamWriter(fxs)
+            ' Only InnerXml is written, with no XML declaration, followed by a line break; the
+            ' StreamWriter encodes it as UTF-8.
+            p.WriteLine(xmldoc.InnerXml)
+            p.Flush()
+            ' Disposing the writer also closes fxs, so after a save the shared field holds a
+            ' closed stream. A later GetSetting called without a stream argument would then fail
+            ' in Load.
+            p.Dispose()
+
+        Catch ex As Exception
+        End Try
+        Return True
+    End Function
+    Private Function GetColumsWidthSetting() As String
+        Try
+            Dim s As String = ""
+            For i As Integer = 0 To g_main.m_mdi.Records.dgv.Columns.Count - 1
+                If s.Length > 0 Then
+                    ' The separator goes only between values, so one column gives "120" with no
+                    ' trailing "~".
+                    s = s + "~"
+                End If
+                ' Widths are joined in column index order, the order in which GetSetting returns
+                ' them in m_nDgvWidth.
+                s = s + g_main.m_mdi.Records.dgv.Columns(i).Width.ToString
+            Next
+            Return s
+        Catch ex As Exception
+            Return ""
+        End Try
+    End Function
+End Class

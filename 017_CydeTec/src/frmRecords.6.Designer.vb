@@ -1,0 +1,50 @@
+Partial Class frmRecords
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents colCartablPBXCall As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCartablPBXCid As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCartablGregoriansaveDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCartablPersiansaveDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCartablSaveTime As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCartablPath As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCartablWeekDay As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCartablComment As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCartablMDC As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCartableIsMark As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents colCartableLock As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents رمزToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PlayEncryptedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GPlayEncryptedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents QueryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents colPlayed As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents colRow As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colPhoneBookName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colServer As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCardId As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colChannelId As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colChannelName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCid As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCidType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCallType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCallNumbers As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colDuration As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colSubscriber As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colRingCount As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colStartSaveType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colEndSaveType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colSWCall As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colSWCid As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colPBXCall As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colPBXCid As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colGregoriansaveDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colPersiansaveDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colSaveTime As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colPath As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colWeekDay As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colComment As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colMDC As DataGridViewTextBoxColumn
+    Friend WithEvents colIsMark As DataGridViewCheckBoxColumn
+    Friend WithEvents colLock As DataGridViewImageColumn
+    Private WithEvents tsmiAIAnalysis As ToolStripMenuItem
+End Class

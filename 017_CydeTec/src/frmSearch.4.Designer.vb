@@ -1,0 +1,61 @@
+Partial Class frmSearch
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents dGGDFrom As System.Windows.Forms.DateTimePicker
+    Friend WithEvents rbGG As System.Windows.Forms.RadioButton
+    Friend WithEvents rbGF As System.Windows.Forms.RadioButton
+    Friend WithEvents pnlGF As System.Windows.Forms.Panel
+    Friend WithEvents dGFDTo As Atf.UI.DateTimeSelector
+    Friend WithEvents lblGFTo As System.Windows.Forms.Label
+    Friend WithEvents lblGFFrom As System.Windows.Forms.Label
+    Friend WithEvents dGFDFrom As Atf.UI.DateTimeSelector
+    Friend WithEvents pnlGT As System.Windows.Forms.Panel
+    Friend WithEvents rbFF As System.Windows.Forms.RadioButton
+    Friend WithEvents rbFG As System.Windows.Forms.RadioButton
+    Friend WithEvents pnlFF As System.Windows.Forms.Panel
+    Friend WithEvents dFFDTo As Atf.UI.DateTimeSelector
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents dFFDFrom As Atf.UI.DateTimeSelector
+    Friend WithEvents pnlFG As System.Windows.Forms.Panel
+    Friend WithEvents dFGDTo As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents dFGDFrom As System.Windows.Forms.DateTimePicker
+    Friend WithEvents pnlFT As System.Windows.Forms.Panel
+    Friend WithEvents gbSaveMode As System.Windows.Forms.GroupBox
+    Friend WithEvents cmbFEndSaveMode As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbFStartSaveMode As System.Windows.Forms.ComboBox
+    Friend WithEvents lblcdStartsaveMode As System.Windows.Forms.Label
+    Friend WithEvents lblcdEndSaveMode As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlFFax As System.Windows.Forms.Panel
+    Friend WithEvents nudFPageTo As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudFPageFrom As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents lblcFToOage As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents cmbFProtocol As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents cmbGStartSaveMode As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbGEndSaveMode As System.Windows.Forms.ComboBox
+    Friend WithEvents Label58 As System.Windows.Forms.Label
+    Friend WithEvents Label71 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox10 As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlGFax As System.Windows.Forms.Panel
+    Friend WithEvents nudGPageTo As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudGPageFrom As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents cmbGProtocol As System.Windows.Forms.ComboBox
+    Friend WithEvents Label72 As System.Windows.Forms.Label
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents cmsG As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+
+    Friend WithEvents gbGPlay As System.Windows.Forms.GroupBox
+    Friend WithEvents rbGBothPlayed As System.Windows.Forms.RadioButton
+    Friend WithEvents rbGPlayed As System.Windows.Forms.RadioButton
+End Class

@@ -1,0 +1,50 @@
+Partial Class frmSearch
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents rbGNotPlayed As System.Windows.Forms.RadioButton
+    Friend WithEvents gbFPlay As System.Windows.Forms.GroupBox
+    Friend WithEvents rbFBothPlayed As System.Windows.Forms.RadioButton
+    Friend WithEvents rbFPlayed As System.Windows.Forms.RadioButton
+    Friend WithEvents rbFNotPlayed As System.Windows.Forms.RadioButton
+    Friend WithEvents cmbGSys As System.Windows.Forms.ComboBox
+    Friend WithEvents lblGUsers As System.Windows.Forms.Label
+    Friend WithEvents lblGSys As System.Windows.Forms.Label
+    Friend WithEvents lvGUsers As System.Windows.Forms.ListView
+    Friend WithEvents bwUsers As System.ComponentModel.BackgroundWorker
+    Friend WithEvents lvFUsers As System.Windows.Forms.ListView
+    Friend WithEvents cmbFSys As System.Windows.Forms.ComboBox
+    Friend WithEvents lblFUser As System.Windows.Forms.Label
+    Friend WithEvents lblFSys As System.Windows.Forms.Label
+    Friend WithEvents chkGallUsers As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFAllUsers As System.Windows.Forms.CheckBox
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents lvFCartables As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents chkFAllCartables As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFOnlyCartable As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFNoCartable As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox11 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkGNoCartables As System.Windows.Forms.CheckBox
+    Friend WithEvents chkGOnlyCartables As System.Windows.Forms.CheckBox
+    Friend WithEvents chkGAllCartables As System.Windows.Forms.CheckBox
+    Friend WithEvents lvGCartables As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents chkFLocks As System.Windows.Forms.CheckBox
+    Friend WithEvents chkGLock As System.Windows.Forms.CheckBox
+    Friend WithEvents rbFTelContains As System.Windows.Forms.RadioButton
+    Friend WithEvents rbFTelPrecise As System.Windows.Forms.RadioButton
+    Friend WithEvents rbFTelStartWith As System.Windows.Forms.RadioButton
+    Friend WithEvents rbGTelContains As System.Windows.Forms.RadioButton
+    Friend WithEvents rbGTelStartWith As System.Windows.Forms.RadioButton
+    Friend WithEvents rbGTelPresice As System.Windows.Forms.RadioButton
+    Friend WithEvents chkGLogicDelete As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFLogicallyDeleted As System.Windows.Forms.CheckBox
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents txtGSubs As System.Windows.Forms.TextBox
+    Friend WithEvents txtGRef As System.Windows.Forms.TextBox
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents bwRefreshCards As System.ComponentModel.BackgroundWorker
+    Friend WithEvents SetInActiveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ShowInActiveCardsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

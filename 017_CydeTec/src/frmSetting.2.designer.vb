@@ -1,0 +1,55 @@
+Partial Class frmSetting
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents OkButton As System.Windows.Forms.Button
+    Friend WithEvents DefaultButton As System.Windows.Forms.Button
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents CancelSetting As System.Windows.Forms.Button
+    Friend WithEvents ApplyButton As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents TimerLogOut As System.Windows.Forms.Timer
+    Friend WithEvents tcMainSetting As System.Windows.Forms.TabControl
+    Friend WithEvents tpGeneral As System.Windows.Forms.TabPage
+    Friend WithEvents gbRecordsList As System.Windows.Forms.GroupBox
+    Friend WithEvents chkpoll As System.Windows.Forms.CheckBox
+    Friend WithEvents gbLanguage As System.Windows.Forms.GroupBox
+    Friend WithEvents rbFarsi As System.Windows.Forms.RadioButton
+    Friend WithEvents rbEnglish As System.Windows.Forms.RadioButton
+    Friend WithEvents tpIconWindow As System.Windows.Forms.TabPage
+    Friend WithEvents tpCallCenter As System.Windows.Forms.TabPage
+    Friend WithEvents gbLog As System.Windows.Forms.GroupBox
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents lblHighLog As System.Windows.Forms.Label
+    Friend WithEvents lblMedLog As System.Windows.Forms.Label
+    Friend WithEvents lblNoLog As System.Windows.Forms.Label
+    Friend WithEvents HighRadioButton As System.Windows.Forms.RadioButton
+    Friend WithEvents MedumRadioButton As System.Windows.Forms.RadioButton
+    Friend WithEvents NoneRadioButton As System.Windows.Forms.RadioButton
+    Friend WithEvents tpSecurity As System.Windows.Forms.TabPage
+    Friend WithEvents pnlSecurity As System.Windows.Forms.Panel
+    Friend WithEvents lblUserName As System.Windows.Forms.Label
+    Friend WithEvents btnRemUser As System.Windows.Forms.Button
+    Friend WithEvents lblcUserName As System.Windows.Forms.Label
+    Friend WithEvents btnChangePass As System.Windows.Forms.Button
+    Friend WithEvents GroupBox12 As System.Windows.Forms.GroupBox
+    Friend WithEvents rbSqlSecurity As System.Windows.Forms.RadioButton
+    Friend WithEvents rbWinSecurity As System.Windows.Forms.RadioButton
+    Friend WithEvents pnlSqlSecurity As System.Windows.Forms.Panel
+    Friend WithEvents txtUserName As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents txtPassword As System.Windows.Forms.TextBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents chkPBRead As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPBDelete As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPBAll As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPBEdit As System.Windows.Forms.CheckBox
+    Friend WithEvents chkRLRead As System.Windows.Forms.CheckBox
+    Friend WithEvents chkRLDelete As System.Windows.Forms.CheckBox
+    Friend WithEvents chkRLPlay As System.Windows.Forms.CheckBox
+    Friend WithEvents chkRLAll As System.Windows.Forms.CheckBox
+    Friend WithEvents chkRLEdit As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSCreate As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAcSetting As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAcOnliePlay As System.Windows.Forms.CheckBox
+    Friend WithEvents bwRefresh As System.ComponentModel.BackgroundWorker
+End Class

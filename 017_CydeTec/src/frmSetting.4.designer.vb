@@ -1,0 +1,54 @@
+Partial Class frmSetting
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnSqlServer As System.Windows.Forms.Button
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents sfd As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents bw As System.ComponentModel.BackgroundWorker
+    Friend WithEvents cmsClient As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ClientGetLogs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClientGetInfo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClientView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LargeIconToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SmallIconToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DetailToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents imlstChannelAccess As System.Windows.Forms.ImageList
+    Friend WithEvents lblNotSave As System.Windows.Forms.Label
+    Friend WithEvents nudNotSaveAlarm As System.Windows.Forms.NumericUpDown
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents tcRecorderServers As System.Windows.Forms.TabControl
+    Friend WithEvents tpOfflineRecordServer As System.Windows.Forms.TabPage
+    Friend WithEvents tpOfflineChannel As System.Windows.Forms.TabPage
+    Friend WithEvents btnPrintSetup As System.Windows.Forms.Button
+    Friend WithEvents tcPermision As System.Windows.Forms.TabControl
+    Friend WithEvents tbAllRecords As System.Windows.Forms.TabPage
+    Friend WithEvents tbCallCenter As System.Windows.Forms.TabPage
+    Friend WithEvents tbFax As System.Windows.Forms.TabPage
+    Friend WithEvents tbCartables As System.Windows.Forms.TabPage
+    Friend WithEvents tbPhoneBook As System.Windows.Forms.TabPage
+    Friend WithEvents tbUserSecurity As System.Windows.Forms.TabPage
+    Friend WithEvents chkCCPlay As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCCAll As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCcDelete As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCCRead As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCCEdit As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFaxPlay As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFaxAll As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFaxDelete As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFaxRead As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFaxEdit As System.Windows.Forms.CheckBox
+    Friend WithEvents chkRLStatus As System.Windows.Forms.CheckBox
+    Friend WithEvents tv As System.Windows.Forms.TreeView
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents opacityTrackBar As System.Windows.Forms.TrackBar
+    Friend WithEvents btnNewUser As System.Windows.Forms.Button
+    Friend WithEvents btnSaveUser As System.Windows.Forms.Button
+    Friend WithEvents chkWebSetting As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAccessToLog As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAccesstoProgramFolder As System.Windows.Forms.CheckBox
+    Friend WithEvents txtUserPass As System.Windows.Forms.TextBox
+    Friend WithEvents lblcPassword As System.Windows.Forms.Label
+    Friend WithEvents chkAccessToServiceManager As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,61 @@
+Partial Class frmSetting
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnCopyAccesses As System.Windows.Forms.Button
+    Friend WithEvents btnPasteAccess As System.Windows.Forms.Button
+    Friend WithEvents bwUsers As System.ComponentModel.BackgroundWorker
+    Friend WithEvents chkAllCartables As System.Windows.Forms.CheckBox
+    Friend WithEvents chkChangePassword As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAddCartable As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAccessToIconWindows As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPBLimited As System.Windows.Forms.CheckBox
+    Friend WithEvents tcCC As System.Windows.Forms.TabControl
+    Friend WithEvents tbPhysicalLayerSetting As System.Windows.Forms.TabPage
+
+    Friend WithEvents tvUser As System.Windows.Forms.TreeView
+    Friend WithEvents ImageList2 As System.Windows.Forms.ImageList
+    Friend WithEvents lvSubUser As System.Windows.Forms.TreeView
+    Friend WithEvents chkRecordReport As System.Windows.Forms.CheckBox
+    Friend WithEvents chkUsageReport As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAccesstoRecorderSetting As System.Windows.Forms.CheckBox
+    Friend WithEvents lblUserLastUpdate As System.Windows.Forms.Label
+    Friend WithEvents chkRemoveLoopBackPhone As System.Windows.Forms.CheckBox
+    Friend WithEvents chkRLCartabled As System.Windows.Forms.CheckBox
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents chkRLQuery As System.Windows.Forms.CheckBox
+    Friend WithEvents chkLogUserActivity As System.Windows.Forms.CheckBox
+    Friend WithEvents tpSms As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents TxtPassSms As System.Windows.Forms.TextBox
+    Friend WithEvents TxtUserSms As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents btnRefresh As System.Windows.Forms.Button
+    Friend WithEvents cmbServer As System.Windows.Forms.ComboBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtReportPort As System.Windows.Forms.TextBox
+    Friend WithEvents txtReportEmailPass As System.Windows.Forms.TextBox
+    Friend WithEvents txtReportEmail As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents txtUserSmsLine As System.Windows.Forms.TextBox
+    Friend WithEvents txtReportServer As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents dgvManagers As System.Windows.Forms.DataGridView
+    Friend WithEvents ManagerID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Status As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ManagerName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ManagerCellNumber As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ManagerEmail As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents AddManager As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents Delete As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel3 As System.Windows.Forms.LinkLabel
+    Friend WithEvents tpCartables As System.Windows.Forms.TabPage
+End Class

@@ -1,0 +1,56 @@
+Partial Class frmSetting
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents UcCartables1 As CydeTec.ucCartables
+    Friend WithEvents tpArchiveSettingQuasanor As System.Windows.Forms.TabPage
+    Friend WithEvents picArchiveServer As System.Windows.Forms.PictureBox
+    Friend WithEvents btnRefreshPId As System.Windows.Forms.Button
+    Friend WithEvents lblArchiveUserName As System.Windows.Forms.Label
+    Friend WithEvents txtArchivePath As System.Windows.Forms.TextBox
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents chkArchiveUseIP As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCodeMP3 As System.Windows.Forms.CheckBox
+    Friend WithEvents txtArchiveServerIP As System.Windows.Forms.TextBox
+    Friend WithEvents lblMaxSqlRow As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents lblArchiveServerIP As System.Windows.Forms.Label
+    Friend WithEvents lblArchivePassword As System.Windows.Forms.Label
+    Friend WithEvents txtArchiveUserName As System.Windows.Forms.TextBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents chkArchiveSameWithDB As System.Windows.Forms.CheckBox
+    Friend WithEvents chkWithPlayer As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPersianDate As System.Windows.Forms.CheckBox
+    Friend WithEvents txtArchivePasswrod As System.Windows.Forms.TextBox
+    Friend WithEvents lblDelMinCall As System.Windows.Forms.Label
+    Friend WithEvents lblArchiveServerName As System.Windows.Forms.Label
+    Friend WithEvents lblArchiveSize As System.Windows.Forms.Label
+    Friend WithEvents nudMaxSqlRows As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudMaxDayCount As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents chkFaxDetection As System.Windows.Forms.CheckBox
+    Friend WithEvents chkWithAccess As System.Windows.Forms.CheckBox
+    Friend WithEvents nudDeleteMinCall As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblMaxSqlRowrows As System.Windows.Forms.Label
+    Friend WithEvents lblArchivePath As System.Windows.Forms.Label
+    Friend WithEvents lblArchivesizebyte As System.Windows.Forms.Label
+    Friend WithEvents nudAchiveSize As System.Windows.Forms.NumericUpDown
+    Friend WithEvents btnRefreshArchive As System.Windows.Forms.Button
+    Friend WithEvents chkFaxDecoding As System.Windows.Forms.CheckBox
+    Friend WithEvents btnArchiveSave As System.Windows.Forms.Button
+    Friend WithEvents cmbArchiveServerName As System.Windows.Forms.ComboBox
+    Friend WithEvents lblDelMinCallSec As System.Windows.Forms.Label
+    Friend WithEvents lblArchiveNote As System.Windows.Forms.Label
+    Friend WithEvents tbMp3Quality As TrackBar
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents chBoxNoActiveUser As CheckBox
+    Friend WithEvents tbCallCenterMapping As TabPage
+    Friend WithEvents btnCCRefresh As Button
+    Friend WithEvents chkCCAutoAdjust As CheckBox
+    Friend WithEvents tbCallCenterFormating As TabPage
+    Friend WithEvents tpPhoneBook As TabPage
+    Friend WithEvents chBoxShowPopupWindow As CheckBox
+    Friend WithEvents GroupBox3 As GroupBox
+    Friend WithEvents Label8 As Label
+    Friend WithEvents txtBoxKeyEncryption As TextBox
+End Class

@@ -1,0 +1,7 @@
+''' <summary>
+''' Incomming is 0 and is the default for an unset value.
+''' </summary>
+Public Enum TDirection
+    Incomming
+    Outgoing
+End Enum

@@ -1,0 +1,134 @@
+Public Class clsRecordServersFinder
+    Private m_udpFinder As System.Net.Sockets.UdpClient
+    Private m_bActive As Boolean = True
+    Private m_trFinder As New System.Threading.Thread(AddressOf tr_finder)
+    Private m_DBMng As CDatabaseManager
+    Public Property Enable() As Boolean
+        Get
+            Return m_bActive
+        End Get
+        Set(ByVal Value As Boolean)
+            If Value = True Then
+                m_DBMng = New CDatabaseManager
+                m_DBMng.OpenConnection()
+                m_bActive = True
+                If m_trFinder.ThreadState <> Threading.ThreadState.Running Then
+
+                    Try
+                        m_trFinder.Priority = Threading.ThreadPriority.Lowest
+                        m_trFinder.Start()
+                    Catch ex As Exception
+
+                    End Try
+
+                End If
+            Else
+                m_DBMng.CloseConnection()
+
+                m_bActive = False
+                Try
+                    If Not m_udpFinder Is Nothing Then
+                        m_udpFinder.Close()
+
+                    End If
+                Catch ex As Exception
+                End Try
+            End If
+        End Set
+    End Property
+
+    Private Sub tr_finder()
+        Dim remoteIPEndPoint As New System.Net.IPEndPoint(System.Net.IPAddress.Any, 2020)
+
+        Dim SC_IsConnected As Boolean
+        SC_IsConnected = False
+        Dim recv As Byte() = Nothing
+        Dim SC_strMsg As String = ""
+        Dim sMsgs() As String = Nothing
+        Dim strMsg As String
+        Dim ex As Exception
+        Dim strRecordServerName As String
+        Dim nCount As Integer
+        Dim eeee As Exception
+        If My.Computer.Network.IsAvailable = False Then
+            strRecordServerName = UCase(My.Computer.Name)
+            If Not CheckPhysicalLayer(strRecordServerName) Then
+                g_LogManager.AddSuccessfullyLog("Founded Record Server : " + strRecordServerName)
+            End If
+        Else
+            Try
+                If m_udpFinder Is Nothing Then
+                    m_udpFinder = New System.Net.Sockets.UdpClient(2023) ' server broadcast port
+                End If
+            Catch ex
+            End Try
+            Do While m_bActive = True
+                Try
+
+                    recv = m_udpFinder.Receive(remoteIPEndPoint)
+
+                    SC_strMsg = ""
+                    SC_strMsg = System.Text.Encoding.GetEncoding(1256).GetString(recv)
+                    If SC_strMsg.Contains(":") Then
+                        If SC_strMsg.Contains("PhysicalLayer") Then
+                            sMsgs = SC_strMsg.Split(New Char() {":"c})
+                            strMsg = sMsgs(1)
+                            If strMsg(strMsg.Length - 1) = "." Then
+                                strMsg = strMsg.Remove(strMsg.Length - 1, 1)
+                                If Not CheckPhysicalLayer(strMsg) Then
+                                    g_LogManager.AddSuccessfullyLog("Founded PhysicalLayer : " + strMsg)
+                                Else
+                                    For nCount = 0 To 600
+                                        If Me.m_bActive = False Then Exit For
+                                        System.Threading.Thread.Sleep(500)
+                                    Next
+                                End If
+                            End If
+                        End If
+                    End If
+                Catch eeee
+                End Try
+            Loop
+        End If
+
+    End Sub
+    Public Sub New()
+        m_trFinder.Priority = Threading.ThreadPriority.Lowest
+        m_trFinder.Start()
+    End Sub
+    Private Function CheckPhysicalLayer(ByVal strRecordServerName As String) As Boolean
+        Dim n As Integer
+
+        g_mutexPhysicalLayerList.WaitOne()
+        n = g_PhysicalLayerList.Count
+        g_mutexPhysicalLayerList.ReleaseMutex()
+        For nD = 0 To n - 1
+            Dim PL As New TPhysicalLayer
+            g_mutexPhysicalLayerList.WaitOne()
+            PL = CType(g_PhysicalLayerList.Item(nD), TPhysicalLayer)
+            g_mutexPhysicalLayerList.ReleaseMutex()
+            If String.Compare(PL.Info.strTcpServerName, strRecordServerName) = 0 Then
+                Return True
+            End If
+        Next
+        If Me.m_DBMng.CheckGeneralSettingTable(strRecordServerName) Then
+            Return True
+        Else
+            Dim PL As New TPhysicalLayer
+            PL.Info = New CDatabaseManager.CGeneralSettingTable.CValue
+            PL.Info.strTcpServerName = strRecordServerName
+            PL.Info.nIsActive = 1
+            PL.Info.nPalseRate = 20
+
+            Me.m_DBMng.AddRowInGeneralSettingTable(PL.Info)
+            PL.TcpClient = New clsClient(PL.Info.strTcpServerName)
+            PL.TcpClient.EnableCommands = True
+            PL.TcpClient.EnableConnection = True
+            g_mutexPhysicalLayerList.WaitOne()
+            g_PhysicalLayerList.Add(PL)
+            g_mutexPhysicalLayerList.ReleaseMutex()
+            Return False
+        End If
+    End Function
+
+End Class

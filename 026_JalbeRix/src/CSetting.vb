@@ -1,0 +1,156 @@
+Public Class CSetting
+    Private m_nOutputFileType As TFileType
+    Private m_NorvivexCo As CNorvivexCo
+    Private m_bOk As Boolean
+    ''' <summary>
+    ''' m_bOk becomes True only when Connect succeeds. No getter checks it, so reads after a failed
+    ''' connect still go to GetValue.
+    ''' </summary>
+    Public Sub StartWork()
+        m_bOk = False
+
+        m_NorvivexCo = New CNorvivexCo
+        If m_NorvivexCo.Connect() = True Then
+            g_LogFile.AddLog("Setting connected to SQL.")
+            m_bOk = True
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' StartWork must have run first, or m_NorvivexCo is Nothing and Disconnect throws.
+    ''' </summary>
+    Public Sub StopWork()
+        m_NorvivexCo.Disconnect()
+        m_bOk = False
+    End Sub
+
+#Region " General Setting "
+    ''' <summary>
+    ''' Reads the column as Integer first and, if that throws, as Boolean. Only a stored False on
+    ''' that second path gives 0.
+    ''' </summary>
+    Public Function GetGDate() As Integer
+        Try
+            Dim nValue As Integer = m_NorvivexCo.GetValue("OfflineGeneralSetting", "ID", 1, "bSaveGDate")
+            Return nValue
+        Catch ex As Exception
+        End Try
+
+        Try
+            Dim nValue As Boolean = m_NorvivexCo.GetValue("OfflineGeneralSetting", "ID", 1, "bSaveGDate")
+            If nValue = False Then
+                Return 0
+            End If
+        Catch ex As Exception
+        End Try
+
+        ' Reached when the Boolean read is True or both reads throw, so any failure counts as 1.
+        Return 1
+    End Function
+
+    ''' <summary>
+    ''' Unlike GetGDate, the other getters let exceptions from GetValue reach the caller.
+    ''' </summary>
+    Public Function GetCodeMp3() As Integer
+
+        Return m_NorvivexCo.GetValue("OfflineGeneralSetting", "ID", 1, "CodeMp3")
+
+    End Function
+
+    ''' <summary>
+    ''' The number is cast to TModeUse without a check, so values other than 0 and 1 pass through.
+    ''' </summary>
+    Public Function GetModeUse() As TModeUse
+
+        Return CInt(m_NorvivexCo.GetValue("OfflineGeneralSetting", "ID", 1, "ModeUse"))
+
+    End Function
+
+    Public Function GetDeleteMinCall() As Integer
+        Return m_NorvivexCo.GetValue("OfflineGeneralSetting", "ID", 1, "DeleteMinCall")
+
+    End Function
+
+    Public Function GetHasLog() As TValidation
+        Return CInt(m_NorvivexCo.GetValue("OfflineGeneralSetting", "ID", 1, "HasLog"))
+
+    End Function
+#End Region
+
+#Region " Channel Setting "
+    ''' <summary>
+    ''' Each channel getter maps the stored flag to Yes (-1) or No (0). A failed read throws to the
+    ''' caller.
+    ''' </summary>
+    Public Function GetFaxDetection(ByVal nChannelID As Integer) As TValidation
+
+        Dim nValue As Boolean
+        nValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "FaxDetection")
+        If nValue = True Then
+            Return TValidation.Yes
+        Else
+            Return TValidation.No
+        End If
+
+    End Function
+
+    Public Function GetFaxDecoding(ByVal nChannelID As Integer) As TValidation
+
+        Dim nValue As Boolean
+        nValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "FaxDecoding")
+        If nValue = True Then
+            Return TValidation.Yes
+        Else
+            Return TValidation.No
+        End If
+
+    End Function
+
+    Public Function GetMdcDetection(ByVal nChannelID As Integer) As TValidation
+
+        Dim nValue As Boolean
+        nValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "MdcDetection")
+        If nValue = True Then
+            Return TValidation.Yes
+        Else
+            Return TValidation.No
+        End If
+
+
+    End Function
+
+    Public Function GetSilenceDetection(ByVal nChannelID As Integer) As TValidation
+        Dim nValue As Boolean
+        nValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "SilenceDetection")
+        If nValue = True Then
+            Return TValidation.Yes
+        Else
+            Return TValidation.No
+        End If
+
+    End Function
+
+    Public Function GetDeleteStars(ByVal nChannelID As Integer) As TValidation
+
+        Dim nValue As Boolean
+        nValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "DeleteStars")
+        If nValue = True Then
+            Return TValidation.Yes
+        Else
+            Return TValidation.No
+        End If
+
+    End Function
+
+    ''' <summary>
+    ''' The stored number becomes TFileType without a range check. Only 1 to 6 are defined.
+    ''' </summary>
+    Public Function GetOutputFileType(ByVal nChannelID As Integer) As TFileType
+        Dim nValue As TFileType = TFileType.mp3
+        nValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "OutputFileType")
+        Return nValue
+
+    End Function
+#End Region
+
+End Class

@@ -1,0 +1,2 @@
+Public Class clsPrepareEnviroment
+End Class

@@ -1,0 +1,248 @@
+Public Class clsSecurityManager
+    Public Const RECORDSLIST As String = "RecordsList"
+    Public Const FAX As String = "Fax"
+    Public Const CC As String = "CC"
+    Public Const PHONEBOOK As String = "PhoneBook"
+    Public Const SECURITY As String = "Security"
+    Public Const SETTING As String = "Setting"
+    Public Const ONLINEPLAY As String = "Onlineplay"
+    Public Const RLSTATUS As String = "RLStatus"
+    Public Const HARDWAREMAINTENANCE As String = "HardwareMaintenance"
+    Public Const LOGFILE As String = "LogFile"
+    Public Const WEBSETTING As String = "WebSetting"
+    Public Const SERVICEMONITORING As String = "ServiceMonitoring"
+    Public Const PROGRAMFOLDER As String = "ProgramFolder"
+    Public Const CHANGEPASSWORD As String = "ChangePassword"
+    Public Const ADDCARTABLE As String = "AddCartable"
+    Public Const ICONWINDOW As String = "IconWindow"
+    'Track the connections for giving the access.
+    Private m_cn As SqlClient.SqlConnection
+
+    Public m_UserInfo As TUserInfo = Nothing
+
+    '1. the security manager should get to informations :
+    '1.1 User Access Level (Administrator, Developer, Limited access, Guest, ...)
+    '1.2 The username whom the auth has been logged.(as the config of the Windows defined it!)
+    Public sUserName As String = ""
+
+    Private iUserId As Integer = -1
+
+    Public Function GetAccessLevel(ByVal iId As String) As Integer
+        Dim u As New clsUsers()
+        Return u.GetAccessLevel(iId)
+    End Function
+    Public Shared Function IsAccessedToSearch(ByRef sc As clsSecurityObjects, ByVal iUserId As Integer, ByVal ObjName As String) As Boolean
+        Dim adv As String = sc.GetAdvAccess(iUserId, ObjName)
+        If adv.Length > 0 Then   'only one type of acess is permited!
+            Return False
+        End If
+        Return True
+    End Function
+    Public Shared Function IsAccessed(ByVal iac As Integer) As Boolean
+        Return iac <= 1
+    End Function
+    Public Shared Function IsAccessed(ByRef ac As Integer, ByVal mode As enmSecurityAccessMod) As Boolean
+        If ac = -1 Then     'All access is permided!
+            Return True
+        End If
+        Dim iMode As Integer = mode
+        Dim sAc As String = ac.ToString
+        Dim sMode As String = iMode.ToString
+        If sAc.Length < sMode.Length Then
+            Return False
+        End If
+        Dim sLast As String = sAc.Substring(sAc.Length - sMode.Length)
+        If sLast >= sMode Then
+            Return True
+        End If
+        Return False
+    End Function
+    Public Function GetUserAccesses(ByVal iUserId As String, ByRef uf As TUserInfo) As TUserInfo
+        Dim i As Integer
+        If uf Is Nothing Then
+            uf = New TUserInfo()
+        End If
+        uf.iLevel = GetAccessLevel(iUserId)
+        uf.bAccessToCreateUser = False
+        uf.bAccessToRemoveUser = False
+        uf.bAccessToRRecordsList = False
+        uf.bAccessToWRecordsList = False
+        uf.bAccessToDRecordsList = False
+        uf.bAccessToPRecordsList = False
+        uf.bAccessToSetting = False
+        uf.bAccessToOnlinePlay = False
+        uf.bAccessToRPhoneBook = False
+        uf.bAccessToWPhoneBook = False
+        uf.bAccessToDPhoneBook = False
+        uf.bAccessToRCC = False
+        uf.bAccessToWCC = False
+        uf.bAccessToDCC = False
+        uf.bAccessToPCC = False
+        uf.bAccessToSCC = False
+        uf.bAccessToRFax = False
+        uf.bAccessToWFax = False
+        uf.bAccessToDFax = False
+        uf.bAccessToPFax = False
+        uf.bAccessToSFax = False
+        uf.bAccessToLogFile = False
+        uf.bAccessToWebSetting = False
+        uf.bAccessToServiceMonitoring = False
+        uf.bAccessToProgramFolder = False
+        uf.bAccessToAddCartable = False
+        Dim sc As New clsSecurityObjects()
+        i = sc.GetAccess(iUserId, RECORDSLIST)
+        uf.bAccessToRRecordsList = IsAccessed(i, enmSecurityAccessMod.Read)
+        uf.bAccessToWRecordsList = IsAccessed(i, enmSecurityAccessMod.Write)
+        uf.bAccessToDRecordsList = IsAccessed(i, enmSecurityAccessMod.Delete)
+        uf.bAccessToPRecordsList = IsAccessed(i, enmSecurityAccessMod.Play)
+        uf.bAccessToSRecordsList = uf.bAccessToRRecordsList
+        i = sc.GetAccess(iUserId, FAX)
+        uf.bAccessToRFax = IsAccessed(i, enmSecurityAccessMod.Read)
+        uf.bAccessToWFax = IsAccessed(i, enmSecurityAccessMod.Write)
+        uf.bAccessToDFax = IsAccessed(i, enmSecurityAccessMod.Delete)
+        uf.bAccessToPFax = IsAccessed(i, enmSecurityAccessMod.Play)
+        uf.bAccessToSFax = uf.bAccessToRFax
+        i = sc.GetAccess(iUserId, CC)
+        uf.bAccessToRCC = IsAccessed(i, enmSecurityAccessMod.Read)
+        uf.bAccessToWCC = IsAccessed(i, enmSecurityAccessMod.Write)
+        uf.bAccessToDCC = IsAccessed(i, enmSecurityAccessMod.Delete)
+        uf.bAccessToPCC = IsAccessed(i, enmSecurityAccessMod.Play)
+        uf.bAccessToSCC = uf.bAccessToRCC
+
+        i = sc.GetAccess(iUserId, PHONEBOOK)
+        uf.bAccessToRPhoneBook = IsAccessed(i, enmSecurityAccessMod.Read)
+        uf.bAccessToWPhoneBook = IsAccessed(i, enmSecurityAccessMod.Write)
+        uf.bAccessToDPhoneBook = IsAccessed(i, enmSecurityAccessMod.Delete)
+
+        i = sc.GetAccess(iUserId, SECURITY)
+        uf.bAccessToCreateUser = IsAccessed(i, enmSecurityAccessMod.CreateUser)
+        uf.bAccessToRemoveUser = IsAccessed(i, enmSecurityAccessMod.DelUser)
+
+        i = sc.GetAccess(iUserId, SETTING)
+        uf.bAccessToSetting = IsAccessed(i, enmSecurityAccessMod.OnlinePlay)
+
+        i = sc.GetAccess(iUserId, ONLINEPLAY)
+        uf.bAccessToOnlinePlay = IsAccessed(i, enmSecurityAccessMod.OnlinePlay)
+
+        i = sc.GetAccess(iUserId, RLSTATUS)
+        uf.bAccessToRLStatus = IsAccessed(i)
+        i = sc.GetAccess(iUserId, HARDWAREMAINTENANCE)
+        uf.bAccessToHardwareMaintenance = IsAccessed(i)
+        i = sc.GetAccess(iUserId, LOGFILE)
+        uf.bAccessToLogFile = IsAccessed(i)
+        i = sc.GetAccess(iUserId, WEBSETTING)
+        uf.bAccessToWebSetting = IsAccessed(i)
+        i = sc.GetAccess(iUserId, SERVICEMONITORING)
+        uf.bAccessToServiceMonitoring = IsAccessed(i)
+        i = sc.GetAccess(iUserId, PROGRAMFOLDER)
+        uf.bAccessToProgramFolder = IsAccessed(i)
+        i = sc.GetAccess(iUserId, CHANGEPASSWORD)
+        uf.bAccessToChangePassword = IsAccessed(i)
+
+        i = sc.GetAccess(iUserId, ADDCARTABLE)
+        uf.bAccessToAddCartable = IsAccessed(i)
+        i = sc.GetAccess(iUserId, ICONWINDOW)
+        uf.bAccessToIconWindows = IsAccessed(i)
+        Dim ca As String = ""
+        sc.GetChannelAccess(iUserId, ca)
+        uf.bAccessToCartables = False
+        ca = ""
+        sc.GetCartablsAccess(iUserId, ca)
+        Return uf
+    End Function
+    Private Sub GuestAccess()
+        m_UserInfo.bAccessToCreateUser = False
+        m_UserInfo.bAccessToRemoveUser = False
+        m_UserInfo.bAccessToRRecordsList = False
+        m_UserInfo.bAccessToWRecordsList = False
+        m_UserInfo.bAccessToDRecordsList = False
+        m_UserInfo.bAccessToPRecordsList = False
+        m_UserInfo.bAccessToSRecordsList = False
+        m_UserInfo.bAccessToRCC = False
+        m_UserInfo.bAccessToWCC = False
+        m_UserInfo.bAccessToDCC = False
+        m_UserInfo.bAccessToPCC = False
+        m_UserInfo.bAccessToSCC = False
+        m_UserInfo.bAccessToRFax = False
+        m_UserInfo.bAccessToWFax = False
+        m_UserInfo.bAccessToDFax = False
+        m_UserInfo.bAccessToPFax = False
+        m_UserInfo.bAccessToSFax = False
+        m_UserInfo.bAccessToSetting = False
+        m_UserInfo.bAccessToOnlinePlay = False
+        m_UserInfo.bAccessToRPhoneBook = False
+        m_UserInfo.bAccessToWPhoneBook = False
+        m_UserInfo.bAccessToDPhoneBook = False
+        m_UserInfo.bAccessToAddCartable = False
+        m_UserInfo.bAccessToCartables = False
+        m_UserInfo.bAccessToHardwareMaintenance = False
+        m_UserInfo.bAccessToLogFile = False
+        m_UserInfo.bAccessToWebSetting = False
+        m_UserInfo.bAccessToServiceMonitoring = False
+        m_UserInfo.bAccessToProgramFolder = False
+        m_UserInfo.iLevel = enmSecurityUserLevel.Guest
+    End Sub
+    Private Sub LimitedAccess()
+        m_UserInfo.bAccessToCreateUser = False
+        m_UserInfo.bAccessToRemoveUser = False
+        m_UserInfo.bAccessToRRecordsList = False
+        m_UserInfo.bAccessToWRecordsList = False
+        m_UserInfo.bAccessToDRecordsList = False
+        m_UserInfo.bAccessToPRecordsList = False
+        m_UserInfo.bAccessToSetting = True
+        m_UserInfo.bAccessToOnlinePlay = False
+        m_UserInfo.bAccessToRPhoneBook = True
+        m_UserInfo.bAccessToWPhoneBook = True
+        m_UserInfo.bAccessToDPhoneBook = True
+        m_UserInfo.bAccessToAddCartable = False
+
+        m_UserInfo.bAccessToRCC = False
+        m_UserInfo.bAccessToWCC = False
+        m_UserInfo.bAccessToDCC = False
+        m_UserInfo.bAccessToPCC = False
+        m_UserInfo.bAccessToSCC = False
+        m_UserInfo.bAccessToRFax = False
+        m_UserInfo.bAccessToWFax = False
+        m_UserInfo.bAccessToDFax = False
+        m_UserInfo.bAccessToPFax = False
+        m_UserInfo.bAccessToSFax = False
+        m_UserInfo.bAccessToCartables = False
+        m_UserInfo.bAccessToLogFile = False
+        m_UserInfo.bAccessToWebSetting = False
+        m_UserInfo.bAccessToServiceMonitoring = False
+        m_UserInfo.bAccessToProgramFolder = False
+        m_UserInfo.bAccessToChangePassword = False
+        m_UserInfo.bAccessToHardwareMaintenance = False
+        m_UserInfo.iLevel = enmSecurityUserLevel.Limited
+    End Sub
+    Public Sub AdminAccess()
+        m_UserInfo.Admin()
+    End Sub
+
+    Public Function TryLogIn(ByVal sUserName As String, ByVal sPass As String, ByRef info As TUserInfo) As Boolean
+        Try
+            m_UserInfo = info
+            m_UserInfo.sUserName = sUserName
+            Me.sUserName = sUserName
+            m_UserInfo.sPassword = sPass
+            m_UserInfo.sUserName = Me.sUserName
+            iUserId = m_UserInfo.iId
+            Try
+                Select Case m_UserInfo.chDes
+                    Case "0"
+                        GuestAccess()
+                    Case "1"
+                        LimitedAccess()
+                    Case "2"
+                        AdminAccess()
+                    Case Else
+                        m_UserInfo.iLevel = enmSecurityUserLevel.Custom
+                        GetUserAccesses(m_UserInfo.iId.ToString, m_UserInfo)
+                End Select
+            Catch
+            End Try
+            Return True
+        Catch ex As Exception
+        End Try
+    End Function
+End Class

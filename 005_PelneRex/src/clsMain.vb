@@ -106,4 +106,9 @@ Public Class clsMain
     End Class
 
     Public Shared m_mgr As clsTextLogManager
+
+    ''' <summary>The folder of the running program, where its Logs folder is made.</summary>
+    Public Shared Function GetApplicationPath() As String
+        Return System.AppDomain.CurrentDomain.BaseDirectory
+    End Function
 End Class

@@ -183,7 +183,7 @@ Public Class clsClient
                     End If
                 Catch ex As Exception
                     Try
-                        If g_LogMgr Is Nothing = False Then g_LogMgr.AddLog(ex.Message & " in Enable a Client (first)", TC_LogMgr.clsMain.enmLogType.Error)
+                        If g_LogMgr Is Nothing = False Then g_LogMgr.AddLog(ex.Message & " in Enable a Client (first)", TC_LogMgr.clsMain.enmLogType.Errors)
                         m_trMsgs = New Thread(AddressOf tr_Client)
                         m_trMsgs.Start()
                         Try
@@ -191,11 +191,11 @@ Public Class clsClient
                                 ar_Command()
                             End If
                         Catch exx2 As Exception
-                            If g_LogMgr Is Nothing = False Then g_LogMgr.AddLog(exx2.Message & " in Enable a Client (second)", TC_LogMgr.clsMain.enmLogType.Error)
+                            If g_LogMgr Is Nothing = False Then g_LogMgr.AddLog(exx2.Message & " in Enable a Client (second)", TC_LogMgr.clsMain.enmLogType.Errors)
                         End Try
 
                     Catch exx3 As Exception
-                        If g_LogMgr Is Nothing = False Then g_LogMgr.AddLog(exx3.Message & " in Enable a Client (Last) , so close the connection ", TC_LogMgr.clsMain.enmLogType.Error)
+                        If g_LogMgr Is Nothing = False Then g_LogMgr.AddLog(exx3.Message & " in Enable a Client (Last) , so close the connection ", TC_LogMgr.clsMain.enmLogType.Errors)
                         If m_Client Is Nothing = False Then
                             If m_Client.Connected Then
                                 m_Client.Close()
@@ -230,10 +230,10 @@ DoSend:
         Catch ex As Exception
 
             If nTry > 6 Or (m_Client.Connected = False) Then
-                g_LogMgr.AddLog(ex.Message & " in sending msg to client", TC_LogMgr.clsMain.enmLogType.Error)
+                g_LogMgr.AddLog(ex.Message & " in sending msg to client", TC_LogMgr.clsMain.enmLogType.Errors)
                 m_sErrors &= ex.Message & " in sending :" & vbLf & vbCr & sMsg & "|"
             Else
-                g_LogMgr.AddLog(ex.Message & " in sending msg to client so,retry", TC_LogMgr.clsMain.enmLogType.Error)
+                g_LogMgr.AddLog(ex.Message & " in sending msg to client so,retry", TC_LogMgr.clsMain.enmLogType.Errors)
                 nTry += 1
                 GoTo DoSend
             End If
@@ -400,7 +400,7 @@ Retry:
                     Else
                         m_nTry += 1
                         If m_nTry >= 3 Then
-                            GiveMsg("*!! Sorry ( you have 3 unsuccessfull Attemps ) so close your connection!." & vbLf & vbCr)
+                            SendToClient("*!! Sorry ( you have 3 unsuccessfull Attemps ) so close your connection!." & vbLf & vbCr)
                             m_Client.Close()
                         Else
                             GiveMsg("*!! Sorry ,Incorrect password In " & m_nTry.ToString & "." & vbLf & vbCr)
@@ -417,7 +417,7 @@ Retry:
                     Else
                         m_nTry += 1
                         If m_nTry >= 3 Then
-                            GiveMsg("*!! Sorry ( you have 3 unsuccessfull Attemps ) so close your connection!." & vbLf & vbCr)
+                            SendToClient("*!! Sorry ( you have 3 unsuccessfull Attemps ) so close your connection!." & vbLf & vbCr)
                             m_Client.Close()
                         Else
                             GiveMsg("*!! Sorry ,Incorrect username In " & m_nTry.ToString & "'th attemps." & vbLf & vbCr)
@@ -427,7 +427,7 @@ Retry:
             End Select
             Return True
         Catch ex As Exception
-            g_LogMgr.AddLog(ex.Message & " in check inputs", TC_LogMgr.clsMain.enmLogType.Error)
+            g_LogMgr.AddLog(ex.Message & " in check inputs", TC_LogMgr.clsMain.enmLogType.Errors)
             Return False
         End Try
 
@@ -463,7 +463,7 @@ Retry:
                     m_sCommand &= sCommand
                 End If
             Catch ex As Exception
-                g_LogMgr.AddLog(ex.Message & " in proccess commands", TC_LogMgr.clsMain.enmLogType.Error)
+                g_LogMgr.AddLog(ex.Message & " in proccess commands", TC_LogMgr.clsMain.enmLogType.Errors)
             End Try
         Loop
     End Sub
@@ -503,7 +503,7 @@ Retry:
 
 
             Catch ex As Exception
-                g_LogMgr.AddLog(ex.Message & " in tr_client", TC_LogMgr.clsMain.enmLogType.Error)
+                g_LogMgr.AddLog(ex.Message & " in tr_client", TC_LogMgr.clsMain.enmLogType.Errors)
             End Try
 
         Loop
@@ -511,7 +511,7 @@ Retry:
             m_state = enmClientstate.DisConnect
             Close()
         Catch ex As Exception
-            g_LogMgr.AddLog(ex.Message & " in close connection", TC_LogMgr.clsMain.enmLogType.Error)
+            g_LogMgr.AddLog(ex.Message & " in close connection", TC_LogMgr.clsMain.enmLogType.Errors)
 
         End Try
 

@@ -5,7 +5,7 @@ using System.Threading;
 
 namespace BRIREVEL
 {
-    class clsTcpClient
+    public class clsTcpClient
     {
         private TcpClient m_TCPClient;
         private Thread m_thReceived;

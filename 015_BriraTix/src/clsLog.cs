@@ -65,7 +65,7 @@ namespace BriraTix
         /// </summary>
         void m_TcpServer_Rec(clsAcceptableClient c, string strMsg)
         {
-            if (c.m_State == clsAcceptableClient.eClientState.Authenticated)
+            if (c.m_State == clsAcceptableClient.eClientState.eOk)
             {
                 if (strMsg.ToLower() == "password-placeholder")
                 {

@@ -5,6 +5,23 @@
 ''' </summary>
 Public Class ucCartables
     Public m_preDef As String()
+    Private m_bShowEditCartable As Boolean = True
+
+    ''' <summary>
+    ''' Shows or hides the create, edit and delete controls (the settings tab shows them).
+    ''' </summary>
+    Public Property ShowEditCartable() As Boolean
+        Get
+            Return m_bShowEditCartable
+        End Get
+        Set(ByVal value As Boolean)
+            m_bShowEditCartable = value
+            pnlF.Visible = value
+            btnNew.Visible = value
+            btnFNewOrEdit.Visible = value
+            btnFDel.Visible = value
+        End Set
+    End Property
 
     Public Sub New()
         InitializeComponent()
@@ -649,11 +666,11 @@ Public Class ucCartables
 
                 For index = 0 To m_Calldb.Rows.Count - 1
                     m_playedlog.AddLog(clsSolsaBex.m_uc.m_UserInfo.iId, m_Calldb.Rows(index)(1).ToString, False, SyvaTix.clsPlayedLog.CallInfoActionType.Stored, Nothing)
-                    m_clsOffline.SetFiled(m_Calldb.Rows(index)(1).ToString, SyvaTix.clsOfflineCallInfo.ColumnName.iScurityCartablId, "1", False, "")
+                    m_clsOffline.SetFiled(m_Calldb.Rows(index)(1).ToString, SyvaTix.clsOfflineCallInfo.ColumnName.CartablID, "1", False, "")
                 Next
                 ' OnClose is raised only when the bulk update succeeds. The per-call log entries
                 ' and flags above are written before it either way.
-                If m_db.SetFiled(SyvaTix.clsOfflineCallInfo.ColumnName.Incoming, sCartable, True, clsSolsaBex.m_sQuery) Then
+                If m_db.SetFiled(SyvaTix.clsOfflineCallInfo.ColumnName.SecurityCartablID, sCartable, True, clsSolsaBex.m_sQuery) Then
                     RaiseEvent OnClose()
                 End If
             End If

@@ -108,6 +108,7 @@ Public Class clsPlayedLog
         Lock
         UnLock
         Delete
+        Stored
     End Enum
     ''' <summary>
     ''' Writes one log row for this user and call, then marks the call as played. Returns False
@@ -179,6 +180,14 @@ Public Class clsPlayedLog
 
             End Try
         End Try
+    End Function
+
+    ''' <summary>
+    ''' The form the client's callers use: the log row is written for the signed-in user
+    ''' (NorvivexSecurityManager.clsSQLConnection.iUserId).
+    ''' </summary>
+    Public Function AddPlayedLogs(ByVal sGuid As String, ByVal bProfPlay As Boolean, ByVal iType As CallInfoActionType, ByVal chComment As String) As Boolean
+        Return AddLog(NorvivexSecurityManager.clsSQLConnection.iUserId, sGuid, bProfPlay, iType)
     End Function
 
     Public Sub New()

@@ -433,9 +433,9 @@ Public Class frmHelp
                     ' The local machine, or the literal "(LOCAL)", uses the controller without a
                     ' machine name. Any other name is passed through as the remote machine.
                     If UCase(sServerName) = UCase(My.Computer.Name) Or UCase(sServerName) = "(LOCAL)" Then
-                        oServiceProcess = New System.ServiceProcess.ServiceController(sServiceName)
+                        oServiceProcess = New ServiceProcess.ServiceController(sServiceName)
                     Else
-                        oServiceProcess = New System.ServiceProcess.ServiceController(sServiceName, sServerName)
+                        oServiceProcess = New ServiceProcess.ServiceController(sServiceName, sServerName)
                     End If
                     If status = enmServiceTargetStatus.Stop Then
                         oServiceProcess.Stop()

@@ -3,8 +3,6 @@ Option Compare Text
 Imports System.Drawing
 Imports System.Data.SqlClient
 Imports System.Globalization
-Imports MSIEncryption
-Imports TelsaAlarm
 
 Public Class clsSecurityCartabls
     Private m_con As SqlConnection = Nothing
@@ -16,7 +14,7 @@ Public Class clsSecurityCartabls
     Private tb As DataTable
     Private da As SqlDataAdapter
 
-    Public Function AddInBL(ByVal iCartableId As Integer, ByVal chNum As String, ByVal chComment As String, ByVal iPercent As Integer) As Boolean
+    Public Function AddInBL(ByVal iCartableId As Integer, ByVal chNum As String, ByVal chComment As String, ByVal iPercent As Integer, ByVal iUserId As Integer) As Boolean
 
         Try
             Dim cn As New clsSQLConnection
@@ -30,7 +28,7 @@ Public Class clsSecurityCartabls
                 " ,[iPercent] " & _
                 " ,[iCartableId]) " & _
                 " VALUES (  @chNum, " & _
-                " @chDes," & g_main.m_SimpleSecurityManager.m_UserInfo.iId.ToString & ", " & _
+                " @chDes," & iUserId.ToString & ", " & _
                 "'" & Now.ToString & "','" & Now.ToString & "'," & _
                 iPercent.ToString & "," & iCartableId.ToString & " ) "
             com.Parameters.AddWithValue("@chNum", If(chNum, ""))
@@ -38,12 +36,12 @@ Public Class clsSecurityCartabls
             com.ExecuteNonQuery()
             Return True
         Catch ex As Exception
-            g_main.p_LogMgr.Addlog(ex.Message & " in Add in bl", enmLogState.Mediume)
+            Addlog(ex.Message & " in Add in bl", enmLogState.Mediume)
             Return False
         End Try
     End Function
 
-    Public Function UpdateInBL(ByVal iId As Integer, ByVal chNum As String, ByVal chComment As String, ByVal iPercent As Integer) As Boolean
+    Public Function UpdateInBL(ByVal iId As Integer, ByVal chNum As String, ByVal chComment As String, ByVal iPercent As Integer, ByVal iUserId As Integer) As Boolean
 
         Try
             Dim cn As New clsSQLConnection
@@ -52,7 +50,7 @@ Public Class clsSecurityCartabls
             com.CommandText = "Update [dbo].[OfflineBlackList] Set [chNum] = @chNum " & _
                 " ,[chDes] = @chDes " & _
                 " ,[iPercent] = " & iPercent.ToString & _
-                " ,[iUserId] = " & g_main.m_SimpleSecurityManager.m_UserInfo.iId.ToString & _
+                " ,[iUserId] = " & iUserId.ToString & _
                 " ,[chLastEditTime] = '" & Now.ToString & "' " & _
                 " Where iId = " & iId.ToString
             com.Parameters.AddWithValue("@chNum", If(chNum, ""))
@@ -61,7 +59,7 @@ Public Class clsSecurityCartabls
             com.ExecuteNonQuery()
             Return True
         Catch ex As Exception
-            g_main.p_LogMgr.Addlog(ex.Message & " in Add in bl", enmLogState.Mediume)
+            Addlog(ex.Message & " in Add in bl", enmLogState.Mediume)
             Return False
         End Try
     End Function
@@ -76,7 +74,7 @@ Public Class clsSecurityCartabls
             com.ExecuteNonQuery()
             Return True
         Catch ex As Exception
-            g_main.p_LogMgr.Addlog(ex.Message & " in Add in bl", enmLogState.Mediume)
+            Addlog(ex.Message & " in Add in bl", enmLogState.Mediume)
             Return False
         End Try
     End Function
@@ -86,7 +84,7 @@ Public Class clsSecurityCartabls
         Dim cn As New clsSQLConnection
         Dim com As New SqlCommand("", cn.SimpleConnectToDB(Nothing, "TelsaCo"))
         If com.Connection Is Nothing Then Return ""
-        com.CommandText = " Select  SecurityCartablID From " & g_main.Setting.strCallInfoTable & _
+        com.CommandText = " Select  SecurityCartablID From " & clsOfflineCallInfo.m_sCallInfoTable & _
             "  Where CallID = @g " & _
             " or PRISubscriber = @g"
         com.Parameters.AddWithValue("@g", g.ToString)
@@ -156,9 +154,9 @@ Public Class clsSecurityCartabls
                         dbFolder = obj
                     End If
                     If bBeginCall Then
-                        sqlcomm.CommandText = "Select StartSaveDataGregorian From " & g_main.Setting.strCallInfoTable & " Where CallID = @CallID"
+                        sqlcomm.CommandText = "Select StartSaveDataGregorian From " & clsOfflineCallInfo.m_sCallInfoTable & " Where CallID = @CallID"
                     Else
-                        sqlcomm.CommandText = "Select StartSaveDatePersian From " & g_main.Setting.strCallInfoTable & " Where CallID = @CallID"
+                        sqlcomm.CommandText = "Select StartSaveDatePersian From " & clsOfflineCallInfo.m_sCallInfoTable & " Where CallID = @CallID"
                     End If
 
                     chdate = sqlcomm.ExecuteScalar()
@@ -228,14 +226,14 @@ Public Class clsSecurityCartabls
                             Dim fn As String = tb.Rows(0)("StartSaveTime").ToString
                             so &= fn & System.IO.Path.GetExtension(path)
                             My.Computer.FileSystem.CopyFile(path, so, True)
-                            sqlcomm.CommandText = "Update " & g_main.Setting.strCallInfoTable & " Set FileName = " & fn & " Where CallID = @CallID"
+                            sqlcomm.CommandText = "Update " & clsOfflineCallInfo.m_sCallInfoTable & " Set FileName = " & fn & " Where CallID = @CallID"
                             sqlcomm.ExecuteNonQuery()
                         Catch ex As Exception
 
                         End Try
 
                         sqlcomm.Parameters.AddWithValue("@LocationID", obj.ToString)
-                        sqlcomm.CommandText = "Update " & g_main.Setting.strCallInfoTable & " Set locationid = @LocationID Where CallID = @CallID"
+                        sqlcomm.CommandText = "Update " & clsOfflineCallInfo.m_sCallInfoTable & " Set locationid = @LocationID Where CallID = @CallID"
                         obj = sqlcomm.ExecuteNonQuery()
                         Return True
                     End If
@@ -266,7 +264,7 @@ Public Class clsSecurityCartabls
             End If
         Next
 
-        com.CommandText = "Update " & g_main.Setting.strCallInfoTable & " set SecurityCartablID = @s " & _
+        com.CommandText = "Update " & clsOfflineCallInfo.m_sCallInfoTable & " set SecurityCartablID = @s " & _
                             " Where CallID = @g " & _
                             " or PRISubscriber = @g"
         com.Parameters.AddWithValue("@s", s)
@@ -274,7 +272,7 @@ Public Class clsSecurityCartabls
 
         Try
             com.ExecuteNonQuery()
-            g_main.p_LogMgr.Addlog("Add To Cartable successfully.", enmLogState.high)
+            Addlog("Add To Cartable successfully.", enmLogState.high)
             AddToCartable = True
             sUpdateID = s
         Catch ex As Exception
@@ -296,7 +294,7 @@ Public Class clsSecurityCartabls
 #End Region
 
 #Region "Minimum Access Cartables"
-    Public Function DeleteCartable(ByVal iID As String) As Boolean
+    Public Function DeleteCartable(ByVal iID As String, ByVal strCallInfoTable As String) As Boolean
         'iId is the only field
         'so when we click on Delete Cartable button from cartable manager
         Try
@@ -308,7 +306,7 @@ Public Class clsSecurityCartabls
                 'We delete one Cartable
 
                 Dim Check As MsgBoxResult = MsgBoxResult.Cancel
-                If g_main.Setting.iLanguage = enmLanguage.English_US Then 'English Language
+                If m_bEnglish Then 'English Language
                     Check = MsgBox("Are you sure you want to delete this cartable?", MsgBoxStyle.YesNo)
                 Else                'Farsi  Language
                     Check = MsgBox("آیا برای پاک کردن این کارتابل مطمئن هستید؟", MsgBoxStyle.YesNo)
@@ -341,34 +339,34 @@ Public Class clsSecurityCartabls
             ''   Delete For Archive List
             ''''''''''''''''''''''''''''''''
             m_command.CommandText = _
-                    "update " & g_main.Setting.strCallInfoTable & _
+                    "update " & strCallInfoTable & _
                     " " & _
                     " Set securitycartablid = null " & _
                     " where len(securitycartablid) < 4 and  " & _
                     " charindex('|" & iID & "|',securitycartablid) > 0 " & _
                     " " & _
-                    " update " & g_main.Setting.strCallInfoTable & _
+                    " update " & strCallInfoTable & _
                     " " & _
                     " set securitycartablid = replace(securitycartablid,'|" & iID & "|' ,'|') " & _
                     " where  Len(securitycartablid) > 0 "
 
             m_command.ExecuteNonQuery()
         Catch ex As Exception
-            g_main.p_LogMgr.Addlog(ex.Message & " in AddOrEditOneCartable", enmLogState.Mediume)
+            Addlog(ex.Message & " in AddOrEditOneCartable", enmLogState.Mediume)
             Return False
         Finally
         End Try
         Return True
     End Function
 
-    Public Function GetCartabls(ByRef tb As DataTable) As Boolean
+    Public Function GetCartabls(ByRef tb As DataTable, ByVal uc As NorvivexSecurityManager.clsSecurityManager) As Boolean
         'in Telsa Call center when minimum access cartable reader open
         'if we want cartable reader get cartable id,name,color,comment and... from this table
 
         Try
             tb.Clear()
             Dim s As String = "SELECT CartableColor, CartableName, Comment, DTMFCode, Editable,ID FROM SecurityCartable "
-            Dim sFilter As String = clsCartablsVirtualCache.GetCartablAccessID
+            Dim sFilter As String = GetCartablAccessID(uc)
             If sFilter.Length > 0 Then
                 s &= "Where " & sFilter
             End If
@@ -381,7 +379,7 @@ Public Class clsSecurityCartabls
             Return True
 
         Catch ex As Exception
-            g_main.p_LogMgr.Addlog(ex.Message, enmLogState.Mediume)
+            Addlog(ex.Message, enmLogState.Mediume)
             Return False
 
         End Try
@@ -389,12 +387,12 @@ Public Class clsSecurityCartabls
 
     End Function
 
-    Public Function GetCardtablsWithQuery(ByRef tb As DataTable) As Boolean
+    Public Function GetCardtablsWithQuery(ByRef tb As DataTable, ByVal uc As NorvivexSecurityManager.clsSecurityManager) As Boolean
         'in Telsa Call center when minimum access cartable reader open
         'if we want cartable reader get cartable id,name,color,comment and... from this table
         CheckColumns()
         Dim s As String = "SELECT ID, CartableName,CartableColor, Comment, DTMFCode, Editable,Query,Ctrl FROM SecurityCartable "
-        Dim sFilter As String = clsCartablsVirtualCache.GetCartablAccessID
+        Dim sFilter As String = GetCartablAccessID(uc)
         If sFilter.Length > 0 Then
             s &= "Where " & sFilter
         End If
@@ -411,9 +409,9 @@ Public Class clsSecurityCartabls
             For ri As Integer = 0 To tb.Rows.Count - 1
 
                 id = tb.Rows(ri)("ID")
-                For iRights As Integer = 0 To g_main.m_SimpleSecurityManager.m_UserInfo.arCartabls.Count - 1
-                    If id = g_main.m_SimpleSecurityManager.m_UserInfo.arCartabls(iRights).m_sId Then
-                        If g_main.m_SimpleSecurityManager.m_UserInfo.arCartabls(iRights).m_bRead = False Then
+                For iRights As Integer = 0 To uc.m_UserInfo.arCartabls.Count - 1
+                    If id = uc.m_UserInfo.arCartabls(iRights).m_sId Then
+                        If uc.m_UserInfo.arCartabls(iRights).m_bRead = False Then
                             tb.Rows(ri)("ID") = -1
                         End If
                         Exit For
@@ -433,13 +431,13 @@ Public Class clsSecurityCartabls
     End Function
 
 
-    Public Function GetCardtabls(ByRef tb As DataTable, ByVal onlyadd As Boolean) As String
+    Public Function GetCardtabls(ByRef tb As DataTable, ByVal uc As NorvivexSecurityManager.clsSecurityManager) As String
         'in Telsa Call center when minimum access cartable reader open
         'if we want cartable reader get cartable id,name,color,comment and... from this table
         Dim s As String = "SELECT CartableColor, CartableName, Comment, DTMFCode, Editable,ID FROM SecurityCartable "
         Dim sAccessId As String = ""
 
-        sAccessId = clsCartablsVirtualCache.GetCartablAccessID
+        sAccessId = GetCartablAccessID(uc)
         If sAccessId.Length > 0 Then
             s &= "Where " & sAccessId
         End If
@@ -454,7 +452,7 @@ Public Class clsSecurityCartabls
             If tb Is Nothing Then tb = New DataTable
             m_da.Fill(tb)
         Catch ex As Exception
-            g_main.p_LogMgr.Addlog(ex.Message & " in getting cardtabl names", enmLogState.high)
+            Addlog(ex.Message & " in getting cardtabl names", enmLogState.high)
         Finally
 
         End Try
@@ -479,7 +477,7 @@ Public Class clsSecurityCartabls
             m_con = m_sql.SimpleConnectToDB(m_con, "TelsaCo")
             m_command.Connection = m_con
 
-            If g_main.Setting.iLanguage = enmLanguage.English_US Then
+            If m_bEnglish Then
 
                 m_command.CommandText = " SELECT [iId] " & _
                         " ,[iCartableId] " & _
@@ -506,14 +504,14 @@ Public Class clsSecurityCartabls
 
             Return True
         Catch ex As Exception
-            g_main.p_LogMgr.Addlog(ex.Message & " in Get DTMF", enmLogState.Mediume)
+            Addlog(ex.Message & " in Get DTMF", enmLogState.Mediume)
             Return False
         End Try
 
     End Function
 
 
-    Public Function GetOneCartable(ByVal iId As String, ByRef Sec As String) As String
+    Public Function GetOneCartable(ByVal iId As String, Optional ByRef Sec As String = "") As String
         'iId is the only field
         'so when we click on Edit Cartable button from cartable manager
         'we select all things that we want to show to user for Edit cartable
@@ -650,7 +648,7 @@ Public Class clsSecurityCartabls
             End Try
 
         Catch ex As Exception
-            g_main.p_LogMgr.Addlog(ex.Message & " in GetOneCartable", enmLogState.Mediume)
+            Addlog(ex.Message & " in GetOneCartable", enmLogState.Mediume)
 
             Return ""
         Finally
@@ -717,6 +715,13 @@ Public Class clsSecurityCartabls
             Catch ex As Exception
 
             End Try
+            ' Creator is written by AddOrEditOneCartable and read by the access filter; no CREATE TABLE has it.
+            m_command.CommandText = "Alter table SecurityCartable Add Creator int Null "
+            Try
+                m_command.ExecuteNonQuery()
+            Catch ex As Exception
+
+            End Try
 
         Catch ex As Exception
 
@@ -746,7 +751,7 @@ Public Class clsSecurityCartabls
 
     End Function
 
-    Public Function AddOrEditOneCartable(ByRef iId As String, ByVal sCartableName As String, ByVal sDTMFCode As String, ByVal sColor As String, ByVal sComment As String, ByRef sQuery As String, ByRef sCtrl As String, ByVal Creator As Integer, ByVal Virual As String, ByVal Path As String, ByVal DelFiles As String, ByVal DelLogs As String) As Boolean
+    Public Function AddOrEditOneCartable(ByRef iId As String, ByVal sCartableName As String, ByVal sDTMFCode As String, ByVal sColor As String, ByVal sComment As String, Optional ByRef sQuery As String = "", Optional ByRef sCtrl As String = "", Optional ByVal Creator As Integer = 0, Optional ByVal Virual As String = "1", Optional ByVal Path As String = "", Optional ByVal DelFiles As String = "0", Optional ByVal DelLogs As String = "0") As Boolean
         'iId is the only field
         'so when we click on Add New Cartable button from cartable manager
         'iId = "" And cartable info divided with & and save new cartable
@@ -814,7 +819,7 @@ Public Class clsSecurityCartabls
             End If
             Return False
         Catch ex As Exception
-            g_main.p_LogMgr.Addlog(ex.Message & " in AddOrEditOneCartable", enmLogState.Mediume)
+            Addlog(ex.Message & " in AddOrEditOneCartable", enmLogState.Mediume)
             Return False
         End Try
     End Function
@@ -833,4 +838,58 @@ Public Class clsSecurityCartabls
         Return wa
     End Function
 
+    ''' <summary>
+    ''' English messages when True, Farsi otherwise. The client sets it from its language setting.
+    ''' </summary>
+    Public Shared m_bEnglish As Boolean = False
+
+    Private Enum enmLogState
+        None = 1
+        Mediume
+        high
+    End Enum
+
+    ''' <summary>
+    ''' Writes to the text log that PelneRex.clsMain.Main opened; nothing is written before it is opened.
+    ''' </summary>
+    Private Shared Sub Addlog(ByVal sLog As String, ByVal r As enmLogState)
+        Try
+            If PelneRex.clsMain.m_mgr IsNot Nothing Then PelneRex.clsMain.m_mgr.AddLog(sLog)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Shared Sub ShowError(ByVal sMsg As String, ByVal sSource As String, ByVal r As enmLogState)
+        Try
+            Addlog(sMsg & "Accoured in " & sSource, r)
+            MsgBox(sMsg & "accoured in " & sSource, MsgBoxStyle.OkOnly)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Where clause over the cartables the user may read, e.g. "( ( CHARINDEX('|3|' ,...) > 0 ) OR ... )".
+    ''' Empty when the user has no cartable rights listed.
+    ''' </summary>
+    Shared Function GetCartablAccessID(ByVal uc As NorvivexSecurityManager.clsSecurityManager) As String
+        Dim str As String = ""
+        Try
+            For i As Integer = 0 To uc.m_UserInfo.arCartabls.Count - 1
+                If uc.m_UserInfo.arCartabls(i).m_bRead Then
+                    If str.Length > 0 Then
+                        str &= " OR "
+                    Else
+                        str &= " ( "
+                    End If
+                    str &= "( CHARINDEX('|" + uc.m_UserInfo.arCartabls(i).m_sId + "|' ,'|' + Cast (ID as nvarchar(100)) + '|',0) > 0 )  "
+                End If
+            Next
+        Catch ex As Exception
+            Addlog(ex.Message + " in getting cardtabl names", enmLogState.high)
+        End Try
+        If str.Length > 0 Then str &= " Or Creator = " & uc.m_UserInfo.iId.ToString & " ) "
+        Return str
+    End Function
+
 End Class
+

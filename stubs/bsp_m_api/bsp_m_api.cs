@@ -1,0 +1,108 @@
+// Stand-in for the bsp_m_api fax-modem library (T.30 fax reception from a recorded call into a
+// TIFF). The fax modem isn't had here. Convert listens for the fax calling tone (CNG, 1100 Hz) and
+// answer tone (CED, 2100 Hz) with the Goertzel filter: a call without them is "not a fax"
+// (result 0, NumOfPage "0"); a call with them can't be decoded here and returns 1 with a message.
+using System;
+using System.IO;
+using System.Text;
+
+namespace bsp_m_api
+{
+    public class bsp_m_api
+    {
+        private readonly int options;
+        private readonly string programFolder;
+
+        public bsp_m_api(int options, string programFolder)
+        {
+            this.options = options;
+            this.programFolder = programFolder;
+        }
+
+        public int Convert(string wavFile, string tifFile, ref string numOfPage, ref string protocol, ref string errorMessage)
+        {
+            short[] s;
+            try
+            {
+                s = ReadSamples(wavFile);
+            }
+            catch (Exception ex)
+            {
+                errorMessage = ex.Message;
+                return 1;
+            }
+            int block = 400; // 50 ms at 8 kHz
+            int toneBlocks = 0;
+            for (int start = 0; start + block <= s.Length; start += block)
+            {
+                double e = 0;
+                for (int i = 0; i < block; i++) e += (double)s[start + i] * s[start + i];
+                if (e / block < 200.0 * 200.0) continue;
+                double full = e * block / 2;
+                if (Goertzel(s, start, block, 1100) > 0.6 * full || Goertzel(s, start, block, 2100) > 0.6 * full) toneBlocks++;
+            }
+            if (toneBlocks < 6)
+            {
+                numOfPage = "0";
+                protocol = "";
+                return 0;
+            }
+            errorMessage = "fax tones found, but fax page decoding is not available in this stand-in";
+            return 1;
+        }
+
+        private static double Goertzel(short[] s, int start, int n, double freq)
+        {
+            double coeff = 2 * Math.Cos(2 * Math.PI * freq / 8000);
+            double q1 = 0, q2 = 0;
+            for (int i = 0; i < n; i++)
+            {
+                double q0 = coeff * q1 - q2 + s[start + i];
+                q2 = q1;
+                q1 = q0;
+            }
+            return q1 * q1 + q2 * q2 - q1 * q2 * coeff;
+        }
+
+        private static short[] ReadSamples(string fileName)
+        {
+            var b = File.ReadAllBytes(fileName);
+            if (b.Length < 12 || Encoding.ASCII.GetString(b, 0, 4) != "RIFF")
+                throw new InvalidDataException("not a wave file");
+            int pos = 12, format = 1, channels = 1, bits = 16;
+            while (pos + 8 <= b.Length)
+            {
+                var id = Encoding.ASCII.GetString(b, pos, 4);
+                int size = BitConverter.ToInt32(b, pos + 4);
+                if (id == "fmt ")
+                {
+                    format = BitConverter.ToInt16(b, pos + 8);
+                    channels = BitConverter.ToInt16(b, pos + 10);
+                    bits = BitConverter.ToInt16(b, pos + 22);
+                }
+                else if (id == "data")
+                {
+                    int len = Math.Min(size < 0 ? int.MaxValue : size, b.Length - pos - 8);
+                    int bytes = Math.Max(1, bits / 8) * channels;
+                    var r = new short[len / bytes];
+                    for (int i = 0; i < r.Length; i++)
+                    {
+                        int p = pos + 8 + i * bytes;
+                        if (format == 6)
+                        {
+                            int a = b[p] ^ 0x55, t = (a & 0x0f) << 4, seg = (a & 0x70) >> 4;
+                            t += seg == 0 ? 8 : 0x108;
+                            if (seg > 1) t <<= seg - 1;
+                            r[i] = (short)((a & 0x80) != 0 ? t : -t);
+                        }
+                        else if (bits == 8) r[i] = (short)((b[p] - 128) << 8);
+                        else r[i] = BitConverter.ToInt16(b, p);
+                    }
+                    return r;
+                }
+                pos += 8 + size + (size & 1);
+            }
+            throw new InvalidDataException("no data chunk");
+        }
+    }
+}

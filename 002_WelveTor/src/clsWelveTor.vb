@@ -17,6 +17,8 @@ Public Class clsWelveTor
     Public Sub Init(ByVal sConnectionString As String, ByVal iUerId As Integer, ByVal sPassword As String)
         Try
             clsSQLConnection.sConnectionString = sConnectionString
+            ' The rights are read by the security classes, on their own connection setting.
+            NorvivexSecurityManager.clsSQLConnection.sConnectionString = sConnectionString
             ' A string the builder cannot parse leaves the help form's server unset, but the user
             ' id is still stored.
             Try

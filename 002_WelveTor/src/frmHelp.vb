@@ -6,7 +6,7 @@ Public Class frmHelp
     Private m_arcmb As Collections.ObjectModel.Collection(Of ComboBox)
     Public m_AccessedSize As Size
     Public m_UnAccessedSize As Size
-    Public m_sql As clsSQLConnection
+    Public m_sql As New clsSQLConnection
     Public m_sServer As String
 
     Private Const NorvivexHW As String = "NorvivexHW"
@@ -16,6 +16,18 @@ Public Class frmHelp
     Private Const SoldeRel As String = "SoldeRel"
     Private Const JalbeRix As String = "JalbeRix"
     Private Const NorvivexLoginServer As String = "NorvivexLoginServer"
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+    ' As the main client opens it: server, connection string and the user whose rights it shows.
+    Public Sub New(ByVal sServer As String, ByVal sConnectionString As String, ByVal iUserId As Integer)
+        InitializeComponent()
+        m_sServer = sServer
+        clsSQLConnection.sConnectionString = sConnectionString
+        NorvivexSecurityManager.clsSQLConnection.sConnectionString = sConnectionString
+        clsSQLConnection.iUserId = iUserId
+    End Sub
 
     Private Sub frmHelp_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' Both panels fill pnlHelp, so sending pnlG to the back leaves the Farsi legend on top.
@@ -75,7 +87,7 @@ Public Class frmHelp
 
     ' Show Document
     Private Sub lblRS232Cable_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles _
-        lblRS232Cable.LinkClicked, lblMotorolaUsermanual.LinkClicked
+        lblRS232Cable.LinkClicked, lblMotorolaUsermanual.LinkClicked, LinkLabel1.LinkClicked, LinkLabel2.LinkClicked
         ' One handler serves both links. Each link's Tag holds the file name inside the Help
         ' folder.
         Dim sFilePath As String
@@ -97,7 +109,7 @@ Public Class frmHelp
     End Sub
 
     ' Show home page
-    Private Sub lblNorvivexHome_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblNorvivexHome.LinkClicked
+    Private Sub lblNorvivexHome_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblNorvivexHome.LinkClicked, LinkLabel3.LinkClicked
         Try
             System.Diagnostics.Process.Start("Http://www.vendor-site.example")
         Catch ex As Exception
@@ -123,6 +135,32 @@ Public Class frmHelp
             e.Result = _ServerDatatable
         Catch ex As Exception
             e.Result = Nothing
+        End Try
+    End Sub
+
+    ' The servers of the network, for the server lists (as the service monitor lists them).
+    Private Sub bwNetWork_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwNetWork.DoWork
+        Try
+            Dim oNetUtil As New NorvivexNetUtils.clsNorvivexNetUtils
+            e.Result = oNetUtil.EnumNetServer()
+        Catch ex As Exception
+            e.Result = Nothing
+        End Try
+    End Sub
+
+    ' The active record servers that bwInit read go into the server lists (m_arcmb).
+    Private Sub bwInit_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwInit.RunWorkerCompleted
+        Try
+            Dim dt As DataTable = e.Result
+            If dt Is Nothing OrElse dt.Rows.Count = 0 Then Exit Sub
+            For Each cmb As ComboBox In m_arcmb
+                cmb.Items.Clear()
+                For i As Integer = 0 To dt.Rows.Count - 1
+                    cmb.Items.Add(dt.Rows(i)("serverName"))
+                Next
+                cmb.Text = dt.Rows(0)("serverName")
+            Next
+        Catch ex As Exception
         End Try
     End Sub
 

@@ -465,10 +465,10 @@ Public Class clsClient
                     ' socket.
                     If sRet.Contains("*Please Enter your UserName") Then
                         Me.ClearCommands()
-                        Me.SendCommand("USERNAME_PLACEHOLDER")
+                        Me.SendCommand(TCTCPConnection.clsMain.g_UserName)
                     ElseIf sRet.Contains("*Please Enter your Password") Then
                         Me.ClearCommands()
-                        Me.SendCommand("PASSWORD_PLACEHOLDER")
+                        Me.SendCommand(TCTCPConnection.clsMain.g_Password)
                     ElseIf sRet.Contains("WellCome") Then
 
                         ' m_dstarttime is set only here, so TimeElapsed counts from the server's
@@ -625,7 +625,7 @@ Public Class clsClient
                 data = ASCIIEncoding.GetEncoding(1256).GetBytes(responseData)
 
                 stream.Write(data, 0, data.Length)
-                responseData = responseData.Replace("PASSWORD_PLACEHOLDER", "[****]")
+                responseData = responseData.Replace(TCTCPConnection.clsMain.g_Password, "[****]")
                 m_qCommand.Dequeue()
                 Interlocked.Add(Me.m_nSentBytes, data.Length)
 

@@ -15,6 +15,8 @@ Public Class clsComPort
     Public Const FinderPort As Integer = 2023
 
     Private m_Port As New SerialPort()
+    ''' <summary>The device read as a plain stream, when it is a pseudo-terminal (see OpenPort).</summary>
+    Private m_Stream As IO.Stream
     Private m_Setting As New TComSettingItems
     Private m_thRead As Thread
     Private m_thAnnounce As Thread
@@ -24,6 +26,7 @@ Public Class clsComPort
     Public Sub New()
         m_Port.ReadTimeout = 500
         Dim oMain As New TCTCPConnection.clsMain()
+        TCTCPConnection.clsMain.g_ProgramName = "JalvoVex"
         Dim sHelp As String = "*SETPORT(Port,HandShake,BaudRate,Parity,StopBits,DataBits)! -> set the COM port" & vbLf & vbCr &
                               "*PORTSETTING?  -> the COM port setting" & vbLf & vbCr &
                               "*GETLOGS(ip)   -> logs of the clients of ip" & vbLf & vbCr &
@@ -42,7 +45,7 @@ Public Class clsComPort
 
     Public ReadOnly Property IsOpen() As Boolean
         Get
-            Return m_Port.IsOpen
+            Return m_Port.IsOpen OrElse m_Stream IsNot Nothing
         End Get
     End Property
 
@@ -78,16 +81,29 @@ Public Class clsComPort
         End SyncLock
     End Sub
 
+    ''' <summary>
+    ''' Opens the port. A pseudo-terminal (a virtual serial port, such as socat's or ser2net's) has no
+    ''' modem lines, and Mono's SerialPort fails on their ioctl; such a device, named by its path, is
+    ''' read as a plain stream (its line settings are the terminal's own).
+    ''' </summary>
     Public Sub OpenPort()
         SyncLock m_Port
-            m_Port.Open()
             m_sLine = ""
+            Try
+                m_Port.Open()
+            Catch ex As IO.IOException When IO.File.Exists(m_Port.PortName)
+                m_Stream = New IO.FileStream(m_Port.PortName, IO.FileMode.Open, IO.FileAccess.Read)
+            End Try
         End SyncLock
     End Sub
 
     Public Sub ClosePort()
         SyncLock m_Port
             If m_Port.IsOpen Then m_Port.Close()
+            If m_Stream IsNot Nothing Then
+                m_Stream.Close()
+                m_Stream = Nothing
+            End If
         End SyncLock
     End Sub
 
@@ -97,8 +113,11 @@ Public Class clsComPort
         Do
             Dim n As Integer = 0
             Try
+                Dim stream As IO.Stream = m_Stream
                 If m_Port.IsOpen Then
                     n = m_Port.Read(buffer, 0, buffer.Length)
+                ElseIf stream IsNot Nothing Then
+                    n = stream.Read(buffer, 0, buffer.Length)
                 Else
                     Thread.Sleep(200)
                 End If
@@ -115,6 +134,8 @@ Public Class clsComPort
                     If sLine.Trim().Length > 0 Then OnLine(sLine)
                     i = m_sLine.IndexOfAny(New Char() {vbCr(0), vbLf(0)})
                 Loop
+            Else
+                Thread.Sleep(50)
             End If
         Loop
     End Sub
@@ -157,7 +178,7 @@ Public Class clsComPort
                            "Parity : " & CType(m_Setting.nParity, Parity).ToString & vbLf & vbCr &
                            "StopBits : " & CType(m_Setting.nStopBit, StopBits).ToString & vbLf & vbCr &
                            "DataBit  : " & m_Setting.nDataBit.ToString & vbLf & vbCr &
-                           "IsOpen : " & m_Port.IsOpen.ToString & "." & vbLf & vbCr)
+                           "IsOpen : " & IsOpen.ToString & "." & vbLf & vbCr)
         ElseIf sCommand.StartsWith("GETLOGS(") Then
             m_TCPServer.Clients.GetLogs(client.m_iId.ToString, client.m_myip, sS, sS)
         ElseIf sCommand = "CLIENTSLIST?" Then

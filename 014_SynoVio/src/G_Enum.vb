@@ -55,6 +55,7 @@ End Enum
 ''' Saturday is 0 here, unlike .NET DayOfWeek, where Sunday is 0.
 ''' </summary>
 Public Enum TWeekDay
+    unknown = -1
     Saturday
     Sunday
     Monday

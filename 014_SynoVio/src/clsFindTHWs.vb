@@ -257,14 +257,14 @@ Public Class clsFindTHWs
             pNewPath = GetCheckedPath(pNewPath)
 
             If (UCase(v.strPath) <> UCase(pNewPath)) Then
-                If (m_NorvivexCo.SetValue("OfflineRecordServers", "ServerID", v.nServerID(), "NORDAREXPath", pNewPath)) Then
+                If (m_NorvivexCo.SetValue("OfflineRecordServers", "ServerID", v.nServerID, "NORDAREXPath", pNewPath)) Then
                     v.strPath = pNewPath
-                    m_NorvivexCo.SetValue("OfflineRecordServers", "ServerID", v.nServerID(), "iType", "1")
+                    m_NorvivexCo.SetValue("OfflineRecordServers", "ServerID", v.nServerID, "iType", "1")
                 End If
             End If
 
             If UCase(v.strServerIP) <> UCase(sNewIP) Then
-                m_NorvivexCo.SetValue("OfflineRecordServers", "ServerID", v.nServerID(), "ServerIP", sNewIP)
+                m_NorvivexCo.SetValue("OfflineRecordServers", "ServerID", v.nServerID, "ServerIP", sNewIP)
                 v.strServerIP = sNewIP
             End If
         Catch ex As Exception
@@ -288,7 +288,7 @@ Public Class clsFindTHWs
                 If m_NorvivexCo.AddRowInRecordServer(v) Then
                     Do
 1:                      v.nServerID = m_NorvivexCo.GetValue("OfflineRecordServers", "ServerName", "'" & Replace(v.strServerName, "'", "''") & "'", "ServerID")
-                        If (v.nServerID <> 0) AndAlso (v.nServerID() <> 0) Then
+                        If (v.nServerID <> 0) AndAlso (v.nServerID <> 0) Then
                             g_NORDAREXServerList.Add(v)
 2:                          Exit Do
                         Else
@@ -306,7 +306,7 @@ Public Class clsFindTHWs
                 If m_NorvivexCo.AddRowInRecordServer(v) Then
                     Do
 3:                      v.nServerID = m_NorvivexCo.GetValue("OfflineRecordServers", "ServerName", "'" & Replace(v.strServerName, "'", "''") & "'", "ServerID")
-                        If (v.nServerID <> 0) AndAlso (v.nServerID() <> 0) Then
+                        If (v.nServerID <> 0) AndAlso (v.nServerID <> 0) Then
                             g_mutexRecordServerList.WaitOne()
                             g_NORDAREXServerList.Add(v)
                             g_mutexRecordServerList.ReleaseMutex()

@@ -81,8 +81,17 @@ Partial Public Class Service1
 #Region "Functions And Sub"
 
 #End Region
+    Private m_Archive As CArchive
+
+    ''' <summary>
+    ''' Opens the log file and starts the archive engine (CArchive.StartWork), which creates the
+    ''' console server, the database and the settings and then archives.
+    ''' </summary>
     Protected Overrides Sub OnStart(ByVal args() As String)
-    MsgBox("teststs")
+        g_strVersion = My.Application.Info.Version.ToString
+        g_LogFile = New CLogFile
+        m_Archive = New CArchive
+        m_Archive.StartWork()
     End Sub
 
     Protected Overrides Sub OnContinue()

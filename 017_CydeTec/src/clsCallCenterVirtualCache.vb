@@ -196,14 +196,14 @@ Retry:
         End Try
     End Function
 
-    Public ReadOnly Property SelectQuery(ByVal strCodition As String, ByVal bInAllTable As Boolean, Optional ByVal bArchive As Boolean = True) As String
+    Default Public ReadOnly Property SelectQuery(ByVal strCodition As String, ByVal bInAllTable As Boolean, Optional ByVal bArchive As Boolean = True) As String
         Get
             Dim str As String = " SELECT [PhoneBookname] , [MessageID],[Co], [RawMessage],   [Status], [StartDate], [StartTime],   [Ext],  [Direction], [CallNumber],   [CallerID], [Ring], [Duration], [IsInternal],  [IsTransfer], [IsNotAnswer], [RelatedID],   [CallId], [Pals], [Comment],[PhonebookId]" & _
                             (" FROM " + IIf(bInAllTable, "CallCenterMessage_" + g_main.m_mdi.cmbActiveCallInfo.Items(g_main.m_mdi.cmbActiveCallInfo.Items.Count - 1), g_main.Setting.strCallCenterTable)) & _
                             (" WHERE (Status = 1) And ( IsDeleted = 0 or IsDeleted is null) " + IIf(strCodition.Length > 0, " and (" & strCodition & ")", ""))
             Dim str2 As String = ""
             If bInAllTable Then
-                str2 = PELRAVELNorvivexCoDBMng.clsGeneralTools.MakeQueryForAllCallCenterMsgTable(gConnectionString.g_strConnectionString, str, "")
+                str2 = clsGeneralTools.MakeQueryForAllCallCenterMsgTable(gConnectionString.g_strConnectionString, str, "")
             Else
                 str2 = str
             End If

@@ -399,7 +399,7 @@ Public Class clsCartablsVirtualCache
         End If
         If bAllTable Then
             s = s.Replace("order by persianstartsavedatetime desc", "")
-            s = PELRAVELNorvivexCoDBMng.clsGeneralTools.MakeQueryForAllCallInfoTable(gConnectionString.g_strConnectionString, s, "order by PersianStartSaveDateTime desc")
+            s = clsGeneralTools.MakeQueryForAllCallInfoTable(gConnectionString.g_strConnectionString, s, "order by PersianStartSaveDateTime desc")
         End If
         Dim sq As New SqlCommand(s)
         sq.CommandTimeout = 5000
@@ -450,7 +450,7 @@ Public Class clsCartablsVirtualCache
             s = s.Replace("Where", "Where " + str + " AND ")
         End If
         If bAllTable Then
-            s = PELRAVELNorvivexCoDBMng.clsGeneralTools.MakeQueryForAllCallInfoTable(gConnectionString.g_strConnectionString, s, "order by PersianStartSaveDateTime desc")
+            s = clsGeneralTools.MakeQueryForAllCallInfoTable(gConnectionString.g_strConnectionString, s, "order by PersianStartSaveDateTime desc")
         End If
 
         sCartableFilter = ""

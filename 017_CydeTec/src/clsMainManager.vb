@@ -6,7 +6,7 @@ Imports System.Net
 ''' thread, and the tr_MsgManager thread takes messages off the queue and creates, moves and changes
 ''' the icon windows.
 ''' </summary>
-Public Class clsMainManager : Inherits ObjectModel.Collection(Of CydeTec.frmIconwindow)
+Public Class clsMainManager : Inherits ObjectModel.Collection(Of frmIconwindow)
 
     Private m_trMsg As New Thread(AddressOf tr_MsgManager)
     Public m_mEvt As New ManualResetEvent(False)
@@ -638,7 +638,7 @@ L0:
     ''' </summary>
     Private Sub Modify(ByVal mr As clsRecMessage, Optional ByVal retry As Boolean = False)
         Try
-            Dim F As CydeTec.frmIconwindow = Nothing
+            Dim F As frmIconwindow = Nothing
             Dim i As Integer
             Dim iId As Integer = -1
             Dim iCId As Integer = -1
@@ -669,7 +669,7 @@ L0:
     Private Sub CloseOnFixed()
         On Error GoTo L0
         For i As Integer = 0 To Me.Count - 1
-            Dim F As CydeTec.frmIconwindow
+            Dim F As frmIconwindow
             F = Me.Item(i)
             ' Only the first fixed window is retired here, while CloseAllFixed retires every one.
             If F.m_bFixed Then
@@ -685,7 +685,7 @@ L0:
     Private Sub CloseAllFixed()
         On Error GoTo L0
         For i As Integer = 0 To Me.Count - 1
-            Dim F As CydeTec.frmIconwindow
+            Dim F As frmIconwindow
             F = Me.Item(i)
             If F.m_bFixed Then
                 F.m_bEnableTimer = False
@@ -1040,7 +1040,7 @@ L0:
 
             Dim sNew As String = "Not Find!"
             m_LogMgr.Addlog("in Find Contact Server:" & msgr.Server & "," & "Card:" & msgr.strlm & ",channel:" & msgr.strlp, enmLogState.Mediume)
-            Dim iwindow As CydeTec.frmIconwindow = FindIconWindow(msgr.Server, msgr.strlm, msgr.strlp)
+            Dim iwindow As frmIconwindow = FindIconWindow(msgr.Server, msgr.strlm, msgr.strlp)
             Dim msginfo As clsPhoneInfo
             If Not iwindow Is Nothing Then
                 m_LogMgr.Addlog("Find IconWindow:" & msgr.Server & "," & "Card:" & msgr.strlm & ",channel:" & msgr.strlp, enmLogState.Mediume)

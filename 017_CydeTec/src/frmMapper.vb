@@ -339,7 +339,7 @@ Public Class frmMapper
         m_bTime = False
         Call InitQuery()
         Dim Q As String = ""
-        Q = m_vc.Item(GetTableName())
+        Q = m_vc.SelectQuery(GetTableName())
         Q = Q & " And " & m_sDate
         If chkUseCo.Checked Then
             Q = Q & m_sCo
@@ -367,7 +367,7 @@ Public Class frmMapper
     Private Function FirstStep() As String
         Call InitQuery()
         Dim Q As String = ""
-        Q = m_vc.Item(GetTableName())
+        Q = m_vc.SelectQuery(GetTableName())
         Q = Q & " And " & m_sDate & m_sCallType & m_sTime
         ResetcheckBoxes()
         m_bDate = True
@@ -381,7 +381,7 @@ Public Class frmMapper
     ''' </summary>
     Private Function WidespreadSearch() As String
         Dim Q As String = ""
-        Q = m_vc.Item(GetTableName())
+        Q = m_vc.SelectQuery(GetTableName())
         m_sTime = " and i.startsavetime <  " & ShiftTimeWidth() & _
         vbNewLine & " and dbo.getccstop(i.startsavetime,i.duration) > dbo.getccstop(" & ShiftTimeWidth(False) & "," & m_TCallCenterMassages.m_iDuration.ToString() & ") " & vbNewLine
         Q = Q & " And " & m_sDate & m_sCallType & m_sTime
@@ -397,7 +397,7 @@ Public Class frmMapper
     ''' </summary>
     Private Function AllInThisDay() As String
         Dim Q As String = ""
-        Q = m_vc.Item(GetTableName())
+        Q = m_vc.SelectQuery(GetTableName())
         ResetcheckBoxes()
         m_bDate = True
         m_bCallType = True
@@ -407,7 +407,7 @@ Public Class frmMapper
 
     Private Function UseCo_First() As String
         Dim Q As String = ""
-        Q = m_vc.Item(GetTableName())
+        Q = m_vc.SelectQuery(GetTableName())
         Q = Q & " And " & m_sDate & m_sCallType & m_sTime & m_sCo
         ResetcheckBoxes()
         m_bDate = True
@@ -419,7 +419,7 @@ Public Class frmMapper
 
     Private Function UseCo_Second() As String
         Dim Q As String = ""
-        Q = m_vc.Item(GetTableName())
+        Q = m_vc.SelectQuery(GetTableName())
         Q = Q & " And " & m_sDate & m_sCallType & m_sTime & m_sCo & m_sCallNumber & m_sCid
         ResetcheckBoxes()
         m_bDate = True
@@ -433,7 +433,7 @@ Public Class frmMapper
 
     Private Function UseNumber() As String
         Dim Q As String = ""
-        Q = m_vc.Item(GetTableName())
+        Q = m_vc.SelectQuery(GetTableName())
         ResetcheckBoxes()
         Q = Q & " And " & m_sDate & m_sCallType & m_sTime & m_sCallNumber & m_sCid
         m_bTime = True
@@ -446,7 +446,7 @@ Public Class frmMapper
 
     Private Function UseNumberWidth() As String
         Dim Q As String = ""
-        Q = m_vc.Item(GetTableName())
+        Q = m_vc.SelectQuery(GetTableName())
         m_sTime = " and i.startsavetime <  " & ShiftTimeWidth(True) & _
            vbNewLine & " and dbo.getccstop(i.startsavetime,i.duration) > dbo.getccstop(" & ShiftTimeWidth(False) & "," & m_TCallCenterMassages.m_iDuration.ToString() & ") " & vbNewLine
         Q = Q & " And " & m_sDate & m_sCallType & m_sTime & m_sCallNumber & m_sCid

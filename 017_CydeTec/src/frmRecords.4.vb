@@ -8,7 +8,7 @@ Partial Public Class frmRecords
     Public Sub UpdateCache(sGuid As String, tab As enmRecordListTabs, sFiled As String, Optional nVal As Int32 = 1, Optional sVal As String = "")
         m_PlayedGuid = sGuid
         ' Unknown matches every tab condition, so it updates all four lists.
-        If tab = enmRecordListTabs.CallCenterRecords OrElse tab = enmRecordListTabs.Unknown Then
+        If tab = enmRecordListTabs.AllRecords OrElse tab = enmRecordListTabs.Unknown Then
             Try
                 ' Only the first row whose column 0 equals the GUID is updated. Any error,
                 ' including a missing list, is swallowed, so a failed update just leaves the grid

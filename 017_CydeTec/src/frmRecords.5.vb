@@ -481,7 +481,7 @@ Partial Public Class frmRecords
                     End If
                     If strTmp = tbgRecords.Text Then Return m_ds.Tables(0)
                     If strTmp = tbpCallCenter.Text Then Return m_dsCC.Tables(0)
-                    If strTmp = TabPageSearch.Text Then Return m_dtbSearch
+                    If strTmp = tbSearchResult.Text Then Return m_dtbSearch
             End Select
         Catch ex As Exception
             ShowError(ex.Message, "Get Actvie grid", enmLogState.Mediume)
@@ -519,7 +519,7 @@ Partial Public Class frmRecords
                     End If
                     If strTmp = tbgRecords.Text Then Return dgv
                     If strTmp = tbpCallCenter.Text Then Return dgvCC
-                    If strTmp = TabPageSearch.Text Then Return dgvSearch
+                    If strTmp = tbSearchResult.Text Then Return dgvSearch
             End Select
         Catch ex As Exception
             ShowError(ex.Message, "Get Actvie grid", enmLogState.Mediume)
@@ -607,7 +607,7 @@ Partial Public Class frmRecords
 
                         End Try
                         If dgv.SelectedRows.Count > 0 Then Return (IIf(IsDBNull(dgv.SelectedRows(index).Cells("colPath").Value), "", dgv.SelectedRows(index).Cells("colPath").Value))
-                    ElseIf strTmp = TabPageSearch.Text Then
+                    ElseIf strTmp = tbSearchResult.Text Then
                         Try
                             sCallID = m_arSearch(dgvSearch.SelectedRows(index).Index).Item("CallID").ToString
                             sDate = m_arSearch(dgvSearch.SelectedRows(index).Index).Item("PersianSaveDate").ToString

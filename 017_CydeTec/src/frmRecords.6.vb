@@ -152,7 +152,7 @@ Partial Public Class frmRecords
             ' The properties object is created once and reused. It is re-initialised on every
             ' click with "CallID|table|PLAY" for the current selection.
             If m_fileInfo Is Nothing Then
-                m_fileInfo = New clsNorvivex4SFileProperties
+                m_fileInfo = New RenmeTro.clsRenmeTro
 
             End If
             m_fileInfo.Init(clsSQLConnection.sConnectionString, EnumMdl.g_main.m_SimpleSecurityManager.m_UserInfo.iId, _
@@ -188,7 +188,7 @@ Partial Public Class frmRecords
                 End If
             ElseIf sText = tbpCallCenter.Text Then
                 tab = EnumMdl.enmRecordListTabs.CallCenter
-            ElseIf sText = TabPageSearch.Text Then
+            ElseIf sText = tbSearchResult.Text Then
                 ' The search page holds both result grids, and whichever record grid is visible
                 ' decides which kind of result is active.
                 If dgvSearch.Visible Then

@@ -223,7 +223,7 @@ Partial Public Class frmRecords
     ''' <summary>
     ''' Fully qualified type; the field is Nothing until an instance is assigned.
     ''' </summary>
-    Private m_fileInfo As Norvivex4SFileProperties.clsNorvivex4SFileProperties
+    Private m_fileInfo As RenmeTro.clsRenmeTro
 
 
 End Class

@@ -1,7 +1,7 @@
 Partial Class frmSetting
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents UcCartables1 As CydeTec.ucCartables
+    Friend WithEvents UcCartables1 As SolsaBex.ucCartables
     Friend WithEvents tpArchiveSettingQuasanor As System.Windows.Forms.TabPage
     Friend WithEvents picArchiveServer As System.Windows.Forms.PictureBox
     Friend WithEvents btnRefreshPId As System.Windows.Forms.Button

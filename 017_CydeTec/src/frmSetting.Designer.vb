@@ -207,7 +207,7 @@ Partial Class frmSetting
         Me.tpOfflineRecordServer = New System.Windows.Forms.TabPage()
         Me.tpOfflineChannel = New System.Windows.Forms.TabPage()
         Me.tpCartables = New System.Windows.Forms.TabPage()
-        Me.UcCartables1 = New CydeTec.ucCartables()
+        Me.UcCartables1 = New SolsaBex.ucCartables()
         Me.tpPhoneBook = New System.Windows.Forms.TabPage()
         Me.tpSms = New System.Windows.Forms.TabPage()
         Me.GroupBox7 = New System.Windows.Forms.GroupBox()

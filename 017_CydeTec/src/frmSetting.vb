@@ -38,10 +38,10 @@ Partial Public Class frmSetting
     Friend WithEvents Label11 As System.Windows.Forms.Label
     Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
     Friend WithEvents rbtnPopUpWindowByCallCenter As System.Windows.Forms.RadioButton
-    Friend WithEvents rbtnPopUpWindowByTelsa As System.Windows.Forms.RadioButton
+    Friend WithEvents rbtnPopUpWindowByNorvivex As System.Windows.Forms.RadioButton
     Friend WithEvents chBoxDeleteTables As System.Windows.Forms.CheckBox
     Friend WithEvents Label17 As System.Windows.Forms.Label
-    Friend WithEvents txtBoxTelsaIpStatic As System.Windows.Forms.TextBox
+    Friend WithEvents txtBoxNorvivexIpStatic As System.Windows.Forms.TextBox
     Friend WithEvents tpIVR As System.Windows.Forms.TabPage
     Friend WithEvents GroupBox8 As System.Windows.Forms.GroupBox
     Friend WithEvents Label25 As System.Windows.Forms.Label
@@ -100,6 +100,8 @@ Partial Public Class frmSetting
     ''' </summary>
     Public m_enmConnectTarget As EnumMdl.enmConnectTarget
     Public m_frmWait As frmWait
+    Public Delegate Sub ShowWaitfrm(ByVal strMsg As String, ByVal rank As enmConnectTarget)
+    Public Delegate Sub ShowLogInForm(ByVal msg As Object)
     Public _ShowWaitfrm As frmSetting.ShowWaitfrm
     Public _ShowLogInForm As frmSetting.ShowLogInForm
 

@@ -153,7 +153,7 @@ Partial Public Class frmSetting
     End Sub
     Private Sub ArchiveServer()
         If g_main.Setting.iLanguage = enmLanguage.English_US Then
-            tpArchiveSettingMariam.Text = "Archive"
+            tpArchiveSettingQuasanor.Text = "Archive"
             btnRefreshArchive.Text = "&Archive refresh"
             lblArchivePath.Text = "Archive path:"
             lblMaxSqlRow.Text = "Max sql rows:"
@@ -174,7 +174,7 @@ Partial Public Class frmSetting
             lblArchiveNote.RightToLeft = RightToLeft.No
             chkPersianDate.Text = "Set PersianDate in folder name"
         Else
-            tpArchiveSettingMariam.Text = "مديريت سرورها"
+            tpArchiveSettingQuasanor.Text = "مديريت سرورها"
             btnRefreshArchive.Text = "بروز رساني آرشيو"
             lblArchivePath.Text = "مسير آرشيو"
             lblMaxSqlRow.Text = "حداکثر رکوردها "

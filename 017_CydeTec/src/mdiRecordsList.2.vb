@@ -248,7 +248,7 @@ Partial Public Class mdiRecordsList
 
     End Sub
 #Region "CartableEvent"
-    Private Sub m_frmAddToCartable_OnOk(ByVal sDtmfs() As Object, ByVal sIds() As Object, ByVal sRef As String, ByVal sRecorder As String, ByVal sCard As String, ByVal sChannel As String)
+    Private Sub m_frmAddToCartable_OnOk(ByVal sDtmfs() As Object, ByVal sIds() As Object, ByVal sRef As String, ByVal sRecorder As String, ByVal sCard As String, ByVal sChannel As String) Handles m_frmAddToCartable.OnOk
         Try
 
             Dim sCallId As String = ""
@@ -613,7 +613,7 @@ Partial Public Class mdiRecordsList
                 PlayW(True, enmRecordListTabs.AllRecords, True)
             ElseIf Records.tcMain.SelectedTab.Text = Records.tbpCallCenter.Text Then
                 PlayWCC(True)
-            ElseIf Records.tcMain.SelectedTab.Text = Records.TabPageSearch.Text Then
+            ElseIf Records.tcMain.SelectedTab.Text = Records.tbSearchResult.Text Then
                 If Records.dgvSearch.Visible = True Then
                     PlayW(True, enmRecordListTabs.RecordsSearchResult, True)
                 Else
@@ -642,7 +642,7 @@ Partial Public Class mdiRecordsList
                 PlayW(False, enmRecordListTabs.AllRecords, True)
             ElseIf Records.tcMain.SelectedTab.Text = Records.tbpCallCenter.Text Then
                 PlayWCC(False)
-            ElseIf Records.tcMain.SelectedTab.Text = Records.TabPageSearch.Text Then
+            ElseIf Records.tcMain.SelectedTab.Text = Records.tbSearchResult.Text Then
                 If Records.dgvSearch.Visible = True Then
                     PlayW(False, enmRecordListTabs.RecordsSearchResult, True)
                 Else

@@ -120,7 +120,7 @@ Partial Public Class mdiRecordsList
                 If Records.dgv.SelectedRows.Count = 0 Then
                     Return ""
                 End If
-                Return Records.m_ar.Item(Records.dgv.SelectedRows(0).Index).Item(0).ToString()
+                Return Records.m_ar(Records.dgv.SelectedRows(0).Index).Item(0).ToString()
             ElseIf enmActiveTab = enmRecordListTabs.CallCenter Then
                 Return ""
             ElseIf enmActiveTab = enmRecordListTabs.CallCentersSearchResult Then
@@ -175,7 +175,7 @@ Partial Public Class mdiRecordsList
     Private Sub rbtnFileInfo_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim strCallId As String = GetActiveCallId()
         If strCallId.Length > 1 Then
-            If m_fileInfo Is Nothing Then m_fileInfo = New Norvivex4SFileProperties.clsNorvivex4SFileProperties
+            If m_fileInfo Is Nothing Then m_fileInfo = New RenmeTro.clsRenmeTro
             m_fileInfo.Init(clsSQLConnection.sConnectionString, g_main.m_SimpleSecurityManager.m_UserInfo.iId, g_main.m_SimpleSecurityManager.m_UserInfo.sPassword, strCallId & "|" & g_main.Setting.strCallInfoTable)
             m_fileInfo.ActiveShow()
         Else
@@ -241,7 +241,7 @@ Partial Public Class mdiRecordsList
     Private Sub PlayInfoToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim strCallId As String = GetActiveCallId()
         If strCallId.Length > 1 Then
-            If m_fileInfo Is Nothing Then m_fileInfo = New Norvivex4SFileProperties.clsNorvivex4SFileProperties
+            If m_fileInfo Is Nothing Then m_fileInfo = New RenmeTro.clsRenmeTro
             m_fileInfo.Init(clsSQLConnection.sConnectionString, g_main.m_SimpleSecurityManager.m_UserInfo.iId, g_main.m_SimpleSecurityManager.m_UserInfo.sPassword, strCallId & "|" & g_main.Setting.strCallInfoTable & "|PLAY")
             m_fileInfo.ActiveShow()
         Else

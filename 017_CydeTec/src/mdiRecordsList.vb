@@ -206,13 +206,13 @@ Partial Public Class mdiRecordsList
     Dim m_advSearch As frmSearch
     Dim m_delcon As frmDeleteConfirm
     Dim m_GDelCorRL As frmGDelCartablOrRL
-    Dim m_FDelCorRL As frmFDelCartablOrRL
+    Dim m_FDelCorRL As ElneNo.frmFDelCartablOrRL
     Dim m_GSelorAll As frmGSelectedOrAll
     Dim m_FSelorAll As frmFSelectedOrAll
     Dim m_addToCartabel As frmFAddToCartable
     Dim m_ccinfo As Norvivex4SCallCenterInfo.clNorvivex4SCallCenterInfo
     Dim m_report As Norvivex4RecorderReport.clsNorvivex4RecorderReport
-    Dim m_fileInfo As Norvivex4SFileProperties.clsNorvivex4SFileProperties
+    Dim m_fileInfo As RenmeTro.clsRenmeTro
     Dim m_mapper As frmMapper
     ''' <summary>
     ''' This field is Public, so other forms can read and overwrite the advanced search state
@@ -231,7 +231,7 @@ Partial Public Class mdiRecordsList
     ''' This is separate from m_fileInfo. Only an instance held in this field has its events
     ''' handled here.
     ''' </summary>
-    Private WithEvents m_FileInfoForm As Norvivex4SFileProperties.frmFileInfo
+    Private WithEvents m_FileInfoForm As RenmeTro.frmFileInfo
     Private m_Archive As ElneNo.clsElneNo
     Public m_MediaPlayer As NorvivexMediaPlayer.UCMain
     ''' <summary>

@@ -406,7 +406,7 @@ Public Class clsRenmeTro
         
         If Not m_Logger Is Nothing Then
             Dim datetime As String = Now.ToString
-            m_Logger.AddLog("[" + datetime + "]: " + sLog + " in " + sSource + "." + vbCrLf, enmLogType.LOG)
+            m_Logger.AddLog("[" + datetime + "]: " + sLog + " in " + sSource + "." + vbCrLf, enmLogType.All)
         End If
         Catch ex As Exception
         End Try

@@ -12,4 +12,11 @@ Public Enum enmCallInfoActionType
     Lock
     UnLock
     Delete
+    ' The names frmFileInfo logs its actions under (the same values).
+    DeletingFile = Delete
+    ArchivingFile = Archive
+    SeeingFax = ViewFax
+    CallLocking = Lock
+    CallUnLocking = UnLock
+    Finding = FindDirectory
 End Enum

@@ -71,10 +71,23 @@ Public Class frmImportArchved
 
     End Function
 
+    ''' <summary>
+    ''' The id of the archive folder (OfflineArchiveInfo) holding the chosen store file; -1 when the
+    ''' folder is not listed.
+    ''' </summary>
     Private Function GetArchiveFolder() As Integer
-        sql.SimpleConnectToDB(con)
+        con = sql.SimpleConnectToDB(con)
         cmd.Connection = con
-        cmd.CommandText = "Select "
+        cmd.CommandText = "Select ID From OfflineArchiveInfo Where FolderName = @FolderName"
+        cmd.Parameters.Clear()
+        cmd.Parameters.AddWithValue("@FolderName", IO.Path.GetFileName(IO.Path.GetDirectoryName(Me.txtPath.Text)))
+        Try
+            Dim o As Object = cmd.ExecuteScalar()
+            If o Is Nothing OrElse IsDBNull(o) Then Return -1
+            Return CInt(o)
+        Finally
+            If con IsNot Nothing Then con.Close()
+        End Try
     End Function
 
     ''' <summary>

@@ -18,7 +18,7 @@ Public Class clsSqlConnection
     Public Function CheckTable(ByRef con As Object) As Boolean
 
         ' Fails when the table already exists; the empty Catch turns this into create-if-missing.
-        command.CommandText = "CREATE TABLE [dbo].[OfflineBlackList]( [iId] [int] IDENTITY(1,1) NOT NULL, [chNum] [nvarchar](50) NOT NULL, [chDes] [ntext] NULL, [iUserId] [int] NOT NULL, [chLastEditTime] [nvarchar](50) NOT NULL, [chCreateTime] [nvarchar](50) NOT NULL ) ON [PRIMARY] "
+        command.CommandText = "CREATE TABLE [dbo].[OfflineBlackList]( [iId] [int] IDENTITY(1,1) NOT NULL, [chNum] [nvarchar](50) NOT NULL, [chDes] [ntext] NULL, [iUserId] [int] NOT NULL, [chLastEditTime] [nvarchar](50) NOT NULL, [chCreateTime] [nvarchar](50) NOT NULL, [iCartableId] [int] NULL, [iPercent] [int] NULL ) ON [PRIMARY] "
         Try
             command.ExecuteNonQuery()
         Catch ex As Exception

@@ -78,6 +78,9 @@ Public Class ucBlackList
     Public Sub RefreshBlackList()
         ' A call made while a load is running is dropped, not queued.
         If Not bw.IsBusy Then
+            ' The worker refills tb, so the grid lets go of it until bw_RunWorkerCompleted binds it
+            ' again; otherwise it paints from a table that another thread is changing.
+            dgv.DataSource = Nothing
             bw.RunWorkerAsync()
 
         End If
@@ -190,9 +193,9 @@ Public Class ucBlackList
                 ' bl is set by this point because rows only appear after bw_DoWork has created it.
                 Dim stb = bl.Search(iId, sError)
 
-                ' On a failed lookup, the boxes keep their previous text but saving becomes an
-                ' add.
-                If stb Is Nothing Then
+                ' On a failed lookup (Search gives the empty structure, iId 0), the boxes keep their
+                ' previous text but saving becomes an add.
+                If stb.iId = 0 Then
                     iId = -1
                     If frmMain.Language = frmMain.TLanguage.English Then
                         btnAdd.Text = "Add"

@@ -39,7 +39,7 @@ Partial Public Class CDatabaseManager
             ss = V.GetConnectionString(strConnectionString)
             Return ss
         Catch ex As Exception
-            g_LogManager.AddExceptionLog("GetConnectionString", ex.Message)
+            g_LogManager.AddExceptionLog("GetConnectionString", ex.Message, 1)
         End Try
         Return ""
     End Function
@@ -693,7 +693,7 @@ Partial Public Class CDatabaseManager
 
             ' Takes the newest 30 waiting rows at most. When more are waiting, the older ones stay
             ' until newer ones leave this status. The enum concatenates as its numeric value.
-            Dim strSQL As String = "SELECT TOP 30 * FROM CallCenterMessage WHERE Status=" & TStatusMessage.nwait & " ORDER by MessageID DESC "
+            Dim strSQL As String = "SELECT TOP 30 * FROM CallCenterMessage WHERE Status=" & TStatusMessage.Raw & " ORDER by MessageID DESC "
 
 
 
@@ -1009,7 +1009,7 @@ nAnotherWay:
             str = str & "    WHERE MessageID=" & v1.nMessageID
             ' The full statement is logged before it runs. The log shows the parameter names, not
             ' the Ext, Co, number or caller values.
-            GVar.g_LogManager.AddReportLog(str)
+            GVar.g_LogManager.AddReportLog(str, 1)
 
             command.CommandText = str
             command.Connection = New SqlConnection(m_ConnectionString)

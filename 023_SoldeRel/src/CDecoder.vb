@@ -132,7 +132,7 @@ Public Class CDecoder
                         ResetDecodedMsgStruct()
                         Dim strMsg As String
                         strMsg = ds.Tables(0).Rows(nRow).Item("RawMessage")
-                        GVar.g_LogManager.AddReportLog("Row Msg --> " + strMsg)
+                        GVar.g_LogManager.AddReportLog("Row Msg --> " + strMsg, 1)
                         ' "%" becomes ":" before filtering. Filter strings must therefore be
                         ' stored with ":", and a "%" makes a line count as data.
                         strMsg = strMsg.Replace("%", ":")
@@ -179,7 +179,7 @@ Public Class CDecoder
                             Case TDecodeState.KnownFormat
                                 If GetMsgType(strMsg) = TMessageType.msgData Then
                                     Decode(strMsg, nLen)
-                                    GVar.g_LogManager.AddReportLog("EXT : " + m_DecodedMsg.strExt)
+                                    GVar.g_LogManager.AddReportLog("EXT : " + m_DecodedMsg.strExt, 1)
                                     m_DBMng.UpdateDecodedMessageTable(m_DecodedMsg)
                                 End If
                         End Select
@@ -299,7 +299,7 @@ Public Class CDecoder
                         Continue For
                     End If
                     If strX.Contains(":") And strX.Contains("'") Then
-                        GVar.g_LogManager.AddReportLog("Robin duration : " + strX)
+                        GVar.g_LogManager.AddReportLog("Robin duration : " + strX, 1)
                         m_DecodedMsg.nDuration = DecodeDuration(strX)
                         Continue For
                     End If
@@ -396,7 +396,7 @@ Public Class CDecoder
             ' called number after its first three characters, and the last other plain token is
             ' the extension.
             If str.Contains("EXT") Then
-                GVar.g_LogManager.AddReportLog("It is internal msg")
+                GVar.g_LogManager.AddReportLog("It is internal msg", 1)
                 m_DecodedMsg.bIsInternal = True
                 m_DecodedMsg.nDirection = TDirection.Outgoing
                 arStr = str.Split(CType(" ", Char))
@@ -412,28 +412,28 @@ Public Class CDecoder
                             Continue For
                         End If
 
-                        GVar.g_LogManager.AddReportLog("str --> " + strX)
+                        GVar.g_LogManager.AddReportLog("str --> " + strX, 1)
                         nIOrder = nIOrder + 1
                         If strX.Contains("/") Then
-                            GVar.g_LogManager.AddReportLog("str has '/' --> it is date.")
+                            GVar.g_LogManager.AddReportLog("str has '/' --> it is date.", 1)
                             m_DecodedMsg.nStartDate = DecodeDate(True, strX, True)
 
                         ElseIf strX.Contains(":") Then
-                            GVar.g_LogManager.AddReportLog("str has ':' --> it is time.")
+                            GVar.g_LogManager.AddReportLog("str has ':' --> it is time.", 1)
                             m_DecodedMsg.nStartTime = DecodeTime(strX)
 
                         Else
                             If strX.Contains("EXT") Then
-                                GVar.g_LogManager.AddReportLog("str has 'EXT' --> it is number.")
+                                GVar.g_LogManager.AddReportLog("str has 'EXT' --> it is number.", 1)
                                 m_DecodedMsg.strCallNumber = strX.Remove(0, 3)
                             Else
                                 If strX.Contains(Chr(10)) Or strX.Contains(Chr(13)) Then
-                                    GVar.g_LogManager.AddReportLog("str has enter")
+                                    GVar.g_LogManager.AddReportLog("str has enter", 1)
 
                                 ElseIf strX.Contains(Chr(13) + Chr(10)) Then
-                                    GVar.g_LogManager.AddReportLog("str has enter")
+                                    GVar.g_LogManager.AddReportLog("str has enter", 1)
                                 Else
-                                    GVar.g_LogManager.AddReportLog("str has nothing special char --> it is EXT.")
+                                    GVar.g_LogManager.AddReportLog("str has nothing special char --> it is EXT.", 1)
                                     m_DecodedMsg.strExt = strX
                                 End If
                                 Continue For
@@ -585,9 +585,9 @@ Public Class CDecoder
                     ' An incoming token shorter than 5 characters with one ":" is a ring. Any
                     ' token with two ":" is taken as the duration even at the ring position.
                     If m_DecodedMsg.nDirection = TDirection.Incomming And str.Length < 5 Then
-                        GVar.g_LogManager.AddReportLog("The turn is Ring")
+                        GVar.g_LogManager.AddReportLog("The turn is Ring", 1)
                         If CountCharacterInString(str, ":"c) = 1 Then
-                            GVar.g_LogManager.AddReportLog("String --> " + str + " , it has 1 ':' so it is ring")
+                            GVar.g_LogManager.AddReportLog("String --> " + str + " , it has 1 ':' so it is ring", 1)
                             m_DecodedMsg.nRing = DecodeRing(str)
                         Else
                             iOrder = iOrder + 1
@@ -595,7 +595,7 @@ Public Class CDecoder
                         End If
                     Else
                         If CountCharacterInString(str, ":"c) = 2 Then
-                            GVar.g_LogManager.AddReportLog("String --> " + str + " , it has 2 ':' so it is duration")
+                            GVar.g_LogManager.AddReportLog("String --> " + str + " , it has 2 ':' so it is duration", 1)
                             m_DecodedMsg.nDuration = DecodeDuration(str)
                         Else
                             iOrder = iOrder + 1
@@ -604,10 +604,10 @@ Public Class CDecoder
                     End If
 
                 Case msgForm.DurationMsgStruct.iOrder
-                    GVar.g_LogManager.AddReportLog("The turn is Duration")
+                    GVar.g_LogManager.AddReportLog("The turn is Duration", 1)
 
                     If CountCharacterInString(str, ":"c) = 2 Then
-                        GVar.g_LogManager.AddReportLog("String --> " + str + " , it has 2 ':' so it is duration")
+                        GVar.g_LogManager.AddReportLog("String --> " + str + " , it has 2 ':' so it is duration", 1)
                         m_DecodedMsg.nDuration = DecodeDuration(str)
                         Exit While
                     Else
@@ -737,19 +737,19 @@ Public Class CDecoder
         Return decodedRing
     End Function
     Private Function DecodeDuration(ByVal strDuration As String) As Integer
-        GVar.g_LogManager.AddReportLog("start duration process on --> " + strDuration)
+        GVar.g_LogManager.AddReportLog("start duration process on --> " + strDuration, 1)
         Dim s As String = strDuration
         Dim decodedDuration, h, m, sec As Integer
         ' Expects exactly two digits per field, each followed by one separator character. For
         ' example "00:04'12" gives 0 * 3600 + 4 * 60 + 12 = 252 seconds.
         h = Integer.Parse(Microsoft.VisualBasic.Left$(s, 2))
-        GVar.g_LogManager.AddReportLog(" h : " + h.ToString)
+        GVar.g_LogManager.AddReportLog(" h : " + h.ToString, 1)
         s = s.Remove(0, 3)
         m = Integer.Parse(Microsoft.VisualBasic.Left$(s, 2))
-        GVar.g_LogManager.AddReportLog(" m : " + m.ToString)
+        GVar.g_LogManager.AddReportLog(" m : " + m.ToString, 1)
         s = s.Remove(0, 3)
         sec = Integer.Parse(Microsoft.VisualBasic.Left$(s, 2))
-        GVar.g_LogManager.AddReportLog(" s : " + sec.ToString)
+        GVar.g_LogManager.AddReportLog(" s : " + sec.ToString, 1)
         decodedDuration = sec + m * 60 + h * 3600
         Return decodedDuration
     End Function

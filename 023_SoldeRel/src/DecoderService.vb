@@ -27,6 +27,12 @@ Public Class DecoderService
         System.ServiceProcess.ServiceBase.Run(ServicesToRun)
     End Sub
 
+    Public Sub New()
+        MyBase.New()
+        ' Sets ServiceName, which ServiceBase.Run needs.
+        InitializeComponent()
+    End Sub
+
     'Required by the Component Designer
     Private components As System.ComponentModel.IContainer
 

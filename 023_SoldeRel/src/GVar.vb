@@ -9,6 +9,6 @@ Module GVar
     ''' ArrayList is not synchronized; this mutex starts unowned, for guarding g_PhysicalLayerList.
     ''' </summary>
     Public g_mutexPhysicalLayerList As New Mutex(False)
-    Public g_LogManager As New clsLog("SoldeRel")
+    Public g_LogManager As New BriraTix.clsLog("SoldeRel", False, 0)
 
 End Module

@@ -15,7 +15,60 @@ Public Class CMessageFormat
         ' read or update goes through it.
         m_DBMng.OpenConnection()
     End Sub
+    ''' <summary>
+    ''' Learns the field order from a header line: each word that names a field (DATE, TIME, EXT, CO,
+    ''' NUMBER, RING, DURATION, ACC, CID, TYPE) gets its position, counted from 1 like the tokens of a
+    ''' data line, in both formats and in CallCenterMsgFormat. The date keeps its position in the
+    ''' thousands; its layout is left 0 for MakeDateFormat to add from the first date seen. For
+    ''' example "DATE TIME EXT CO NUMBER DURATION" gives Date 1000, Time 2, ..., Duration 6. True when
+    ''' any field was found.
+    ''' </summary>
     Public Function MakeFormat(ByVal strHeader As String) As Boolean
+        Dim words() As String = UCase(strHeader).Split(New Char() {" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
+        Dim bFound As Boolean = False
+        For i As Integer = 0 To words.Length - 1
+            Dim w As String = words(i).Trim("."c, ","c, "-"c, "*"c)
+            Dim name As TMsgName
+            Dim nOrder As Integer = i + 1
+            If w.StartsWith("DATE") Then
+                name = TMsgName.msgDate
+                nOrder = nOrder * 1000
+            ElseIf w.StartsWith("TIME") Then
+                name = TMsgName.msgTime
+            ElseIf w.StartsWith("EXT") Then
+                name = TMsgName.msgExt
+            ElseIf w = "CO" OrElse w = "TRUNK" OrElse w = "LINE" Then
+                name = TMsgName.msgCo
+            ElseIf w.StartsWith("NUMBER") OrElse w.StartsWith("DIAL") Then
+                name = TMsgName.msgNumber
+            ElseIf w.StartsWith("RING") Then
+                name = TMsgName.msgRing
+            ElseIf w.StartsWith("DUR") Then
+                name = TMsgName.msgDuration
+            ElseIf w.StartsWith("ACC") OrElse w = "CD" Then
+                name = TMsgName.msgAccCodeCD
+            ElseIf w = "CID" OrElse w.StartsWith("CALLER") Then
+                name = TMsgName.msgCID
+            ElseIf w.EndsWith("TYPE") Then
+                name = TMsgName.msgCallType
+            Else
+                Continue For
+            End If
+            For Each mformat As TFormat In New TFormat() {m_InComFormat, m_OutComFormat}
+                For Each field As TMsgStruct In New TMsgStruct() {mformat.DateMsgStruct, mformat.TimeMsgStruct, mformat.ExtMsgStruct, mformat.CoMsgStruct,
+                                                                  mformat.NumberMsgStruct, mformat.RingMsgStruct, mformat.DurationMsgStruct,
+                                                                  mformat.AccCodeMsgStruct, mformat.CIDStruct, mformat.CallTypeMsgStruct}
+                    If field.iID = name Then field.iOrder = nOrder
+                Next
+                mformat.bValidFormat = True
+            Next
+            Dim MsgFormatTable As New CDatabaseManager.CMsgFormatTable.CValue
+            MsgFormatTable.nID = name
+            MsgFormatTable.nOrder = nOrder
+            m_DBMng.UpdateMsgFormatTable(MsgFormatTable)
+            bFound = True
+        Next
+        Return bFound
     End Function
     ''' <summary>
     ''' Works out the date field order by matching each "/" token against today's values: the

@@ -53,7 +53,7 @@ Public Class clsRecordServersFinder
         If My.Computer.Network.IsAvailable = False Then
             strRecordServerName = UCase(My.Computer.Name)
             If Not CheckPhysicalLayer(strRecordServerName) Then
-                g_LogManager.AddSuccessfullyLog("Founded Record Server : " + strRecordServerName)
+                g_LogManager.AddSuccessfullyLog("Founded Record Server : " + strRecordServerName, 1)
             End If
         Else
             Try
@@ -76,7 +76,7 @@ Public Class clsRecordServersFinder
                             If strMsg(strMsg.Length - 1) = "." Then
                                 strMsg = strMsg.Remove(strMsg.Length - 1, 1)
                                 If Not CheckPhysicalLayer(strMsg) Then
-                                    g_LogManager.AddSuccessfullyLog("Founded PhysicalLayer : " + strMsg)
+                                    g_LogManager.AddSuccessfullyLog("Founded PhysicalLayer : " + strMsg, 1)
                                 Else
                                     For nCount = 0 To 600
                                         If Me.m_bActive = False Then Exit For

@@ -132,11 +132,11 @@ Public Class clsSClient
                                 Me.ar_Command()
                             End If
                         Catch ex2 As Exception
-                            g_LogManager.AddExceptionLog("Enable a Client (second)", ex1.Message)
+                            g_LogManager.AddExceptionLog("Enable a Client (second)", ex1.Message, 1)
                         End Try
                     Catch ex3 As Exception
 
-                        g_LogManager.AddExceptionLog("Enable a Client (Last) , so close the connection ", ex1.Message)
+                        g_LogManager.AddExceptionLog("Enable a Client (Last) , so close the connection ", ex1.Message, 1)
 
                         If Not m_Client Is Nothing Then
                             If m_Client.Connected Then
@@ -170,10 +170,10 @@ Public Class clsSClient
                 Return True
             Catch ex1 As Exception
                 If nTry > 6 Or m_Client.Connected = False Then
-                    g_LogManager.AddExceptionLog(ex1.Message & " in sending msg to client", ex1.Message)
+                    g_LogManager.AddExceptionLog(ex1.Message & " in sending msg to client", ex1.Message, 1)
                     m_sErrors += "sending :" & vbLf & vbCr & sMsg & "|"
                 Else
-                    g_LogManager.AddExceptionLog("sending msg to client so,retry", ex1.Message)
+                    g_LogManager.AddExceptionLog("sending msg to client so,retry", ex1.Message, 1)
                     nTry += 1
                     Continue Do
                 End If
@@ -351,7 +351,7 @@ Public Class clsSClient
             End Select
             Return True
         Catch ex1 As Exception
-            g_LogManager.AddExceptionLog("check inputs", ex1.Message)
+            g_LogManager.AddExceptionLog("check inputs", ex1.Message, 1)
             Return False
         End Try
     End Function
@@ -390,7 +390,7 @@ Public Class clsSClient
                 End If
 
             Catch ex1 As Exception
-                g_LogManager.AddExceptionLog("proccess commands", ex1.Message)
+                g_LogManager.AddExceptionLog("proccess commands", ex1.Message, 1)
 
 
             End Try
@@ -406,7 +406,7 @@ Public Class clsSClient
 
     Private Sub tr_Client()
         Dim sM As String = ""
-        g_LogManager.AddReportLog(m_state.ToString & " in starting the thread")
+        g_LogManager.AddReportLog(m_state.ToString & " in starting the thread", 1)
         stream = m_Client.GetStream()
         Do While Not m_state = enmClientstate.DisConnect And Not m_state = enmClientstate.Rejected
             Try
@@ -431,16 +431,16 @@ Public Class clsSClient
                 End If
 
             Catch ex As Exception
-                g_LogManager.AddExceptionLog("tcp thread : tr_client", ex.Message)
+                g_LogManager.AddExceptionLog("tcp thread : tr_client", ex.Message, 1)
             End Try
         Loop
 paia1:
         Try
-            g_LogManager.AddReportLog("close connection in client tcp thread " & m_state.ToString)
+            g_LogManager.AddReportLog("close connection in client tcp thread " & m_state.ToString, 1)
             m_state = enmClientstate.DisConnect
             Close()
         Catch ex1 As Exception
-            g_LogManager.AddExceptionLog("close connection", ex1.Message)
+            g_LogManager.AddExceptionLog("close connection", ex1.Message, 1)
         End Try
 
     End Sub

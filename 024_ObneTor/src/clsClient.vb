@@ -489,7 +489,7 @@ Public Class clsClient
     End Function
     Private Function RecordServer(ByVal SServer As String, ByVal sS As String) As Boolean
 
-        If mdlmain.g_main.RecordsServersMGR.IsAlive(SServer) = True Then
+        If mdlmain.g_main.isAlive(SServer) = True Then
             mdlmain.g_main.RecordsServersMGR(SServer).SendCommand(m_iId.ToString & mdlmain.g_main.RecordsServersMGR(SServer).sAnsDel & sS)
 
             If sS.Contains("ONLINEPLAY(") Then
@@ -557,7 +557,7 @@ Public Class clsClient
                     Else
                         m_nTry = m_nTry + 1
                         If m_nTry >= 3 Then
-                            GiveMsg("*!! Sorry ( you have 3 unsuccessfull Attemps ) so close your connection!." & vbLf & vbCr)
+                            SendToClient("*!! Sorry ( you have 3 unsuccessfull Attemps ) so close your connection!." & vbLf & vbCr)
                             m_Client.Close()
                         Else
                             GiveMsg("*!! Sorry ,Incorrect username In " & m_nTry.ToString & "'th attemps." & vbLf & vbCr)
@@ -577,7 +577,7 @@ Public Class clsClient
                     Else
                         m_nTry = m_nTry + 1
                         If m_nTry >= 3 Then
-                            GiveMsg("*!! Sorry ( you have 3 unsuccessfull Attemps ) so close your connection!." & vbLf & vbCr)
+                            SendToClient("*!! Sorry ( you have 3 unsuccessfull Attemps ) so close your connection!." & vbLf & vbCr)
                             m_Client.Close()
                         Else
                             GiveMsg("*!! Sorry ,Incorrect password In " & m_nTry.ToString & "." & vbLf & vbCr)

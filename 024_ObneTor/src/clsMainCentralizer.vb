@@ -132,6 +132,13 @@ Public Class clsMainCentralizer
         ' Kept outside the Try so the records server manager is enabled even when enabling one of
         ' the jobs throws.
         m_rsMgr.Enable = True
+        Try
+            m_ArchiveServerClient.EnableConnection = True
+            m_ArchiveServerClient.EnableMsg = True
+            m_ArchiveServerClient.EnableCommands = True
+        Catch ex As Exception
+
+        End Try
     End Sub
     Public Sub Enable()
         Try

@@ -327,8 +327,8 @@ Public Class clsRecordsServersMgr
                 ' Removal is deferred until after the For Each, because removing while enumerating
                 ' the collection would throw.
                 For i = 0 To m_diedArray.Count - 1
-                    If Me.Contains(m_diedArray(i)) Then
-                        Me.Remove(m_diedArray(i))
+                    If Me.Contains(CStr(m_diedArray(i))) Then
+                        Me.Remove(CStr(m_diedArray(i)))
                     End If
                 Next
                 m_diedArray.Clear()

@@ -142,9 +142,10 @@ RepeatGetDTMF:
             com = tc.ConnectToDB(com, "NorvivexCo")
 
             Dim stSQL As String
-            stSQL = "Update tblCentralizerSetting set [bArchiveTA] = " & IIf(m_bTAArchive, "1", "0") & ", [bRecorderTA]= " & IIf(m_bTARecorder, "1", "0") & ", [chOther] = @chOther)"
+            stSQL = "Update tblCentralizerSetting set [bArchiveTA] = " & IIf(m_bTAArchive, "1", "0") & ", [bRecorderTA]= " & IIf(m_bTARecorder, "1", "0") & ", [chOther] = @chOther"
             Dim cmd As New System.Data.SqlClient.SqlCommand(stSQL, com)
             cmd.Parameters.AddWithValue("@chOther", If(m_chOther, ""))
+            cmd.ExecuteNonQuery()
 
         Catch ex As Exception
 

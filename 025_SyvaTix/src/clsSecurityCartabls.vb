@@ -715,8 +715,14 @@ Public Class clsSecurityCartabls
             Catch ex As Exception
 
             End Try
-            ' Creator is written by AddOrEditOneCartable and read by the access filter; no CREATE TABLE has it.
+            ' Creator and DelLogs are written by AddOrEditOneCartable; no CREATE TABLE has them.
             m_command.CommandText = "Alter table SecurityCartable Add Creator int Null "
+            Try
+                m_command.ExecuteNonQuery()
+            Catch ex As Exception
+
+            End Try
+            m_command.CommandText = "Alter table SecurityCartable Add DelLogs bit Null "
             Try
                 m_command.ExecuteNonQuery()
             Catch ex As Exception

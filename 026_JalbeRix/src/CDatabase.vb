@@ -395,4 +395,23 @@ Jump:
 
     End Function
   
+    ''' <summary>
+    ''' Closes the connection when it is open; True when it is closed afterwards.
+    ''' </summary>
+    Protected Function CloseConnection() As Boolean
+        Try
+            If AliveConnection(m_Connection) = True Then
+                m_Connection.Close()
+            End If
+            Return True
+        Catch ex As Exception
+            g_LogFile.AddLog("ex in CloseConnection : " & ex.Message)
+            Return False
+        End Try
+    End Function
+
+    Public Function CreateGuid() As System.Guid
+        Return Guid.NewGuid()
+    End Function
+
 End Class

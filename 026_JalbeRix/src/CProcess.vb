@@ -6,7 +6,7 @@ Imports DataConversion
 Imports System.Threading
 Imports System.IO
 Imports Mp3Tags
-Imports NorvivexMDCDetectionWrapper
+Imports TelsaMDCDetectionWrapper
 Imports System.Math
 Imports System.Data.SqlClient.SqlConnection
 Imports NetworkApi
@@ -55,10 +55,15 @@ Public Class CProcess
         Cid = 1
         Both = 2
     End Enum
-    Declare Unicode Function FileDTMFDetectionV1 Lib "DTMFDetection.dll" Alias "_FileDTMFDetectionV1@20" ( _
+    ' DTMFDetection.dll and FSKDetection.dll are native Windows DLLs; their managed stand-ins (stubs/) do the work.
+    Function FileDTMFDetectionV1( _
       ByVal vtFileName As Object, ByRef vtDTMFs As Object) As Integer
-    Declare Unicode Function FileFSKDetectionV1 Lib "FSKDetection.dll" Alias "_FileFSKDetectionV1@20" ( _
+        Return DTMFDetection.DTMFDetectionDll.FileDTMFDetectionV1(vtFileName, vtDTMFs)
+    End Function
+    Function FileFSKDetectionV1( _
       ByVal vtFileName As Object, ByRef vtFSK As Object) As Integer
+        Return FSKDetection.FSKDetectionDll.FileFSKDetectionV1(vtFileName, vtFSK)
+    End Function
     ''' <summary>
     ''' Used by ConnectToArchiveServer to drop an existing connection to the server before a new one
     ''' is added; its result is not checked.
@@ -1576,7 +1581,7 @@ retry:
             Dim ConvertMdc As Object
 
 
-            ConvertMdc = New NorvivexMDCDetectionWrapper.MdcDetectionWrapper
+            ConvertMdc = New TelsaMDCDetectionWrapper.MdcDetectionWrapper
 
 
             If (ConvertMdc.GetMDC(strOut, strMdc)) Then

@@ -153,4 +153,60 @@ Public Class CSetting
     End Function
 #End Region
 
+#Region " Archive Setting "
+    ''' <summary>
+    ''' The general settings the archive server (014) reads; each getter reads the stored value.
+    ''' </summary>
+    Public Function GetArchivePath() As String
+        Dim strPath As String = CStr(m_NorvivexCo.GetValue("OfflineGeneralSetting", "ID", 1, "ArchivePath"))
+        If strPath.Length > 0 AndAlso Not strPath.EndsWith("\") Then strPath &= "\"
+        Return strPath
+    End Function
+
+    Public Function GetArchiveSize() As ULong
+        Return CULng(m_NorvivexCo.GetValue("OfflineGeneralSetting", "ID", 1, "ArchiveSize"))
+    End Function
+
+    Public Function GetMaxSqlRow() As Long
+        Return CLng(m_NorvivexCo.GetValue("OfflineGeneralSetting", "ID", 1, "MaxSqlRow"))
+    End Function
+
+    Public Function GetRecordDayCount() As Integer
+        Dim o As Object = m_NorvivexCo.GetValue("OfflineGeneralSetting", "ID", 1, "RecordDayCount")
+        If o Is Nothing OrElse IsDBNull(o) Then Return -1
+        Return CInt(o)
+    End Function
+
+    Public Function GetSaveGreguriaanDate() As Boolean
+        Return GetGDate() = 1
+    End Function
+
+    Public ReadOnly Property ServerName() As String
+        Get
+            Return CStr(m_NorvivexCo.GetValue("OfflineGeneralSetting", "ID", 1, "ServerName"))
+        End Get
+    End Property
+
+    Public ReadOnly Property UserName() As String
+        Get
+            Return CStr(m_NorvivexCo.GetValue("OfflineGeneralSetting", "ID", 1, "UserName"))
+        End Get
+    End Property
+
+    Public ReadOnly Property Password() As String
+        Get
+            Return CStr(m_NorvivexCo.GetValue("OfflineGeneralSetting", "ID", 1, "Password"))
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Reopens the settings connection, so that the next reads see the stored values afresh.
+    ''' </summary>
+    Public Sub UpdateSetting()
+        m_NorvivexCo.Disconnect()
+        m_bOk = m_NorvivexCo.Connect()
+    End Sub
+#End Region
+
+
 End Class

@@ -113,6 +113,17 @@ Public Enum TCallerIDType
     Dtmf = 1
     Fsk = 2
     Signaling = 3
+    DTMFCID = Dtmf
+    SEMICID = Fsk
+    ShusterdCID = Signaling
+End Enum
+
+''' <summary>
+''' A channel's detection setting as the channel getters of CSetting return it (TValidation).
+''' </summary>
+Public Enum TActiveDetection
+    Deactive = TValidation.No
+    Active = TValidation.Yes
 End Enum
 
 ''' <summary>
@@ -135,6 +146,12 @@ Public Enum TSaveMode
     VOX = 8
     Ring = 16
     CID = 32
+    Manual = ManualSave
+    SaveByScheduling = Scheduling
+    SaveBySinaling = Signalling
+    SaveByVox = VOX
+    SaveByRing = Ring
+    SaveBySemiCID = CID
 
 End Enum
 

@@ -47,6 +47,19 @@ Public Class TUserInfo
     Public bAccessToCartables As Boolean
     Public bAccessToAddCartable As Boolean
     Public bAccessToIconWindows As Boolean
+    'Fields the callers read (as in 017's copy), and the user's channel rows (tbChannels).
+    Public bNoActive As Boolean
+    Public bAccessToQRecordsList As Boolean
+    Public bAccessToCRecordsList As Boolean
+    Public bAccessToRecordReport As Boolean
+    Public bAccessToUsageReport As Boolean
+    Public bAccessToRecorderSetting As Boolean
+    Public bLogActivity As Boolean = True
+    Public bAccessToSyncWinUsers As Boolean = True
+    Public sLastLoginInfo As String = ""
+    Public arChannels As New Collection(Of TChannel)
+    Public arCartabls As New Collection(Of TCartabl)
+    Public tbChannels As DataTable = Nothing
     Public sChannelAccess As String = ""    'String Stream of Channels.
     Public sCartableAccess As String = ""  'String stream of Cartables.
     Sub Admin()
@@ -82,6 +95,12 @@ Public Class TUserInfo
         bAccessToCartables = True
         bAccessToAddCartable = True
         bAccessToIconWindows = True
+        bAccessToCRecordsList = True
+        bAccessToRecordReport = True
+        bAccessToUsageReport = True
+        bAccessToRecorderSetting = True
+        bAccessToSyncWinUsers = True
+        bLogActivity = True
         iLevel = enmSecurityUserLevel.Administrator
     End Sub
 

@@ -15,6 +15,10 @@ Public Class clsSecurityManager
     Public Const CHANGEPASSWORD As String = "ChangePassword"
     Public Const ADDCARTABLE As String = "AddCartable"
     Public Const ICONWINDOW As String = "IconWindow"
+    Public Const RECORDREPORT As String = "RecordReport"
+    Public Const USAGEREPORT As String = "UsageReport"
+    Public Const RECORDERSETTING As String = "RecorderSetting"
+    Private cs As New clsSQLConnection
     'Track the connections for giving the access.
     Private m_cn As SqlClient.SqlConnection
 
@@ -95,6 +99,8 @@ Public Class clsSecurityManager
         uf.bAccessToWRecordsList = IsAccessed(i, enmSecurityAccessMod.Write)
         uf.bAccessToDRecordsList = IsAccessed(i, enmSecurityAccessMod.Delete)
         uf.bAccessToPRecordsList = IsAccessed(i, enmSecurityAccessMod.Play)
+        uf.bAccessToQRecordsList = uf.bAccessToWRecordsList
+        uf.bAccessToCRecordsList = IsAccessed(i, enmSecurityAccessMod.Cartabled)
         uf.bAccessToSRecordsList = uf.bAccessToRRecordsList
         i = sc.GetAccess(iUserId, FAX)
         uf.bAccessToRFax = IsAccessed(i, enmSecurityAccessMod.Read)
@@ -126,6 +132,12 @@ Public Class clsSecurityManager
 
         i = sc.GetAccess(iUserId, RLSTATUS)
         uf.bAccessToRLStatus = IsAccessed(i)
+        i = sc.GetAccess(iUserId, RECORDREPORT)
+        uf.bAccessToRecordReport = IsAccessed(i)
+        i = sc.GetAccess(iUserId, USAGEREPORT)
+        uf.bAccessToUsageReport = IsAccessed(i)
+        i = sc.GetAccess(iUserId, RECORDERSETTING)
+        uf.bAccessToRecorderSetting = IsAccessed(i)
         i = sc.GetAccess(iUserId, HARDWAREMAINTENANCE)
         uf.bAccessToHardwareMaintenance = IsAccessed(i)
         i = sc.GetAccess(iUserId, LOGFILE)
@@ -145,10 +157,142 @@ Public Class clsSecurityManager
         uf.bAccessToIconWindows = IsAccessed(i)
         Dim ca As String = ""
         sc.GetChannelAccess(iUserId, ca)
+        uf.sChannelAccess = ca
+        FillChannels(iUserId, ca, uf, sc)
         uf.bAccessToCartables = False
         ca = ""
         sc.GetCartablsAccess(iUserId, ca)
+        uf.sCartableAccess = ca
+        FillCartabls(ca, uf)
+        uf.sLastLoginInfo = GetLastLoginInfo(iUserId)
         Return uf
+    End Function
+    ''' <summary>
+    ''' The old-style channel access ("server~card~channel~active[~id]|...", object CHANNELS) as
+    ''' TChannel entries, and the channel rows (object CHANNELID: ServerName, CardNum, ChannelNum,
+    ''' iAccessLevel) as tbChannels. As in 017's copy, entries without an id get it looked up
+    ''' and the list is saved back with the ids.
+    ''' </summary>
+    Private Sub FillChannels(ByVal iUserId As String, ByVal uChannelAccess As String, ByVal uf As TUserInfo, ByVal sc As clsSecurityObjects)
+        uf.arChannels.Clear()
+        Dim isSendChid As Boolean = False
+        Dim sTemp As String = ""
+        For Each sChannel As String In uChannelAccess.Split("|"c)
+            Dim schannels() As String = sChannel.Split("~"c)
+            If schannels.Length < 4 Then Continue For
+            Dim Ch As New TChannel
+            Ch.m_sServer = schannels(0)
+            Ch.m_nCardNum = schannels(1)
+            Ch.m_channelnum = schannels(2)
+            Ch.m_bActive = (UCase(schannels(3)) <> "FALSE")
+            If schannels.Length > 4 Then
+                Ch.m_nChannelId = CInt(schannels(4))
+            Else
+                isSendChid = True
+                Ch.m_nChannelId = GetChannelID(Ch.m_sServer, Ch.m_nCardNum, Ch.m_channelnum)
+            End If
+            If sTemp.Length > 0 Then sTemp &= "|"
+            sTemp &= Ch.m_sServer & "~" & Ch.m_nCardNum & "~" & Ch.m_channelnum & "~" & Ch.m_bActive.ToString() & "~" & Ch.m_nChannelId.ToString
+            uf.arChannels.Add(Ch)
+        Next
+        If isSendChid AndAlso sTemp.Length > 0 Then
+            sc.Save("CHANNELS", 4, iUserId, sTemp, 0, "TelsacontactManager", 0)
+        End If
+        Dim tb As New DataTable
+        If sc.GetChannelIdAccess(iUserId, tb) AndAlso tb.Rows.Count > 0 Then
+            uf.tbChannels = tb
+        Else
+            uf.tbChannels = Nothing
+        End If
+    End Sub
+    ''' <summary>
+    ''' The cartable access ("id~read~edit~delete~play|...", object CARTABLS) as TCartabl entries;
+    ''' a readable one gives access to the cartables tab.
+    ''' </summary>
+    Private Sub FillCartabls(ByVal uCartablAccess As String, ByVal uf As TUserInfo)
+        uf.arCartabls.Clear()
+        If Not uCartablAccess.Contains("~") Then Return
+        For Each sCartabl As String In uCartablAccess.Split("|"c)
+            Dim arrCartable() As String = sCartabl.Split("~"c)
+            If arrCartable.Length > 4 Then
+                Dim cr As New TCartabl()
+                cr.m_sId = arrCartable(0)
+                cr.m_bRead = Boolean.Parse(arrCartable(1))
+                cr.m_bEdit = Boolean.Parse(arrCartable(2))
+                cr.m_bDelete = Boolean.Parse(arrCartable(3))
+                cr.m_bPlay = Boolean.Parse(arrCartable(4))
+                uf.bAccessToCartables = uf.bAccessToCartables Or cr.m_bRead
+                uf.arCartabls.Add(cr)
+            End If
+        Next
+    End Sub
+    Private Function GetChannelID(ByVal sServerName As String, ByVal nCardNum As String, ByVal nChannelNum As String) As Integer
+        Try
+            m_cn = cs.SimpleConnectToDB(m_cn, "NorvivexCo")
+            Dim q As New SqlClient.SqlCommand("select ch.ChannelID from   offlinechannel ch inner join OfflineCard ca" & vbTab & _
+            "on ca.CardID = ch.CardID " & _
+            " inner join  OfflineRecordServers srv on srv.ServerID = ch.RecordServerID " & _
+            " where srv.ServerName = @ServerName and ca.CardNum = @CardNum and ch.ChannelNum = @ChannelNum ", m_cn)
+            q.Parameters.AddWithValue("@ServerName", sServerName)
+            q.Parameters.AddWithValue("@CardNum", nCardNum)
+            q.Parameters.AddWithValue("@ChannelNum", nChannelNum)
+            Dim ret As Object = q.ExecuteScalar()
+            If IsDBNull(ret) OrElse ret Is Nothing Then
+                Return -1
+            End If
+            Return CInt(ret)
+        Catch ex As Exception
+            Return 0
+        End Try
+    End Function
+    Public Function GetLastLoginInfo(ByVal iId As String) As String
+        Dim DB As New clsUsers
+        Return DB.GetLastLoginInfo(iId)
+    End Function
+    Public Function GetCartablAccessiblility(ByVal sCartablId As String) As TCartabl
+        Try
+            Dim sData() As String = sCartablId.Split("|")
+            For i As Integer = 0 To m_UserInfo.arCartabls.Count - 1
+                For j As Integer = 0 To sData.Length - 1
+                    If sData(j).Length > 0 AndAlso m_UserInfo.arCartabls.Item(i).m_sId = sData(j) Then
+                        Return m_UserInfo.arCartabls.Item(i)
+                    End If
+                Next
+            Next
+        Catch ex As Exception
+
+        End Try
+        Return Nothing
+    End Function
+    ''' <summary>
+    ''' Loads the user iUserId from [User] (name, password, level) into m_UserInfo and gives it
+    ''' its accesses as TryLogIn does for that level.
+    ''' </summary>
+    Public Function InitUsers(ByVal iUserId As Integer) As Boolean
+        Dim u As New clsUsers()
+        Dim info As New TUserInfo()
+        info.iId = iUserId
+        info.chDes = CInt(u.GetAccessLevel(iUserId.ToString)).ToString
+        Dim sName As String = Trim(u.GetUserName(iUserId.ToString))
+        Dim sPass As String = Trim(u.GetPassword(iUserId.ToString))
+        Return TryLogIn(sName, sPass, info)
+    End Function
+    ''' <summary>
+    ''' The SQL condition (on OfflineChannel c) that leaves out the channels the user's old-style
+    ''' channel access marks inactive, e.g. " And c.ChannelID Not In (3,7)"; "" when none.
+    ''' </summary>
+    Public Function GetOldChannel() As String
+        Dim sIds As String = ""
+        If m_UserInfo IsNot Nothing Then
+            For Each ch As TChannel In m_UserInfo.arChannels
+                If Not ch.m_bActive AndAlso ch.m_nChannelId > 0 Then
+                    If sIds.Length > 0 Then sIds &= ","
+                    sIds &= ch.m_nChannelId.ToString
+                End If
+            Next
+        End If
+        If sIds.Length = 0 Then Return ""
+        Return " And c.ChannelID Not In (" & sIds & ")"
     End Function
     Private Sub GuestAccess()
         m_UserInfo.bAccessToCreateUser = False

@@ -478,7 +478,7 @@ Partial Class ExportWizard
         '
         'ImageList1
         '
-        Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList1.Images.AddRange(New System.Drawing.Image() {Global.EvmeRix.My.Resources.Resources.OK, Global.EvmeRix.My.Resources.Resources.warning})
         Me.ImageList1.TransparentColor = System.Drawing.Color.Magenta
         Me.ImageList1.Images.SetKeyName(0, "OK.bmp")
         Me.ImageList1.Images.SetKeyName(1, "Warning.bmp")
@@ -508,7 +508,7 @@ Partial Class ExportWizard
         Me.Controls.Add(Me.pnlSettings)
         Me.Controls.Add(Me.pnlWellCome)
         Me.Controls.Add(Me.pnlDetail)
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Icon = Global.EvmeRix.My.Resources.Resources.wabIcon
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "ExportWizard"

@@ -817,7 +817,7 @@ L1:
                 con.Close()
             End If
             Dim cm As String
-            cm = "Data Source=" + ServerName + ";Initial Catalog=NorvivexCo;Connect Timeout=30;User Instance=False;Integrated Security=True;"
+            cm = "Data Source=" + ServerName + ";Initial Catalog=NorvivexCo;Connect Timeout=30;User Instance=False;User ID=" + My.Settings.SqlUserId + ";Password=" + My.Settings.SqlPassword + ";"
 
             con.ConnectionString = cm
             Try

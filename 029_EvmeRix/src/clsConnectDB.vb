@@ -13,7 +13,7 @@ Public Class clsConnectDB
 
         Try
 
-            Cn = New SqlConnection("Trusted_Connection=yes; data source = " & mdlMain.mainExport.lblServerName.Text & "; Initial catalog=" & "NorvivexCo" & ";")
+            Cn = New SqlConnection("User ID=" & My.Settings.SqlUserId & ";Password=" & My.Settings.SqlPassword & "; data source = " & mdlMain.mainExport.lblServerName.Text & "; Initial catalog=" & "NorvivexCo" & ";")
             If Cn Is Nothing Then
                 Cn = New SqlConnection
             End If

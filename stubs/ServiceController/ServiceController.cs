@@ -2,7 +2,8 @@
 // does not implement on Linux. It controls the project's own service exes on this machine:
 // <ServiceName>.exe is looked up in $SERVICECONTROLLER_DIR or else beside the loaded assemblies,
 // started in the background with mono-service (lock file /tmp/<ServiceName>.service.lock holds its
-// pid), stopped with SIGTERM (mono-service then calls the service's OnStop), and reported Running
+// pid), stopped with SIGTERM (mono-service then calls the service's OnStop; SIGKILL after 10 s if
+// threads keep the process), and reported Running
 // while that pid is alive. Only the members the callers use.
 using System;
 using System.Diagnostics;
@@ -60,11 +61,19 @@ namespace ServiceProcess
             int pid = Pid();
             if (pid <= 0)
                 throw new InvalidOperationException("Cannot stop " + m_name + " service on computer '" + m_machine + "'. The service has not been started.");
-            using (var k = Process.Start(new ProcessStartInfo("kill", "-TERM " + pid) { UseShellExecute = false })) k.WaitForExit();
-            for (int i = 0; i < 150 && Alive(pid); i++) Thread.Sleep(100);
+            Signal("-TERM", pid);
+            for (int i = 0; i < 100 && Alive(pid); i++) Thread.Sleep(100);
+            // OnStop has run; threads the service left in the foreground keep the process: end it.
+            if (Alive(pid)) Signal("-KILL", pid);
+            for (int i = 0; i < 50 && Alive(pid); i++) Thread.Sleep(100);
             if (Alive(pid))
                 throw new InvalidOperationException("Cannot stop " + m_name + " service on computer '" + m_machine + "'.");
             try { File.Delete(LockFile); } catch { }
+        }
+
+        static void Signal(string sig, int pid)
+        {
+            using (var k = Process.Start(new ProcessStartInfo("kill", sig + " " + pid) { UseShellExecute = false })) k.WaitForExit();
         }
 
         string LockFile { get { return Path.Combine(Path.GetTempPath(), m_name + ".service.lock"); } }

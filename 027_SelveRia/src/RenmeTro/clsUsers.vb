@@ -636,4 +636,62 @@ Public Class clsUsers
             End Try
         End Try
     End Function
+
+    ''' <summary>
+    ''' The user's last login as stored in [User].iLastLoginUpdate; "" when none is stored.
+    ''' </summary>
+    Public Function GetLastLoginInfo(ByVal iId As String) As String
+        Try
+            m_cn = m_sql.SimpleConnectToDB(m_cn)
+            Dim cmd As SqlCommand = New SqlCommand("Select iLastLoginUpdate From [User] Where Id = @Id", m_cn)
+            cmd.Parameters.AddWithValue("@Id", iId)
+            Dim o As Object = cmd.ExecuteScalar
+            If o Is Nothing OrElse IsDBNull(o) Then Return ""
+            Return o.ToString
+        Catch ex As Exception
+            Return ""
+        Finally
+            Try
+                m_cn.Close()
+            Catch ex As Exception
+            End Try
+        End Try
+    End Function
+
+    ''' <summary>The users filled by AllAccessibleUsers (iId and sUserName set).</summary>
+    Public m_Users As New Collections.ObjectModel.Collection(Of TUserInfo)
+    ''' <summary>
+    ''' Fills m_Users with the users whose records iUser may see: every user for an administrator,
+    ''' else iUser and the users under it (USERPARENT, followed down). False when a query fails.
+    ''' </summary>
+    Public Function AllAccessibleUsers(ByVal iUser As Integer) As Boolean
+        m_Users.Clear()
+        Dim tb As New DataTable
+        If GetAccessLevel(iUser.ToString) = enmSecurityUserLevel.Administrator Then
+            If Not FirstLevelUsers(tb) Then Return False
+            For Each r As DataRow In tb.Rows
+                AddUser(CInt(r("Id")), r("NickName").ToString)
+            Next
+            Return True
+        End If
+        AddUser(iUser, Trim(GetUserName(iUser.ToString)))
+        Dim i As Integer = 0
+        While i < m_Users.Count
+            If Not ChildUsers(tb, m_Users(i).iId) Then Return False
+            For Each r As DataRow In tb.Rows
+                AddUser(CInt(r("Id")), r("NickName").ToString)
+            Next
+            i += 1
+        End While
+        Return True
+    End Function
+    Private Sub AddUser(ByVal iId As Integer, ByVal sName As String)
+        For Each u As TUserInfo In m_Users
+            If u.iId = iId Then Return
+        Next
+        Dim info As New TUserInfo
+        info.iId = iId
+        info.sUserName = Trim(sName)
+        m_Users.Add(info)
+    End Sub
 End Class

@@ -21,6 +21,9 @@ Public Enum enmSecurityAccessMod
     ''' <summary>if have this mode access allow user to use search</summary>
     Search = 1000000
 
+    ''' <summary>Cartabled records of the records list (the free power of ten below RLStatus)</summary>
+    Cartabled = 100000000
+
     ' Special Access for Radio Line
     RLStatus = 1000000000
 End Enum

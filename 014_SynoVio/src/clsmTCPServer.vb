@@ -1,0 +1,15 @@
+''' <summary>
+''' The archive server's console server on port 2021: 011's TCP console server serving this part's
+''' own session class, clsClient.
+''' </summary>
+Public Class clsmTCPServer
+    Inherits TCTCPConnection.clsTCPServer
+
+    Public Sub New()
+        MyBase.New(2021)
+    End Sub
+
+    Protected Overrides Function CreateClient(ByVal tcp As System.Net.Sockets.TcpClient, ByVal id As ULong) As Object
+        Return New clsClient(tcp, id)
+    End Function
+End Class

@@ -1,0 +1,275 @@
+// STAND-IN for the recorder hardware services: the NORDAREX / NorvivexHW recorder console on TCP 2001 and the TVS
+// recorder console on TCP 2020 (devices that can't be had here). It speaks the console protocol the project's
+// clients use (024 clsRecordsServerClient, 016/018 through 024): welcome, user name and password prompts (login
+// Norvivex / Norvivex, three tries), "id#COMMAND" (2001) or "id:COMMAND" (2020) answered as "id#answer." with a
+// small model of cards and channels (save flag, save mode), and "**" event lines that a test or the command line
+// asks for (a call: CID / Cid with the caller's number), so that a call can be made to happen.
+//
+//   mono RecorderStandIn.exe [--ports 2001,2020] [--cards 2] [--channels 4] [--announce]
+//   then type on stdin:  CALL <card> <channel> <number>    (a caller-id event to every logged-in client)
+//                        EVENT <raw event text>             (sent as "**<text>.")
+//                        QUIT
+// --announce sends "NORVINIA(NorvivexHW):<MACHINE>." on UDP 2001 every 5 s, as a recorder announces itself.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Net;
+using System.Net.Sockets;
+using System.Text;
+using System.Text.RegularExpressions;
+using System.Threading;
+
+namespace RecorderStandIn
+{
+    public class Recorder
+    {
+        public const string UserName = "Norvivex";
+        public const string Password = "Norvivex";
+        internal static readonly Encoding Enc = Encoding.GetEncoding(1256);
+
+        readonly List<TcpListener> m_listeners = new List<TcpListener>();
+        readonly List<Session> m_sessions = new List<Session>();
+        public readonly int Cards, Channels;
+        readonly bool[,] m_saving;
+        readonly string[,] m_saveMode;
+        public string LastSetTime = "";
+        public readonly DateTime StartTime = DateTime.Now;
+        volatile bool m_stop;
+
+        public Recorder(int cards = 2, int channels = 4)
+        {
+            Cards = cards; Channels = channels;
+            m_saving = new bool[cards, channels];
+            m_saveMode = new string[cards, channels];
+            for (int c = 0; c < cards; c++) for (int ch = 0; ch < channels; ch++) m_saveMode[c, ch] = "HOOK";
+        }
+
+        /// <summary>Starts listening on each port (2001: NORDAREX protocol, "#" answers; others: TVS, ":" answers).</summary>
+        public void Start(params int[] ports)
+        {
+            foreach (int p in ports)
+            {
+                var l = new TcpListener(IPAddress.Any, p);
+                l.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, true);
+                l.Start();
+                m_listeners.Add(l);
+                var t = new Thread(() => Accept(l, p)) { IsBackground = true };
+                t.Start();
+            }
+        }
+
+        public void Stop()
+        {
+            m_stop = true;
+            foreach (var l in m_listeners) try { l.Stop(); } catch { }
+            lock (m_sessions) foreach (var s in m_sessions) s.Close();
+        }
+
+        /// <summary>The number of sessions that have logged in and are still open.</summary>
+        public int LoggedInCount { get { lock (m_sessions) return m_sessions.Count(s => s.LoggedIn && !s.Closed); } }
+
+        void Accept(TcpListener l, int port)
+        {
+            while (!m_stop)
+            {
+                TcpClient c;
+                try { c = l.AcceptTcpClient(); } catch { return; }
+                var s = new Session(this, c, port == 2001);
+                lock (m_sessions) { m_sessions.RemoveAll(x => x.Closed); m_sessions.Add(s); }
+                new Thread(s.Run) { IsBackground = true }.Start();
+            }
+        }
+
+        /// <summary>Sends "**" + text + "." to every logged-in session.</summary>
+        public void SendEvent(string text)
+        {
+            lock (m_sessions) foreach (var s in m_sessions.Where(x => x.LoggedIn && !x.Closed)) s.Send("**" + text + "." + "\r\n");
+        }
+
+        /// <summary>A caller-id event for a call on card/channel from number, in each session's protocol.</summary>
+        public void Call(int card, int channel, string number)
+        {
+            string now = DateTime.Now.ToString("yyyyMMddHHmmss");
+            lock (m_sessions)
+                foreach (var s in m_sessions.Where(x => x.LoggedIn && !x.Closed))
+                    s.Send(s.Nordarex
+                        ? "**CID|" + now + "|" + card + "|" + channel + "|" + number + "|." + "\r\n"
+                        : "**" + card + "|" + channel + "|Cid|DTMF|" + now + "|" + number + "|." + "\r\n");
+        }
+
+        bool Valid(int c, int ch) => c >= 0 && c < Cards && ch >= 0 && ch < Channels;
+
+        /// <summary>The answer to one command (without its id prefix); null closes the session.</summary>
+        internal string Answer(string cmd, Session from)
+        {
+            string u = cmd.Replace(" ", "").ToUpperInvariant();
+            var m = Regex.Match(u, @"^([A-Z]+)\(([^)]*)\)[!?]?$");
+            string name = m.Success ? m.Groups[1].Value : u.TrimEnd('!', '?');
+            string[] a = m.Success ? m.Groups[2].Value.Split(',') : new string[0];
+            int c = a.Length > 0 && int.TryParse(a[0], out int ci) ? ci : -1;
+            int ch = a.Length > 1 && int.TryParse(a[1], out int chi) ? chi : -1;
+            switch (name)
+            {
+                case "CARDS":
+                case "CARDSLIST":
+                    return "CARDS:" + Cards + string.Concat(Enumerable.Range(0, Cards).Select(i => "\rCard " + i + ", Usb Index " + i + ", Channels " + Channels));
+                case "CARDINFO":
+                    return c >= 0 && c < Cards ? "CARDINFO(" + c + "):Card " + c + ", Usb Index " + c + ", Channels " + Channels : "CARDINFO:No such card";
+                case "ONLINEINFO":
+                    return Valid(c, ch) ? "ONLINEINFO(" + c + "," + ch + "):SaveMode " + m_saveMode[c, ch] + ", Saving " + m_saving[c, ch] : "ONLINEINFO:No such channel";
+                case "STARTSAVE":
+                case "STOPSAVE":
+                    if (!Valid(c, ch)) return name + ":No such channel";
+                    m_saving[c, ch] = name == "STARTSAVE";
+                    SendEvent(name + "|" + DateTime.Now.ToString("yyyyMMddHHmmss") + "|" + c + "|" + ch + "|BYUSER|");
+                    return name + "(" + c + "," + ch + "):OK";
+                case "SETSAVEMODE":
+                case "SAVEMODE":
+                    if (!Valid(c, ch) || a.Length < 3) return name + ":No such channel";
+                    m_saveMode[c, ch] = a[2];
+                    return name + "(" + c + "," + ch + "):OK";
+                case "ALLCHANNELSSAVEMODE":
+                    if (c < 0 || c >= Cards || a.Length < 3) return name + ":No such card";
+                    for (int i = 0; i < Channels; i++) m_saveMode[c, i] = a[2];
+                    return name + "(" + c + "):OK";
+                case "GETSAVEMODE":
+                    return Valid(c, ch) ? "GETSAVEMODE(" + c + "," + ch + "):" + m_saveMode[c, ch] : "GETSAVEMODE:No such channel";
+                case "SETTIME":
+                    LastSetTime = a.Length > 0 ? m.Groups[2].Value : "";
+                    return "SETTIME:OK";
+                case "ONLINEPLAY":
+                case "STOPONLINEPLAY":
+                case "STARTDC":
+                case "STOPDC":
+                    return Valid(c, ch) ? name + "(" + c + "," + ch + "):OK" : name + ":No such channel";
+                case "ABOUT":
+                    return "NorvivexHW stand-in Version : 1";
+                case "RSTIME":
+                case "TIME":
+                    return "START TIME : " + StartTime.ToString("yyyy/MM/dd HH:mm:ss") + " CURRENT TIME : " + DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss");
+                case "ERRORS":
+                    return "ERRORS : No Error";
+                case "SERVERSTATUS":
+                    return "SERVER STATUS : Connected";
+                case "RESET":
+                case "RECONNECT":
+                case "TOTALRESET":
+                case "SETLOGON":
+                case "SETLOGOFF":
+                    return name + ":OK";
+                case "LOGOUT":
+                    return null;
+                default:
+                    return "UNKNOWN COMMAND";
+            }
+        }
+
+        internal class Session
+        {
+            readonly Recorder m_rec;
+            readonly TcpClient m_tcp;
+            public readonly bool Nordarex;
+            public volatile bool LoggedIn, Closed;
+            readonly object m_w = new object();
+
+            public Session(Recorder r, TcpClient c, bool nordarex) { m_rec = r; m_tcp = c; Nordarex = nordarex; }
+
+            public void Send(string s)
+            {
+                lock (m_w) try { var b = Enc.GetBytes(s); m_tcp.GetStream().Write(b, 0, b.Length); } catch { Close(); }
+            }
+
+            public void Close() { Closed = true; try { m_tcp.Close(); } catch { } }
+
+            public void Run()
+            {
+                Send("*----WellCome To NorvivexHW----." + "\r\n" + "*Please Enter your UserName." + "\r\n");
+                int state = 0, tries = 0; // 0 user, 1 password, 2 logged in
+                var buf = new byte[1024];
+                var line = new StringBuilder();
+                try
+                {
+                    while (!Closed)
+                    {
+                        int n = m_tcp.GetStream().Read(buf, 0, buf.Length);
+                        if (n <= 0) break;
+                        line.Append(Enc.GetString(buf, 0, n));
+                        string all = line.ToString();
+                        int i;
+                        while ((i = all.IndexOf('\r')) >= 0)
+                        {
+                            string cmd = all.Substring(0, i).Trim('\n', ' ');
+                            all = all.Substring(i + 1);
+                            if (cmd.Length == 0) continue;
+                            if (state == 0 || state == 1)
+                            {
+                                bool ok = string.Equals(cmd, state == 0 ? UserName : Password, StringComparison.OrdinalIgnoreCase);
+                                if (ok) { state++; tries = 0; Send(state == 1 ? "*Please Enter your Password." + "\r\n" : "*Type ? And Press Enter for Help." + "\r\n"); LoggedIn = state == 2; }
+                                else if (++tries >= 3) { Send("*!! Sorry ( you have 3 unsuccessfull Attemps ) so close your connection!." + "\r\n"); Close(); }
+                                else Send("*!! Sorry ,Incorrect " + (state == 0 ? "username" : "password") + " In " + tries + "." + "\r\n");
+                                continue;
+                            }
+                            char del = Nordarex ? '#' : ':';
+                            string id = null, body = cmd;
+                            var m = Regex.Match(cmd, @"^#?(\d+)" + Regex.Escape(del.ToString()) + "(.*)$");
+                            if (m.Success) { id = m.Groups[1].Value; body = m.Groups[2].Value; }
+                            string ans = m_rec.Answer(body, this);
+                            if (ans == null) { Close(); break; }
+                            Send((id != null ? id + del : "") + ans.Replace(".", "-") + "." + "\r\n");
+                        }
+                        line.Clear().Append(all);
+                    }
+                }
+                catch { }
+                Close();
+            }
+        }
+    }
+
+    public static class Program
+    {
+        public static int Main(string[] args)
+        {
+            var ports = new[] { 2001, 2020 };
+            int cards = 2, channels = 4;
+            bool announce = false;
+            for (int i = 0; i < args.Length; i++)
+            {
+                if (args[i] == "--ports") ports = args[++i].Split(',').Select(int.Parse).ToArray();
+                else if (args[i] == "--cards") cards = int.Parse(args[++i]);
+                else if (args[i] == "--channels") channels = int.Parse(args[++i]);
+                else if (args[i] == "--announce") announce = true;
+            }
+            var r = new Recorder(cards, channels);
+            r.Start(ports);
+            Console.WriteLine("Recorder stand-in on " + string.Join(",", ports) + ". Commands: CALL <card> <channel> <number> | EVENT <text> | QUIT");
+            if (announce)
+                new Thread(() =>
+                {
+                    var b = Recorder.Enc.GetBytes("NORVINIA(NorvivexHW):" + Environment.MachineName.ToUpperInvariant() + ".");
+                    using (var u = new UdpClient { EnableBroadcast = true })
+                        while (true)
+                        {
+                            try { u.Send(b, b.Length, new IPEndPoint(IPAddress.Loopback, 2001)); u.Send(b, b.Length, new IPEndPoint(IPAddress.Broadcast, 2001)); } catch { }
+                            Thread.Sleep(5000);
+                        }
+                }) { IsBackground = true }.Start();
+            string line;
+            while ((line = Console.ReadLine()) != null)
+            {
+                var p = line.Trim().Split(new[] { ' ' }, 4, StringSplitOptions.RemoveEmptyEntries);
+                if (p.Length == 0) continue;
+                switch (p[0].ToUpperInvariant())
+                {
+                    case "CALL" when p.Length >= 4: r.Call(int.Parse(p[1]), int.Parse(p[2]), p[3]); break;
+                    case "EVENT" when p.Length >= 2: r.SendEvent(line.Trim().Substring(6)); break;
+                    case "QUIT": r.Stop(); return 0;
+                    default: Console.WriteLine("?"); break;
+                }
+            }
+            // stdin closed (e.g. started in the background): keep serving
+            Thread.Sleep(Timeout.Infinite);
+            return 0;
+        }
+    }
+}

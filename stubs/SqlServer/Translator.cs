@@ -1,0 +1,522 @@
+// SQL Server stand-in: rewrites one parsed T-SQL statement (a token list) into MariaDB SQL.
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Text;
+
+namespace SqlServerStandIn
+{
+    internal static class Translator
+    {
+        /// <summary>Rewrites the statement; parameter values are put in as literals.</summary>
+        public static string Translate(List<Tok> input, IDictionary<string, object> ps)
+        {
+            var t = TSql.Sig(input);
+            if (t.Count == 0) return "";
+            string first = t[0].T.ToUpperInvariant();
+            bool ddlTable = (first == "CREATE" || first == "ALTER") && t.Count > 1 && t[1].Is("TABLE");
+            var outp = new List<string>();
+            var identityCols = new List<string>();
+            var strLike = new List<bool>();
+            // LIMIT insertion points: stack of (depth, limit)
+            var limits = new List<KeyValuePair<int, string>>();
+            int depth = 0;
+
+            Action<string, bool> emit = (s, isStr) => { outp.Add(s); strLike.Add(isStr); };
+
+            for (int i = 0; i < t.Count; i++)
+            {
+                var x = t[i];
+                var prev = i > 0 ? t[i - 1] : null;
+                var next = i + 1 < t.Count ? t[i + 1] : null;
+
+                if (x.IsOp("("))
+                {
+                    depth++;
+                    emit("(", false);
+                    continue;
+                }
+                if (x.IsOp(")"))
+                {
+                    CloseLimits(limits, depth, emit);
+                    depth--;
+                    emit(")", false);
+                    continue;
+                }
+
+                if (x.K == TK.Str) { emit(TSql.Lit(x.T), true); continue; }
+                if (x.K == TK.Num) { emit(x.T, false); continue; }
+                if (x.K == TK.Var)
+                {
+                    object v;
+                    if (ps != null && ps.TryGetValue(x.T, out v)) { emit(TSql.Lit(v), v is string); continue; }
+                    string u = x.T.ToUpperInvariant();
+                    if (u == "@@IDENTITY") { emit("LAST_INSERT_ID()", false); continue; }
+                    if (u == "@@ROWCOUNT") { emit("ROW_COUNT()", false); continue; }
+                    if (u == "@@ERROR") { emit("0", false); continue; }
+                    if (u == "@@VERSION") { emit("'Microsoft SQL Server (MariaDB stand-in)'", true); continue; }
+                    emit(x.T, false);
+                    continue;
+                }
+                if (x.K == TK.Op)
+                {
+                    if (x.T == "!<") { emit(">=", false); continue; }
+                    if (x.T == "!>") { emit("<=", false); continue; }
+                    emit(x.T, false);
+                    continue;
+                }
+
+                // ---- words and quoted identifiers ----
+                if (x.K == TK.Word)
+                {
+                    string w = x.T.ToUpperInvariant();
+                    // TOP n
+                    if (w == "TOP" && prev != null && (prev.Is("SELECT") || prev.Is("DISTINCT")))
+                    {
+                        int j = i + 1;
+                        string n;
+                        if (t[j].IsOp("(")) { n = t[j + 1].T; j += 3; }
+                        else { n = t[j].T; j += 1; }
+                        object pv;
+                        if (n.StartsWith("@") && ps != null && ps.TryGetValue(n, out pv)) n = TSql.Lit(pv);
+                        if (j < t.Count && t[j].Is("PERCENT")) { j++; }
+                        else limits.Add(new KeyValuePair<int, string>(depth, n));
+                        i = j - 1;
+                        continue;
+                    }
+                    if (w == "COLLATE" && next != null) { i++; continue; }
+                    if ((w == "CLUSTERED" || w == "NONCLUSTERED") && ddlTable) continue;
+                    if (w == "TEXTIMAGE_ON" && next != null) { i++; continue; }
+                    if (w == "ON" && next != null && next.IsIdent && next.Name.Equals("PRIMARY", StringComparison.OrdinalIgnoreCase) && (ddlTable || first == "CREATE")) { i++; continue; }
+                    if (w == "WITH" && ddlTable && next != null && (next.IsOp("(") || next.Is("NOCHECK") || next.Is("CHECK")))
+                    {
+                        if (next.IsOp("(")) i = Match(t, i + 1);
+                        else i++;
+                        continue;
+                    }
+                    if (w == "NOT" && ddlTable && next != null && next.Is("FOR") && i + 2 < t.Count && t[i + 2].Is("REPLICATION")) { i += 2; continue; }
+                    if (w == "IDENTITY" && ddlTable)
+                    {
+                        if (next != null && next.IsOp("(")) i = Match(t, i + 1);
+                        emit("AUTO_INCREMENT", false);
+                        // the column is the identifier before the type
+                        for (int k = i - 1; k >= 1; k--)
+                            if (TSql.IsType(t[k]) && t[k - 1].IsIdent) { identityCols.Add(t[k - 1].Name); break; }
+                        continue;
+                    }
+                    if (ddlTable && first == "ALTER" && w == "ALTER" && i > 1 && next != null && next.Is("COLUMN")) { emit("MODIFY", false); continue; }
+                    if (ddlTable && first == "ALTER" && prev != null && prev.IsOp(",") && depth == 0 && AlterAddMode(t, i)) emit("ADD", false);
+                    // functions
+                    if (next != null && next.IsOp("("))
+                    {
+                        switch (w)
+                        {
+                            case "GETDATE": emit("NOW(3)", false); i = Match(t, i + 1); continue;
+                            case "NEWID": emit("UUID()", true); i = Match(t, i + 1); continue;
+                            case "ISNULL": emit("IFNULL", false); continue;
+                            case "CHARINDEX": emit("LOCATE", false); continue;
+                            case "STUFF": emit("INSERT", true); continue;
+                            case "DATALENGTH": emit("LENGTH", false); continue;
+                            case "LEN": emit("tsql.LEN", false); continue;
+                            case "ISNUMERIC": emit("tsql.ISNUMERIC", false); continue;
+                            case "QUOTENAME": emit("tsql.QUOTENAME", true); continue;
+                            case "STR":
+                                {
+                                    int close = Match(t, i + 1);
+                                    int args = CountArgs(t, i + 1, close);
+                                    var inner = Translate(t.GetRange(i + 2, close - i - 2), ps);
+                                    emit("tsql.STR(" + inner + (args < 2 ? ",10" : "") + (args < 3 ? ",0" : "") + ")", true);
+                                    i = close;
+                                    continue;
+                                }
+                            case "OBJECT_ID":
+                            case "OBJECTPROPERTY":
+                            case "COLUMNPROPERTY":
+                                {
+                                    int close = Match(t, i + 1);
+                                    var inner = Translate(t.GetRange(i + 2, close - i - 2), ps);
+                                    emit("tsql." + w + "(" + inner + ", DATABASE())", false);
+                                    i = close;
+                                    continue;
+                                }
+                            case "CONVERT":
+                                {
+                                    // CONVERT(type, expr[, style]) -> CAST(expr AS type)
+                                    int close = Match(t, i + 1);
+                                    int comma = NextComma(t, i + 2, close);
+                                    int comma2 = NextComma(t, comma + 1, close);
+                                    var type = CastType(t.GetRange(i + 2, comma - i - 2));
+                                    var expr = Translate(t.GetRange(comma + 1, comma2 - comma - 1), ps);
+                                    emit("CAST(" + expr + " AS " + type + ")", type.StartsWith("CHAR"));
+                                    i = close;
+                                    continue;
+                                }
+                            case "CAST":
+                                {
+                                    int close = Match(t, i + 1);
+                                    int asPos = -1; int d = 0;
+                                    for (int k = i + 2; k < close; k++)
+                                    {
+                                        if (t[k].IsOp("(")) d++; else if (t[k].IsOp(")")) d--;
+                                        else if (d == 0 && t[k].Is("AS")) asPos = k;
+                                    }
+                                    if (asPos > 0)
+                                    {
+                                        var expr = Translate(t.GetRange(i + 2, asPos - i - 2), ps);
+                                        var type = CastType(t.GetRange(asPos + 1, close - asPos - 1));
+                                        emit("CAST(" + expr + " AS " + type + ")", type.StartsWith("CHAR"));
+                                        i = close;
+                                        continue;
+                                    }
+                                    break;
+                                }
+                            case "LTRIM": case "RTRIM": case "SUBSTRING": case "LEFT": case "RIGHT": case "UPPER": case "LOWER": case "REPLACE": case "REVERSE": case "SPACE": case "REPLICATE":
+                                emit(w == "REPLICATE" ? "REPEAT" : x.T, true); continue;
+                        }
+                    }
+                }
+
+                // ---- names: a.b.c, a..c, a.b ----
+                if (x.IsIdent)
+                {
+                    var parts = new List<Tok> { x };
+                    int j = i + 1;
+                    while (j < t.Count && t[j].IsOp("."))
+                    {
+                        if (j + 1 < t.Count && t[j + 1].IsOp(".")) { parts.Add(null); j++; continue; }
+                        if (j + 1 < t.Count && t[j + 1].IsIdent) { parts.Add(t[j + 1]); j += 2; }
+                        else break;
+                    }
+                    // type names in table definitions
+                    if (parts.Count == 1 && ddlTable && TSql.IsType(x) && prev != null && prev.IsIdent && !IsKeyword(prev))
+                    {
+                        i = MapType(t, i, emit);
+                        continue;
+                    }
+                    string last = parts[parts.Count - 1].Name;
+                    string db = parts.Count >= 3 && parts[0] != null ? parts[0].Name : null;
+                    string lastU = last.ToUpperInvariant();
+                    bool qualifiedSys = parts.Count == 1 || (parts.Count >= 2 && parts[parts.Count - 2] != null && TSql.Owners.Contains(parts[parts.Count - 2].Name)) || parts[parts.Count - 2] == null;
+                    if (parts.Count == 2 && parts[0].Name.Equals("INFORMATION_SCHEMA", StringComparison.OrdinalIgnoreCase))
+                    {
+                        emit(InfoSchema(lastU) + " " + last, false);
+                        i = j - 1;
+                        continue;
+                    }
+                    if (qualifiedSys && (lastU == "SYSOBJECTS" || lastU == "SYSDATABASES" || lastU == "SYSCOLUMNS") && (prev == null || !prev.IsOp(".")))
+                    {
+                        string dbExpr = db != null ? TSql.Lit(db.ToLowerInvariant()) : "DATABASE()";
+                        string sub = lastU == "SYSOBJECTS" ? SysObjects(dbExpr) : lastU == "SYSCOLUMNS" ? SysColumns(dbExpr) : SysDatabases;
+                        var after = j < t.Count ? t[j] : null;
+                        bool hasAlias = after != null && (after.Is("AS") || (after.IsIdent && !IsKeyword(after)));
+                        emit(sub + (hasAlias ? "" : " " + last.ToLowerInvariant()), false);
+                        i = j - 1;
+                        continue;
+                    }
+                    if (parts.Count >= 2)
+                    {
+                        var keep = new List<string>();
+                        if (parts.Count >= 3)
+                        {
+                            if (parts[0] != null) keep.Add(parts[0].Name);
+                            for (int k = 1; k < parts.Count - 1; k++)
+                                if (parts[k] != null && !TSql.Owners.Contains(parts[k].Name)) keep.Add(parts[k].Name);
+                            keep.Add(last);
+                        }
+                        else
+                        {
+                            if (!TSql.Owners.Contains(parts[0].Name)) keep.Add(parts[0].Name);
+                            keep.Add(last);
+                        }
+                        emit(string.Join(".", keep.Select(p => p == "*" ? p : TSql.Q(p))), false);
+                        i = j - 1;
+                        if (j < t.Count && t[j].IsOp(".") && j + 1 < t.Count && t[j + 1].IsOp("*")) { emit(".*", false); i = j + 1; }
+                        continue;
+                    }
+                    if (x.K == TK.Quoted) { emit(TSql.Q(x.Name), false); continue; }
+                    emit(x.T, false);
+                    continue;
+                }
+                emit(x.T, false);
+            }
+            CloseLimits(limits, 0, emit);
+
+            string sql = Concatenations(outp, strLike);
+            if (identityCols.Count > 0)
+            {
+                var keys = string.Join(", ", identityCols.Select(c => (first == "ALTER" ? "ADD " : "") + "KEY (" + TSql.Q(c) + ")"));
+                if (first == "CREATE")
+                {
+                    int close = sql.LastIndexOf(')');
+                    sql = sql.Substring(0, close) + ", " + keys + sql.Substring(close);
+                }
+                else sql = sql + ", " + keys;
+            }
+            return sql;
+        }
+
+        private static bool AlterAddMode(List<Tok> t, int i)
+        {
+            // ALTER TABLE x ADD a int, b int  ->  ADD a int, ADD b int
+            for (int k = 2; k < i; k++) if (t[k].Is("ADD")) return !t[i].Is("ADD") && !t[i].Is("CONSTRAINT") || t[i].Is("CONSTRAINT");
+            return false;
+        }
+
+        private static readonly HashSet<string> Keywords = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
+        { "NULL", "NOT", "AS", "ON", "ADD", "COLUMN", "TABLE", "DEFAULT", "CONSTRAINT", "PRIMARY", "KEY", "SELECT", "FROM", "WHERE", "AND", "OR", "SET", "INTO", "VALUES", "JOIN", "INNER", "LEFT", "RIGHT", "OUTER", "ORDER", "GROUP", "BY", "HAVING", "UNION", "ALL", "WITH", "IDENTITY", "ALTER", "MODIFY", "UNIQUE", "REFERENCES", "CHECK", "FOREIGN", "DESC", "ASC", "TOP", "DISTINCT", "CASE", "WHEN", "THEN", "ELSE", "END", "IS", "IN", "LIKE", "BETWEEN", "EXISTS", "CROSS", "FULL", "WITH", "NOLOCK", "OUTPUT", "EXEC" };
+        private static bool IsKeyword(Tok t) { return t.K == TK.Word && Keywords.Contains(t.T); }
+
+        private static int MapType(List<Tok> t, int i, Action<string, bool> emit)
+        {
+            string name = t[i].Name.ToLowerInvariant();
+            int j = i + 1;
+            string args = null;
+            if (j < t.Count && t[j].IsOp("("))
+            {
+                int close = Match(t, j);
+                args = string.Join("", t.GetRange(j + 1, close - j - 1).Select(z => z.T));
+                j = close + 1;
+            }
+            emit(MapTypeName(name, args), false);
+            return j - 1;
+        }
+
+        private static string MapTypeName(string name, string args)
+        {
+            switch (name)
+            {
+                case "nvarchar": case "varchar": case "nchar": case "char":
+                    {
+                        if (args == null) return name.EndsWith("char") && !name.Contains("var") ? "CHAR(1)" : "VARCHAR(1)";
+                        if (args.Equals("max", StringComparison.OrdinalIgnoreCase)) return "LONGTEXT";
+                        int n = int.Parse(args.Trim());
+                        if (n > 1000) return "TEXT";
+                        return (name.Contains("var") ? "VARCHAR(" : "CHAR(") + n + ")";
+                    }
+                case "varbinary": case "binary":
+                    {
+                        if (args == null) return name == "binary" ? "BINARY(1)" : "VARBINARY(1)";
+                        if (args.Equals("max", StringComparison.OrdinalIgnoreCase)) return "LONGBLOB";
+                        int n = int.Parse(args.Trim());
+                        if (n > 4000) return "BLOB";
+                        return (name == "binary" ? "BINARY(" : "VARBINARY(") + n + ")";
+                    }
+                case "decimal": case "numeric":
+                    return "DECIMAL" + (args != null ? "(" + args + ")" : "(18,0)");
+                case "float":
+                    return "DOUBLE";
+                default:
+                    string m;
+                    return TSqlTypes.TryGetValue(name, out m) ? m : name;
+            }
+        }
+
+        private static readonly Dictionary<string, string> TSqlTypes = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase)
+        {
+            { "int", "INT" }, { "integer", "INT" }, { "smallint", "SMALLINT" }, { "bigint", "BIGINT" }, { "tinyint", "TINYINT UNSIGNED" },
+            { "bit", "TINYINT(1)" }, { "uniqueidentifier", "CHAR(36)" }, { "datetime", "DATETIME(3)" }, { "smalldatetime", "DATETIME" },
+            { "datetime2", "DATETIME(6)" }, { "date", "DATE" }, { "time", "TIME" }, { "money", "DECIMAL(19,4)" }, { "smallmoney", "DECIMAL(10,4)" },
+            { "real", "FLOAT" }, { "ntext", "LONGTEXT" }, { "text", "LONGTEXT" }, { "image", "LONGBLOB" }, { "xml", "LONGTEXT" },
+            { "sysname", "VARCHAR(128)" }, { "timestamp", "BINARY(8)" }, { "rowversion", "BINARY(8)" }, { "sql_variant", "LONGTEXT" },
+        };
+
+        private static string CastType(List<Tok> toks)
+        {
+            var s = TSql.Sig(toks);
+            string name = s[0].Name.ToLowerInvariant();
+            string args = s.Count > 1 ? string.Join("", s.Skip(2).Take(s.Count - 3).Select(z => z.T)) : null;
+            switch (name)
+            {
+                case "nvarchar": case "varchar": case "nchar": case "char": case "ntext": case "text": case "sysname": case "uniqueidentifier":
+                    return args != null && !args.Equals("max", StringComparison.OrdinalIgnoreCase) ? "CHAR(" + args + ")" : "CHAR";
+                case "int": case "smallint": case "bigint": case "tinyint": case "bit": case "integer": return "SIGNED";
+                case "float": case "real": return "DOUBLE";
+                case "money": case "smallmoney": return "DECIMAL(19,4)";
+                case "decimal": case "numeric": return "DECIMAL" + (args != null ? "(" + args + ")" : "(18,0)");
+                case "datetime": case "smalldatetime": case "datetime2": return "DATETIME(3)";
+                case "date": return "DATE";
+                case "varbinary": case "binary": case "image": return "BINARY";
+                default: return name.ToUpperInvariant();
+            }
+        }
+
+        internal static int Match(List<Tok> t, int open)
+        {
+            int d = 0;
+            for (int k = open; k < t.Count; k++)
+            {
+                if (t[k].IsOp("(")) d++;
+                else if (t[k].IsOp(")")) { d--; if (d == 0) return k; }
+            }
+            return t.Count - 1;
+        }
+
+        private static int NextComma(List<Tok> t, int from, int close)
+        {
+            int d = 0;
+            for (int k = from; k < close; k++)
+            {
+                if (t[k].IsOp("(")) d++; else if (t[k].IsOp(")")) d--;
+                else if (d == 0 && t[k].IsOp(",")) return k;
+            }
+            return close;
+        }
+
+        private static int CountArgs(List<Tok> t, int open, int close)
+        {
+            int n = 1, d = 0;
+            for (int k = open + 1; k < close; k++)
+            {
+                if (t[k].IsOp("(")) d++; else if (t[k].IsOp(")")) d--;
+                else if (d == 0 && t[k].IsOp(",")) n++;
+            }
+            return n;
+        }
+
+        private static void CloseLimits(List<KeyValuePair<int, string>> limits, int depth, Action<string, bool> emit)
+        {
+            for (int k = limits.Count - 1; k >= 0; k--)
+                if (limits[k].Key >= depth) { emit(" LIMIT " + limits[k].Value, false); limits.RemoveAt(k); }
+        }
+
+        /// <summary>Joins the emitted pieces; chains a + b + c in which a string takes part become CONCAT(a, b, c).</summary>
+        private static string Concatenations(List<string> o, List<bool> str)
+        {
+            // primaries: find element spans around '+' at the same depth
+            var res = new List<string>(o);
+            bool changed = true;
+            int guard = 0;
+            while (changed && guard++ < 50)
+            {
+                changed = false;
+                for (int k = 0; k < res.Count; k++)
+                {
+                    if (res[k] != "+") continue;
+                    int ls = PrimaryStart(res, k - 1);
+                    int re = PrimaryEnd(res, k + 1);
+                    if (ls < 0 || re < 0) continue;
+                    // extend the chain
+                    var elems = new List<KeyValuePair<int, int>> { new KeyValuePair<int, int>(ls, k - 1), new KeyValuePair<int, int>(k + 1, re) };
+                    int p = re + 1;
+                    while (p < res.Count && res[p] == "+") { int e = PrimaryEnd(res, p + 1); if (e < 0) break; elems.Add(new KeyValuePair<int, int>(p + 1, e)); p = e + 1; }
+                    int ps0 = ls;
+                    while (ps0 - 1 >= 0 && res[ps0 - 1] == "+") { int s = PrimaryStart(res, ps0 - 2); if (s < 0) break; elems.Insert(0, new KeyValuePair<int, int>(s, ps0 - 2)); ps0 = s; }
+                    bool anyStr = false;
+                    foreach (var e in elems) if (IsStringPrimary(res, str, e.Key, e.Value, o)) anyStr = true;
+                    if (!anyStr) { k = p - 1; continue; }
+                    var parts = elems.Select(e => string.Join(" ", res.GetRange(e.Key, e.Value - e.Key + 1))).ToList();
+                    string repl = "CONCAT(" + string.Join(", ", parts) + ")";
+                    int end = elems[elems.Count - 1].Value;
+                    res.RemoveRange(ps0, end - ps0 + 1);
+                    res.Insert(ps0, repl);
+                    str.RemoveRange(ps0, end - ps0 + 1);
+                    str.Insert(ps0, true);
+                    changed = true;
+                    break;
+                }
+            }
+            var sb = new StringBuilder();
+            foreach (var s in res)
+            {
+                if (sb.Length > 0 && NeedsSpace(sb[sb.Length - 1], s)) sb.Append(' ');
+                sb.Append(s);
+            }
+            return sb.ToString();
+        }
+
+        private static bool NeedsSpace(char prev, string s)
+        {
+            if (s.Length == 0) return false;
+            if (s == "(" || s == ")" || s == "," || s == "." || s == ".*") return s == "(" && (char.IsLetterOrDigit(prev) || prev == '`' || prev == '\'') ? false : (s == "(" ? prev != '(' : false);
+            if (prev == '(' || prev == '.') return false;
+            return true;
+        }
+
+        private static readonly HashSet<string> Boundary = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
+        { ",", "(", "=", "<", ">", "<>", "!=", ">=", "<=", "+", "-", "*", "/", "SELECT", "WHERE", "AND", "OR", "SET", "THEN", "ELSE", "WHEN", "AS", "LIKE", "VALUES", "ON", "BY", "NOT", "IN", "IS", "RETURN", "CASE", "FROM", "DISTINCT" };
+
+        private static int PrimaryStart(List<string> r, int k)
+        {
+            if (k < 0) return -1;
+            if (r[k] == ")")
+            {
+                int d = 0;
+                for (int m = k; m >= 0; m--)
+                {
+                    if (r[m] == ")") d++; else if (r[m] == "(") { d--; if (d == 0) { if (m > 0 && !Boundary.Contains(r[m - 1]) && IsWordLike(r[m - 1])) return m - 1; return m; } }
+                }
+                return -1;
+            }
+            if (Boundary.Contains(r[k])) return -1;
+            // a.b
+            int s = k;
+            while (s - 2 >= 0 && r[s - 1] == "." ) s -= 2;
+            return s;
+        }
+
+        private static int PrimaryEnd(List<string> r, int k)
+        {
+            if (k >= r.Count) return -1;
+            if (Boundary.Contains(r[k]) && r[k] != "(") return -1;
+            if (r[k] == "(") return MatchStr(r, k);
+            if (k + 1 < r.Count && r[k + 1] == "(" && IsWordLike(r[k])) return MatchStr(r, k + 1);
+            int e = k;
+            while (e + 2 < r.Count && r[e + 1] == ".") e += 2;
+            return e;
+        }
+
+        private static int MatchStr(List<string> r, int open)
+        {
+            int d = 0;
+            for (int m = open; m < r.Count; m++)
+            {
+                if (r[m] == "(") d++; else if (r[m] == ")") { d--; if (d == 0) return m; }
+            }
+            return -1;
+        }
+
+        private static bool IsWordLike(string s) { return s.Length > 0 && (char.IsLetter(s[0]) || s[0] == '_' || s[0] == '`'); }
+
+        private static bool IsStringPrimary(List<string> res, List<bool> str, int s, int e, List<string> o)
+        {
+            if (str[s]) return true;
+            if (s == e) return str[s];
+            // function call whose name is string-like, or a parenthesized group starting with a string
+            if (str[s]) return true;
+            if (res[s] == "(" && s + 1 <= e && str[s + 1]) return true;
+            return false;
+        }
+
+        // ---------------- catalogue views ----------------
+        private static string SysObjects(string db)
+        {
+            return "(SELECT (CRC32(LOWER(CONCAT(TABLE_SCHEMA,'.',TABLE_NAME))) & 2147483647) AS id, TABLE_NAME AS name, " +
+                   "CASE TABLE_TYPE WHEN 'VIEW' THEN 'V' ELSE 'U' END AS xtype, CASE TABLE_TYPE WHEN 'VIEW' THEN 'V' ELSE 'U' END AS type, 1 AS uid, 0 AS parent_obj, CREATE_TIME AS crdate " +
+                   "FROM information_schema.TABLES WHERE TABLE_SCHEMA = " + db +
+                   " UNION ALL SELECT (CRC32(LOWER(CONCAT(ROUTINE_SCHEMA,'.',ROUTINE_NAME))) & 2147483647), ROUTINE_NAME, CASE ROUTINE_TYPE WHEN 'FUNCTION' THEN 'FN' ELSE 'P' END, CASE ROUTINE_TYPE WHEN 'FUNCTION' THEN 'FN' ELSE 'P' END, 1, 0, CREATED " +
+                   "FROM information_schema.ROUTINES WHERE ROUTINE_SCHEMA = " + db + ")";
+        }
+
+        private static string SysColumns(string db)
+        {
+            return "(SELECT (CRC32(LOWER(CONCAT(TABLE_SCHEMA,'.',TABLE_NAME))) & 2147483647) AS id, COLUMN_NAME AS name, ORDINAL_POSITION AS colid, " +
+                   "CHARACTER_MAXIMUM_LENGTH AS length FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = " + db + ")";
+        }
+
+        private const string SysDatabases =
+            "(SELECT SCHEMA_NAME AS name, (CRC32(SCHEMA_NAME) & 32767) AS dbid, CONCAT(SCHEMA_NAME, '.mdf') AS filename, 0 AS status FROM information_schema.SCHEMATA)";
+
+        private static string InfoSchema(string view)
+        {
+            switch (view)
+            {
+                case "TABLES":
+                    return "(SELECT TABLE_SCHEMA AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, TABLE_NAME, CASE TABLE_TYPE WHEN 'VIEW' THEN 'VIEW' ELSE 'BASE TABLE' END AS TABLE_TYPE FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE())";
+                case "COLUMNS":
+                    return "(SELECT TABLE_SCHEMA AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, TABLE_NAME, COLUMN_NAME, ORDINAL_POSITION, COLUMN_DEFAULT, IS_NULLABLE, DATA_TYPE, CHARACTER_MAXIMUM_LENGTH, NUMERIC_PRECISION, NUMERIC_SCALE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE())";
+                default:
+                    return "information_schema." + view;
+            }
+        }
+    }
+}

@@ -1,0 +1,124 @@
+Imports System.IO
+Imports System.Net.Sockets
+Imports System.Text
+Imports Xunit
+
+''' <summary>
+''' Starts SynoVio once; a test recorder on this machine, with one call file and one invalid file
+''' in a day folder of its Record folder, then announces itself over UDP 2001 as the recorders do.
+''' </summary>
+Public Class SynoVioRun
+    Implements IDisposable
+
+    Public ReadOnly Tag As String = "SV" & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+    Public ReadOnly RecorderDir As String
+    Public ReadOnly GoodFile As String
+    Public ReadOnly BadFile As String
+    Private m_service As Process
+
+    Public Sub New()
+        RecorderDir = Path.Combine(Path.GetTempPath(), "synovio_" & Tag, "rec")
+        Dim day As String = Path.Combine(RecorderDir, "Record", "14050923")
+        Directory.CreateDirectory(day)
+        GoodFile = Path.Combine(day, "g" & Tag & ".wav")
+        BadFile = Path.Combine(day, "b" & Tag & ".wav")
+        Dim lines() As String = {"TELSA", "StartSave:20261214093000", "StopSave:20261214093030", "Server:" & Environment.MachineName,
+                                 "Card:1", "Channel:2", "Number:5551234", "CallerID:", "CallerIDType:DTMF", "Ring:0", "Subscriber:",
+                                 "StartMode:BYHOOK", "EndMode:BYHOOK", "CallType:OUTGOING", "Ref:abcd", "DTMF:", ""}
+        RecorderWave.Write(GoodFile, String.Join(vbCrLf, lines), Tone(2, 0.2, 425))
+        RecorderWave.Write(BadFile, "TELSA" & vbCrLf & "StartSave:20261214093000" & vbCrLf, Tone(2, 0.2, 425))
+
+        ' This machine's recorder is found again by its announcement.
+        If TableExists("OfflineRecordServers") Then
+            Scalar("DELETE FROM OfflineRecordServers WHERE ServerName = @p0", Environment.MachineName.ToUpper())
+        End If
+        m_service = Start("SynoVio.exe")
+        WaitFor(Function() TableExists("OfflineCallInfo") AndAlso CInt(Scalar("SELECT COUNT(*) FROM OfflineGeneralSetting")) > 0, 120)
+        Threading.Thread.Sleep(3000)
+        Using u As New UdpClient()
+            Dim msg() As Byte = Encoding.ASCII.GetBytes("NORDAREX|" & Environment.MachineName & "|C:" & RecorderDir.Replace("/", "\") & "\|127.0.0.1$")
+            For i As Integer = 1 To 3
+                u.Send(msg, msg.Length, "127.0.0.1", 2001)
+                Threading.Thread.Sleep(300)
+            Next
+        End Using
+        WaitFor(Function() Not File.Exists(GoodFile) AndAlso Not File.Exists(BadFile) AndAlso
+                    Scalar("SELECT CallID FROM OfflineCallInfo WHERE FileName = @p0", "g" & Tag) IsNot Nothing, 120)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        [Stop](m_service)
+    End Sub
+End Class
+
+Public Class ArchiveTests
+    Implements IClassFixture(Of SynoVioRun)
+    Private ReadOnly r As SynoVioRun
+
+    Public Sub New(ByVal run As SynoVioRun)
+        r = run
+    End Sub
+
+    <Fact>
+    Public Sub Start_CreatesNorvivexCoWithItsTablesAndDefaults()
+        For Each t As String In {"OfflineCallInfo", "OfflineLocation", "OfflineChannel", "OfflineCard", "OfflineRecordServers",
+                                 "OfflineArchiveInfo", "OfflineFax", "OfflineBlackList", "SecurityCartable", "SecurityUsers"}
+            Assert.True(TableExists(t), t)
+        Next
+        Assert.Equal(10, CInt(Scalar("SELECT DeleteMinCall FROM OfflineGeneralSetting WHERE ID = 1")))
+    End Sub
+
+    <Fact>
+    Public Sub RecorderCall_IsArchivedWithItsRow()
+        Dim callId As Object = Scalar("SELECT CallID FROM OfflineCallInfo WHERE FileName = @p0", "g" & r.Tag)
+        Assert.NotNull(callId)
+        Assert.Equal(30, CInt(Scalar("SELECT Duration FROM OfflineCallInfo WHERE CallID = @p0", callId)))
+        Assert.Equal("5551234", CStr(Scalar("SELECT CallNumbers FROM OfflineCallInfo WHERE CallID = @p0", callId)))
+        Assert.Equal(-1, CInt(Scalar("SELECT IsProcessed FROM OfflineCallInfo WHERE CallID = @p0", callId)))
+        ' The recorder that announced itself is registered.
+        Assert.NotNull(Scalar("SELECT ServerID FROM OfflineRecordServers WHERE ServerName = @p0", Environment.MachineName.ToUpper()))
+        Dim dbFolder As String = CStr(Scalar("SELECT l.DBFolderName FROM OfflineLocation l INNER JOIN OfflineCallInfo i ON i.LocationID = l.LocationID WHERE i.CallID = @p0", callId))
+        Dim folder As String = CStr(Scalar("SELECT l.ArchiveFolderName FROM OfflineLocation l INNER JOIN OfflineCallInfo i ON i.LocationID = l.LocationID WHERE i.CallID = @p0", callId))
+        Dim archived As String = (dbFolder & folder & "\" & Environment.MachineName.ToUpper() & "\card1channel2\g" & r.Tag & ".wav").Replace("\", "/")
+        Assert.True(File.Exists(archived), archived)
+        Assert.False(File.Exists(r.GoodFile))
+    End Sub
+
+    <Fact>
+    Public Sub InvalidFile_IsDroppedWithoutARow()
+        Assert.False(File.Exists(r.BadFile))
+        Assert.Null(Scalar("SELECT CallID FROM OfflineCallInfo WHERE FileName = @p0", "b" & r.Tag))
+    End Sub
+
+    <Fact>
+    Public Sub Console_AnswersAfterLogin()
+        Using c As New TcpClient("127.0.0.1", 2021)
+            Dim s As NetworkStream = c.GetStream()
+            Dim text As New StringBuilder
+            Dim read As Func(Of String, Boolean) =
+                Function(want)
+                    Dim buf(4095) As Byte
+                    Dim t As DateTime = DateTime.Now.AddSeconds(10)
+                    While Not text.ToString().Contains(want) AndAlso DateTime.Now < t
+                        If s.DataAvailable Then
+                            text.Append(Encoding.ASCII.GetString(buf, 0, s.Read(buf, 0, buf.Length)))
+                        Else
+                            Threading.Thread.Sleep(100)
+                        End If
+                    End While
+                    Return text.ToString().Contains(want)
+                End Function
+            Dim send As Action(Of String) = Sub(l)
+                                                Dim b() As Byte = Encoding.ASCII.GetBytes(l & vbCrLf)
+                                                s.Write(b, 0, b.Length)
+                                            End Sub
+            Assert.True(read("UserName"), text.ToString())
+            send("NORVIVEX")
+            Assert.True(read("Password"), text.ToString())
+            send("NORVIVEX")
+            Threading.Thread.Sleep(300)
+            send("ABOUT?")
+            Assert.True(read("SynoVioServer version"), text.ToString())
+        End Using
+    End Sub
+End Class

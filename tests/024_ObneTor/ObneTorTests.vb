@@ -1,0 +1,176 @@
+Imports System.Data.SqlClient
+Imports Xunit
+
+''' <summary>Starts the centralizer as the service's OnStart does, with the recorder stand-in registered in OfflineRecordServers.</summary>
+Public Class CentralizerFixture
+    Implements IDisposable
+
+    Public Const ContactId As Integer = 990001
+    Public Const ContactPhone As String = "02188776655"
+    Public ReadOnly Recorder As New RecorderStandIn.Recorder()
+    Private ReadOnly m_service As New TestService
+
+    Private Class TestService
+        Inherits ObneTor.ObneTorService
+        Public Sub Start()
+            OnStart(Nothing)
+        End Sub
+        Public Sub [Stop]()
+            OnStop()
+        End Sub
+    End Class
+
+    Public Shared Function Exec(ByVal sql As String, ParamArray args() As Object) As Object
+        Dim err As String = ""
+        Using cn As New SqlConnection(New NorvivexSqlConfig.clsNorvivexSQlConfig(AppDomain.CurrentDomain.BaseDirectory).GetConnectionString(err))
+            cn.Open()
+            Dim cmd As New SqlCommand(sql, cn)
+            For i As Integer = 0 To args.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, args(i))
+            Next
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    Public Sub New()
+        Recorder.Start(2001)
+        Cleanup()
+        Exec("INSERT INTO OfflineRecordServers (ServerName, UserName, OfflineProcessShare, IsActive) VALUES (@p0, @p1, 0, 1)", "127.0.0.1", "test")
+        m_service.Start()
+        ' the service makes tblIMS_CompanyPerson on start
+        Dim t0 = Now
+        Do
+            Try
+                Exec("INSERT INTO tblIMS_CompanyPerson (iUserId, iId, chName, chPFName, chTel1, bDelete) VALUES (1, @p0, @p1, @p2, @p3, 0)", ContactId, "Contact", "Test", ContactPhone)
+                Exit Do
+            Catch ex As Exception
+                If (Now - t0).TotalSeconds > 30 Then Throw
+                Threading.Thread.Sleep(500)
+            End Try
+        Loop
+    End Sub
+
+    Private Shared Sub Cleanup()
+        Exec("DELETE FROM OfflineRecordServers WHERE ServerName = @p0", "127.0.0.1")
+        Try
+            Exec("DELETE FROM tblIMS_CompanyPerson WHERE iId = @p0", ContactId)
+        Catch
+        End Try
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            Cleanup()
+        Catch
+        End Try
+        m_service.Stop()
+        Recorder.Stop()
+    End Sub
+End Class
+
+Public Class CentralizerTests
+    Implements IClassFixture(Of CentralizerFixture)
+
+    Private ReadOnly m_fx As CentralizerFixture
+
+    Public Sub New(ByVal fx As CentralizerFixture)
+        m_fx = fx
+    End Sub
+
+    Private Shared Function LogIn() As ConsoleSession
+        Dim c As New ConsoleSession(2022)
+        c.WaitFor("Please Enter your UserName")
+        c.Send("NORVIVEX")
+        c.WaitFor("Please Enter your Password")
+        c.Send("CHANGE_ME")
+        c.WaitFor("Type ? And Press Enter for Help")
+        Return c
+    End Function
+
+    Private Shared Function Ask(ByVal c As ConsoleSession, ByVal cmd As String, ByVal expect As String) As String
+        Dim n = c.Text.Length
+        c.Send(cmd)
+        Return c.WaitFor(expect, n)
+    End Function
+
+    <Fact>
+    Public Sub ConsoleAnswersItsCommands()
+        Using c = LogIn()
+          Try
+            Ask(c, "ABOUT?", "ObneTor Version")
+            Assert.Contains("127-0-0-1 | LogIn", Ask(c, "CLIENTSLIST?", "LogIn"))
+            Ask(c, "CLIENTSCOUNT?", "ACTIVE CLIENTS COUNT : ")
+            Ask(c, "TIME?", "CURRENT TIME")
+            Ask(c, "STOPTIMEADJUSTING!", "successfully")
+            Assert.Contains("Archive Server :False", Ask(c, "TIMEADJUSTING?", "Record Server"))
+            Ask(c, "STARTTIMEADJUSTING!", "successfully")
+            Assert.Contains("Archive Server :True", Ask(c, "TIMEADJUSTING?", "Record Server"))
+            Ask(c, "NOSUCHCOMMAND", "UNKNOWN COMMAND")
+          Finally
+            c.Send("LOGOUT!")
+            Assert.True(c.WaitClosed())
+          End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WrongPasswordIsRefused()
+        Using c As New ConsoleSession(2022)
+            c.WaitFor("Please Enter your UserName")
+            c.Send("NORVIVEX")
+            c.WaitFor("Please Enter your Password")
+            For i As Integer = 1 To 3
+                c.Send("wrong")
+            Next
+            c.WaitFor("3 unsuccessfull Attemps")
+            Assert.True(c.WaitClosed())
+            Assert.DoesNotContain("Type ? And Press Enter for Help", c.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecorderCommandAndCallEventReachConsoleWithContactName()
+        Using c = LogIn()
+            ' 024 finds the recorder in OfflineRecordServers, connects to it on 2001 and logs in
+            Dim t0 = Now
+            Do Until m_fx.Recorder.LoggedInCount > 0
+                If (Now - t0).TotalSeconds > 40 Then Throw New TimeoutException("024 did not log in to the recorder")
+                Threading.Thread.Sleep(200)
+            Loop
+            Try
+                Assert.Contains("CARDS:2", Ask(c, "127.0.0.1:CARDS?", "CARDS:"))
+                Dim n = c.Text.Length
+                m_fx.Recorder.Call(0, 1, "88776655")
+                Dim s = c.WaitFor("Test Contact", n, 30000)
+                Assert.Contains("**CID|", s)
+                Assert.Contains("FindContactName", s)
+                Assert.Contains(CentralizerFixture.ContactId.ToString, s)
+            Finally
+                c.Send("LOGOUT!")
+                c.WaitClosed()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PhoneBookUpdaterNamesTheCall()
+        Dim id = Guid.NewGuid().ToString()
+        CentralizerFixture.Exec("INSERT INTO OfflineCallInfo (CallID, RecordServerID, CardID, ChannelID, LocationID, FileName, SaveType, StartSaveDatePersian, StartSaveDataGregorian, StartSaveTime, PersianStartSaveDateTime, GregorianStartSaveDateTime, WeekDay, StartSaveMode, EndSaveMode, Duration, CallType, FilesCount, CallerID, CallerIDType, Played, PlayLock, IsDeleted, IsArchived) " &
+                                "VALUES (@p0, @p3, 0, 1, @p1, 'test.wav', 0, 99991231, 99991231, 235959, 0, 0, 0, 0, 0, 10, 0, 1, @p2, 0, 0, 0, 0, 0)", id, Guid.Empty.ToString(), "88776655", CInt(CentralizerFixture.Exec("SELECT ServerID FROM OfflineRecordServers WHERE ServerName = @p0", "127.0.0.1")))
+        Try
+            Dim t0 = Now
+            Dim name As Object = Nothing
+            Do
+                name = CentralizerFixture.Exec("SELECT PhoneBookName FROM OfflineCallInfo WHERE CallID = @p0", id)
+                If Not IsDBNull(name) AndAlso name IsNot Nothing AndAlso CStr(name).Length > 0 Then Exit Do
+                If (Now - t0).TotalSeconds > 40 Then Exit Do
+                Threading.Thread.Sleep(500)
+            Loop
+            Assert.Equal("Test Contact", CStr(name))
+            Assert.Equal(CentralizerFixture.ContactId, CInt(CentralizerFixture.Exec("SELECT PhoneBookID FROM OfflineCallInfo WHERE CallID = @p0", id)))
+            Assert.Equal(84, CInt(CentralizerFixture.Exec("SELECT PhoneBookPercent FROM OfflineCallInfo WHERE CallID = @p0", id)))
+        Finally
+            CentralizerFixture.Exec("DELETE FROM OfflineCallInfo WHERE CallID = @p0", id)
+        End Try
+    End Sub
+End Class

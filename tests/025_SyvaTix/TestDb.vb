@@ -1,0 +1,86 @@
+Imports System.Data.SqlClient
+
+''' <summary>
+''' Test setup shared by the 025/020/021 tests: the NorvivexCo database on the SQL Server stand-in
+''' (127.0.0.1,1433) with the tables these parts read, as 014's CREATE TABLE code declares them.
+''' </summary>
+Public Module TestDb
+    Public ReadOnly ConnectionString As String = If(Environment.GetEnvironmentVariable("NORVIVEX_TEST_CONNECTION"),
+        "Data Source=127.0.0.1,1433;Initial Catalog=NorvivexCo;User ID=sa;Password=" &
+        If(Environment.GetEnvironmentVariable("NORVIVEX_SQL_PASSWORD"), "NorvivexSa2026"))
+
+    Private ReadOnly Tables As String()() = {
+        New String() {"OfflineCallInfo", "[CallID] [uniqueidentifier] NOT NULL, [Row] [int] IDENTITY (1, 1) NOT NULL, [RecordServerID] [int] NOT NULL, [CardID] [int] NOT NULL, [ChannelID] [int] NOT NULL, [LocationID] [uniqueidentifier] NOT NULL, [FileName] [nvarchar] (60) NOT NULL, [SaveType] [int] NOT NULL, [StartSaveDatePersian] [int] NOT NULL, [StartSaveDataGregorian] [int] NOT NULL, [StartSaveTime] [int] NOT NULL, [PersianStartSaveDateTime] [bigint] NOT NULL, [GregorianStartSaveDateTime] [bigint] NOT NULL, [WeekDay] [smallint] NOT NULL, [StartSaveMode] [smallint] NOT NULL, [EndSaveMode] [smallint] NOT NULL, [RingCount] [smallint] NULL, [Duration] [int] NOT NULL, [CallType] [int] NOT NULL, [FilesCount] [smallint] NOT NULL, [CallNumbers] [nvarchar] (50) NULL, [CallerID] [nvarchar] (50) NULL, [CallCenterSubscriber] [nvarchar] (50) NULL, [OfflineTone] [nvarchar] (50) NULL, [OfflineCid] [nvarchar] (50) NULL, [CallCenterTone] [nvarchar] (50) NULL, [CallCenterCid] [nvarchar] (50) NULL, [Mdc] [nvarchar] (50) NULL, [CallerIDType] [smallint] NOT NULL, [Played] [smallint] NOT NULL, [PlayLock] [smallint] NOT NULL, [CartablID] [int] NULL, [SecurityCartablID] [nvarchar] (50) NULL, [FaxID] [uniqueidentifier] NULL, [IsDeleted] [smallint] NOT NULL, [IsProcessed] [smallint] NULL, [IsArchived] [smallint] NOT NULL, [PalsNumber] [nvarchar] (50) NULL, [PRICallerID] [nvarchar] (50) NULL, [PRINumber] [nvarchar] (50) NULL, [PRISubscriber] [nvarchar] (50) NULL, [PhoneBookID] [int] NULL, [PhoneBookName] [nvarchar] (100) NULL, [PhoneBookPercent] [int] NULL, [Comment] [nvarchar] (500) NULL, [Refrence] [nvarchar] (50) NULL"},
+        New String() {"SecurityCartable", "[ID] [int] IDENTITY (1, 1) NOT NULL, [CartableName] [nvarchar] (50) NOT NULL, [CartableColor] [nvarchar] (20) NOT NULL, [DTMFCode] [nvarchar] (50) NULL, [Comment] [nvarchar] (70) NULL, [Editable] [tinyint] NOT NULL, [Virtual] [bit] NULL, [Path] [nvarchar](500) Null, [DelFiles] [bit] Null"},
+        New String() {"OfflineBlackList", "[iId] [int] IDENTITY(1,1) NOT NULL, [iCartableId] [int] NOT NULL, [chNum] [nvarchar](50) NOT NULL, [chDes] [ntext] NULL, [iPercent] [int] NULL, [iUserId] [int] NOT NULL, [chLastEditTime] [nvarchar](50) NOT NULL, [chCreateTime] [nvarchar](50) NOT NULL"},
+        New String() {"tblPlayLog", "[iId] [bigint] IDENTITY(1,1) NOT NULL, [iCPId] [int] NULL, [chSystemUserName] [nvarchar](50) NOT NULL, [chUserName] [nvarchar](50) NULL, [iUserId] [int] NOT NULL, [chIP] [nvarchar](20) NOT NULL, [CallId] [uniqueidentifier] NOT NULL, [chDateP] [nvarchar](50) NOT NULL, [chDateG] [nvarchar](50) NOT NULL, [chTime] [nvarchar](50) NOT NULL, [bProfPlay] [bit] NULL, [iProjectCd] [int] NULL, [iType] [int] NULL, [chCommet] [nvarchar](500) NULL, [chComment] [nvarchar](500) NULL"},
+        New String() {"OfflineChannel", "[ChannelID] [int] IDENTITY (1, 1) NOT NULL, [RecordServerID] [int] NOT NULL, [CardID] [int] NOT NULL, [ChannelNum] [int] NOT NULL, [Name] [varchar] (100) NOT NULL, [CallCenterCo] [varchar] (50) NULL, [FaxDetection] [bit] NOT NULL, [FaxDecoding] [bit] NOT NULL, [OutputFileType] [int] NOT NULL, [MdcDetection] [bit] NOT NULL, [SilenceDetection] [bit] NOT NULL, [DeleteStars] [bit] NOT NULL, [SaveMode] [varchar] (50) NULL, [chComment] [varchar] (50) NULL"},
+        New String() {"OfflineRecordServers", "[ServerID] [int] IDENTITY (1, 1) NOT NULL, [ServerName] [nvarchar] (50) NOT NULL, [ServerIP] [nvarchar] (50) NULL, [UserName] [nvarchar] (50) NOT NULL, [Password] [nvarchar] (50) NULL, [OfflineProcessShare] [int] NOT NULL, [IsActive] [smallint] NOT NULL, [iType] [smallint] NULL"}}
+
+    Private m_bReady As Boolean = False
+
+    ''' <summary>Creates the database and the tables once per test run; returns an open connection.</summary>
+    Public Function Open() As SqlConnection
+        If Not m_bReady Then
+            Dim b As New SqlConnectionStringBuilder(ConnectionString)
+            b.InitialCatalog = "master"
+            Using m As New SqlConnection(b.ConnectionString)
+                m.Open()
+                Exec(m, "IF NOT EXISTS (SELECT name FROM master.dbo.sysdatabases WHERE name = N'NorvivexCo') CREATE DATABASE [NorvivexCo]")
+            End Using
+            Using c As New SqlConnection(ConnectionString)
+                c.Open()
+                For Each t As String() In Tables
+                    Exec(c, "IF NOT EXISTS (SELECT name FROM sysobjects WHERE id = object_id(N'[dbo].[" & t(0) & "]') and OBJECTPROPERTY(id, N'IsUserTable') = 1) CREATE TABLE [dbo].[" & t(0) & "] (" & t(1) & ") ON [PRIMARY]")
+                Next
+                ' Another part (022) creates OfflineBlackList without 014's iCartableId and iPercent.
+                For Each sCol As String In New String() {"iCartableId int NULL", "iPercent int NULL"}
+                    Try
+                        Exec(c, "ALTER TABLE OfflineBlackList ADD " & sCol)
+                    Catch ex As SqlException
+                    End Try
+                Next
+            End Using
+            m_bReady = True
+        End If
+        Dim con As New SqlConnection(ConnectionString)
+        con.Open()
+        Return con
+    End Function
+
+    Public Function Exec(ByVal con As SqlConnection, ByVal sql As String, ParamArray args As Object()) As Integer
+        Using cmd As New SqlCommand(sql, con)
+            For i As Integer = 0 To args.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i.ToString, args(i))
+            Next
+            Return cmd.ExecuteNonQuery()
+        End Using
+    End Function
+
+    Public Function Scalar(ByVal sql As String, ParamArray args As Object()) As Object
+        Using con As SqlConnection = Open(), cmd As New SqlCommand(sql, con)
+            For i As Integer = 0 To args.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i.ToString, args(i))
+            Next
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    ''' <summary>Adds one recorded call and returns its CallID.</summary>
+    Public Function AddCall(Optional ByVal iChannelId As Integer = 1, Optional ByVal iDuration As Integer = 30, Optional ByVal iLock As Integer = 0, Optional ByVal sFileName As String = "rec") As String
+        Dim g As String = Guid.NewGuid.ToString
+        Using con As SqlConnection = Open()
+            Exec(con, "INSERT INTO OfflineCallInfo (CallID, RecordServerID, CardID, ChannelID, LocationID, FileName, SaveType, StartSaveDatePersian, StartSaveDataGregorian, StartSaveTime, PersianStartSaveDateTime, GregorianStartSaveDateTime, WeekDay, StartSaveMode, EndSaveMode, RingCount, Duration, CallType, FilesCount, CallerID, CallerIDType, Played, PlayLock, IsDeleted, IsArchived) " &
+                      "VALUES (@p0, 1, 1, @p1, @p0, @p2, 1, 14030915, 20241205, 101500, 14030915101500, 20241205101500, 5, 1, 1, 2, @p3, 17, 1, '021555', 0, 0, @p4, 0, 0)",
+                 g, iChannelId, sFileName, iDuration, iLock)
+        End Using
+        Return g
+    End Function
+
+    ''' <summary>Sets the shared connection the parts use (027's clsSQLConnection).</summary>
+    Public Sub UseDatabase(Optional ByVal iUserId As Integer = 1)
+        Open().Close()
+        SelveRia.clsSQLConnection.sConnectionString = ConnectionString
+        SelveRia.clsSQLConnection.iUserId = iUserId
+    End Sub
+End Module

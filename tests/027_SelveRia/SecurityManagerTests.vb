@@ -1,0 +1,29 @@
+Imports Xunit
+
+Public Class SecurityManagerTests
+    <Fact>
+    Public Sub InitUsers_LoadsTheUserWithItsAccessesChannelsAndCartables()
+        Dim iUser As Integer = TestDb.NewUserId()
+        TestDb.Exec("INSERT INTO [User] (Id, NickName, Password, iLevel) VALUES (@p0, @p1, 'x', 3)", iUser, "U" & iUser.ToString)
+        TestDb.SetAccess(iUser, "RECORDSLIST", 1011)
+        TestDb.SetAccess(iUser, "SERVICEMONITORING", 2)
+        TestDb.SetAccess(iUser, "CHANNELS", 4, "SRV~1~2~FALSE~77|SRV~1~3~TRUE~78")
+        TestDb.SetAccess(iUser, "CARTABLS", 4, "5~True~False~False~True")
+        clsSQLConnection.sConnectionString = TestDb.ConnectionString
+
+        Dim sm As New clsSecurityManager
+        sm.InitUsers(iUser)
+
+        Assert.Equal("U" & iUser.ToString, sm.m_UserInfo.sUserName)
+        Assert.Equal(enmSecurityUserLevel.Custom, sm.m_UserInfo.iLevel)
+        Assert.True(sm.m_UserInfo.bAccessToRRecordsList, "R")
+        Assert.True(sm.m_UserInfo.bAccessToWRecordsList, "W")
+        Assert.False(sm.m_UserInfo.bAccessToDRecordsList)
+        Assert.False(sm.m_UserInfo.bAccessToServiceMonitoring)
+        Assert.Equal(2, sm.m_UserInfo.arChannels.Count)
+        Assert.Equal(" And c.ChannelID Not In (77)", sm.GetOldChannel())
+        Assert.True(sm.m_UserInfo.bAccessToCartables, "C")
+        Assert.True(sm.GetCartablAccessiblility("5").m_bPlay, "P")
+        Assert.False(sm.GetCartablAccessiblility("5").m_bEdit)
+    End Sub
+End Class

@@ -796,6 +796,8 @@ Partial Class frmFileInfo
         'ImageList1
         '
         Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        ' No .resx came with the code: blank placeholders for the 15 images named below.
+        If Me.ImageList1.Images.Count = 0 Then Me.ImageList1.Images.AddRange(Enumerable.Range(0, 15).Select(Function(i) CType(New System.Drawing.Bitmap(16, 16), System.Drawing.Image)).ToArray())
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList1.Images.SetKeyName(0, "Setup_wm-002.ico")
         Me.ImageList1.Images.SetKeyName(1, "anyversion-icon-32x32-32bit.png")

@@ -134,7 +134,7 @@ Public Class clsCreateTables
                                 " CREATE TABLE [dbo].[tblActiveCheck]( " & _
                                 " [iId] [int] IDENTITY(1,1) NOT NULL, " & _
                                 " [chLastNum] [nchar](10) NOT NULL, " & _
-                                " [bRalvevioSend] [bit] NOT NULL, " & _
+                                " [bTibalSend] [bit] NOT NULL, " & _
                                 " [bNorvivexAck] [bit] NOT NULL " & _
                                 " ) ON [PRIMARY] "
             cmd.CommandText = str

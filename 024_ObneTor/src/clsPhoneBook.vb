@@ -8,7 +8,6 @@ Imports System.Data.SqlClient
 Public Class clsPhoneBook
     Private Shared ReadOnly s_Columns As String() = {"chTel1", "chTel2", "chTel3", "chTel4", "chTel5", "chTel6", "chTel7", "chTel8", "chTel9", "chTel10", "chMobile", "chFax"}
     Private m_sql As New clsSQLConnection
-    Private m_cn As SqlConnection
 
     ''' <summary>The contact of sPhone with fPercent in percent (0-100, as OfflineCallInfo.PhoneBookPercent), or Nothing.</summary>
     Public Function GetPhoneInformation(ByVal sPhone As Object) As clsPhoneInfo
@@ -46,27 +45,32 @@ Public Class clsPhoneBook
         Dim sPhone As String = Digits(oPhone.ToString)
         If sPhone.Length = 0 Then Return Nothing
         Dim best As clsPhoneInfo = Nothing
-        m_cn = m_sql.ConnectToDB(m_cn, "NorvivexCo")
-        Dim cmd As New SqlCommand("SELECT iId, chName, chPFName, chAddress, chNote, " & String.Join(", ", s_Columns) & " FROM tblIMS_CompanyPerson WHERE bDelete IS NULL OR bDelete = 0", m_cn)
-        Using dr As SqlDataReader = cmd.ExecuteReader()
-            While dr.Read()
-                For Each col As String In s_Columns
-                    Dim sStored As String = Digits(If(IsDBNull(dr(col)), "", dr(col).ToString))
-                    Dim f As Double = Score(sStored, sPhone)
-                    If f > 0.6 AndAlso (best Is Nothing OrElse f > best.fPercent) Then
-                        best = New clsPhoneInfo
-                        best.iId = CInt(dr("iId"))
-                        best.sChName = ((If(IsDBNull(dr("chPFName")), "", dr("chPFName").ToString) & " ") & If(IsDBNull(dr("chName")), "", dr("chName").ToString)).Trim
-                        best.sAddress = If(IsDBNull(dr("chAddress")), "", dr("chAddress").ToString)
-                        best.sNotes = If(IsDBNull(dr("chNote")), "", dr("chNote").ToString)
-                        best.sKind = col.Substring(2)
-                        best.sOroginalPhone = oPhone.ToString
-                        best.sFindedPhone = dr(col).ToString
-                        best.fPercent = f
-                    End If
-                Next
-            End While
-        End Using
+        Dim cn As SqlConnection = Nothing
+        cn = m_sql.ConnectToDB(cn, "NorvivexCo")
+        Try
+            Dim cmd As New SqlCommand("SELECT iId, chName, chPFName, chAddress, chNote, " & String.Join(", ", s_Columns) & " FROM tblIMS_CompanyPerson WHERE bDelete IS NULL OR bDelete = 0", cn)
+            Using dr As SqlDataReader = cmd.ExecuteReader()
+                While dr.Read()
+                    For Each col As String In s_Columns
+                        Dim sStored As String = Digits(If(IsDBNull(dr(col)), "", dr(col).ToString))
+                        Dim f As Double = Score(sStored, sPhone)
+                        If f > 0.6 AndAlso (best Is Nothing OrElse f > best.fPercent) Then
+                            best = New clsPhoneInfo
+                            best.iId = CInt(dr("iId"))
+                            best.sChName = ((If(IsDBNull(dr("chPFName")), "", dr("chPFName").ToString) & " ") & If(IsDBNull(dr("chName")), "", dr("chName").ToString)).Trim
+                            best.sAddress = If(IsDBNull(dr("chAddress")), "", dr("chAddress").ToString)
+                            best.sNotes = If(IsDBNull(dr("chNote")), "", dr("chNote").ToString)
+                            best.sKind = col.Substring(2)
+                            best.sOroginalPhone = oPhone.ToString
+                            best.sFindedPhone = dr(col).ToString
+                            best.fPercent = f
+                        End If
+                    Next
+                End While
+            End Using
+        Finally
+            cn.Close()
+        End Try
         Return best
     End Function
 End Class

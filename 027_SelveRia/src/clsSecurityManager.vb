@@ -294,6 +294,34 @@ Public Class clsSecurityManager
         If sIds.Length = 0 Then Return ""
         Return " And c.ChannelID Not In (" & sIds & ")"
     End Function
+    ''' <summary>
+    ''' The logged-in user changes its password: the old one must match (old or new hashing).
+    ''' </summary>
+    Public Function ChangePass(ByVal oldpass As String, ByVal newpass As String) As Boolean
+        Dim dbu As New clsUsers
+        Dim msg As String
+        Try
+            Dim pass As String = dbu.GetPassword(m_UserInfo.iId).Replace(" ", "")
+            If Not dbu.ComparationPureAndOrig(oldpass, pass) AndAlso Not clsHSA.VerifyHash(oldpass, "SHA256", pass) Then
+                MsgBox("incorrect password!", MsgBoxStyle.Critical)
+                Return False
+            End If
+        Catch
+            Return False
+        End Try
+        msg = dbu.UpdateById(m_UserInfo.iId, sUserName, newpass)
+        If msg.Contains("~") Then
+            MsgBox("Successfully changed password!")
+            Return True
+        End If
+        Select Case msg
+            Case "Z1"
+                MsgBox("no such username!")
+            Case Else
+                MsgBox(msg)
+        End Select
+        Return False
+    End Function
     Private Sub GuestAccess()
         m_UserInfo.bAccessToCreateUser = False
         m_UserInfo.bAccessToRemoveUser = False

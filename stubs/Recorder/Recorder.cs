@@ -3,6 +3,7 @@
 // clients use (024 clsRecordsServerClient, 016/018 through 024): welcome, user name and password prompts (login
 // Norvivex / Norvivex, three tries), "id#COMMAND" (2001) or "id:COMMAND" (2020) answered as "id#answer." with a
 // small model of cards and channels (save flag, save mode), and "**" event lines that a test or the command line
+// Each message ends with CR LF and then ".": the recorder clients split on "." and read a message from its first character.
 // asks for (a call: CID / Cid with the caller's number), so that a call can be made to happen.
 //
 //   mono RecorderStandIn.exe [--ports 2001,2020] [--cards 2] [--channels 4] [--announce]
@@ -83,7 +84,7 @@ namespace RecorderStandIn
         /// <summary>Sends "**" + text + "." to every logged-in session.</summary>
         public void SendEvent(string text)
         {
-            lock (m_sessions) foreach (var s in m_sessions.Where(x => x.LoggedIn && !x.Closed)) s.Send("**" + text + "." + "\r\n");
+            lock (m_sessions) foreach (var s in m_sessions.Where(x => x.LoggedIn && !x.Closed)) s.Send("**" + text + "\r\n.");
         }
 
         /// <summary>A caller-id event for a call on card/channel from number, in each session's protocol.</summary>
@@ -93,8 +94,8 @@ namespace RecorderStandIn
             lock (m_sessions)
                 foreach (var s in m_sessions.Where(x => x.LoggedIn && !x.Closed))
                     s.Send(s.Nordarex
-                        ? "**CID|" + now + "|" + card + "|" + channel + "|" + number + "|." + "\r\n"
-                        : "**" + card + "|" + channel + "|Cid|DTMF|" + now + "|" + number + "|." + "\r\n");
+                        ? "**CID|" + now + "|" + card + "|" + channel + "|" + number + "|" + "\r\n."
+                        : "**" + card + "|" + channel + "|Cid|DTMF|" + now + "|" + number + "|" + "\r\n.");
         }
 
         bool Valid(int c, int ch) => c >= 0 && c < Cards && ch >= 0 && ch < Channels;
@@ -183,7 +184,7 @@ namespace RecorderStandIn
 
             public void Run()
             {
-                Send("*----WellCome To NorvivexHW----." + "\r\n" + "*Please Enter your UserName." + "\r\n");
+                Send("*----WellCome To NorvivexHW----" + "\r\n." + "*Please Enter your UserName" + "\r\n.");
                 int state = 0, tries = 0; // 0 user, 1 password, 2 logged in
                 var buf = new byte[1024];
                 var line = new StringBuilder();
@@ -204,9 +205,9 @@ namespace RecorderStandIn
                             if (state == 0 || state == 1)
                             {
                                 bool ok = string.Equals(cmd, state == 0 ? UserName : Password, StringComparison.OrdinalIgnoreCase);
-                                if (ok) { state++; tries = 0; Send(state == 1 ? "*Please Enter your Password." + "\r\n" : "*Type ? And Press Enter for Help." + "\r\n"); LoggedIn = state == 2; }
-                                else if (++tries >= 3) { Send("*!! Sorry ( you have 3 unsuccessfull Attemps ) so close your connection!." + "\r\n"); Close(); }
-                                else Send("*!! Sorry ,Incorrect " + (state == 0 ? "username" : "password") + " In " + tries + "." + "\r\n");
+                                if (ok) { state++; tries = 0; Send(state == 1 ? "*Please Enter your Password" + "\r\n." : "*Type ? And Press Enter for Help" + "\r\n."); LoggedIn = state == 2; }
+                                else if (++tries >= 3) { Send("*!! Sorry ( you have 3 unsuccessfull Attemps ) so close your connection!" + "\r\n."); Close(); }
+                                else Send("*!! Sorry ,Incorrect " + (state == 0 ? "username" : "password") + " In " + tries + "\r\n.");
                                 continue;
                             }
                             char del = Nordarex ? '#' : ':';
@@ -215,7 +216,7 @@ namespace RecorderStandIn
                             if (m.Success) { id = m.Groups[1].Value; body = m.Groups[2].Value; }
                             string ans = m_rec.Answer(body, this);
                             if (ans == null) { Close(); break; }
-                            Send((id != null ? id + del : "") + ans.Replace(".", "-") + "." + "\r\n");
+                            Send((id != null ? id + del : "") + ans.Replace(".", "-") + "\r\n.");
                         }
                         line.Clear().Append(all);
                     }

@@ -153,10 +153,11 @@ namespace SqlServerStandIn
             public bool Rpc;
             public bool Failed;
             public string Sql;
+            public int CurCmd = 0xC1;
             public void StmtDone(int status, long rows)
             {
-                if (Rpc) W.DoneInProc(status | 0x01, 0xC1, rows);
-                else W.Done(status | 0x01, 0xC1, rows);
+                if (Rpc) W.DoneInProc(status | 0x01, CurCmd, rows);
+                else W.Done(status | 0x01, CurCmd, rows);
             }
         }
 
@@ -205,6 +206,7 @@ namespace SqlServerStandIn
             string m = ex.Message;
             switch (ex.Number)
             {
+                case 1304:
                 case 1050: n = 2714; m = "There is already an object named '" + Between(ex.Message, "'", "'") + "' in the database."; break;
                 case 1060: n = 2705; m = "Column names in each table must be unique. Column name '" + Between(ex.Message, "'", "'") + "' is specified more than once."; break;
                 case 1146: n = 208; m = "Invalid object name '" + Between(ex.Message, "'", "'") + "'."; break;
@@ -234,6 +236,7 @@ namespace SqlServerStandIn
         private bool RunSimple(Ctx ctx, List<Tok> toks, IDictionary<string, object> ps)
         {
             ctx.Sql = null;
+            ctx.CurCmd = 0xC1;
             var s = TSql.Sig(toks);
             if (s.Count == 0) return true;
             string first = s[0].K == TK.Word ? s[0].T.ToUpperInvariant() : "";
@@ -281,6 +284,14 @@ namespace SqlServerStandIn
                         ctx.W.Info(0, Convert.ToString(Scalar("SELECT " + Translator.Translate(s.Skip(1).ToList(), ps))));
                         return true;
                     case "CREATE":
+                        if (s.Count > 2 && s[1].Is("FUNCTION"))
+                        {
+                            if (_fmtOnly) return true;
+                            ctx.Sql = Translator.CreateFunction(s);
+                            NonQuery(ctx.Sql);
+                            ctx.StmtDone(0, 0);
+                            return true;
+                        }
                         if (s.Count > 2 && s[1].Is("DATABASE"))
                         {
                             if (_fmtOnly) return true;
@@ -435,6 +446,7 @@ namespace SqlServerStandIn
                 if (!any)
                 {
                     bool dml = first == "INSERT" || first == "UPDATE" || first == "DELETE";
+                    ctx.CurCmd = first == "INSERT" ? 0xC3 : first == "DELETE" ? 0xC4 : first == "UPDATE" ? 0xC5 : 0xC1;
                     ctx.StmtDone(dml ? 0x10 : 0, dml ? Math.Max(0, r.RecordsAffected) : 0);
                 }
             }

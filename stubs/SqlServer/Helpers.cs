@@ -1,5 +1,6 @@
 // SQL Server stand-in: the T-SQL built-in functions that MariaDB lacks, made as stored functions in the
-// MariaDB database `tsql` (LEN, ISNUMERIC, STR, QUOTENAME, OBJECT_ID, OBJECTPROPERTY, COLUMNPROPERTY).
+// MariaDB database `tsql` (LEN, ISNUMERIC, STR, QUOTENAME, OBJECT_ID, OBJECT_NAME, OBJECT_SCHEMA_NAME, OBJECTPROPERTY,
+// COLUMNPROPERTY).
 // Object ids are CRC32 of "database.object", the same as the sysobjects rewrite gives.
 namespace SqlServerStandIn
 {
@@ -38,6 +39,10 @@ namespace SqlServerStandIn
                 IF c = 0 THEN RETURN NULL; END IF;
                 RETURN CRC32(LOWER(CONCAT(d, '.', obj))) & 2147483647;
               END",
+            @"CREATE OR REPLACE FUNCTION tsql.OBJECT_NAME(id INT, db VARCHAR(200)) RETURNS VARCHAR(200) READS SQL DATA
+              RETURN (SELECT MAX(TABLE_NAME) FROM information_schema.TABLES WHERE TABLE_SCHEMA = LOWER(db) AND (CRC32(LOWER(CONCAT(TABLE_SCHEMA, '.', TABLE_NAME))) & 2147483647) = id)",
+            @"CREATE OR REPLACE FUNCTION tsql.OBJECT_SCHEMA_NAME(id INT, db VARCHAR(200)) RETURNS VARCHAR(200) READS SQL DATA
+              RETURN IF(tsql.OBJECT_NAME(id, db) IS NULL, NULL, 'dbo')",
             @"CREATE OR REPLACE FUNCTION tsql.OBJECTPROPERTY(id INT, prop VARCHAR(100), db VARCHAR(200)) RETURNS INT READS SQL DATA
               BEGIN
                 DECLARE tt VARCHAR(64) DEFAULT NULL;

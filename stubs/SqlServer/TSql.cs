@@ -160,6 +160,14 @@ namespace SqlServerStandIn
         {
             c.SkipWs();
             var r = new List<Tok>();
+            var t0 = c.PeekAt(0); var t1 = c.PeekAt(1);
+            if (t0 != null && t1 != null && (t0.Is("CREATE") || t0.Is("ALTER")) && (t1.Is("FUNCTION") || t1.Is("PROCEDURE") || t1.Is("PROC") || t1.Is("TRIGGER") || t1.Is("VIEW")))
+            {
+                // these stand alone in their batch
+                r.AddRange(c.T.GetRange(c.P, c.T.Count - c.P));
+                c.P = c.T.Count;
+                return r;
+            }
             int depth = 0, caseDepth = 0;
             Tok first = null, prev = null;
             bool sawValues = false;
@@ -220,7 +228,7 @@ namespace SqlServerStandIn
             if (v == null || v is DBNull) return "NULL";
             if (v is string) return "'" + ((string)v).Replace("'", "''") + "'";
             if (v is bool) return (bool)v ? "1" : "0";
-            if (v is DateTime) return "'" + ((DateTime)v).ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture) + "'";
+            if (v is DateTime) return "CAST('" + ((DateTime)v).ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture) + "' AS DATETIME(3))";
             if (v is TimeSpan) return "'" + ((TimeSpan)v).ToString() + "'";
             if (v is Guid) return "'" + v.ToString() + "'";
             if (v is byte[]) { var b = (byte[])v; if (b.Length == 0) return "X''"; return "0x" + BitConverter.ToString(b).Replace("-", ""); }

@@ -195,7 +195,11 @@ namespace SqlServerStandIn
                     w.Error(4060, 11, err);
                     w.Error(18456, 14, "Login failed for user '" + user + "'.");
                 }
-                else w.Error(18456, 14, "Login failed for user '" + user + "'. " + err);
+                else
+                {
+                    Program.Log("login failed for " + user + ": " + err);
+                    w.Error(18456, 14, "Login failed for user '" + user + "'.");
+                }
                 w.Done(0x02, 0, 0);
                 SendMessage(0x04, w.ToArray());
                 return false;

@@ -303,7 +303,7 @@ namespace SqlServerStandIn
                 I32(0); // user type
                 int flags = 0x0001; // nullable
                 if (c.Identity) flags |= 0x0010;
-                if (!c.ReadOnly && !c.Identity && !c.Expression) flags |= 0x0008; // updateable
+                if (!c.ReadOnly && !c.Identity && !c.Expression) flags |= 0x0008; // updateable (SqlClient reads these bits with mask 0x0B)
                 if (c.Hidden) flags |= 0x2000;
                 U16(flags);
                 switch (c.Kind)

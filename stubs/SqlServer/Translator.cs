@@ -9,12 +9,13 @@ namespace SqlServerStandIn
     internal static class Translator
     {
         /// <summary>Rewrites the statement; parameter values are put in as literals.</summary>
-        public static string Translate(List<Tok> input, IDictionary<string, object> ps)
+        public static string Translate(List<Tok> input, IDictionary<string, object> ps, bool localVars = false)
         {
             var t = TSql.Sig(input);
             if (t.Count == 0) return "";
             string first = t[0].T.ToUpperInvariant();
             bool ddlTable = (first == "CREATE" || first == "ALTER") && t.Count > 1 && t[1].Is("TABLE");
+            if (ddlTable && first == "ALTER") t = AlterClauses(t);
             var outp = new List<string>();
             var identityCols = new List<string>();
             var strLike = new List<bool>();
@@ -44,7 +45,12 @@ namespace SqlServerStandIn
                     continue;
                 }
 
-                if (x.K == TK.Str) { emit(TSql.Lit(x.T), true); continue; }
+                if (x.K == TK.Str)
+                {
+                    if (prev != null && prev.Is("LIKE") && x.T.Contains("[")) { emit(LikePattern(x.T), true); continue; }
+                    emit(TSql.Lit(x.T), true);
+                    continue;
+                }
                 if (x.K == TK.Num) { emit(x.T, false); continue; }
                 if (x.K == TK.Var)
                 {
@@ -55,11 +61,12 @@ namespace SqlServerStandIn
                     if (u == "@@ROWCOUNT") { emit("ROW_COUNT()", false); continue; }
                     if (u == "@@ERROR") { emit("0", false); continue; }
                     if (u == "@@VERSION") { emit("'Microsoft SQL Server (MariaDB stand-in)'", true); continue; }
-                    emit(x.T, false);
+                    emit(localVars && !x.T.StartsWith("@@") ? x.T.Substring(1) : x.T, false);
                     continue;
                 }
                 if (x.K == TK.Op)
                 {
+                    if (x.T == "," && ddlTable && next != null && next.IsOp(")")) continue; // T-SQL allows a trailing comma
                     if (x.T == "!<") { emit(">=", false); continue; }
                     if (x.T == "!>") { emit("<=", false); continue; }
                     emit(x.T, false);
@@ -70,6 +77,7 @@ namespace SqlServerStandIn
                 if (x.K == TK.Word)
                 {
                     string w = x.T.ToUpperInvariant();
+                    if (w == "DELETE" && i == 0 && next != null && !next.Is("FROM")) { emit("DELETE FROM", false); continue; }
                     // TOP n
                     if (w == "TOP" && prev != null && (prev.Is("SELECT") || prev.Is("DISTINCT")))
                     {
@@ -85,7 +93,8 @@ namespace SqlServerStandIn
                         continue;
                     }
                     if (w == "COLLATE" && next != null) { i++; continue; }
-                    if ((w == "CLUSTERED" || w == "NONCLUSTERED") && ddlTable) continue;
+                    if ((w == "CLUSTERED" || w == "NONCLUSTERED" || w == "ROWGUIDCOL") && ddlTable) continue;
+                    if (w == "CONSTRAINT" && ddlTable && i + 2 < t.Count && t[i + 2].Is("DEFAULT")) { i++; continue; }
                     if (w == "TEXTIMAGE_ON" && next != null) { i++; continue; }
                     if (w == "ON" && next != null && next.IsIdent && next.Name.Equals("PRIMARY", StringComparison.OrdinalIgnoreCase) && (ddlTable || first == "CREATE")) { i++; continue; }
                     if (w == "WITH" && ddlTable && next != null && (next.IsOp("(") || next.Is("NOCHECK") || next.Is("CHECK")))
@@ -104,8 +113,6 @@ namespace SqlServerStandIn
                             if (TSql.IsType(t[k]) && t[k - 1].IsIdent) { identityCols.Add(t[k - 1].Name); break; }
                         continue;
                     }
-                    if (ddlTable && first == "ALTER" && w == "ALTER" && i > 1 && next != null && next.Is("COLUMN")) { emit("MODIFY", false); continue; }
-                    if (ddlTable && first == "ALTER" && prev != null && prev.IsOp(",") && depth == 0 && AlterAddMode(t, i)) emit("ADD", false);
                     // functions
                     if (next != null && next.IsOp("("))
                     {
@@ -113,8 +120,20 @@ namespace SqlServerStandIn
                         {
                             case "GETDATE": emit("NOW(3)", false); i = Match(t, i + 1); continue;
                             case "NEWID": emit("UUID()", true); i = Match(t, i + 1); continue;
+                            case "SCOPE_IDENTITY": emit("LAST_INSERT_ID()", false); i = Match(t, i + 1); continue;
                             case "ISNULL": emit("IFNULL", false); continue;
-                            case "CHARINDEX": emit("LOCATE", false); continue;
+                            case "CHARINDEX":
+                                {
+                                    // CHARINDEX(find, in[, start]) -> LOCATE(find, in[, start]); a start below 1 searches from the beginning
+                                    int close = Match(t, i + 1);
+                                    int c1 = NextComma(t, i + 2, close), c2 = NextComma(t, c1 + 1, close);
+                                    var a1 = Translate(t.GetRange(i + 2, c1 - i - 2), ps, localVars);
+                                    var a2 = Translate(t.GetRange(c1 + 1, c2 - c1 - 1), ps, localVars);
+                                    var a3 = c2 < close ? ", GREATEST(" + Translate(t.GetRange(c2 + 1, close - c2 - 1), ps, localVars) + ", 1)" : "";
+                                    emit("LOCATE(" + a1 + ", " + a2 + a3 + ")", false);
+                                    i = close;
+                                    continue;
+                                }
                             case "STUFF": emit("INSERT", true); continue;
                             case "DATALENGTH": emit("LENGTH", false); continue;
                             case "LEN": emit("tsql.LEN", false); continue;
@@ -124,18 +143,20 @@ namespace SqlServerStandIn
                                 {
                                     int close = Match(t, i + 1);
                                     int args = CountArgs(t, i + 1, close);
-                                    var inner = Translate(t.GetRange(i + 2, close - i - 2), ps);
+                                    var inner = Translate(t.GetRange(i + 2, close - i - 2), ps, localVars);
                                     emit("tsql.STR(" + inner + (args < 2 ? ",10" : "") + (args < 3 ? ",0" : "") + ")", true);
                                     i = close;
                                     continue;
                                 }
                             case "OBJECT_ID":
+                            case "OBJECT_NAME":
+                            case "OBJECT_SCHEMA_NAME":
                             case "OBJECTPROPERTY":
                             case "COLUMNPROPERTY":
                                 {
                                     int close = Match(t, i + 1);
-                                    var inner = Translate(t.GetRange(i + 2, close - i - 2), ps);
-                                    emit("tsql." + w + "(" + inner + ", DATABASE())", false);
+                                    var inner = Translate(t.GetRange(i + 2, close - i - 2), ps, localVars);
+                                    emit("tsql." + w + "(" + inner + ", DATABASE())", w.EndsWith("NAME"));
                                     i = close;
                                     continue;
                                 }
@@ -146,7 +167,7 @@ namespace SqlServerStandIn
                                     int comma = NextComma(t, i + 2, close);
                                     int comma2 = NextComma(t, comma + 1, close);
                                     var type = CastType(t.GetRange(i + 2, comma - i - 2));
-                                    var expr = Translate(t.GetRange(comma + 1, comma2 - comma - 1), ps);
+                                    var expr = Translate(t.GetRange(comma + 1, comma2 - comma - 1), ps, localVars);
                                     emit("CAST(" + expr + " AS " + type + ")", type.StartsWith("CHAR"));
                                     i = close;
                                     continue;
@@ -162,7 +183,7 @@ namespace SqlServerStandIn
                                     }
                                     if (asPos > 0)
                                     {
-                                        var expr = Translate(t.GetRange(i + 2, asPos - i - 2), ps);
+                                        var expr = Translate(t.GetRange(i + 2, asPos - i - 2), ps, localVars);
                                         var type = CastType(t.GetRange(asPos + 1, close - asPos - 1));
                                         emit("CAST(" + expr + " AS " + type + ")", type.StartsWith("CHAR"));
                                         i = close;
@@ -197,7 +218,18 @@ namespace SqlServerStandIn
                     string db = parts.Count >= 3 && parts[0] != null ? parts[0].Name : null;
                     string lastU = last.ToUpperInvariant();
                     bool qualifiedSys = parts.Count == 1 || (parts.Count >= 2 && parts[parts.Count - 2] != null && TSql.Owners.Contains(parts[parts.Count - 2].Name)) || parts[parts.Count - 2] == null;
-                    if (parts.Count == 2 && parts[0].Name.Equals("INFORMATION_SCHEMA", StringComparison.OrdinalIgnoreCase))
+                    if (parts.Count == 2 && parts[0] != null && parts[0].Name.Equals("sys", StringComparison.OrdinalIgnoreCase) && (lastU == "TABLES" || lastU == "OBJECTS" || lastU == "DATABASES"))
+                    {
+                        string sub = lastU == "DATABASES" ? SysDatabases : lastU == "TABLES"
+                            ? "(SELECT id AS object_id, name, xtype AS type, crdate AS create_date FROM " + SysObjects("DATABASE()") + " o WHERE xtype = 'U')"
+                            : "(SELECT id AS object_id, name, xtype AS type, crdate AS create_date FROM " + SysObjects("DATABASE()") + " o)";
+                        var after = j < t.Count ? t[j] : null;
+                        bool hasAlias = after != null && (after.Is("AS") || (after.IsIdent && !IsKeyword(after)));
+                        emit(sub + (hasAlias ? "" : " " + last.ToLowerInvariant()), false);
+                        i = j - 1;
+                        continue;
+                    }
+                    if (parts.Count == 2 && parts[0] != null && parts[0].Name.Equals("INFORMATION_SCHEMA", StringComparison.OrdinalIgnoreCase))
                     {
                         emit(InfoSchema(lastU) + " " + last, false);
                         i = j - 1;
@@ -255,11 +287,50 @@ namespace SqlServerStandIn
             return sql;
         }
 
-        private static bool AlterAddMode(List<Tok> t, int i)
+        /// <summary>
+        /// ALTER TABLE x ADD a int, b int -> ADD a int, ADD b int; ALTER COLUMN -> MODIFY COLUMN;
+        /// ADD CONSTRAINT n DEFAULT v FOR c -> ALTER COLUMN c SET DEFAULT v.
+        /// </summary>
+        private static List<Tok> AlterClauses(List<Tok> t)
         {
-            // ALTER TABLE x ADD a int, b int  ->  ADD a int, ADD b int
-            for (int k = 2; k < i; k++) if (t[k].Is("ADD")) return !t[i].Is("ADD") && !t[i].Is("CONSTRAINT") || t[i].Is("CONSTRAINT");
-            return false;
+            int k = 3;
+            while (k + 1 < t.Count && t[k].IsOp(".")) k += 2;
+            if (k < t.Count && t[k].Is("WITH") && k + 1 < t.Count && (t[k + 1].Is("NOCHECK") || t[k + 1].Is("CHECK"))) k += 2;
+            var r = t.GetRange(0, k);
+            var clauses = new List<List<Tok>>();
+            var cur = new List<Tok>();
+            int d = 0;
+            for (int i = k; i < t.Count; i++)
+            {
+                if (t[i].IsOp("(")) d++; else if (t[i].IsOp(")")) d--;
+                if (d == 0 && t[i].IsOp(",")) { clauses.Add(cur); cur = new List<Tok>(); continue; }
+                cur.Add(t[i]);
+            }
+            if (cur.Count > 0) clauses.Add(cur);
+            Tok verb = null;
+            for (int c = 0; c < clauses.Count; c++)
+            {
+                var cl = clauses[c];
+                if (cl.Count == 0) continue;
+                if (c > 0) r.Add(new Tok(TK.Op, ","));
+                if (cl[0].Is("ADD") || cl[0].Is("ALTER") || cl[0].Is("DROP")) { verb = cl[0]; cl = cl.GetRange(1, cl.Count - 1); }
+                if (verb == null) { r.AddRange(cl); continue; }
+                if (verb.Is("ADD") && cl.Count > 3 && cl[0].Is("CONSTRAINT") && cl[2].Is("DEFAULT"))
+                {
+                    int f = cl.FindIndex(3, x => x.Is("FOR"));
+                    if (f > 0 && f + 1 < cl.Count)
+                    {
+                        r.Add(new Tok(TK.Word, "ALTER")); r.Add(new Tok(TK.Word, "COLUMN")); r.Add(cl[f + 1]);
+                        r.Add(new Tok(TK.Word, "SET")); r.Add(new Tok(TK.Word, "DEFAULT"));
+                        r.AddRange(cl.GetRange(3, f - 3));
+                        continue;
+                    }
+                }
+                if (verb.Is("ALTER") && cl.Count > 0 && cl[0].Is("COLUMN")) { r.Add(new Tok(TK.Word, "MODIFY")); r.AddRange(cl); continue; }
+                r.Add(verb);
+                r.AddRange(cl);
+            }
+            return r;
         }
 
         private static readonly HashSet<string> Keywords = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
@@ -281,7 +352,7 @@ namespace SqlServerStandIn
             return j - 1;
         }
 
-        private static string MapTypeName(string name, string args)
+        internal static string MapTypeName(string name, string args)
         {
             switch (name)
             {
@@ -338,6 +409,92 @@ namespace SqlServerStandIn
                 case "varbinary": case "binary": case "image": return "BINARY";
                 default: return name.ToUpperInvariant();
             }
+        }
+
+        /// <summary>A type written as tokens (name [ (args) ]) in MariaDB's words.</summary>
+        internal static string TypeOf(List<Tok> toks)
+        {
+            var s = TSql.Sig(toks).Where(x => !x.Is("AS")).ToList();
+            string args = s.Count > 1 && s[1].IsOp("(") ? string.Join("", s.Skip(2).Take(s.Count - 3).Select(z => z.T)) : null;
+            return MapTypeName(s[0].Name.ToLowerInvariant(), args);
+        }
+
+        /// <summary>CREATE FUNCTION name (@a type, ...) RETURNS type AS BEGIN ... END (a scalar T-SQL function).</summary>
+        internal static string CreateFunction(List<Tok> s)
+        {
+            int i = 2;
+            string name = s[i].Name; i++;
+            while (i + 1 < s.Count && s[i].IsOp(".")) { name = s[i + 1].Name; i += 2; }
+            var sb = new StringBuilder("CREATE FUNCTION " + TSql.Q(name) + "(");
+            if (s[i].IsOp("("))
+            {
+                int close = Match(s, i);
+                var parts = new List<string>();
+                int st = i + 1, d = 0;
+                for (int k = i + 1; k <= close; k++)
+                {
+                    if (s[k].IsOp("(")) d++; else if (s[k].IsOp(")") && k < close) d--;
+                    if ((d == 0 && s[k].IsOp(",")) || k == close)
+                    {
+                        if (k > st) parts.Add(s[st].T.TrimStart('@') + " " + TypeOf(s.GetRange(st + 1, k - st - 1)));
+                        st = k + 1;
+                    }
+                }
+                sb.Append(string.Join(", ", parts));
+                i = close + 1;
+            }
+            sb.Append(")");
+            if (s[i].Is("RETURNS")) i++;
+            int ts = i;
+            while (i < s.Count && !s[i].Is("AS") && !s[i].Is("BEGIN")) i++;
+            sb.Append(" RETURNS " + TypeOf(s.GetRange(ts, i - ts)) + " DETERMINISTIC ");
+            if (s[i].Is("AS")) i++;
+            int end = s.Count - 1;
+            while (end > i && !s[end].Is("END")) end--;
+            var body = TSql.Parse(s.GetRange(i + 1, end - i - 1));
+            sb.Append("BEGIN " + Body(body) + " END");
+            return sb.ToString();
+        }
+
+        private static string Body(List<Node> nodes)
+        {
+            var sb = new StringBuilder();
+            foreach (var n in nodes)
+            {
+                var f = n as IfNode;
+                if (f != null)
+                {
+                    sb.Append("IF " + Translate(f.Cond, null, true) + " THEN " + Body(f.Then));
+                    if (f.Else.Count > 0) sb.Append(" ELSE " + Body(f.Else));
+                    sb.Append(" END IF; ");
+                    continue;
+                }
+                var s = TSql.Sig(((SimpleNode)n).Toks);
+                if (s.Count == 0) continue;
+                if (s[0].Is("DECLARE"))
+                {
+                    int i = 1;
+                    while (i < s.Count)
+                    {
+                        string v = s[i].T.TrimStart('@'); i++;
+                        int st = i, d = 0, eq = -1;
+                        while (i < s.Count && !(d == 0 && s[i].IsOp(",")))
+                        {
+                            if (s[i].IsOp("(")) d++; else if (s[i].IsOp(")")) d--;
+                            else if (d == 0 && s[i].IsOp("=") && eq < 0) eq = i;
+                            i++;
+                        }
+                        int te = eq > 0 ? eq : i;
+                        sb.Append("DECLARE " + v + " " + TypeOf(s.GetRange(st, te - st)));
+                        if (eq > 0) sb.Append(" DEFAULT " + Translate(s.GetRange(eq + 1, i - eq - 1), null, true));
+                        sb.Append("; ");
+                        i++;
+                    }
+                    continue;
+                }
+                sb.Append(Translate(s, null, true) + "; ");
+            }
+            return sb.ToString();
         }
 
         internal static int Match(List<Tok> t, int open)
@@ -438,6 +595,16 @@ namespace SqlServerStandIn
         private static int PrimaryStart(List<string> r, int k)
         {
             if (k < 0) return -1;
+            if (r[k].Equals("END", StringComparison.OrdinalIgnoreCase))
+            {
+                int d = 0;
+                for (int m = k; m >= 0; m--)
+                {
+                    if (r[m].Equals("END", StringComparison.OrdinalIgnoreCase)) d++;
+                    else if (r[m].Equals("CASE", StringComparison.OrdinalIgnoreCase)) { d--; if (d == 0) return m; }
+                }
+                return -1;
+            }
             if (r[k] == ")")
             {
                 int d = 0;
@@ -457,6 +624,16 @@ namespace SqlServerStandIn
         private static int PrimaryEnd(List<string> r, int k)
         {
             if (k >= r.Count) return -1;
+            if (r[k].Equals("CASE", StringComparison.OrdinalIgnoreCase))
+            {
+                int d = 0;
+                for (int m = k; m < r.Count; m++)
+                {
+                    if (r[m].Equals("CASE", StringComparison.OrdinalIgnoreCase)) d++;
+                    else if (r[m].Equals("END", StringComparison.OrdinalIgnoreCase)) { d--; if (d == 0) return m; }
+                }
+                return -1;
+            }
             if (Boundary.Contains(r[k]) && r[k] != "(") return -1;
             if (r[k] == "(") return MatchStr(r, k);
             if (k + 1 < r.Count && r[k + 1] == "(" && IsWordLike(r[k])) return MatchStr(r, k + 1);
@@ -476,6 +653,26 @@ namespace SqlServerStandIn
         }
 
         private static bool IsWordLike(string s) { return s.Length > 0 && (char.IsLetter(s[0]) || s[0] == '_' || s[0] == '`'); }
+
+        /// <summary>T-SQL LIKE classes of one character ([_], [%], [x]) as MariaDB escapes.</summary>
+        private static string LikePattern(string p)
+        {
+            char esc = p.IndexOf('!') < 0 ? '!' : '|';
+            var sb = new StringBuilder();
+            bool used = false;
+            for (int k = 0; k < p.Length; k++)
+            {
+                if (p[k] == '[' && k + 2 < p.Length && p[k + 2] == ']')
+                {
+                    char c = p[k + 1];
+                    if (c == '%' || c == '_' || c == esc) { sb.Append(esc); used = true; }
+                    sb.Append(c);
+                    k += 2;
+                }
+                else sb.Append(p[k]);
+            }
+            return TSql.Lit(sb.ToString()) + (used ? " ESCAPE '" + esc + "'" : "");
+        }
 
         private static bool IsStringPrimary(List<string> res, List<bool> str, int s, int e, List<string> o)
         {

@@ -32,6 +32,8 @@ Public Class SynoVioRun
         If TableExists("OfflineRecordServers") Then
             Scalar("DELETE FROM OfflineRecordServers WHERE ServerName = @p0", Environment.MachineName.ToUpper())
         End If
+        ' The settings table and its default row are made anew by the service.
+        If TableExists("OfflineGeneralSetting") Then Scalar("DROP TABLE OfflineGeneralSetting")
         m_service = Start("SynoVio.exe")
         WaitFor(Function() TableExists("OfflineCallInfo") AndAlso CInt(Scalar("SELECT COUNT(*) FROM OfflineGeneralSetting")) > 0, 120)
         Threading.Thread.Sleep(3000)
@@ -66,6 +68,7 @@ Public Class ArchiveTests
             Assert.True(TableExists(t), t)
         Next
         Assert.Equal(10, CInt(Scalar("SELECT DeleteMinCall FROM OfflineGeneralSetting WHERE ID = 1")))
+        Assert.Equal(4000000, CLng(Scalar("SELECT MaxSqlRow FROM OfflineGeneralSetting WHERE ID = 1")))
     End Sub
 
     <Fact>

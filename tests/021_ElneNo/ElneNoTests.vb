@@ -25,6 +25,7 @@ Public Class ElneNoTests
         Dim watcher As New Thread(Sub()
                                       While Not Volatile.Read(bStop)
                                           For Each o As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                              Console.WriteLine("DBG form " & o.GetType().FullName)
                                               If o.GetType().Name.Contains("MessageBox") Then
                                                   Dim box As Form = o
                                                   Try
@@ -57,7 +58,7 @@ Public Class ElneNoTests
                         "StartSaveDataGregorian as GregorianSaveDate, StartSaveDatePersian as PersianSaveDate, StartSaveMode, StartSaveTime as SaveTime, " &
                         "WeekDay as DayOfweek, CallerID as cid, CallNumbers as HWCall, Comment, Mdc, CallCenterSubscriber as Subscribers, PlayLock as [lock], " &
                         "SecurityCartablId, 0 as IsMark, 'SRV1' as ServerName, 'Ch1' as ChannelName, @p as Path FROM OfflineCallInfo WHERE CallID = @g", con)
-                    da.SelectCommand.Parameters.AddWithValue("@p", sFile)
+                    da.SelectCommand.Parameters.AddWithValue("@p", sFile.Replace("/", "\"))
                     da.SelectCommand.Parameters.AddWithValue("@g", g)
                     da.Fill(dt)
                 End Using
@@ -68,6 +69,7 @@ Public Class ElneNoTests
 
     Private Shared Function Archive(ByVal sArchive As String, ByVal bDelete As Boolean, ByVal ar As DataRow()) As frmArchive
         Dim dgv As New DataGridView
+        dgv.AllowUserToAddRows = False
         dgv.ColumnCount = 1
         For i As Integer = 0 To ar.Length - 1
             dgv.Rows.Add("")
@@ -81,6 +83,10 @@ Public Class ElneNoTests
         AddHandler bw.DoWork, Sub() bStarted = True
         Click(f, "btnArchive_Click")
         WaitFor(Function() bStarted AndAlso Not bw.IsBusy)
+        For Each it As ListViewItem In Ctl(Of ListView)(f, "lv").Items
+            Console.WriteLine("DBG lv " & it.Text & " | " & it.SubItems(1).Text)
+        Next
+        Console.WriteLine("DBG files " & Ctl(Of TextBox)(f, "txtPath").Text & " " & String.Join(",", Directory.GetFiles(sArchive)))
         Return f
     End Function
 
@@ -100,7 +106,7 @@ Public Class ElneNoTests
     Public Sub TwoCalls_AreArchivedToTheFolder_MarkedArchived_AndImportBack()
         Setup()
         Dim sRec As String = NewDir("rec")
-        Dim sArchive As String = Path.Combine(Path.GetDirectoryName(sRec), "archive")
+        Dim sArchive As String = NewDir("archive")
         Dim a As String = TestDb.AddCall(), b As String = TestDb.AddCall()
 
         Archive(sArchive, False, Rows(sRec, a, b))
@@ -127,7 +133,7 @@ Public Class ElneNoTests
     Public Sub ArchiveWithDelete_KeepsALockedCall()
         Setup()
         Dim sRec As String = NewDir("rec")
-        Dim sArchive As String = Path.Combine(Path.GetDirectoryName(sRec), "archive")
+        Dim sArchive As String = NewDir("archive")
         Dim locked As String = TestDb.AddCall(iLock:=1), free As String = TestDb.AddCall()
 
         Archive(sArchive, True, Rows(sRec, locked, free))

@@ -41,13 +41,20 @@ Public Class CentralizerFixture
         Dim t0 = Now
         Do
             Try
-                Exec("INSERT INTO tblIMS_CompanyPerson (iUserId, iId, chName, chPFName, chTel1, bDelete) VALUES (1, @p0, @p1, @p2, @p3, 0)", ContactId, "Contact", "Test", ContactPhone)
+                EnsureContact()
                 Exit Do
             Catch ex As Exception
                 If (Now - t0).TotalSeconds > 30 Then Throw
                 Threading.Thread.Sleep(500)
             End Try
         Loop
+    End Sub
+
+    ''' <summary>The test's contact in the phone book (the shared database may have lost it).</summary>
+    Public Shared Sub EnsureContact()
+        If CInt(Exec("SELECT COUNT(*) FROM tblIMS_CompanyPerson WHERE iId = @p0", ContactId)) = 0 Then
+            Exec("INSERT INTO tblIMS_CompanyPerson (iUserId, iId, chName, chPFName, chTel1, bDelete) VALUES (1, @p0, @p1, @p2, @p3, 0)", ContactId, "Contact", "Test", ContactPhone)
+        End If
     End Sub
 
     Private Shared Sub Cleanup()
@@ -131,13 +138,14 @@ Public Class CentralizerTests
     <Fact>
     Public Sub RecorderCommandAndCallEventReachConsoleWithContactName()
         Using c = LogIn()
-            ' 024 finds the recorder in OfflineRecordServers, connects to it on 2001 and logs in
-            Dim t0 = Now
-            Do Until m_fx.Recorder.LoggedInCount > 0
-                If (Now - t0).TotalSeconds > 40 Then Throw New TimeoutException("024 did not log in to the recorder")
-                Threading.Thread.Sleep(200)
-            Loop
             Try
+                ' 024 finds the recorder in OfflineRecordServers, connects to it on 2001 and logs in
+                Dim t0 = Now
+                Do Until m_fx.Recorder.LoggedInCount > 0
+                    If (Now - t0).TotalSeconds > 40 Then Throw New TimeoutException("024 did not log in to the recorder")
+                    Threading.Thread.Sleep(200)
+                Loop
+                CentralizerFixture.EnsureContact()
                 Assert.Contains("CARDS:2", Ask(c, "127.0.0.1:CARDS?", "CARDS:"))
                 Dim n = c.Text.Length
                 m_fx.Recorder.Call(0, 1, "88776655")
@@ -155,6 +163,7 @@ Public Class CentralizerTests
     <Fact>
     Public Sub PhoneBookUpdaterNamesTheCall()
         Dim id = Guid.NewGuid().ToString()
+        CentralizerFixture.EnsureContact()
         CentralizerFixture.Exec("INSERT INTO OfflineCallInfo (CallID, RecordServerID, CardID, ChannelID, LocationID, FileName, SaveType, StartSaveDatePersian, StartSaveDataGregorian, StartSaveTime, PersianStartSaveDateTime, GregorianStartSaveDateTime, WeekDay, StartSaveMode, EndSaveMode, Duration, CallType, FilesCount, CallerID, CallerIDType, Played, PlayLock, IsDeleted, IsArchived) " &
                                 "VALUES (@p0, @p3, 0, 1, @p1, 'test.wav', 0, 99991231, 99991231, 235959, 0, 0, 0, 0, 0, 10, 0, 1, @p2, 0, 0, 0, 0, 0)", id, Guid.Empty.ToString(), "88776655", CInt(CentralizerFixture.Exec("SELECT ServerID FROM OfflineRecordServers WHERE ServerName = @p0", "127.0.0.1")))
         Try

@@ -26,4 +26,21 @@ Public Class SecurityManagerTests
         Assert.True(sm.GetCartablAccessiblility("5").m_bPlay, "P")
         Assert.False(sm.GetCartablAccessiblility("5").m_bEdit)
     End Sub
+
+    <Fact>
+    Public Sub ChangePass_NeedsTheOldPasswordAndStoresTheNewOne()
+        clsSQLConnection.sConnectionString = TestDb.ConnectionString
+        TestDb.Open().Dispose()
+        TestDb.CloseMessageBoxes()
+        Dim sName As String = "P" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim iUser As Integer = CInt(New clsUsers().Save(sName, "old-pass", enmSecurityUserLevel.Limited).ToString.Split("~"c)(0))
+        Dim sm As New clsSecurityManager
+        sm.InitUsers(iUser)
+
+        Assert.False(sm.ChangePass("wrong", "new-pass"))
+        Assert.True(sm.ChangePass("old-pass", "new-pass"))
+        Dim sStored As String = Trim(New clsUsers().GetPassword(iUser.ToString))
+        Assert.True(clsHSA.VerifyHash("new-pass", "SHA256", sStored))
+        Assert.False(clsHSA.VerifyHash("old-pass", "SHA256", sStored))
+    End Sub
 End Class

@@ -89,4 +89,24 @@ Public Class ServiceMonitorTests
             Assert.Equal(5, CInt(TestDb.Scalar("SELECT iPriority FROM tblCentralizerSetting")))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub UdpButton_OpensAWatcherThatListsTheDatagramsOnItsPort()
+        Using frm As New frmHelp("127.0.0.1", TestDb.ConnectionString, 1)
+            Dim btn As Button = TestDb.Ctl(Of Button)(frm, "Button2")
+            TestDb.Raise(frm, "btnTHWUDP_Click", btn, EventArgs.Empty)
+            Dim w As NorvivexUDPWatcher.frmMain = Application.OpenForms.OfType(Of NorvivexUDPWatcher.frmMain)().Single()
+            Try
+                Assert.Equal(CInt(btn.Tag), w.PortNumber)
+                Using u As New UdpClient()
+                    Dim b() As Byte = Text.Encoding.ASCII.GetBytes("**ALIVE ARCHIVE")
+                    u.Send(b, b.Length, "127.0.0.1", w.PortNumber)
+                End Using
+                Dim lst As ListBox = TestDb.Ctl(Of ListBox)(w, "lstMessages")
+                Assert.True(TestDb.WaitFor(Function() lst.Items.Cast(Of Object)().Any(Function(o) o.ToString.EndsWith("**ALIVE ARCHIVE"))))
+            Finally
+                w.Close()
+            End Try
+        End Using
+    End Sub
 End Class

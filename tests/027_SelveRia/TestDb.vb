@@ -121,7 +121,8 @@ Public Module TestDb
         AddHandler m_msgTimer.Tick, Sub()
                                         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                             If f.GetType().Name.Contains("MessageBox") Then
-                                                Messages.Add(String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)) & f.Text)
+                                                Dim fi As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                                Messages.Add(If(fi Is Nothing, f.Text, CStr(fi.GetValue(f))))
                                                 f.Close()
                                             End If
                                         Next

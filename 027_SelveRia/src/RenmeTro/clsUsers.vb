@@ -694,4 +694,29 @@ Public Class clsUsers
         info.sUserName = Trim(sName)
         m_Users.Add(info)
     End Sub
+
+    ''' <summary>True when the plain password, hashed the old way (HMAC), is the stored one.</summary>
+    Public Function ComparationPureAndOrig(ByRef chPureOldPass As String, ByVal chOriginalHachedPass As String) As Boolean
+        Dim bs() As Byte = m_cr.ComputeHash(System.Text.Encoding.GetEncoding(1256).GetBytes(chPureOldPass))
+        Dim s As String = System.Text.Encoding.GetEncoding(1256).GetString(bs)
+        s = s.Replace("|", "").Replace("~", "").Replace("'", "")
+        Return s = chOriginalHachedPass
+    End Function
+    ''' <summary>
+    ''' Stores a new password (hashed as Save does) for user iId. Returns "Id~NAME" on success,
+    ''' "Z1" when there is no such user, or the error text.
+    ''' </summary>
+    Public Function UpdateById(ByVal iId As Integer, ByVal chUserName As String, ByVal chPureUserPas As String) As String
+        Try
+            m_cn = m_sql.SimpleConnectToDB(m_cn)
+            If m_cn Is Nothing Then Return "no Connection"
+            Dim cmd As New SqlCommand("Update [User] Set [Password] = @Password Where Id = @Id", m_cn)
+            cmd.Parameters.AddWithValue("@Password", clsHSA.ComputeHash(chPureUserPas, "SHA256", Nothing))
+            cmd.Parameters.AddWithValue("@Id", iId)
+            If cmd.ExecuteNonQuery() = 0 Then Return "Z1"
+            Return iId.ToString & "~" & UCase(Trim(chUserName))
+        Catch ex As Exception
+            Return ex.Message
+        End Try
+    End Function
 End Class

@@ -136,7 +136,7 @@ Public Class frmIconwindow
             ' The phone book ID is looked up only when none is known yet and a name is shown. The
             ' update request below is raised even if the lookup finds nothing.
             If iPhoneBookID <= 0 AndAlso lblName.Text.Length > 0 Then
-                Dim sAnswer As String = ucIconWindows.m_uc.UcObneTorClient1.OnlineInfo(lblServer.Text, m_sCardId, m_sChannelid)
+                Dim sAnswer As String = ucIconWindows.this.UcObneTorClient1.OnlineInfo(lblServer.Text, m_sCardId, m_sChannelid)
                 If sAnswer.Length > 0 AndAlso sAnswer <> "No Answer." Then
                     sAnswer = sAnswer.Replace(vbLf, "")
                     ' After the LF characters are removed, the answer is split on ':' and CR.
@@ -153,7 +153,7 @@ Public Class frmIconwindow
                     End If
                 End If
             End If
-            ucIconWindows.m_uc.RaiseOnWantUpdateInPhoneBook(iPhoneBookID, m_sServer, m_sCardId, m_sChannelid, m_sPhonenumber)
+            ucIconWindows.this.RaiseOnWantUpdateInPhoneBook(iPhoneBookID, m_sServer, m_sCardId, m_sChannelid, m_sPhonenumber)
         Catch ex As Exception
             Call ucIconWindows.AddLog(ex.Message, "AddToPhoneBookMnu_Click")
         End Try
@@ -237,7 +237,7 @@ Public Class frmIconwindow
 
     Private Sub OnlineInfoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OnlineInfoToolStripMenuItem.Click
         Try
-            Dim sAnswer As String = ucIconWindows.m_uc.UcObneTorClient1.OnlineInfo(m_sServer, m_sCardId, m_sChannelid)
+            Dim sAnswer As String = ucIconWindows.this.UcObneTorClient1.OnlineInfo(m_sServer, m_sCardId, m_sChannelid)
             MsgBox(sAnswer, MsgBoxStyle.Information)
         Catch ex As Exception
             Call ucIconWindows.AddLog(ex.Message, "OnlineInfoToolStripMenuItem_Click")

@@ -72,6 +72,20 @@ Module MdlMsgLoop
 	Declare Sub PostQuitMessage Lib "USER32" (ByVal nExitCode As Integer)
 	
 	''' <summary>
+	''' The same wait for a managed event: on Windows the native loop below, elsewhere (Mono, where
+	''' USER32 and KERNEL32 are not had) a managed wait that keeps the thread's window messages going.
+	''' </summary>
+	Public Function WaitWithMsgLoop(ByVal evt As System.Threading.WaitHandle, ByVal timeout As Integer) As Boolean
+		If Environment.OSVersion.Platform = PlatformID.Win32NT Then Return WaitWithMsgLoop(evt.SafeWaitHandle.DangerousGetHandle(), timeout)
+		Dim t0 As Integer = Environment.TickCount
+		Do
+			System.Windows.Forms.Application.DoEvents()
+			If evt.WaitOne(20) Then Return True
+			If timeout <> INFINITE AndAlso Environment.TickCount - t0 >= timeout Then Return False
+		Loop
+	End Function
+
+	''' <summary>
 	''' Waits until hEvent is signalled or timeout ms have passed. Returns True only when the event
 	''' fires, and False on timeout or WM_QUIT. The timer handle is closed on every exit.
 	''' </summary>

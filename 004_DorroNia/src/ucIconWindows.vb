@@ -320,7 +320,7 @@ Partial Public Class ucIconWindows
     Public Shared Sub AddLog(ByVal sError As String, ByVal sSource As String)
         Try
             If m_LogMgr IsNot Nothing Then
-                m_LogMgr.AddLog(sError & " in " & sSource, PelneRex.clsMain.enmLogType.elog_error)
+                m_LogMgr.AddLog(sError & " in " & sSource, PelneRex.clsMain.enmLogType.Errors)
             End If
         Catch ex As Exception
         End Try

@@ -171,7 +171,7 @@ Public Class frmClock
             m_mdi.Show()
             TimerClock.Start()
         Catch ex As Exception
-            p_LogMgr.Addlog(ex.Message & " in starting the main window", enmLogState.high)
+            p_LogMgr.Addlog(ex.ToString & " in starting the main window", enmLogState.high)
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub

@@ -90,7 +90,7 @@ Friend Class clsAccessMgr
             File.Copy(sSource, Path.Combine(m_sFolder, sName & Path.GetExtension(sSource)), True)
             Return True
         Catch ex As Exception
-            sDes = ex.Message & " DBGDEST " & Path.Combine(m_sFolder, sName & Path.GetExtension(sSource))
+            sDes = ex.Message
             Return False
         End Try
     End Function

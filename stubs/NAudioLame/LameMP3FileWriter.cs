@@ -1,6 +1,8 @@
 // Stand-in for the NuGet package NAudio.Lame (not served here; its native LAME DLL is Windows-only).
 // LameMP3FileWriter hands the 16-bit PCM written to it to Debian's `lame` encoder (package lame)
-// through a process and its standard input; closing the writer waits for lame to finish the file.
+// through a process: the PCM goes to lame's standard input, and the MP3 from its standard output
+// is written to the file here (so that the path goes through the runtime's own file handling);
+// closing the writer waits for lame to finish the file.
 using System;
 using System.Diagnostics;
 using System.IO;
@@ -13,23 +15,30 @@ namespace NAudio.Lame
         private Process lame;
         private Stream input;
         private long written;
+        private FileStream output;
+        private System.Threading.Thread copier;
 
         public LameMP3FileWriter(string outFileName, WaveFormat format, int bitRate)
         {
             if (format.Encoding != WaveFormatEncoding.Pcm || format.BitsPerSample != 16)
                 throw new ArgumentException("Only 16-bit PCM input is supported");
             var args = string.Format(System.Globalization.CultureInfo.InvariantCulture,
-                "--quiet -r -s {0} --bitwidth 16 --signed --little-endian -m {1} -b {2} - \"{3}\"",
-                format.SampleRate / 1000.0, format.Channels == 1 ? "m" : "j", bitRate, outFileName);
+                "--quiet -r -s {0} --bitwidth 16 --signed --little-endian -m {1} -b {2} - -",
+                format.SampleRate / 1000.0, format.Channels == 1 ? "m" : "j", bitRate);
             var psi = new ProcessStartInfo("lame", args)
             {
                 UseShellExecute = false,
                 RedirectStandardInput = true,
+                RedirectStandardOutput = true,
                 RedirectStandardError = true,
                 CreateNoWindow = true
             };
+            output = new FileStream(outFileName, FileMode.Create, FileAccess.Write);
             lame = Process.Start(psi);
             input = lame.StandardInput.BaseStream;
+            var mp3 = lame.StandardOutput.BaseStream;
+            copier = new System.Threading.Thread(() => mp3.CopyTo(output)) { IsBackground = true };
+            copier.Start();
         }
 
         public override void Write(byte[] buffer, int offset, int count)
@@ -45,6 +54,8 @@ namespace NAudio.Lame
                 input.Close();
                 var err = lame.StandardError.ReadToEnd();
                 lame.WaitForExit();
+                copier.Join();
+                output.Close();
                 var code = lame.ExitCode;
                 lame.Dispose();
                 lame = null;

@@ -3,8 +3,8 @@
 // clients use (024 clsRecordsServerClient, 016/018 through 024): welcome, user name and password prompts (login
 // Norvivex / Norvivex, three tries), "id#COMMAND" (2001) or "id:COMMAND" (2020) answered as "id#answer." with a
 // small model of cards and channels (save flag, save mode), and "**" event lines that a test or the command line
-// Each message ends with CR LF and then ".": the recorder clients split on "." and read a message from its first character.
 // asks for (a call: CID / Cid with the caller's number), so that a call can be made to happen.
+// Each message ends with CR LF and then ".": the recorder clients split on "." and read a message from its first character.
 //
 //   mono RecorderStandIn.exe [--ports 2001,2020] [--cards 2] [--channels 4] [--announce]
 //   then type on stdin:  CALL <card> <channel> <number>    (a caller-id event to every logged-in client)

@@ -28,9 +28,9 @@ Public Class SynoVioRun
         RecorderWave.Write(GoodFile, String.Join(vbCrLf, lines), Tone(2, 0.2, 425))
         RecorderWave.Write(BadFile, "TELSA" & vbCrLf & "StartSave:20261214093000" & vbCrLf, Tone(2, 0.2, 425))
 
-        ' This machine's recorder is found again by its announcement.
         If TableExists("OfflineRecordServers") Then
-            Scalar("DELETE FROM OfflineRecordServers WHERE ServerName = @p0", Environment.MachineName.ToUpper())
+            ' Recorder rows as the archive server keeps them (with a password); this machine's is found again by its announcement.
+            Scalar("DELETE FROM OfflineRecordServers WHERE ServerName = @p0 OR Password IS NULL", Environment.MachineName.ToUpper())
         End If
         ' The settings table and its default row are made anew by the service.
         If TableExists("OfflineGeneralSetting") Then Scalar("DROP TABLE OfflineGeneralSetting")
@@ -115,11 +115,14 @@ Public Class ArchiveTests
                                                 Dim b() As Byte = Encoding.ASCII.GetBytes(l & vbCrLf)
                                                 s.Write(b, 0, b.Length)
                                             End Sub
-            Assert.True(read("UserName"), text.ToString())
-            send("NORVIVEX")
-            Assert.True(read("Password"), text.ToString())
-            send("NORVIVEX")
-            Threading.Thread.Sleep(300)
+            Assert.True(read("WellCome To SynoVioServer"), text.ToString())
+            ' An address that logged in before is let in without the login.
+            If read("UserName") Then
+                send("NORVIVEX")
+                Assert.True(read("Password"), text.ToString())
+                send("NORVIVEX")
+                Threading.Thread.Sleep(300)
+            End If
             send("ABOUT?")
             Assert.True(read("SynoVioServer version"), text.ToString())
         End Using

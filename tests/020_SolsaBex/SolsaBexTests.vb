@@ -93,4 +93,23 @@ Public Class SolsaBexTests
         Click(uc, "btnOk_Click")
         Assert.Equal("4321", clsSolsaBex.m_sDTMFNums)
     End Sub
+
+    <Fact>
+    Public Sub DeleteCartable_RemovesItAndUnfilesItsCalls()
+        Dim sId As String = NewCartable("X" & Guid.NewGuid.ToString("N").Substring(0, 10))
+        Dim g As String = TestDb.AddCall()
+        Using con = TestDb.Open()
+            TestDb.Exec(con, "UPDATE OfflineCallInfo SET SecurityCartablID = @p0 WHERE CallID = @p1", "|" & sId & "|999|", g)
+        End Using
+        Dim uc = NewControl("")
+        uc.InitCartable()
+        RowOf(uc, sId).Selected = True
+        TestDb.AnswerMessageBoxes()
+
+        Click(uc, "btnDel_Click")
+
+        Assert.Equal(0, CInt(TestDb.Scalar("SELECT COUNT(*) FROM SecurityCartable WHERE ID = @p0", CInt(sId))))
+        Assert.Null(RowOf(uc, sId))
+        Assert.Equal("|999|", TestDb.Scalar("SELECT SecurityCartablID FROM OfflineCallInfo WHERE CallID = @p0", g).ToString)
+    End Sub
 End Class

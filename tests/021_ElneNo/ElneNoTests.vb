@@ -19,32 +19,13 @@ Public Class ElneNoTests
         f.GetType().GetMethod(handler, Flags).Invoke(f, New Object() {f, EventArgs.Empty})
     End Sub
 
-    ''' <summary>Pumps messages (answering message boxes) until done() holds or 30 s pass.</summary>
+    ''' <summary>Pumps messages until done() holds or 30 s pass.</summary>
     Private Shared Sub WaitFor(ByVal done As Func(Of Boolean))
-        Dim bStop As Boolean = False
-        Dim watcher As New Thread(Sub()
-                                      While Not Volatile.Read(bStop)
-                                          For Each o As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                              Console.WriteLine("DBG form " & o.GetType().FullName)
-                                              If o.GetType().Name.Contains("MessageBox") Then
-                                                  Dim box As Form = o
-                                                  Try
-                                                      box.BeginInvoke(New MethodInvoker(Sub() box.DialogResult = DialogResult.Yes))
-                                                  Catch ex As Exception
-                                                  End Try
-                                              End If
-                                          Next
-                                          Thread.Sleep(100)
-                                      End While
-                                  End Sub)
-        watcher.IsBackground = True
-        watcher.Start()
         Dim t As DateTime = Now.AddSeconds(30)
         While Not done() AndAlso Now < t
             Application.DoEvents()
             Thread.Sleep(20)
         End While
-        Volatile.Write(bStop, True)
     End Sub
 
     ''' <summary>The records list's rows (017's column names) for these calls, their recordings in dir.</summary>
@@ -83,10 +64,6 @@ Public Class ElneNoTests
         AddHandler bw.DoWork, Sub() bStarted = True
         Click(f, "btnArchive_Click")
         WaitFor(Function() bStarted AndAlso Not bw.IsBusy)
-        For Each it As ListViewItem In Ctl(Of ListView)(f, "lv").Items
-            Console.WriteLine("DBG lv " & it.Text & " | " & it.SubItems(1).Text)
-        Next
-        Console.WriteLine("DBG files " & Ctl(Of TextBox)(f, "txtPath").Text & " " & String.Join(",", Directory.GetFiles(sArchive)))
         Return f
     End Function
 
@@ -98,6 +75,7 @@ Public Class ElneNoTests
 
     Private Shared Sub Setup()
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        TestDb.AnswerMessageBoxes()
         TestDb.UseDatabase(1)
         JalmeRa.clsFileInfo.m_sServerName = My.Computer.Name
     End Sub

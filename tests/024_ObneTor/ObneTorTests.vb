@@ -68,7 +68,8 @@ Public Class CentralizerFixture
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
             Cleanup()
-        Catch
+        Catch ex As Exception
+            Console.Error.WriteLine("CLEANUP: " & ex.ToString())
         End Try
         m_service.Stop()
         Recorder.Stop()
@@ -108,9 +109,18 @@ Public Class CentralizerTests
             Assert.Contains("127-0-0-1 | LogIn", Ask(c, "CLIENTSLIST?", "LogIn"))
             Ask(c, "CLIENTSCOUNT?", "ACTIVE CLIENTS COUNT : ")
             Ask(c, "TIME?", "CURRENT TIME")
+            Ask(c, "SERVERSSTATUS?", "RECORDS SERVERS STATUS")
+            Ask(c, "ERRORS?", "ERRORS : No Error")
+            Ask(c, "PHONEBOOKREMINDER?", "Reminded : ")
+            Assert.Contains("*Message from 127-0-0-1 : hi", Ask(c, "SEND(127.0.0.1,hi)", "got the message"))
+            Ask(c, "GETLOGS(127.0.0.1)", "LOGS OF 127-0-0-1")
+            Ask(c, "SYNCALL(1214101010)", "Syncronize All of Connected Record Server To : 1214101010")
+            ' the time-adjusting switch is a setting kept in tblCentralizerSetting
             Ask(c, "STOPTIMEADJUSTING!", "successfully")
             Assert.Contains("Archive Server :False", Ask(c, "TIMEADJUSTING?", "Record Server"))
+            Assert.False(CBool(CentralizerFixture.Exec("SELECT bArchiveTA FROM tblCentralizerSetting")))
             Ask(c, "STARTTIMEADJUSTING!", "successfully")
+            Assert.True(CBool(CentralizerFixture.Exec("SELECT bArchiveTA FROM tblCentralizerSetting")))
             Assert.Contains("Archive Server :True", Ask(c, "TIMEADJUSTING?", "Record Server"))
             Ask(c, "NOSUCHCOMMAND", "UNKNOWN COMMAND")
           Finally
@@ -153,6 +163,9 @@ Public Class CentralizerTests
                 Assert.Contains("**CID|", s)
                 Assert.Contains("FindContactName", s)
                 Assert.Contains(CentralizerFixture.ContactId.ToString, s)
+                ' online play: forwarded to the recorder, announced to the console clients
+                Assert.Contains("WantStartOnlinePlay", Ask(c, "127.0.0.1:ONLINEPLAY(0,1)", "WantStartOnlinePlay"))
+                Ask(c, "127.0.0.1:STOPONLINEPLAY(0,1)", "WantStopOnlinePlay")
             Finally
                 c.Send("LOGOUT!")
                 c.WaitClosed()
@@ -181,5 +194,21 @@ Public Class CentralizerTests
         Finally
             CentralizerFixture.Exec("DELETE FROM OfflineCallInfo WHERE CallID = @p0", id)
         End Try
+    End Sub
+    <Fact>
+    Public Sub AliveIsBroadcastOn2024()
+        Using u As New Net.Sockets.UdpClient()
+            u.Client.SetSocketOption(Net.Sockets.SocketOptionLevel.Socket, Net.Sockets.SocketOptionName.ReuseAddress, True)
+            u.Client.Bind(New Net.IPEndPoint(Net.IPAddress.Any, 2024))
+            u.Client.ReceiveTimeout = 20000
+            Dim ep As New Net.IPEndPoint(Net.IPAddress.Any, 0)
+            Assert.StartsWith("NORVINIA(ObneTor):", Text.Encoding.ASCII.GetString(u.Receive(ep)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StartMakesTablesAndDefaultAdministrator()
+        Assert.True(CInt(CentralizerFixture.Exec("SELECT COUNT(*) FROM tblSecurityUsers WHERE bActive = 1")) > 0)
+        Assert.Equal(1, CInt(CentralizerFixture.Exec("SELECT COUNT(*) FROM tblCentralizerSetting WHERE iId = 1")))
     End Sub
 End Class

@@ -77,6 +77,32 @@ Public Module TestDb
         Return g
     End Function
 
+    Private m_watcher As Threading.Thread
+
+    ''' <summary>
+    ''' Answers every message box Yes (OK) from a background thread for the rest of the run, as a user
+    ''' confirming the dialogs' questions would.
+    ''' </summary>
+    Public Sub AnswerMessageBoxes()
+        If m_watcher IsNot Nothing Then Return
+        m_watcher = New Threading.Thread(Sub()
+                                             While True
+                                                 For Each o As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToArray()
+                                                     If o.GetType().Name.Contains("MessageBox") Then
+                                                         Dim box As Windows.Forms.Form = o
+                                                         Try
+                                                             box.BeginInvoke(New Windows.Forms.MethodInvoker(Sub() box.DialogResult = Windows.Forms.DialogResult.Yes))
+                                                         Catch ex As Exception
+                                                         End Try
+                                                     End If
+                                                 Next
+                                                 Threading.Thread.Sleep(100)
+                                             End While
+                                         End Sub)
+        m_watcher.IsBackground = True
+        m_watcher.Start()
+    End Sub
+
     ''' <summary>Sets the shared connection the parts use (027's clsSQLConnection).</summary>
     Public Sub UseDatabase(Optional ByVal iUserId As Integer = 1)
         Open().Close()

@@ -21,9 +21,11 @@ Public Class JalbeRixRun
     Public Sub New()
         Dir = Path.Combine(Path.GetTempPath(), "jalberix_" & Tag) & "/"
         ' NorvivexCo and its tables are the archive server's (014) work.
-        If Not TableExists("OfflineCallInfo") OrElse Not TableExists("OfflineGeneralSetting") Then
+        If Not TableExists("OfflineCallInfo") OrElse Not TableExists("OfflineCartable") OrElse Not TableExists("OfflineGeneralSetting") OrElse Scalar("SELECT ID FROM OfflineGeneralSetting WHERE ID = 1") Is Nothing Then
+            ' The settings row (ID 1) is made with its table.
+            If TableExists("OfflineGeneralSetting") Then Scalar("DROP TABLE OfflineGeneralSetting")
             Dim synovio As Process = Start("SynoVio.exe")
-            WaitFor(Function() TableExists("OfflineCallInfo") AndAlso CInt(Scalar("SELECT COUNT(*) FROM OfflineGeneralSetting")) > 0, 120)
+            WaitFor(Function() TableExists("OfflineCartable") AndAlso Scalar("SELECT ID FROM OfflineGeneralSetting WHERE ID = 1") IsNot Nothing, 120)
             [Stop](synovio)
         End If
 
@@ -45,7 +47,7 @@ Public Class JalbeRixRun
         dtmfAudio.AddRange(Tone(3, 0.2, 425))
         RecorderWave.Write(Path.Combine(folder, "d" & Tag & ".WAV"), text, dtmfAudio.ToArray())
         SilentFile = Path.Combine(folder, "s" & Tag & ".WAV")
-        RecorderWave.Write(SilentFile, text, Tone(4, 0))
+        RecorderWave.Write(SilentFile, "", Tone(4, 0))
         AddCall(DtmfCall, "d" & Tag, server, channel, location, 93015)
         AddCall(SilentCall, "s" & Tag, server, channel, location, 93020)
 
@@ -126,11 +128,14 @@ Public Class ProcessTests
                                                 Dim b() As Byte = Encoding.ASCII.GetBytes(l & vbCrLf)
                                                 s.Write(b, 0, b.Length)
                                             End Sub
-            Assert.True(read("JalbeRixServer"))
-            send("NORVIVEX")
-            Assert.True(read("Password"))
-            send("NORVIVEX")
-            Threading.Thread.Sleep(300)
+            Assert.True(read("WellCome To JalbeRixServer"), text.ToString())
+            ' An address that logged in before is let in without the login.
+            If read("UserName") Then
+                send("NORVIVEX")
+                Assert.True(read("Password"), text.ToString())
+                send("NORVIVEX")
+                Threading.Thread.Sleep(300)
+            End If
             send("CLIENTS COUNT?")
             Assert.True(read("Active clients count"), text.ToString())
         End Using

@@ -266,7 +266,7 @@ Partial Class frmEnterpriseSetting
         '
         'ImageList1
         '
-        Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        AddBlankImages(Me.ImageList1, 16)
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList1.Images.SetKeyName(0, "")
         Me.ImageList1.Images.SetKeyName(1, "")
@@ -567,7 +567,7 @@ Partial Class frmEnterpriseSetting
         '
         'ImageList2
         '
-        Me.ImageList2.ImageStream = CType(resources.GetObject("ImageList2.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        AddBlankImages(Me.ImageList2, 8)
         Me.ImageList2.TransparentColor = System.Drawing.Color.Blue
         Me.ImageList2.Images.SetKeyName(0, "Explorer 001.ico")
         Me.ImageList2.Images.SetKeyName(1, "Shell32 009.ico")

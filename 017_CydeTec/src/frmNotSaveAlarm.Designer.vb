@@ -68,7 +68,7 @@ Partial Class frmNotSaveAlarm
         '
         'ImageList1
         '
-        Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        AddBlankImages(Me.ImageList1, 2)
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList1.Images.SetKeyName(0, "Recovered_Png_88.PNG")
         Me.ImageList1.Images.SetKeyName(1, "Recovered_Png_53.PNG")

@@ -2155,7 +2155,7 @@ Partial Class frmRecords
         '
         'imgTabs
         '
-        Me.imgTabs.ImageStream = CType(resources.GetObject("imgTabs.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        AddBlankImages(Me.imgTabs, 12)
         Me.imgTabs.TransparentColor = System.Drawing.Color.Blue
         Me.imgTabs.Images.SetKeyName(0, "Shell32 127.ico")
         Me.imgTabs.Images.SetKeyName(1, "Shell32 023.ico")
@@ -2195,7 +2195,7 @@ Partial Class frmRecords
         '
         'imgPlayed
         '
-        Me.imgPlayed.ImageStream = CType(resources.GetObject("imgPlayed.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        AddBlankImages(Me.imgPlayed, 6)
         Me.imgPlayed.TransparentColor = System.Drawing.Color.Transparent
         Me.imgPlayed.Images.SetKeyName(0, "Untitled-6 copy.png")
         Me.imgPlayed.Images.SetKeyName(1, "Recovered_Png_88.PNG")

@@ -638,7 +638,7 @@ Partial Class frmSearch
         '
         'ImageList2
         '
-        Me.ImageList2.ImageStream = CType(resources.GetObject("ImageList2.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        AddBlankImages(Me.ImageList2, 4)
         Me.ImageList2.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList2.Images.SetKeyName(0, "Explorer 001.ico")
         Me.ImageList2.Images.SetKeyName(1, "Shell32 009.ico")

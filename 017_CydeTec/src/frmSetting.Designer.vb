@@ -384,7 +384,7 @@ Partial Class frmSetting
         '
         'ImageList1
         '
-        Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        AddBlankImages(Me.ImageList1, 4)
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList1.Images.SetKeyName(0, "Explorer 001.ico")
         Me.ImageList1.Images.SetKeyName(1, "Check_24x24.png")
@@ -483,7 +483,7 @@ Partial Class frmSetting
         '
         'ImageList2
         '
-        Me.ImageList2.ImageStream = CType(resources.GetObject("ImageList2.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        AddBlankImages(Me.ImageList2, 4)
         Me.ImageList2.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList2.Images.SetKeyName(0, "boss-32x32.png")
         Me.ImageList2.Images.SetKeyName(1, "user-48x48.png")
@@ -1769,7 +1769,7 @@ Partial Class frmSetting
         '
         'imlstLogs
         '
-        Me.imlstLogs.ImageStream = CType(resources.GetObject("imlstLogs.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        AddBlankImages(Me.imlstLogs, 5)
         Me.imlstLogs.TransparentColor = System.Drawing.Color.Transparent
         Me.imlstLogs.Images.SetKeyName(0, "")
         Me.imlstLogs.Images.SetKeyName(1, "")
@@ -2906,7 +2906,7 @@ Partial Class frmSetting
         '
         'imlstChannelAccess
         '
-        Me.imlstChannelAccess.ImageStream = CType(resources.GetObject("imlstChannelAccess.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        AddBlankImages(Me.imlstChannelAccess, 16)
         Me.imlstChannelAccess.TransparentColor = System.Drawing.Color.Blue
         Me.imlstChannelAccess.Images.SetKeyName(0, "")
         Me.imlstChannelAccess.Images.SetKeyName(1, "")

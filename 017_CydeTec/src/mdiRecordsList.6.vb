@@ -70,6 +70,7 @@ Partial Public Class mdiRecordsList
             ChangeUI()
             RefreshDataBase()
         Catch ex As Exception
+            g_main.p_LogMgr.Addlog(ex.ToString, enmLogState.Mediume)
             ShowError(ex.Message, "Records list load", enmLogState.Mediume)
         End Try
     End Sub

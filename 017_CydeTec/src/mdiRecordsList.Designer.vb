@@ -473,7 +473,7 @@ Partial Class mdiRecordsList
         '
         'ImageListChannelState
         '
-        Me.ImageListChannelState.ImageStream = CType(resources.GetObject("ImageListChannelState.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        AddBlankImages(Me.ImageListChannelState, 23)
         Me.ImageListChannelState.TransparentColor = System.Drawing.Color.FromArgb(CType(CType(178, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(178, Byte), Integer))
         Me.ImageListChannelState.Images.SetKeyName(0, "RunningServer.bmp")
         Me.ImageListChannelState.Images.SetKeyName(1, "StoppedServer.bmp")
@@ -585,7 +585,7 @@ Partial Class mdiRecordsList
         '
         'imgSearch
         '
-        Me.imgSearch.ImageStream = CType(resources.GetObject("imgSearch.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        AddBlankImages(Me.imgSearch, 3)
         Me.imgSearch.TransparentColor = System.Drawing.Color.Transparent
         Me.imgSearch.Images.SetKeyName(0, "advanced.ico")
         Me.imgSearch.Images.SetKeyName(1, "Shell32 023.ico")

@@ -103,6 +103,9 @@ Public Class SolsaBexTests
         End Using
         Dim uc = NewControl("")
         uc.InitCartable()
+        Dim dgv = Ctl(Of DataGridView)(uc, "dgv")
+        dgv.ClearSelection()
+        dgv.CurrentCell = RowOf(uc, sId).Cells(2)
         RowOf(uc, sId).Selected = True
         TestDb.AnswerMessageBoxes()
 

@@ -1,0 +1,31 @@
+Imports Xunit
+
+''' <summary>006's client of the physical layer, against 010 run under mono-service.</summary>
+Public Class ClientTests
+    <Fact>
+    Public Sub SetPortThenPortSetting_ShowsTheNewComSetting()
+        Using run As New ServiceRun()
+            run.StartService("JalvoVex.exe")
+            ServiceRun.WaitFor(Function() ServiceRun.CanConnect(2028), 30, "JalvoVex's console")
+            Dim client As New SelreDor.clsClient(2028, "127.0.0.1", Nothing)
+            client.Connect("127.0.0.1")
+            Try
+                ServiceRun.WaitFor(Function()
+                                       Dim a = client.About
+                                       Console.WriteLine("ABOUT=" & a)
+                                       Return a.Contains("JalvoVex Version")
+                                   End Function, 30, "the client to log in")
+                Assert.Contains("SET PORT : OK", client.SetPortSetting("COM7", "None", "19200", "Even", "Two", "7"))
+                ' The physical layer applies a stored setting on its next 3 s pass.
+                ServiceRun.WaitFor(Function() client.GetPortSetting.Contains("BaudRate : 19200"), 15, "the setting to be applied")
+                Dim s As String = client.GetPortSetting
+                Assert.Contains("PortName : COM7", s)
+                Assert.Contains("Parity : Even", s)
+                Assert.Contains("StopBits : Two", s)
+                Assert.Contains("DataBit  : 7", s)
+            Finally
+                client.DisConnect()
+            End Try
+        End Using
+    End Sub
+End Class

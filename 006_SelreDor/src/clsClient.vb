@@ -404,16 +404,16 @@ Public Class clsClient
     End Sub
     Private Sub MyNormalize(ByRef smsg As String)
         Dim n As Integer = -1
-        n = smsg.IndexOf(Chr(10))
-        ' Leading LF characters are removed one at a time. The loop stops once the first LF is no
-        ' longer at position 0, including when no LF is left.
+        n = smsg.IndexOfAny(New Char() {Chr(10), Chr(13)})
+        ' Leading LF and CR characters are removed one at a time (the server ends each message with
+        ' LF CR, so the next message starts with them). The loop stops at the first other character.
         While n = 0 And smsg.Length > 0
             If smsg.Chars(n) = Chr(10) Or smsg.Chars(n) = Chr(13) Then
                 smsg = smsg.Remove(n, 1)
             Else
                 Exit Sub
             End If
-            n = smsg.IndexOf(Chr(10))
+            n = smsg.IndexOfAny(New Char() {Chr(10), Chr(13)})
         End While
     End Sub
     Private Sub PackAnswer(ByVal sServer As String, ByVal s As String)

@@ -1714,6 +1714,7 @@ CHECK_IF_CONNECTION_BROKE:
             CreateSecurityTables()
             CreateServiceScheduler()
             CreateService()
+            CreateCartabl()
             CreateBlackList()
             CheckOfflineBlackList()
             CheckOfflineFax()

@@ -1704,7 +1704,7 @@ Partial Class frmRecords
         'colCartableIsMark
         '
         Me.colCartableIsMark.DividerWidth = 1
-        Me.colCartableIsMark.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.colCartableIsMark.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.colCartableIsMark.HeaderText = ""
         Me.colCartableIsMark.Name = "colCartableIsMark"
         Me.colCartableIsMark.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
@@ -1991,7 +1991,7 @@ Partial Class frmRecords
         'colSearchIsMark
         '
         Me.colSearchIsMark.DividerWidth = 1
-        Me.colSearchIsMark.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.colSearchIsMark.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.colSearchIsMark.HeaderText = "مارک"
         Me.colSearchIsMark.Name = "colSearchIsMark"
         Me.colSearchIsMark.Resizable = System.Windows.Forms.DataGridViewTriState.[True]

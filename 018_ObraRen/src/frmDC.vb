@@ -23,7 +23,7 @@ Public Class frmDC
         For i As Integer = 0 To m_Ch16channels.Count - 1
             m_Ch16channels.Item(i).m_pureChannels.Clear()
             m_Ch16channels.Item(i).m_bShowDC = False
-            m_Ch16channels.Item(i).m_bIsAllChannels(0) = False
+            m_Ch16channels.Item(i).EnableConnection(False) = False
         Next
         m_Purechannels.Clear()
         m_Ch16channels.Clear()

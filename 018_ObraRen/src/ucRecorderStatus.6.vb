@@ -18,6 +18,10 @@ Public Enum enmCardActivity
     Active = 0
     DeActive = 1
     Auto = 2
+    ' The card-visibility menu's names for the same three states.
+    AlwaysShow = 0
+    AlwaysHide = 1
+    AutoDetect = 2
 End Enum
 
 Public Enum enmChannelType As Byte
@@ -27,6 +31,19 @@ Public Enum enmChannelType As Byte
     Channel0Sp16 = 3
     Channel1Sp16 = 4
     Dummy = 5
+    ' The hardware names of the same channel kinds: E1 data channels send their own number,
+    ' the DSP (zero) and signalling (16) channels the fixed codes 1001/1002 and 16001/16002.
+    E1 = 0
+    SLIP2WFSK = 1
+    FSK6W2W = 2
+    E1FourW = 3
+    FSK6W2W4W = 4
+    ' The special channels by the card-info line their port is read from: play data from
+    ' "Channel Special0", save data from "Channel Special16".
+    ChannelPlayData = 1
+    ChannelPlayDataEx = 2
+    ChannelSaveData = 3
+    ChannelSaveDataEx = 4
 End Enum
 
 Public Enum enmHookState
@@ -538,8 +555,6 @@ End Sub
 
 #Region ""
 
-Public Connectionstring As String
-Public UserId As Integer
 Public m_sUserName As String = ""
 Public m_iUserId As Integer = 1
 

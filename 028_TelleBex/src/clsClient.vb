@@ -341,14 +341,14 @@ Public Class clsClient
     End Sub
     Private Sub MyNormalize(ByRef smsg As String)
         Dim ind As Integer = -1
-        ind = smsg.IndexOf(vbFormFeed)
+        ind = smsg.IndexOfAny(New Char() {vbLf, vbCr})
         While ind = 0 And smsg.Length > 0
             If smsg.Chars(ind) = vbLf Or smsg.Chars(ind) = vbCr Then
                 smsg = smsg.Remove(ind, 1)
             Else
                 Exit While
             End If
-            ind = smsg.IndexOf(vbFormFeed)
+            ind = smsg.IndexOfAny(New Char() {vbLf, vbCr})
         End While
 
     End Sub

@@ -10,11 +10,7 @@ Public Class ClientTests
             Dim client As New SelreDor.clsClient(2028, "127.0.0.1", Nothing)
             client.Connect("127.0.0.1")
             Try
-                ServiceRun.WaitFor(Function()
-                                       Dim a = client.About
-                                       Console.WriteLine("ABOUT=" & a)
-                                       Return a.Contains("JalvoVex Version")
-                                   End Function, 30, "the client to log in")
+                ServiceRun.WaitFor(Function() client.About.Contains("JalvoVex Version"), 30, "the client to log in")
                 Assert.Contains("SET PORT : OK", client.SetPortSetting("COM7", "None", "19200", "Even", "Two", "7"))
                 ' The physical layer applies a stored setting on its next 3 s pass.
                 ServiceRun.WaitFor(Function() client.GetPortSetting.Contains("BaudRate : 19200"), 15, "the setting to be applied")

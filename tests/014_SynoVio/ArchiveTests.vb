@@ -112,7 +112,7 @@ Public Class ArchiveTests
                     Return text.ToString().Contains(want)
                 End Function
             Dim send As Action(Of String) = Sub(l)
-                                                Dim b() As Byte = Encoding.ASCII.GetBytes(l & vbCrLf)
+                                                Dim b() As Byte = Encoding.ASCII.GetBytes(l & vbCr)
                                                 s.Write(b, 0, b.Length)
                                             End Sub
             Assert.True(read("WellCome To SynoVioServer"), text.ToString())

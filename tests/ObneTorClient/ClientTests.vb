@@ -1,0 +1,93 @@
+Imports Xunit
+Imports ObneTorClient
+
+''' <summary>The centralizer client control against a running 024 and the recorder stand-in behind it.</summary>
+<Collection("Centralizer")>
+Public Class ClientTests
+    Private ReadOnly m_fx As Centralizer
+
+    Public Sub New(ByVal fx As Centralizer)
+        m_fx = fx
+    End Sub
+
+    Private Class Seen
+        Public ReadOnly States As New List(Of ConnectionStateType)
+        Public ReadOnly Events As New List(Of Object())
+    End Class
+
+    ''' <summary>A control as its callers make it: server from its setting, then IsConnected.</summary>
+    Private Shared Function Connect(ByVal seen As Seen) As ucObneTorClient
+        Dim uc As New ucObneTorClient()
+        AddHandler uc.OnConntionStateChanged, Sub(st, n) SyncLock seen : seen.States.Add(st) : End SyncLock
+        AddHandler uc.OnEvent, Sub(t, srv, c, ch, chn, info, add, oth) SyncLock seen : seen.Events.Add(New Object() {t, srv, c, ch, info, add}) : End SyncLock
+        uc.IsConnected = True
+        Assert.True(WaitFor(Function() uc.State = ConnectionStateType.Connected, 20), "not logged in to 024")
+        Return uc
+    End Function
+
+    Private Shared Function WaitFor(ByVal f As Func(Of Boolean), ByVal iSeconds As Integer) As Boolean
+        Dim t As DateTime = Now.AddSeconds(iSeconds)
+        Do Until f()
+            If Now > t Then Return False
+            Threading.Thread.Sleep(50)
+        Loop
+        Return True
+    End Function
+
+    Private Shared Function FindEvent(ByVal seen As Seen, ByVal t As EventType, ByVal iCard As Short, ByVal iChannel As Short) As Object()
+        SyncLock seen
+            Return seen.Events.FirstOrDefault(Function(e) CType(e(0), EventType) = t AndAlso CShort(e(2)) = iCard AndAlso CShort(e(3)) = iChannel)
+        End SyncLock
+    End Function
+
+    <Fact>
+    Public Sub LogsInAndAsks024ForTheServersStatus()
+        Dim seen As New Seen
+        Using uc = Connect(seen)
+            Assert.Contains(ConnectionStateType.Connected, seen.States)
+            Dim s As String = uc.ServersStatus()
+            Assert.Contains("SERVERS STATUS", s)
+            Assert.Contains("127$0$0$1", s)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub QuestionsForARecorderGetTheRecordersAnswer()
+        Using uc = Connect(New Seen)
+            Assert.StartsWith("CARDS:2", uc.CardsList(Centralizer.Server))
+            Assert.StartsWith("ONLINEINFO(0,1):SaveMode", uc.OnlineInfo(Centralizer.Server, "0", "1"))
+            ' 024 answers for a recorder it does not know, and the question ends with that answer.
+            Dim t0 As DateTime = Now
+            Assert.Contains("UNKNOWN HOST: NOSUCHREC", uc.CardInfo("NOSUCHREC", "0"))
+            Assert.True((Now - t0).TotalMilliseconds < 2500)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CallOnAChannelRaisesTheCallAndTheContactEvents()
+        Dim seen As New Seen
+        Using uc = Connect(seen)
+            m_fx.Recorder.Call(0, 3, "44556677")
+            Assert.True(WaitFor(Function() FindEvent(seen, EventType.CID, 0, 3) IsNot Nothing, 20), "no CID event")
+            Dim e = FindEvent(seen, EventType.CID, 0, 3)
+            Assert.Equal(Centralizer.Server, CStr(e(1)))
+            Assert.Equal("44556677", CStr(e(5)))
+            ' 024 finds the caller in the phone book and says so.
+            Assert.True(WaitFor(Function() FindEvent(seen, EventType.ExchgeInfoWithArchive, 0, 3) IsNot Nothing, 30), "no contact event")
+            e = FindEvent(seen, EventType.ExchgeInfoWithArchive, 0, 3)
+            Assert.Equal(Centralizer.Server, CStr(e(1)))
+            Assert.Equal(Centralizer.ContactId.ToString, CStr(e(4)))
+            Assert.Contains("Nasrin Karimi", CStr(e(5)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SentCommandReachesTheRecorder()
+        Dim seen As New Seen
+        Using uc = Connect(seen)
+            uc.SendCommand(Centralizer.Server & ":STARTSAVE(1,2)!" & vbLf & vbCr)
+            Assert.True(WaitFor(Function() FindEvent(seen, EventType.RecordStarted, 1, 2) IsNot Nothing, 20), "the recorder did not start saving")
+            Assert.Contains("Saving True", uc.OnlineInfo(Centralizer.Server, "1", "2"))
+        End Using
+    End Sub
+End Class

@@ -266,6 +266,8 @@ namespace SqlServerStandIn
                         continue;
                     }
                     if (x.K == TK.Quoted) { emit(TSql.Q(x.Name), false); continue; }
+                    // a column alias that MariaDB reserves but T-SQL does not (e.g. "AS lock")
+                    if (prev != null && prev.Is("AS") && MariaReserved.Contains(x.T)) { emit(TSql.Q(x.T), false); continue; }
                     emit(x.T, false);
                     continue;
                 }
@@ -333,6 +335,7 @@ namespace SqlServerStandIn
             return r;
         }
 
+        private static readonly HashSet<string> MariaReserved = new HashSet<string>(StringComparer.OrdinalIgnoreCase) { "LOCK", "RANGE", "RANK", "ROWS", "CONDITION", "INTERVAL", "LOCALTIME", "SIGNAL", "USAGE", "ACCESSIBLE" };
         private static readonly HashSet<string> Keywords = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
         { "NULL", "NOT", "AS", "ON", "ADD", "COLUMN", "TABLE", "DEFAULT", "CONSTRAINT", "PRIMARY", "KEY", "SELECT", "FROM", "WHERE", "AND", "OR", "SET", "INTO", "VALUES", "JOIN", "INNER", "LEFT", "RIGHT", "OUTER", "ORDER", "GROUP", "BY", "HAVING", "UNION", "ALL", "WITH", "IDENTITY", "ALTER", "MODIFY", "UNIQUE", "REFERENCES", "CHECK", "FOREIGN", "DESC", "ASC", "TOP", "DISTINCT", "CASE", "WHEN", "THEN", "ELSE", "END", "IS", "IN", "LIKE", "BETWEEN", "EXISTS", "CROSS", "FULL", "WITH", "NOLOCK", "OUTPUT", "EXEC" };
         private static bool IsKeyword(Tok t) { return t.K == TK.Word && Keywords.Contains(t.T); }

@@ -28,6 +28,7 @@ Partial Class Card
         Me.picState = New System.Windows.Forms.PictureBox
         Me.picExpand = New System.Windows.Forms.PictureBox
         Me.pnlChannels = New System.Windows.Forms.Panel
+        Me.picInfo = New System.Windows.Forms.PictureBox
         Me.ExpandablePanel1.SuspendLayout()
         CType(Me.picState, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.picExpand, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -51,6 +52,7 @@ Partial Class Card
         Me.ExpandablePanel1.Controls.Add(Me.picState)
         Me.ExpandablePanel1.Controls.Add(Me.picExpand)
         Me.ExpandablePanel1.Controls.Add(Me.lblCardNum)
+        Me.ExpandablePanel1.Controls.Add(Me.picInfo)
         Me.ExpandablePanel1.Location = New System.Drawing.Point(18, 3)
         Me.ExpandablePanel1.Name = "ExpandablePanel1"
         Me.ExpandablePanel1.Size = New System.Drawing.Size(575, 25)
@@ -74,6 +76,15 @@ Partial Class Card
         Me.picExpand.Size = New System.Drawing.Size(19, 17)
         Me.picExpand.TabIndex = 12
         Me.picExpand.TabStop = False
+        '
+        'picInfo
+        '
+        Me.picInfo.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.picInfo.Image = My.Resources.Resources.Information_16x16
+        Me.picInfo.Location = New System.Drawing.Point(110, 4)
+        Me.picInfo.Name = "picInfo"
+        Me.picInfo.Size = New System.Drawing.Size(16, 16)
+        Me.picInfo.TabStop = False
         '
         'pnlChannels
         '
@@ -108,5 +119,6 @@ Partial Class Card
     Friend WithEvents lblCardNum As System.Windows.Forms.Label
     Friend WithEvents ExpandablePanel1 As System.Windows.Forms.Panel
     Friend WithEvents pnlChannels As System.Windows.Forms.Panel
+    Friend WithEvents picInfo As System.Windows.Forms.PictureBox
 
 End Class

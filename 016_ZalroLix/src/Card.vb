@@ -422,7 +422,7 @@ Partial Public Class Card
             _cardinfo = value
         End Set
     End Property
-    Private Sub picInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub picInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picInfo.Click
         Try
             ' This card number keeps any spaces, unlike Cardnum.
             Dim sAns As String = frmMain.this.UcObneTorClient1.CardInfo(Me.Recorder.txtServerName.Text, Me.lblCardNum.Text.ToUpper.Replace("CARD", ""))
@@ -477,7 +477,7 @@ Partial Public Class Card
 
                 Select Case state
                     '数字捡机
-                    Case ObneTorClient.EventType.OFF_HOOKBIG
+                    Case ObneTorClient.EventType.OFF_HOOKBIG, ObneTorClient.EventType.RecordStarted, ObneTorClient.EventType.rs
                         ' OFF_HOOKBIG moves each non-recording state to its recording form.
                         ' ON_HOOKBIG below takes both hook recording states back to
                         ' ChannelOnHookBig. Any state not listed stays unchanged.
@@ -490,7 +490,7 @@ Partial Public Class Card
                                 ch.State = enmNORDAREXObjects.ChannelRecording
                         End Select
                         '数字挂机
-                    Case ObneTorClient.EventType.ON_HOOKBIG
+                    Case ObneTorClient.EventType.ON_HOOKBIG, ObneTorClient.EventType.RecordStopped, ObneTorClient.EventType.re
                         Select Case ch.State
                             Case enmNORDAREXObjects.ChannelOffHookBigRecording
                                 ch.State = enmNORDAREXObjects.ChannelOnHookBig
@@ -501,7 +501,7 @@ Partial Public Class Card
                         End Select
 
                         '模拟挂机 ON_HOOKSMALL
-                    Case ObneTorClient.EventType.ON_HOOKSMALL
+                    Case ObneTorClient.EventType.ON_HOOKSMALL, ObneTorClient.EventType.hn
 
                         ' The SMALL events change only the hook side and keep whether the channel
                         ' is recording.
@@ -517,7 +517,7 @@ Partial Public Class Card
                         End Select
 
                         '模拟捡机()
-                    Case ObneTorClient.EventType.OFF_HOOKSMALL
+                    Case ObneTorClient.EventType.OFF_HOOKSMALL, ObneTorClient.EventType.hf
 
                         Select Case ch.State
                             Case enmNORDAREXObjects.ChannelOnHookBigRecording

@@ -25,6 +25,7 @@ Partial Class Channel
         Me.lblChannelName = New System.Windows.Forms.Label
         Me.pnlControls = New System.Windows.Forms.Panel
         Me.picState = New System.Windows.Forms.PictureBox
+        Me.picExpand = New System.Windows.Forms.PictureBox
         CType(Me.picState, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -55,8 +56,18 @@ Partial Class Channel
         Me.picState.TabIndex = 8
         Me.picState.TabStop = False
         '
+        'picExpand
+        '
+        Me.picExpand.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.picExpand.Image = My.Resources.Resources.expand
+        Me.picExpand.Location = New System.Drawing.Point(4, 2)
+        Me.picExpand.Name = "picExpand"
+        Me.picExpand.Size = New System.Drawing.Size(19, 17)
+        Me.picExpand.TabStop = False
+        '
         'Channel
         '
+        Me.Controls.Add(Me.picExpand)
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.Controls.Add(Me.pnlControls)
@@ -72,4 +83,5 @@ Partial Class Channel
     Friend WithEvents lblChannelName As System.Windows.Forms.Label
     Friend WithEvents picState As System.Windows.Forms.PictureBox
     Friend WithEvents pnlControls As System.Windows.Forms.Panel
+    Friend WithEvents picExpand As System.Windows.Forms.PictureBox
 End Class

@@ -60,7 +60,7 @@ Public Class Channel
 
         End Set
     End Property
-    Private Sub picExpand_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub picExpand_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles picExpand.Click
 
         Me.Expand = Not _Expand
         RaiseEvent OnSelect(Me)

@@ -30,6 +30,7 @@ Partial Class Recorder
         Me.picExpand = New System.Windows.Forms.PictureBox
         Me.txtServerName = New System.Windows.Forms.TextBox
         Me.pnlCards = New System.Windows.Forms.Panel
+        Me.btnRecSetting = New System.Windows.Forms.Button
         Me.ExpandablePanel1.SuspendLayout()
         CType(Me.picState, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.picExpand, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -45,6 +46,7 @@ Partial Class Recorder
         Me.ExpandablePanel1.Controls.Add(Me.picState)
         Me.ExpandablePanel1.Controls.Add(Me.picExpand)
         Me.ExpandablePanel1.Controls.Add(Me.txtServerName)
+        Me.ExpandablePanel1.Controls.Add(Me.btnRecSetting)
         Me.ExpandablePanel1.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ExpandablePanel1.Location = New System.Drawing.Point(4, -1)
         Me.ExpandablePanel1.Name = "ExpandablePanel1"
@@ -112,6 +114,15 @@ Partial Class Recorder
         Me.txtServerName.Size = New System.Drawing.Size(418, 21)
         Me.txtServerName.TabIndex = 0
         '
+        'btnRecSetting
+        '
+        Me.btnRecSetting.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.btnRecSetting.Location = New System.Drawing.Point(556, 2)
+        Me.btnRecSetting.Name = "btnRecSetting"
+        Me.btnRecSetting.Size = New System.Drawing.Size(70, 21)
+        Me.btnRecSetting.Text = "Setting"
+        Me.btnRecSetting.UseVisualStyleBackColor = True
+        '
         'pnlCards
         '
         Me.pnlCards.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
@@ -145,6 +156,7 @@ Partial Class Recorder
     Friend WithEvents pnlCards As System.Windows.Forms.Panel
     Friend WithEvents lblSplitter2 As System.Windows.Forms.Label
     Friend WithEvents txtServerName As System.Windows.Forms.TextBox
+    Friend WithEvents btnRecSetting As System.Windows.Forms.Button
     Friend WithEvents lblSplitter1 As System.Windows.Forms.Label
     Friend WithEvents lblRecCount As System.Windows.Forms.Label
 

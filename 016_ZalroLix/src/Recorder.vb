@@ -1,5 +1,5 @@
 Imports ObneTorClient.ObneTorClient
-Imports NorvivexOnlineObjects.NorvivexCoDataSet
+Imports ZalroLix.NorvivexCoDataSet
 
 Public Class Recorder
     Public serverid As Integer = 0
@@ -351,7 +351,7 @@ Public Class Recorder
 
         End Try
     End Sub
-    Private Sub btnRecSetting_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnRecSetting_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRecSetting.Click
         Try
             Dim freset As New frmRecorderSetting
             freset.m_sRecorderName = txtServerName.Text

@@ -538,7 +538,7 @@ Public Class clsChannelClient
         End While
     End Sub
 
-    Public Sub New(ByVal nPort As Integer, ByRef lg As Object, ByVal sServer As String, ByVal b16 As Boolean, ByVal Card As String, ByVal Channel As String, ByVal nChannel As Integer)
+    Public Sub New(ByVal nPort As Integer, ByRef lg As Object, ByVal sServer As String, Optional ByVal b16 As Boolean = False, Optional ByVal Card As String = "", Optional ByVal Channel As String = "", Optional ByVal nChannel As Integer = 0)
         port = nPort
         m_ar = Nothing
         m_trConnect = New Threading.Thread(New ThreadStart(AddressOf Me.tr_Connect))
@@ -553,7 +553,7 @@ Public Class clsChannelClient
         m_nch = CShort(nChannel)
     End Sub
 
-    Property EnableConnection(ByVal bPCM As Boolean, Optional ByVal nType As Integer = 0) As Boolean
+    Default Public Property EnableConnection(ByVal bPCM As Boolean, Optional ByVal nType As Integer = 0) As Boolean
         Get
             Return m_trConnect.IsAlive
         End Get
@@ -605,6 +605,18 @@ Public Class clsChannelClient
                 End If
 
             End If
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The signal form switches a shown channel's connection with this (as EnableConnection).
+    ''' </summary>
+    Public Property ShowSignalRWrapper(ByVal bPCM As Boolean, Optional ByVal nType As Integer = 0) As Boolean
+        Get
+            Return EnableConnection(bPCM, nType)
+        End Get
+        Set(ByVal Value As Boolean)
+            EnableConnection(bPCM, nType) = Value
         End Set
     End Property
 

@@ -34,6 +34,9 @@ Public Enum enmHookState
    HookState_UnKnown = 2
    HookState_Ring = 3
    HookState_DisConnet = 4
+   enmHookState_Hookoff = HookState_OffHook
+   enmHookState_Hookon = HookState_OnHook
+   enmHookState_SpecialDialing = 5
 End Enum
 
 ''' <summary>
@@ -54,6 +57,9 @@ Public Enum enmSaveMode
    SaveMode_Hox = 2       'ձայնագրում միայն զանգի դեպքում
    SaveMode_Conditional = 4   'ձայնագրում ձայնի առկայության պայմանի դեպքում
    SaveMode_None = 8
+   DefHox = SaveMode_DefHox
+   Hook = SaveMode_Hook
+   Hox = SaveMode_Hox
 End Enum  ' ձայնագրման ակտիվ/պասիվ վիճակը
 
 

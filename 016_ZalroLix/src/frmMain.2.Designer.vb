@@ -31,8 +31,8 @@ Partial Class frmMain
     Friend WithEvents btnStopCentralizer As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents btnRestartCentralizer As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents bwServiceStatus As System.ComponentModel.BackgroundWorker
-    Friend WithEvents ServiceController1 As System.ServiceProcess.ServiceController
-    Friend WithEvents ServiceControllerChange As System.ServiceProcess.ServiceController
+    Friend WithEvents ServiceController1 As ServiceProcess.ServiceController
+    Friend WithEvents ServiceControllerChange As ServiceProcess.ServiceController
     Friend WithEvents btnChannelShowing As System.Windows.Forms.ToolStripDropDownButton
     Friend WithEvents btnShowActiveChannels As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents btnShowAllChannels As System.Windows.Forms.ToolStripMenuItem

@@ -9,7 +9,7 @@ Partial Public Class frmMain
 
     Public Shared selcrt As UserControl = Nothing
 
-    Public Shared g_connectionstring As String = "Data source= server; uid=sa; pwd=YOUR_PASSWORD;  initial catalog=NorvivexCo;"
+    Public Shared g_connectionstring As String = My.Settings.NorvivexCoConnectionString
 
     Public Shared iUserId As Integer = 1
     Public Shared UserName As String = "ADMIN"
@@ -576,7 +576,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub Label1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label1.Click
 
         Try
             bw.RunWorkerAsync()

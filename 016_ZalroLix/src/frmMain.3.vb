@@ -18,7 +18,7 @@ Partial Public Class frmMain
 #Region "Central Client"
 
     Dim _inEdit As Boolean = False
-    Dim arRecorder As New CRecorders
+    Friend arRecorder As New CRecorders
     Dim m_nChangeState As Integer = 0
     ''' <summary>
     ''' The outer Try keeps any failure in one event from escaping back into the centralizer client

@@ -13,10 +13,6 @@ Partial Public Class frmMain
 #Region "Load And unload Routine"
 
     ''' <summary>
-    ''' Windows service names used by RestartService. The bOffline argument picks between them.
-    ''' </summary>
-    Private Const SynoVioService As String = "SynoVio", JalbeRixService As String = "JalbeRix"
-    ''' <summary>
     ''' Tries the restart at most twice. If the first attempt fails with a message mentioning
     ''' "privileges", it connects to the service's machine and tries again. bNetUseConnected stops a
     ''' second connect, so the loop cannot repeat forever.
@@ -186,7 +182,7 @@ Partial Public Class frmMain
 
 #End Region
 
-    Private Sub TabControl1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TabControl1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TabControl1.KeyDown
         If e.KeyData = Keys.F5 Then
             ' F5 reloads only when no load is already running.
             If Not bw.IsBusy Then bw.RunWorkerAsync()

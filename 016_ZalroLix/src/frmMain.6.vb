@@ -36,7 +36,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub btnchStartsave_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btnchStartsave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnchStartsave.Click
         Try
             ' Sends e.g. "Server1:Startsave(3,5)!" followed by LF then CR. Any failure is silently
             ' ignored.
@@ -44,7 +44,7 @@ Partial Public Class frmMain
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub btnchStopSave_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btnchStopSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnchStopSave.Click
         Try
             frmMain.this.UcObneTorClient1.SendCommand(selchannel.Card.Recorder.txtServerName.Text & ":Stopsave(" & _ActiveCard.lblCardNum.Text.ToUpper.Replace("CARD", "") & "," & selchannel.info.ChannelNum.ToString & ")!" & vbLf & vbCr)
         Catch ex As Exception

@@ -37,8 +37,8 @@ Partial Class frmMain
         Me.btnShowAllChannels = New System.Windows.Forms.ToolStripMenuItem
         Me.btnShowLogs = New System.Windows.Forms.ToolStripStatusLabel
         Me.bwServiceStatus = New System.ComponentModel.BackgroundWorker
-        Me.ServiceController1 = New System.ServiceProcess.ServiceController
-        Me.ServiceControllerChange = New System.ServiceProcess.ServiceController
+        Me.ServiceController1 = New ServiceProcess.ServiceController
+        Me.ServiceControllerChange = New ServiceProcess.ServiceController
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.TimercheckInActive = New System.Windows.Forms.Timer(Me.components)
         Me.pnlLogs = New System.Windows.Forms.Panel
@@ -107,6 +107,8 @@ Partial Class frmMain
         Me.pnlChannelCommand = New System.Windows.Forms.Panel
         Me.picStartSave = New System.Windows.Forms.PictureBox
         Me.btnVoxSetting = New System.Windows.Forms.Button
+        Me.btnchStartsave = New System.Windows.Forms.Button
+        Me.btnchStopSave = New System.Windows.Forms.Button
         Me.pnlRecorderCommand = New System.Windows.Forms.Panel
         Me.picIsActive2 = New System.Windows.Forms.PictureBox
         Me.Label4 = New System.Windows.Forms.Label
@@ -1077,6 +1079,8 @@ Partial Class frmMain
         '
         Me.pnlChannelCommand.Controls.Add(Me.picStartSave)
         Me.pnlChannelCommand.Controls.Add(Me.btnVoxSetting)
+        Me.pnlChannelCommand.Controls.Add(Me.btnchStartsave)
+        Me.pnlChannelCommand.Controls.Add(Me.btnchStopSave)
         Me.pnlChannelCommand.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlChannelCommand.Location = New System.Drawing.Point(0, 0)
         Me.pnlChannelCommand.Name = "pnlChannelCommand"
@@ -1094,6 +1098,24 @@ Partial Class frmMain
         Me.picStartSave.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.picStartSave.TabIndex = 30
         Me.picStartSave.TabStop = False
+        '
+        'btnchStartsave
+        '
+        Me.btnchStartsave.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.btnchStartsave.Location = New System.Drawing.Point(9, 42)
+        Me.btnchStartsave.Name = "btnchStartsave"
+        Me.btnchStartsave.Size = New System.Drawing.Size(84, 23)
+        Me.btnchStartsave.Text = "Start Save"
+        Me.btnchStartsave.UseVisualStyleBackColor = True
+        '
+        'btnchStopSave
+        '
+        Me.btnchStopSave.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.btnchStopSave.Location = New System.Drawing.Point(9, 71)
+        Me.btnchStopSave.Name = "btnchStopSave"
+        Me.btnchStopSave.Size = New System.Drawing.Size(84, 23)
+        Me.btnchStopSave.Text = "Stop Save"
+        Me.btnchStopSave.UseVisualStyleBackColor = True
         '
         'btnVoxSetting
         '
@@ -1278,4 +1300,6 @@ Partial Class frmMain
         Me.PerformLayout()
 
     End Sub
+    Friend WithEvents btnchStartsave As System.Windows.Forms.Button
+    Friend WithEvents btnchStopSave As System.Windows.Forms.Button
 End Class

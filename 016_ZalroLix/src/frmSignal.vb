@@ -40,9 +40,9 @@ Public Class frmSignal
     End Sub
 
     Private Sub frmSignal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' This first frame covers the whole form; after the first Paint, frames are Height-46 high
-        ' and 32bpp.
-        m_bitmap = New Bitmap(Me.Width, Me.Height, PixelFormat.Format16bppRgb555)
+        ' This first frame covers the whole form; after the first Paint, frames are Height-46 high.
+        ' All frames are 32bpp (GDI+ here can't draw on a 16bpp frame).
+        m_bitmap = New Bitmap(Me.Width, Me.Height, PixelFormat.Format32bppRgb)
         m_g = Graphics.FromImage(m_bitmap)
         Me.SetStyle( _
             ControlStyles.AllPaintingInWmPaint Or ControlStyles.ResizeRedraw Or _

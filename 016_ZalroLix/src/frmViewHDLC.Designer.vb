@@ -37,6 +37,7 @@ Partial Class frmViewHDLC
         Me.btnSaveAll = New System.Windows.Forms.ToolStripMenuItem
         Me.btnSaveBits = New System.Windows.Forms.ToolStripMenuItem
         Me.btnSaveHex = New System.Windows.Forms.ToolStripMenuItem
+        Me.btnSaveBin = New System.Windows.Forms.ToolStripMenuItem
         Me.btnClear = New System.Windows.Forms.ToolStripMenuItem
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog
         Me.TableLayoutPanel1.SuspendLayout()
@@ -115,7 +116,7 @@ Partial Class frmViewHDLC
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnPause, Me.btnSaveAll, Me.btnSaveBits, Me.btnSaveHex, Me.btnClear})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnPause, Me.btnSaveAll, Me.btnSaveBits, Me.btnSaveHex, Me.btnSaveBin, Me.btnClear})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(431, 24)
@@ -142,6 +143,12 @@ Partial Class frmViewHDLC
         Me.btnSaveBits.Name = "btnSaveBits"
         Me.btnSaveBits.Size = New System.Drawing.Size(84, 20)
         Me.btnSaveBits.Text = "Save Text"
+        '
+        'btnSaveBin
+        '
+        Me.btnSaveBin.Name = "btnSaveBin"
+        Me.btnSaveBin.Size = New System.Drawing.Size(70, 20)
+        Me.btnSaveBin.Text = "Save Bin"
         '
         'btnSaveHex
         '
@@ -193,6 +200,7 @@ Partial Class frmViewHDLC
     Friend WithEvents btnPause As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents btnSaveBits As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents btnSaveHex As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnSaveBin As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents btnSaveAll As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents btnClear As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog

@@ -219,11 +219,15 @@ Public Class frmViewHDLC
         End If
     End Sub
 
-    Private Sub btnSaveBin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSaveBin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveBin.Click
         If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             Try
                 Dim sFile As String = SaveFileDialog1.FileName
                 Dim fs As New FileStream(sFile, FileMode.CreateNew)
+                ' The raw bytes of the frame shown (the selected one).
+                Dim b() As Byte = CType(lvAll.SelectedItems(0).Tag, Byte())
+                fs.Write(b, 0, b.Length)
+                fs.Close()
                 MsgBox("Sucessfully Finished.")
             Catch ex As Exception
                 MsgBox(ex.Message)

@@ -413,7 +413,7 @@ Partial Public Class mdiRecordsList
 
     End Sub
 
-    Private Sub m_Records_OnCountChanged(iCount As Long, iTotalCount As Long)
+    Private Sub m_Records_OnCountChanged(iCount As Long, iTotalCount As Long) Handles m_Records.OnCountChanged
         ' Everything after the first "(" is kept. For example, "All 10 Records (5)" with a total
         ' of 12 becomes "All 12 Records (5)".
         Dim strList() As String = Records.tbgRecords.Text.Split("(")

@@ -67,6 +67,7 @@ Partial Public Class mdiRecordsList
             m_MediaPlayer = New NorvivexMediaPlayer.UCMain With {.Dock = DockStyle.Fill}
             pnlMediaPlayer.Controls.Add(m_MediaPlayer, 1, 0)
             Dim r As frmRecords = Records
+            FillActiveCallInfo()
             ChangeUI()
             RefreshDataBase()
         Catch ex As Exception
@@ -77,6 +78,27 @@ Partial Public Class mdiRecordsList
 #End Region
 
 #Region "Refresh and search"
+    ''' <summary>
+    ''' Lists the call tables to choose from: the current one ("Last"), then the monthly copies
+    ''' (OfflineCallInfo_xxx as "xxx"); the one in the settings is selected.
+    ''' </summary>
+    Private Sub FillActiveCallInfo()
+        cmbActiveCallInfo.Items.Clear()
+        cmbActiveCallInfo.Items.Add(IIf(g_main.Setting.iLanguage = enmLanguage.English_US, "Last", "ماه جاري"))
+        If Records.s_Vch.GetCallInfoLists(Nothing) Then
+            For Each row As DataRow In Records.s_Vch.m_CallInfoDtb.Rows
+                Dim sName As String = row("TABLE_NAME").ToString
+                cmbActiveCallInfo.Items.Add(sName.Substring(sName.IndexOf("_") + 1))
+            Next
+        End If
+        Dim sTable As String = g_main.Setting.strCallInfoTable
+        If sTable IsNot Nothing AndAlso sTable.Contains("_") Then
+            cmbActiveCallInfo.Text = sTable.Substring(sTable.IndexOf("_") + 1)
+        Else
+            cmbActiveCallInfo.SelectedIndex = 0
+        End If
+    End Sub
+
     ''' <summary>Reloads the records list, the call center, the fax and the cartable lists.</summary>
     Public Sub RefreshDataBase()
         RefreshRecords(0)

@@ -57,22 +57,22 @@ Namespace Global.DCSearchEngine
             m_nFrame = nChannelsCount + 1
         End Sub
 
-        ''' <summary>Finds the first offset from which every whole frame starts with 255, fills arS
-        ''' and returns the offset (res CR_OK); with no such offset res is notFound and 0 is
-        ''' returned.</summary>
+        ''' <summary>Finds the first offset from which consecutive frames start with 255 (two, or the
+        ''' one whole frame there is), fills arS from those frames and returns the offset (res
+        ''' CR_OK); with no such offset res is notFound and 0 is returned.</summary>
         Public Function CompileData255(ByVal ar() As Byte, ByVal nLength As Integer, ByRef res As TCompileResult, ByRef arS() As Short) As Integer
             res = TCompileResult.notFound
             If ar Is Nothing OrElse nChannelsCount = 0 Then Return 0
             nLength = Math.Min(nLength, ar.Length)
+            Dim nWhole As Integer = nLength \ m_nFrame
             For nStart As Integer = 0 To Math.Min(m_nFrame, nLength) - 1
-                Dim bSync As Boolean = nStart + m_nFrame <= nLength
-                Dim p As Integer = nStart
-                While bSync AndAlso p + m_nFrame <= nLength
-                    If ar(p) <> 255 Then bSync = False
-                    p += m_nFrame
+                ' the frames in a row from nStart that start with the sync byte
+                Dim nFrames As Integer = 0
+                While nStart + (nFrames + 1) * m_nFrame <= nLength AndAlso ar(nStart + nFrames * m_nFrame) = 255
+                    nFrames += 1
                 End While
-                If bSync Then
-                    Spread(ar, nLength, nStart, 1, arS)
+                If nFrames > 0 AndAlso nFrames >= Math.Min(2, nWhole) Then
+                    Spread(ar, nStart + nFrames * m_nFrame, nStart, 1, arS)
                     res = TCompileResult.CR_OK
                     Return nStart
                 End If

@@ -47,7 +47,6 @@ Public Class clsOnlinePlay
         m_bActive = True
         Try
             m_Player.playbackBuffer.SetCurrentPosition(1)
-            m_Player.iStart = 0
             ' Zeroing nRead makes tr_Play wait for fresh data again before it plays.
             m_client.nRead = 0
         Catch ex As Exception
@@ -125,7 +124,8 @@ Public Class clsOnlinePlay
 
 
         m_Player.Play()
-        m_Player.iStart = 0
+        ' The player takes its start segment with each Add (j), so it restarts at 0 here.
+        j = 0
 
 
         bArrive = False

@@ -16,4 +16,13 @@ Public Class frmMain
         Me.Text = "Recorder Status"
         Me.ResumeLayout(False)
     End Sub
+
+    ''' <summary>The tree's live status comes from the centralizer: connect while the window is open.</summary>
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        UcRecorderStatus1.IsConnected = True
+    End Sub
+
+    Private Sub frmMain_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        UcRecorderStatus1.IsConnected = False
+    End Sub
 End Class

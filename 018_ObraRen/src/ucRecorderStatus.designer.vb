@@ -110,6 +110,8 @@ Partial Class ucRecorderStatus
         'imgNORDAREXObject
         '
         Me.imgNORDAREXObject.ImageStream = CType(resources.GetObject("imgNORDAREXObject.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        ' No .resx came with the code: blank placeholders for the 28 images named below.
+        If Me.imgNORDAREXObject.Images.Count = 0 Then Me.imgNORDAREXObject.Images.AddRange(Enumerable.Range(0, 28).Select(Function(i) CType(New System.Drawing.Bitmap(16, 16), System.Drawing.Image)).ToArray())
         Me.imgNORDAREXObject.TransparentColor = System.Drawing.Color.FromArgb(CType(CType(178, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(178, Byte), Integer))
         Me.imgNORDAREXObject.Images.SetKeyName(0, Empty)
         Me.imgNORDAREXObject.Images.SetKeyName(1, "servers.png")
@@ -724,6 +726,8 @@ Partial Class ucRecorderStatus
         'imgNORDAREXObjectState
         '
         Me.imgNORDAREXObjectState.ImageStream = CType(resources.GetObject("imgNORDAREXObjectState.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        ' No .resx came with the code: blank placeholders for the 2 images named below.
+        If Me.imgNORDAREXObjectState.Images.Count = 0 Then Me.imgNORDAREXObjectState.Images.AddRange(Enumerable.Range(0, 2).Select(Function(i) CType(New System.Drawing.Bitmap(16, 16), System.Drawing.Image)).ToArray())
         Me.imgNORDAREXObjectState.TransparentColor = System.Drawing.Color.FromArgb(CType(CType(178, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(178, Byte), Integer))
         Me.imgNORDAREXObjectState.Images.SetKeyName(0, Empty)
         Me.imgNORDAREXObjectState.Images.SetKeyName(1, "graph0-16x16.png")

@@ -22,7 +22,9 @@ Public Module modMain
         If m_bLoaded Then Exit Sub
         m_bLoaded = True
         Try
-            Dim sPath As String = Path.Combine(Path.GetDirectoryName(GetType(modMain).Assembly.Location), cSettingFile)
+            ' The folder the dll was loaded from (CodeBase: a shadow copy's Location has no settings file).
+            Dim sPath As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(modMain).Assembly.CodeBase).LocalPath), cSettingFile)
+            If Not File.Exists(sPath) Then sPath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, cSettingFile)
             If Not File.Exists(sPath) Then Exit Sub
             Dim doc As New XmlDocument
             doc.Load(sPath)

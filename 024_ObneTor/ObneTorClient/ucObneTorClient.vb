@@ -27,7 +27,7 @@ Public Class ucObneTorClient
     Private m_client As TcpClient
     Private m_stream As NetworkStream
     Private ReadOnly m_objWrite As New Object
-    Private m_dLastWrite As DateTime = DateTime.MinValue
+    Private m_nLastWrite As Integer = Environment.TickCount - 1000
     Private m_state As ConnectionStateType = ConnectionStateType.DisConnected
     Private m_nCount As Integer = 0
     Private m_sMsg As String = ""
@@ -186,7 +186,7 @@ Public Class ucObneTorClient
         SyncLock m_objWrite
             Dim ns As NetworkStream = m_stream
             If ns Is Nothing Then Exit Sub
-            Dim wait As Integer = 60 - CInt((Now - m_dLastWrite).TotalMilliseconds)
+            Dim wait As Integer = 60 - (Environment.TickCount - m_nLastWrite)
             If wait > 0 Then Thread.Sleep(wait)
             Dim b() As Byte = Encoding.GetEncoding(1256).GetBytes(s & vbCr)
             Try
@@ -194,7 +194,7 @@ Public Class ucObneTorClient
             Catch ex As Exception
                 Message(enmMsgType.ErrorMsg, ex.Message & " in sending " & s)
             End Try
-            m_dLastWrite = Now
+            m_nLastWrite = Environment.TickCount
             If Not s.Equals(g_sPassword) Then Message(enmMsgType.DebugMsg, "<-" & s)
         End SyncLock
     End Sub

@@ -262,7 +262,7 @@ Public Class frmLoginClient
             entry.Invoke(Activator.CreateInstance(entry.DeclaringType), args)
         Catch ex As Exception
             Me.Show()
-            MsgBox(If(ex.InnerException, ex).Message, MsgBoxStyle.Critical)
+            MsgBox(IO.Path.GetFileName(sDll) & ": " & If(ex.InnerException, ex).Message, MsgBoxStyle.Critical)
             Return False
         End Try
         tmrWait.Start()

@@ -19,6 +19,9 @@ namespace NorvivexOnlinePlayer
         public event OnlinePlayEventHandler OnStopOnlinePlay;
         public event ErrorEventHandler OnError;
 
+        /// <summary>The channel to play (016 sets it before StartOnlinePlay).</summary>
+        public clsChannelClient m_Client;
+
         UdpClient m_udp;
         string m_sServer = "";
         int m_nCard, m_nChannel, m_nPort;

@@ -4,6 +4,8 @@
 // Norvivex / Norvivex, three tries), "id#COMMAND" (2001) or "id:COMMAND" (2020) answered as "id#answer." with a
 // small model of cards and channels (save flag, save mode), and "**" event lines that a test or the command line
 // asks for (a call: CID / Cid with the caller's number), so that a call can be made to happen.
+// ALLCHANNELSSTATUS(c)?, CARDINFO, ONLINEINFO (their later lines), VOXSENSIVITY, SLIENCETIMEOUT and SETTING answer
+// as 016's card view, card info, channel view, VOX settings and recorder settings read them.
 // Each message ends with CR LF and then ".": the recorder clients split on "." and read a message from its first character.
 //
 //   mono RecorderStandIn.exe [--ports 2001,2020] [--cards 2] [--channels 4] [--announce]
@@ -33,6 +35,7 @@ namespace RecorderStandIn
         public readonly int Cards, Channels;
         readonly bool[,] m_saving;
         readonly string[,] m_saveMode;
+        readonly int[,] m_voxVariance, m_voxAverage, m_silenceTimeOut;
         public string LastSetTime = "";
         public readonly DateTime StartTime = DateTime.Now;
         volatile bool m_stop;
@@ -43,6 +46,8 @@ namespace RecorderStandIn
             m_saving = new bool[cards, channels];
             m_saveMode = new string[cards, channels];
             for (int c = 0; c < cards; c++) for (int ch = 0; ch < channels; ch++) m_saveMode[c, ch] = "HOOK";
+            m_voxVariance = new int[cards, channels]; m_voxAverage = new int[cards, channels]; m_silenceTimeOut = new int[cards, channels];
+            for (int c = 0; c < cards; c++) for (int ch = 0; ch < channels; ch++) { m_voxVariance[c, ch] = 160; m_voxAverage[c, ch] = 160; m_silenceTimeOut[c, ch] = 5; }
         }
 
         /// <summary>Starts listening on each port (2001: NORDAREX protocol, "#" answers; others: TVS, ":" answers).</summary>
@@ -115,9 +120,37 @@ namespace RecorderStandIn
                 case "CARDSLIST":
                     return "CARDS:" + Cards + string.Concat(Enumerable.Range(0, Cards).Select(i => "\rCard " + i + ", Usb Index " + i + ", Channels " + Channels));
                 case "CARDINFO":
-                    return c >= 0 && c < Cards ? "CARDINFO(" + c + "):Card " + c + ", Usb Index " + c + ", Channels " + Channels : "CARDINFO:No such card";
+                    // then the card's details, a line each, in the order 016's card info reads them
+                    return c >= 0 && c < Cards ? "CARDINFO(" + c + "):Card " + c + ", Usb Index " + c + ", Channels " + Channels
+                        + "\rJumber ID:" + c + "\rModel: NORDAREX-E1\rCardSignallingType: CAS\rSampleCoding: ALAW\rCardDspType: 1"
+                        + "\rUsb Index: " + c + "\rAvailableIoModes: 1\rDataChannel Count: " + Channels + "\rE1 Chip Type 0: 1\rE1 Chip Type 1: 0"
+                        + "\rFirmware: 1\rfeature: VOX|DTMF|CID\rSerial: " + c + "\rDriver: 1\rData TCP Base: 5000"
+                        + "\rData TCP Ports: " + string.Join(",", Enumerable.Range(0, Channels).Select(i => (5000 + c * 100 + i).ToString()))
+                        + "\rSp0 TCP: 0\rSp16 TCP: 0\rChannel Special0: 0\rChannel Special16 Count: 0\rReserved: 0\rReserved: 0\rReserved: 0\rReserved: 0\rHDLC Port: 0"
+                        : "CARDINFO:No such card";
                 case "ONLINEINFO":
-                    return Valid(c, ch) ? "ONLINEINFO(" + c + "," + ch + "):SaveMode " + m_saveMode[c, ch] + ", Saving " + m_saving[c, ch] : "ONLINEINFO:No such channel";
+                    // then the channel's state, a line each, in the order 016's channel view and VOX settings read them
+                    return Valid(c, ch) ? "ONLINEINFO(" + c + "," + ch + "):SaveMode " + m_saveMode[c, ch] + ", Saving " + m_saving[c, ch]
+                        + "\rSaving: " + (m_saving[c, ch] ? 1 : 0) + "\rHook State: 1\rSave Mode: " + m_saveMode[c, ch] + "\rLevel: 0\rRing: 0"
+                        + "\rPort16: 0\rData Port: 0\rHook Level: 90\rVox Sensitivity: " + m_voxVariance[c, ch] + "," + m_voxAverage[c, ch]
+                        + "\rSilence TimeOut: " + m_silenceTimeOut[c, ch] + "\rDis Watcher: 0\rReserved: 0\rVoice: 0,0"
+                        : "ONLINEINFO:No such channel";
+                case "VOXSENSIVITY":
+                    if (!Valid(c, ch) || a.Length < 4) return name + ":No such channel";
+                    int.TryParse(a[2], out m_voxVariance[c, ch]); int.TryParse(a[3], out m_voxAverage[c, ch]);
+                    return name + "(" + c + "," + ch + "):SUCCESS";
+                case "SLIENCETIMEOUT":
+                    if (!Valid(c, ch) || a.Length < 3) return name + ":No such channel";
+                    int.TryParse(a[2], out m_silenceTimeOut[c, ch]);
+                    return name + "(" + c + "," + ch + "):SUCCESS";
+                case "SETTING":
+                    return "SETTING:Cards " + Cards + "\rChannels " + Channels + "\rStart Time " + StartTime.ToString("yyyy/MM/dd HH:mm:ss");
+                case "ALLCHANNELSSTATUS":
+                    // 016's card view: a header with the special channels' ports, then one line a channel:
+                    // "channel,saving(0/1),hook(2 = online, not off hook),0,watcher(0),hook level,port".
+                    if (c < 0 || c >= Cards) return "ALLCHANNELSSTATUS:No such card";
+                    return "ALLCHANNELSSTATUS(" + c + "):ALLCHANNELSTATUS[0,0,0,0]" + string.Concat(Enumerable.Range(0, Channels)
+                        .Select(i => "\r" + i + "," + (m_saving[c, i] ? 1 : 0) + ",2,0,0,90,0"));
                 case "STARTSAVE":
                 case "STOPSAVE":
                     if (!Valid(c, ch)) return name + ":No such channel";

@@ -21,8 +21,11 @@ namespace ServiceProcess
 
     public class ServiceController
     {
-        readonly string m_name;
-        readonly string m_machine;
+        string m_name;
+        string m_machine;
+
+        /// <summary>A controller whose ServiceName (and MachineName) are set afterwards, as a designer component.</summary>
+        public ServiceController() : this("", ".") { }
 
         public ServiceController(string name) : this(name, ".") { }
 
@@ -32,8 +35,22 @@ namespace ServiceProcess
             m_machine = string.IsNullOrEmpty(machineName) ? "." : machineName;
         }
 
-        public string ServiceName { get { return m_name; } }
-        public string MachineName { get { return m_machine; } }
+        public string ServiceName { get { return m_name; } set { m_name = value; } }
+        public string MachineName { get { return m_machine; } set { m_machine = string.IsNullOrEmpty(value) ? "." : value; } }
+
+        /// <summary>A running service can be stopped.</summary>
+        public bool CanStop { get { return Status == ServiceControllerStatus.Running; } }
+
+        /// <summary>Waits (polling) until the service has the status; TimeoutException after the timeout.</summary>
+        public void WaitForStatus(ServiceControllerStatus desiredStatus, TimeSpan timeout)
+        {
+            DateTime end = DateTime.Now + timeout;
+            while (Status != desiredStatus)
+            {
+                if (DateTime.Now >= end) throw new System.TimeoutException("Time out has expired and the operation has not been completed.");
+                Thread.Sleep(250);
+            }
+        }
 
         public ServiceControllerStatus Status
         {

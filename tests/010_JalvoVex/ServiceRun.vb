@@ -125,6 +125,10 @@ Public Class ServiceRun
             Catch ex As Exception
             End Try
         Next
+        Try
+            Directory.Delete(Folder, True)
+        Catch ex As Exception
+        End Try
     End Sub
 End Class
 

@@ -29,8 +29,8 @@ Public Class SynoVioRun
         RecorderWave.Write(BadFile, "TELSA" & vbCrLf & "StartSave:20261214093000" & vbCrLf, Tone(2, 0.2, 425))
 
         If TableExists("OfflineRecordServers") Then
-            ' Recorder rows as the archive server keeps them (with a password); this machine's is found again by its announcement.
-            Scalar("DELETE FROM OfflineRecordServers WHERE ServerName = @p0 OR Password IS NULL", Environment.MachineName.ToUpper())
+            ' Recorder rows as the archive server writes them carry a password.
+            Scalar("UPDATE OfflineRecordServers SET Password = '' WHERE Password IS NULL")
         End If
         ' The settings table and its default row are made anew by the service.
         If TableExists("OfflineGeneralSetting") Then Scalar("DROP TABLE OfflineGeneralSetting")
@@ -38,7 +38,7 @@ Public Class SynoVioRun
         WaitFor(Function() TableExists("OfflineCallInfo") AndAlso CInt(Scalar("SELECT COUNT(*) FROM OfflineGeneralSetting")) > 0, 120)
         Threading.Thread.Sleep(3000)
         Using u As New UdpClient()
-            Dim msg() As Byte = Encoding.ASCII.GetBytes("NORDAREX|" & Environment.MachineName & "|C:" & RecorderDir.Replace("/", "\") & "\|127.0.0.1$")
+            Dim msg() As Byte = Encoding.ASCII.GetBytes("NORDAREX|" & Environment.MachineName & "|" & RecorderDir.Replace("/", "\") & "\|127.0.0.1$")
             For i As Integer = 1 To 3
                 u.Send(msg, msg.Length, "127.0.0.1", 2001)
                 Threading.Thread.Sleep(300)

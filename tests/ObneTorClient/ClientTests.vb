@@ -18,8 +18,16 @@ Public Class ClientTests
     ''' <summary>A control as its callers make it: server from its setting, then IsConnected.</summary>
     Private Shared Function Connect(ByVal seen As Seen) As ucObneTorClient
         Dim uc As New ucObneTorClient()
-        AddHandler uc.OnConntionStateChanged, Sub(st, n) SyncLock seen : seen.States.Add(st) : End SyncLock
-        AddHandler uc.OnEvent, Sub(t, srv, c, ch, chn, info, add, oth) SyncLock seen : seen.Events.Add(New Object() {t, srv, c, ch, info, add}) : End SyncLock
+        AddHandler uc.OnConntionStateChanged, Sub(st, n)
+                                                  SyncLock seen
+                                                      seen.States.Add(st)
+                                                  End SyncLock
+                                              End Sub
+        AddHandler uc.OnEvent, Sub(t, srv, c, ch, chn, info, add, oth)
+                                   SyncLock seen
+                                       seen.Events.Add(New Object() {t, srv, c, ch, info, add})
+                                   End SyncLock
+                               End Sub
         uc.IsConnected = True
         Assert.True(WaitFor(Function() uc.State = ConnectionStateType.Connected, 20), "not logged in to 024")
         Return uc
@@ -77,7 +85,7 @@ Public Class ClientTests
             e = FindEvent(seen, EventType.ExchgeInfoWithArchive, 0, 3)
             Assert.Equal(Centralizer.Server, CStr(e(1)))
             Assert.Equal(Centralizer.ContactId.ToString, CStr(e(4)))
-            Assert.Contains("Nasrin Karimi", CStr(e(5)))
+            Assert.StartsWith("Karimi Nasrin", CStr(e(5)))
         End Using
     End Sub
 

@@ -18,7 +18,7 @@ Namespace My
 
         <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString), _
-         Global.System.Configuration.DefaultSettingValueAttribute("Data Source=127.0.0.1,1433;Initial Catalog=NorvivexCo;User ID=sa;Password=NorvivexSa2026")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("Data Source=127.0.0.1;Initial Catalog=NorvivexCo;User ID=sa;Password=NorvivexSa2026")> _
         Public ReadOnly Property NorvivexCoConnectionString() As String
             Get
                 Return CType(Me("NorvivexCoConnectionString"), String)

@@ -591,6 +591,38 @@ Public Class clsUsers
         End Try
     End Function
 
+    ''' <summary>No column of [User] marks a user inactive, so every user counts as active (0).</summary>
+    Public Function GetNoActive(ByVal iId As String) As Integer
+        Return 0
+    End Function
+
+    ''' <summary>The [bSync] flag of the user (014 adds the column); False when unset.</summary>
+    Public Function GetSyncStat(ByVal iId As String) As Boolean
+        Return ReadUserFlag(iId, "bSync")
+    End Function
+
+    ''' <summary>The [bLogUserActivit] flag of the user (014 adds the column); False when unset.</summary>
+    Public Function GetLogUserActivityStat(ByVal iId As String) As Boolean
+        Return ReadUserFlag(iId, "bLogUserActivit")
+    End Function
+
+    Private Function ReadUserFlag(ByVal iId As String, ByVal sColumn As String) As Boolean
+        Try
+            m_cn = m_sql.SimpleConnectToDB(m_cn)
+            Dim cmd As SqlCommand = New SqlCommand("Select [" & sColumn & "] From [User] Where Id = @Id", m_cn)
+            cmd.Parameters.AddWithValue("@Id", iId)
+            Dim v As Object = cmd.ExecuteScalar
+            Return v IsNot Nothing AndAlso Not IsDBNull(v) AndAlso CBool(v)
+        Catch ex As Exception
+            Return False
+        Finally
+            Try
+                m_cn.Close()
+            Catch ex As Exception
+            End Try
+        End Try
+    End Function
+
     ''' <summary>
     ''' On a NULL value or an error, the result is enmSecurityUserLevel.Custom converted to text,
     ''' not an empty string.

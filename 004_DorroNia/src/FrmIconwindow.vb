@@ -36,6 +36,17 @@ Public Class frmIconwindow
     Public iPhoneBookID As Long
 
     Public m_bOnline As Boolean
+    'the contact the archive server found for the call (clsMainManager.FindContact), for Show Item
+    Public m_PhoneInfo As clsPhoneInfo
+
+    ''' <summary>
+    ''' A new window starts from Reset's state: its timer enabled (m_bEnableTimer), so the manager
+    ''' finds it for the rest of the call, and the long-call alarm armed.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        Reset()
+    End Sub
 
     ''' <summary>
     ''' Runs once a second (Timer1.Interval is 1000 ms). While the call is live it advances the
@@ -122,7 +133,7 @@ Public Class frmIconwindow
         End Try
     End Sub
 
-    Private Sub frmIconwindow_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmIconwindow_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Try
             pnl.Height = Me.Height - pnl.Top
             pnl.Width = Me.Width - (2 * ((pnl.Left)))
@@ -246,6 +257,31 @@ Public Class frmIconwindow
 
     Private Sub AddToCartablesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddToCartablesToolStripMenuItem.Click
         ucIconWindows.this.RaiseOnWantAddToCartable(m_sServer, m_sRefrence, CInt(m_sCardId), CInt(m_sChannelid))
+    End Sub
+
+    Private Sub CancelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelToolStripMenuItem.Click
+        cmsIconWindow.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Show Item: the found contact's address, note, quarantine or creator in the info line.
+    ''' </summary>
+    Private Sub ShowItemToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddressToolStripMenuItem.Click, NoteToolStripMenuItem.Click, QurantineToolStripMenuItem.Click, CreatorToolStripMenuItem.Click
+        Try
+            If m_PhoneInfo Is Nothing Then
+                lblInfo.Text = ""
+            ElseIf sender Is AddressToolStripMenuItem Then
+                lblInfo.Text = m_PhoneInfo.sAddress
+            ElseIf sender Is NoteToolStripMenuItem Then
+                lblInfo.Text = m_PhoneInfo.sNotes
+            ElseIf sender Is QurantineToolStripMenuItem Then
+                lblInfo.Text = "قرنطینه توسط: " & m_PhoneInfo.sQuratin & vbLf & vbCr & "از " & m_PhoneInfo.sQStartTime & " تا " & m_PhoneInfo.sQEndTime
+            ElseIf sender Is CreatorToolStripMenuItem Then
+                lblInfo.Text = "ایجاد شده توسط: " & m_PhoneInfo.sCauser & vbLf & vbCr & m_PhoneInfo.sDate
+            End If
+        Catch ex As Exception
+            ucIconWindows.AddLog(ex.Message, "ShowItemToolStripMenuItem_Click")
+        End Try
     End Sub
 
     Private Sub picOnlinePlay_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles picOnlinePlay.Click

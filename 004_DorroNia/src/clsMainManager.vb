@@ -781,6 +781,7 @@ EE:
                 If msgr.sNumberOrIconIdOrSaveType.Contains(",") Then
 
                     info = DecodeContactInfo(msgr.sNumberOrIconIdOrSaveType)
+                    frmicomwin.m_PhoneInfo = info
                     frmicomwin.picWait.Visible = False
                     frmicomwin.lblname.Text = info.sChName
                     frmicomwin.lblCompany.Text = info.sCompany

@@ -2,6 +2,7 @@ Public Class clsPhoneInfo
     Public sChName As String
     Public sOroginalPhone As String
     Public sFindedPhone As String
+    Public fPercent As Double
     Public sCauser As String
     Public sQuratin As String
     Public sDate As String
@@ -10,6 +11,7 @@ Public Class clsPhoneInfo
     Public sCompany As String
     Public sQStartTime As String
     Public sQEndTime As String
+    Public sKind As String
     ''' <summary>
     ''' Stays -1 until an id is assigned.
     ''' </summary>
@@ -30,5 +32,6 @@ Public Class clsPhoneInfo
         sCompany = ""
         sQStartTime = ""
         sQEndTime = ""
+        sKind = ""
     End Sub
 End Class

@@ -654,9 +654,9 @@ L0:
                 If F.ID = iCId Then
                     F.lblName.Text = mr.strlp
                     F.lblCompany.Text = mr.strlr
-                    F.iID = iId
+                    F.iPhoneBookID = iId
 
-                ElseIf F.iID = iId Then
+                ElseIf F.iPhoneBookID = iId Then
                     F.lblName.Text = mr.strlp
                     F.lblCompany.Text = mr.strlr
                 End If
@@ -1049,7 +1049,7 @@ L0:
                     iwindow.picWait.Visible = False
                     iwindow.lblName.Text = msginfo.sChName
                     iwindow.lblCompany.Text = msginfo.sCompany
-                    iwindow.iID = msginfo.iId
+                    iwindow.iPhoneBookID = msginfo.iId
                     ' A quarantine name of one character or less counts as none.
                     If msginfo.sQuratin.Length > 1 Then
                         CorrectRighToLeft(msginfo.sQStartTime)
@@ -1103,7 +1103,7 @@ L0:
                     iwindow.picWait.Visible = False
                     iwindow.lblName.Text = msginfo.sChName
                     iwindow.lblCompany.Text = msginfo.sCompany
-                    iwindow.iID = msginfo.iId
+                    iwindow.iPhoneBookID = msginfo.iId
                     If msginfo.sQuratin.Length > 1 Then
                         CorrectRighToLeft(msginfo.sQStartTime)
                         CorrectRighToLeft(msginfo.sQEndTime)
@@ -1434,7 +1434,7 @@ L0:
                 iwindow.m_sCardId = Trim(msg.strlm)
                 iwindow.m_sChannelid = Trim(msg.strlp)
                 iwindow.ID = m_iNextID
-                iwindow.m_sRef = msg.Refrence
+                iwindow.m_sRefrence = msg.Refrence
                 m_iNextID += 1
                 ' This returns the configured name, the raw channel name when no connection could
                 ' be made, or Nothing when the query fails or finds no row. Only Nothing falls

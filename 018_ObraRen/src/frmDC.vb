@@ -43,7 +43,8 @@ Public Class frmDC
 
 
     Private Sub frmSignal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        m_bitmap = New System.Drawing.Bitmap(Me.Width, Me.Height, System.Drawing.Imaging.PixelFormat.Format16bppRgb555)
+        ' 32-bpp RGB: Mono's GDI+ makes no drawing surface for 16-bpp 555 bitmaps.
+        m_bitmap = New System.Drawing.Bitmap(Me.Width, Me.Height, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
         m_g = Graphics.FromImage(m_bitmap)
 
         Me.SetStyle(System.Windows.Forms.ControlStyles.AllPaintingInWmPaint Or System.Windows.Forms.ControlStyles.UserPaint Or System.Windows.Forms.ControlStyles.ResizeRedraw Or System.Windows.Forms.ControlStyles.OptimizedDoubleBuffer, True)
@@ -119,7 +120,7 @@ Public Class frmDC
             Try
                 ShowChannels()
                 e.Graphics.DrawImage(m_bitmap, 0, 30, Me.Width, Me.Height - 30)
-                m_bitmap = New System.Drawing.Bitmap(Me.Width, Me.Height - 30, System.Drawing.Imaging.PixelFormat.Format16bppRgb555)
+                m_bitmap = New System.Drawing.Bitmap(Me.Width, Me.Height - 30, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
                 m_bitmap.MakeTransparent()
                 m_g = Graphics.FromImage(m_bitmap)
             Catch ex As Exception

@@ -6,7 +6,7 @@ Public Class frmRecorderSetting
 
     Public m_sRecorderName As String = ""
     Private m_parent As ucRecorderStatus
-    Friend txtSettings As New TextBox With {.Multiline = True, .ReadOnly = True, .ScrollBars = ScrollBars.Both, .Dock = DockStyle.Fill}
+    Friend txtSettings As New TextBox With {.Name = "txtSettings", .Multiline = True, .ReadOnly = True, .ScrollBars = ScrollBars.Both, .Dock = DockStyle.Fill}
 
     Public Sub New()
         Me.ClientSize = New Size(480, 360)

@@ -10,10 +10,10 @@ Public Class frmVoxSetting
     Private m_sRecorder As String = ""
     Private m_sCard As String = ""
     Private m_sChannel As String = ""
-    Friend nudVariance As New NumericUpDown With {.Maximum = 100}
-    Friend nudAverage As New NumericUpDown With {.Maximum = 100}
-    Friend nudSlienceTimeOut As New NumericUpDown With {.Maximum = 3600}
-    Friend WithEvents btnOk As New Button With {.Text = "OK"}
+    Friend nudVariance As New NumericUpDown With {.Name = "nudVariance", .Maximum = 10000}
+    Friend nudAverage As New NumericUpDown With {.Name = "nudAverage", .Maximum = 10000}
+    Friend nudSlienceTimeOut As New NumericUpDown With {.Name = "nudSlienceTimeOut", .Maximum = 3600}
+    Friend WithEvents btnOk As New Button With {.Name = "btnOk", .Text = "OK"}
     Friend lblReply As New Label
 
     Public Sub New()
@@ -43,14 +43,22 @@ Public Class frmVoxSetting
         Me.Text = "Vox Setting " & sRecorder & ":Card" & sCard & " Channel " & sChannel
         lblReply.Text = ""
         Try
-            ' "key:value" lines of the online info; the vox and silence lines give the current values.
+            ' "key:value" lines of the online info: "Vox Sensitivity: variance,average" and
+            ' "Silence TimeOut: seconds" give the current values.
             Dim sReply As String = parent.Client.OnlineInfo(sRecorder, sCard, sChannel)
             For Each sLine As String In sReply.Replace(vbLf, "").Split(vbCr)
                 Dim kv() As String = sLine.Split(":"c)
+                If kv.Length < 2 Then Continue For
+                Dim ar() As String = kv(1).Split(","c)
                 Dim n As Integer
-                If kv.Length < 2 OrElse Not Integer.TryParse(kv(1).Trim, n) Then Continue For
-                If kv(0).ToUpper.Contains("VOX") Then nudVariance.Value = Math.Min(n, nudVariance.Maximum)
-                If kv(0).ToUpper.Contains("SLIENCE") Then nudSlienceTimeOut.Value = Math.Min(n, nudSlienceTimeOut.Maximum)
+                If Not Integer.TryParse(ar(0).Trim, n) Then Continue For
+                Dim sKey As String = kv(0).ToUpper
+                If sKey.Contains("VOX") Then
+                    nudVariance.Value = Math.Min(n, nudVariance.Maximum)
+                    If ar.Length > 1 AndAlso Integer.TryParse(ar(1).Trim, n) Then nudAverage.Value = Math.Min(n, nudAverage.Maximum)
+                ElseIf sKey.Contains("SILENCE") OrElse sKey.Contains("SLIENCE") Then
+                    nudSlienceTimeOut.Value = Math.Min(n, nudSlienceTimeOut.Maximum)
+                End If
             Next
         Catch ex As Exception
         End Try

@@ -131,8 +131,8 @@ namespace RecorderStandIn
                 case "ONLINEINFO":
                     // then the channel's state, a line each, in the order 016's channel view and VOX settings read them
                     return Valid(c, ch) ? "ONLINEINFO(" + c + "," + ch + "):SaveMode " + m_saveMode[c, ch] + ", Saving " + m_saving[c, ch]
-                        + "\rSaving: " + (m_saving[c, ch] ? 1 : 0) + "\rHook State: 1\rSave Mode: " + m_saveMode[c, ch] + "\rLevel: 0\rRing: 0"
-                        + "\rPort16: 0\rData Port: 0\rHook Level: 90\rVox Sensitivity: " + m_voxVariance[c, ch] + "," + m_voxAverage[c, ch]
+                        + "\rSaving: " + (m_saving[c, ch] ? 1 : 0) + "\rHookState: 1\rSave Mode: " + m_saveMode[c, ch] + "\rLevel: 0\rRing: 0"
+                        + "\rPort16: 0\rData Port: " + (5000 + c * 100 + ch) + "\rHook Level: 90\rVox Sensitivity: " + m_voxVariance[c, ch] + "," + m_voxAverage[c, ch]
                         + "\rSilence TimeOut: " + m_silenceTimeOut[c, ch] + "\rDis Watcher: 0\rReserved: 0\rVoice: 0,0"
                         : "ONLINEINFO:No such channel";
                 case "VOXSENSIVITY":

@@ -99,6 +99,23 @@ Public Class IconWindowsTests
         Assert.Contains(f, ucIconWindows.m_MainMgr)
     End Sub
 
+    Private Shared Function SentToRecorder(ByVal sCommand As String) As Boolean
+        SyncLock s_messages
+            Return s_messages.Any(Function(m) m.StartsWith(Centralizer.Server & "<-") AndAlso m.Contains(sCommand))
+        End SyncLock
+    End Function
+
+    <Fact>
+    Public Sub SetDTMFSendsTheCodeToTheChannel()
+        s_host.Invoke(New Action(Sub()
+                                     Dim f As frmSetDTMF = ucIconWindows.m_MainMgr.SetDTMFCodeForm
+                                     f.Init(Centralizer.Server, "0", "4")
+                                     CType(f.GetType().GetProperty("txt", Flags).GetValue(f, Nothing), TextBox).Text = "58"
+                                     f.GetType().GetMethod("btn_Click", Flags).Invoke(f, New Object() {f, EventArgs.Empty})
+                                 End Sub))
+        Assert.True(WaitFor(Function() SentToRecorder("USERDTMF(0,4,58)"), 20), "USERDTMF did not reach the recorder")
+    End Sub
+
     <Fact>
     Public Sub AddToCartableGivesTheCallTheCartablesCode()
         TestDb.Exec("IF NOT EXISTS (SELECT name FROM sysobjects WHERE id = object_id(N'[dbo].[SecurityCartable]') and OBJECTPROPERTY(id, N'IsUserTable') = 1) CREATE TABLE [dbo].[SecurityCartable] ([ID] [int] IDENTITY (1, 1) NOT NULL, [CartableName] [nvarchar] (50) NOT NULL, [CartableColor] [nvarchar] (20) NOT NULL, [DTMFCode] [nvarchar] (50) NULL, [Comment] [nvarchar] (70) NULL, [Editable] [tinyint] NOT NULL, [Virtual] [bit] NULL, [Path] [nvarchar](500) Null, [DelFiles] [bit] Null) ON [PRIMARY]")
@@ -131,11 +148,7 @@ Public Class IconWindowsTests
                                   dlg.Close()
                               End Sub))
         ' The code goes through 024 to the recorder, which files the call under it.
-        Assert.True(WaitFor(Function()
-                                SyncLock s_messages
-                                    Return s_messages.Any(Function(m) m.StartsWith(Centralizer.Server & "<-") AndAlso m.Contains("USERDTMF(1,3,7390)"))
-                                End SyncLock
-                            End Function, 20), "USERDTMF did not reach the recorder")
+        Assert.True(WaitFor(Function() SentToRecorder("USERDTMF(1,3,7390)"), 20), "USERDTMF did not reach the recorder")
         Assert.True(WaitFor(Function() bRaised, 5))
     End Sub
 End Class

@@ -17,11 +17,12 @@ Public Class SynoVioRun
     Private m_service As Process
 
     Public Sub New()
-        RecorderDir = Path.Combine(Path.GetTempPath(), "synovio_" & Tag, "rec")
+        ' The archive server upper-cases a recorder's path (Windows paths ignore case), so the folder is named in capitals.
+        RecorderDir = Path.Combine(Path.GetPathRoot(Path.GetTempPath()), "NORVIVEXREC", Tag, "REC")
         Dim day As String = Path.Combine(RecorderDir, "Record", "14050923")
         Directory.CreateDirectory(day)
-        GoodFile = Path.Combine(day, "g" & Tag & ".wav")
-        BadFile = Path.Combine(day, "b" & Tag & ".wav")
+        GoodFile = Path.Combine(day, "G" & Tag & ".wav")
+        BadFile = Path.Combine(day, "B" & Tag & ".wav")
         Dim lines() As String = {"TELSA", "StartSave:20261214093000", "StopSave:20261214093030", "Server:" & Environment.MachineName,
                                  "Card:1", "Channel:2", "Number:5551234", "CallerID:", "CallerIDType:DTMF", "Ring:0", "Subscriber:",
                                  "StartMode:BYHOOK", "EndMode:BYHOOK", "CallType:OUTGOING", "Ref:abcd", "DTMF:", ""}
@@ -36,16 +37,18 @@ Public Class SynoVioRun
         If TableExists("OfflineGeneralSetting") Then Scalar("DROP TABLE OfflineGeneralSetting")
         m_service = Start("SynoVio.exe")
         WaitFor(Function() TableExists("OfflineCallInfo") AndAlso CInt(Scalar("SELECT COUNT(*) FROM OfflineGeneralSetting")) > 0, 120)
+        ' Admin mode keeps a copy of an invalid call in the archive's InValidRecords folder.
+        Scalar("UPDATE OfflineGeneralSetting SET ModeUse = 1 WHERE ID = 1")
         Threading.Thread.Sleep(3000)
         Using u As New UdpClient()
-            Dim msg() As Byte = Encoding.ASCII.GetBytes("NORDAREX|" & Environment.MachineName & "|" & RecorderDir.Replace("/", "\") & "\|127.0.0.1$")
+            Dim msg() As Byte = Encoding.ASCII.GetBytes("NORDAREX|" & Environment.MachineName.ToUpper() & "|" & RecorderDir.Replace("/", "\") & "\|127.0.0.1$")
             For i As Integer = 1 To 3
                 u.Send(msg, msg.Length, "127.0.0.1", 2001)
                 Threading.Thread.Sleep(300)
             Next
         End Using
         WaitFor(Function() Not File.Exists(GoodFile) AndAlso Not File.Exists(BadFile) AndAlso
-                    Scalar("SELECT CallID FROM OfflineCallInfo WHERE FileName = @p0", "g" & Tag) IsNot Nothing, 120)
+                    Scalar("SELECT CallID FROM OfflineCallInfo WHERE FileName = @p0", "G" & Tag) IsNot Nothing, 120)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -73,7 +76,7 @@ Public Class ArchiveTests
 
     <Fact>
     Public Sub RecorderCall_IsArchivedWithItsRow()
-        Dim callId As Object = Scalar("SELECT CallID FROM OfflineCallInfo WHERE FileName = @p0", "g" & r.Tag)
+        Dim callId As Object = Scalar("SELECT CallID FROM OfflineCallInfo WHERE FileName = @p0", "G" & r.Tag)
         Assert.NotNull(callId)
         Assert.Equal(30, CInt(Scalar("SELECT Duration FROM OfflineCallInfo WHERE CallID = @p0", callId)))
         Assert.Equal("5551234", CStr(Scalar("SELECT CallNumbers FROM OfflineCallInfo WHERE CallID = @p0", callId)))
@@ -82,15 +85,17 @@ Public Class ArchiveTests
         Assert.NotNull(Scalar("SELECT ServerID FROM OfflineRecordServers WHERE ServerName = @p0", Environment.MachineName.ToUpper()))
         Dim dbFolder As String = CStr(Scalar("SELECT l.DBFolderName FROM OfflineLocation l INNER JOIN OfflineCallInfo i ON i.LocationID = l.LocationID WHERE i.CallID = @p0", callId))
         Dim folder As String = CStr(Scalar("SELECT l.ArchiveFolderName FROM OfflineLocation l INNER JOIN OfflineCallInfo i ON i.LocationID = l.LocationID WHERE i.CallID = @p0", callId))
-        Dim archived As String = (dbFolder & folder & "\" & Environment.MachineName.ToUpper() & "\card1channel2\g" & r.Tag & ".wav").Replace("\", "/")
+        Dim archived As String = (dbFolder & folder & "\" & Environment.MachineName.ToUpper() & "\card1channel2\G" & r.Tag & ".wav").Replace("\", "/")
         Assert.True(File.Exists(archived), archived)
         Assert.False(File.Exists(r.GoodFile))
     End Sub
 
     <Fact>
-    Public Sub InvalidFile_IsDroppedWithoutARow()
+    Public Sub InvalidFile_IsSetAsideWithoutARow()
         Assert.False(File.Exists(r.BadFile))
-        Assert.Null(Scalar("SELECT CallID FROM OfflineCallInfo WHERE FileName = @p0", "b" & r.Tag))
+        Assert.Null(Scalar("SELECT CallID FROM OfflineCallInfo WHERE FileName = @p0", "B" & r.Tag))
+        Dim archive As String = CStr(Scalar("SELECT ArchivePath FROM OfflineGeneralSetting WHERE ID = 1")).Replace("\", "/")
+        Assert.NotEmpty(Directory.GetFiles(archive.TrimEnd("/"c) & "/InValidRecords", "B" & r.Tag & ".wav", SearchOption.AllDirectories))
     End Sub
 
     <Fact>

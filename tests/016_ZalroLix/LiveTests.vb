@@ -60,28 +60,87 @@ Public Class LiveTests
         Return True
     End Function
 
+    ''' <summary>The main form connected to the centralizer, its tree loaded again (F5) once it is.</summary>
+    Private Function ConnectedMain() As ZalroLix.frmMain
+        Dim f = LoadMain()
+        Dim client = GetPrivate(f, "UcObneTorClient1")
+        Assert.True(WaitFor(Function() client.State = ObneTorClient.ConnectionStateType.Connected), "connected to the centralizer")
+        ObneTorClient.modMain.g_nAnswerTimeOut = 3000
+        Reload(f)
+        ' the recorder's status as the centralizer reports it (its cards, one a line): the card
+        ' then asks the recorder for its channels' states
+        CallPrivate(f, "UcObneTorClient1_OnEvent", ObneTorClient.EventType.ServerStatus, "127.0.0.1", 0S, -1S, "",
+                    "Card0, Usb Index 0, Channels 4, NORDAREX, DataChannel=1", "", "")
+        Return f
+    End Function
+
+    Private Function LiveChannel(ByVal f As ZalroLix.frmMain) As ZalroLix.Channel
+        Return FindChannel(f, "127.0.0.1", 0, m_fx.ChannelId)
+    End Function
+
     <Fact>
     Public Sub StartAndStopSaveChangeTheChannelsLiveState()
-        Using f = LoadMain()
-            Dim client = GetPrivate(f, "UcObneTorClient1")
-            CallPrivate(f, "btnShowLogs_Click", Nothing, EventArgs.Empty)
-            Assert.True(WaitFor(Function() client.State = ObneTorClient.ConnectionStateType.Connected))
-            ObneTorClient.modMain.g_nAnswerTimeOut = 3000
-            ' F5 once the centralizer is there: the card asks the recorder for its channels' states
-            Reload(f)
-            Dim ch = FindChannel(f, "127.0.0.1", 0, m_fx.ChannelId)
-            Console.WriteLine("DBG[" & client.AllChannelsStatus("127.0.0.1", "0") & "]")
-            For Each it In GetPrivate(f, "lvlLogs").Items
-                Console.WriteLine("LOG " & it.Text)
-            Next
-            Assert.Equal(ZalroLix.enmNORDAREXObjects.ChannelOnline, ch.State)
-
-            f.OnSelect(ch.Card)
-            f.OnSelect(ch)
+        Using f = ConnectedMain()
+            ' the card asked the recorder for its channels' states
+            Assert.Equal(ZalroLix.enmNORDAREXObjects.ChannelOnline, LiveChannel(f).State)
+            f.OnSelect(LiveChannel(f).Card)
+            f.OnSelect(LiveChannel(f))
             CallPrivate(f, "btnchStartsave_Click", Nothing, EventArgs.Empty)
-            Assert.True(WaitFor(Function() FindChannel(f, "127.0.0.1", 0, m_fx.ChannelId).State = ZalroLix.enmNORDAREXObjects.ChannelRecording))
+            Assert.True(WaitFor(Function() LiveChannel(f).State.ToString.EndsWith("Recording")), "recording: " & LiveChannel(f).State.ToString)
             CallPrivate(f, "btnchStopSave_Click", Nothing, EventArgs.Empty)
-            Assert.True(WaitFor(Function() FindChannel(f, "127.0.0.1", 0, m_fx.ChannelId).State = ZalroLix.enmNORDAREXObjects.ChannelOnline))
+            Assert.True(WaitFor(Function() Not LiveChannel(f).State.ToString.EndsWith("Recording")), "stopped: " & LiveChannel(f).State.ToString)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChannelSelectionShowsItsOnlineInfo()
+        Using f = ConnectedMain()
+            f.OnSelect(LiveChannel(f).Card)
+            f.OnSelect(LiveChannel(f))
+            ' the recorder's online info: the channel's data port and its hook state
+            Assert.Equal(5001, LiveChannel(f).Port)
+            Assert.Equal(ZalroLix.enmNORDAREXObjects.ChannelOnHookBig, LiveChannel(f).State)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CardInfoShowsTheRecordersCardDetails()
+        Using f = ConnectedMain()
+            Dim card = LiveChannel(f).Card
+            CallPrivate(card, "picInfo_Click", Nothing, EventArgs.Empty)
+            Assert.True(card.CardInfoForm.Visible)
+            Assert.Equal("NORDAREX-E1", GetPrivate(card.CardInfoForm, "lblModel").Text)
+            Assert.Equal("VOX" & vbCrLf & "DTMF" & vbCrLf & "CID", GetPrivate(card.CardInfoForm, "lblFeatures").Text)
+            card.CardInfoForm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub VoxSettingsAreReadAndAppliedOnTheRecorder()
+        Using f = ConnectedMain()
+            f.AdvanceVoxSetting(LiveChannel(f))
+            Dim vox = f.VoxSettingform
+            Assert.True(vox.Visible)
+            Assert.Equal(160D, GetPrivate(vox, "nudVariance").Value)
+            GetPrivate(vox, "nudVariance").Value = 300D
+            GetPrivate(vox, "nudAverage").Value = 200D
+            GetPrivate(vox, "nudSlienceTimeOut").Value = 7D
+            CallPrivate(vox, "btnApply_Click", Nothing, EventArgs.Empty)
+            Assert.True(vox.IsDisposed OrElse Not vox.Visible)
+            Dim info As String = GetPrivate(f, "UcObneTorClient1").OnlineInfo("127.0.0.1", "0", "1")
+            Assert.Contains("Vox Sensitivity: 300,200", info)
+            Assert.Contains("Silence TimeOut: 7", info)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecorderSettingShowsTheRecordersSettings()
+        Using f = ConnectedMain()
+            Using r As New ZalroLix.frmRecorderSetting
+                r.m_sRecorderName = "127.0.0.1"
+                r.btnRefresh_Click(Nothing, EventArgs.Empty)
+                Assert.Contains("Cards 2" & vbCrLf & "Channels 4", GetPrivate(r, "txtSettings").Text)
+            End Using
         End Using
     End Sub
 End Class

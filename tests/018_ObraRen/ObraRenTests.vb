@@ -5,7 +5,7 @@ Imports Xunit
 ''' <summary>
 ''' Loads 018 as the login client loads a plug-in (clsObraRen.Main with the connection string,
 ''' user and password) on its own UI thread, with a recorder on 127.0.0.2 (the recorder stand-in on
-''' 2001, card 0 with channels 1 and 2) in OfflineRecordServers and the centralizer (024) running.
+''' 2001, card 0 with channels 1 to 3) in OfflineRecordServers and the centralizer (024) running.
 ''' </summary>
 Public Class PlugInFixture
     Implements IDisposable
@@ -60,7 +60,7 @@ Public Class PlugInFixture
         Cleanup()
         ServerId = CInt(Exec("INSERT INTO OfflineRecordServers (ServerName, UserName, OfflineProcessShare, IsActive) VALUES (@p0, 'test', 0, 1); SELECT SCOPE_IDENTITY()", Server))
         CardId = CInt(Exec("INSERT INTO OfflineCard (RecordServerID, CardNum, iActive, Name) VALUES (@p0, 0, 1, 'Card0'); SELECT SCOPE_IDENTITY()", ServerId))
-        For ch As Integer = 1 To 2
+        For ch As Integer = 1 To 3
             Dim id As Integer = CInt(Exec("INSERT INTO OfflineChannel (RecordServerID, CardID, ChannelNum, Name, FaxDetection, FaxDecoding, OutputFileType, MdcDetection, SilenceDetection, DeleteStars) VALUES (@p0, @p1, @p2, @p3, 0, 0, 0, 0, 0, 0); SELECT SCOPE_IDENTITY()", ServerId, CardId, ch, "TestLine" & ch))
             If ch = 1 Then Channel1Id = id
         Next
@@ -125,12 +125,13 @@ Public Class PlugInFixture
     End Function
 
     ''' <summary>Selects the node and clicks the named item of the tree's menu, as the user does.</summary>
-    Public Sub ClickMenu(ByVal nd As TreeNode, ByVal sItem As String)
+    Public Sub ClickMenu(ByVal nd As TreeNode, ByVal sItem As String, Optional ByVal afterOpening As Action = Nothing)
         OnUi(Function()
                  Dim tv As TreeView = Tree()
                  tv.SelectedNode = nd
                  Dim cms As ContextMenuStrip = tv.ContextMenuStrip
                  cms.Show(tv, New Point(10, 10))
+                 If afterOpening IsNot Nothing Then afterOpening()
                  Dim item As ToolStripItem = FindItem(cms.Items, sItem)
                  If item IsNot Nothing Then
                      item.PerformClick()
@@ -233,7 +234,7 @@ Public Class PlugInTests
         Dim nd As TreeNode = PlugInFixture.WaitFor(Function() m_fx.ChannelNode("Ch-Signalling_1"), 30)
         Assert.Equal("16001", m_fx.OnUi(Function() CStr(m_fx.Status.GetNodeChannelNum(nd))))
         Assert.Equal("1001", m_fx.OnUi(Function() CStr(m_fx.Status.GetNodeChannelNum(nd.PrevNode))))
-        Assert.Equal("2", m_fx.OnUi(Function() CStr(m_fx.Status.GetNodeChannelNum(nd.PrevNode.PrevNode))))
+        Assert.Equal("3", m_fx.OnUi(Function() CStr(m_fx.Status.GetNodeChannelNum(nd.PrevNode.PrevNode))))
     End Sub
 
     <Fact>
@@ -347,10 +348,13 @@ Public Class PlugInTests
         For i As Integer = 0 To pcm.Length - 1 Step 2
             pcm(i) = 100 ' little-endian 16-bit samples of 100
         Next
-        Using srv As New DataServer(pcm, 200)
+        ' the channel's data port is the one the recorder's online info names ("Data Port: n")
+        RecorderSays("Data Port")
+        Dim sInfo As String = m_fx.Status.Client.OnlineInfo(PlugInFixture.Server, "0", "1")
+        Dim nPort As Integer = CInt(Text.RegularExpressions.Regex.Match(sInfo, "Data Port:\s*(\d+)").Groups(1).Value)
+        Using srv As New DataServer(pcm, 200, nPort)
             Dim nd As TreeNode = PlugInFixture.WaitFor(Function() m_fx.ChannelNode("TestLine1"), 30)
             Dim info As ObraRen.CChannelInfo = m_fx.OnUi(Function() CType(nd.Tag, ObraRen.CChannelInfo))
-            info.m_sPort = srv.Port.ToString
             m_fx.ClickMenu(nd, "ChannelShowSignal")
             Try
                 Assert.True(PlugInFixture.WaitFor(Function() m_fx.OnUi(Function() info.m_SignalForm IsNot Nothing AndAlso info.m_SignalForm.Visible AndAlso nd.Checked), 10))
@@ -376,12 +380,11 @@ Public Class PlugInTests
         Next
         Using srv As New DataServer(frames.ToArray(), 5)
             Dim nd As TreeNode = PlugInFixture.WaitFor(Function() m_fx.ChannelNode("TestLine1"), 30)
-            m_fx.OnUi(Function()
-                          CType(CType(nd.Tag, ObraRen.CChannelInfo).m_ch16.Tag, ObraRen.CChannelInfo).m_sPort = srv.Port.ToString
-                          CType(nd.Parent.Tag, ObraRen.CCardInfo).m_nChannelNum = 4
-                          Return True
-                      End Function)
-            m_fx.ClickMenu(nd, "ChannelShowDC")
+            ' the channel's signalling port as the recorder's online info names it
+            m_fx.ClickMenu(nd, "ChannelShowDC", Sub()
+                                                    CType(CType(nd.Tag, ObraRen.CChannelInfo).m_ch16.Tag, ObraRen.CChannelInfo).m_sPort = srv.Port.ToString
+                                                    CType(nd.Parent.Tag, ObraRen.CCardInfo).m_nChannelNum = 4
+                                                End Sub)
             Dim dc As ObraRen.frmDC = ObraRen.ucRecorderStatus.DCForm
             Try
                 Assert.True(m_fx.OnUi(Function() dc.Visible))
@@ -403,10 +406,10 @@ Public Class PlugInTests
             pcm(i) = CByte(i Mod 251)
         Next
         Using srv As New DataServer(pcm, 0)
-            Dim nd As TreeNode = PlugInFixture.WaitFor(Function() m_fx.ChannelNode("TestLine1"), 30)
+            Dim nd As TreeNode = PlugInFixture.WaitFor(Function() m_fx.ChannelNode("TestLine3"), 30)
             Dim info As ObraRen.CChannelInfo = m_fx.OnUi(Function() CType(nd.Tag, ObraRen.CChannelInfo))
-            info.m_sPort = srv.Port.ToString
-            m_fx.ClickMenu(nd, "ChannelStartOnlinePlay")
+            ' the channel's data port as the recorder's online info names it
+            m_fx.ClickMenu(nd, "ChannelStartOnlinePlay", Sub() info.m_sPort = srv.Port.ToString)
             Try
                 Dim play As ObraRen.clsOnlinePlay = ObraRen.ucRecorderStatus.m_play
                 Assert.NotNull(play)
@@ -418,6 +421,82 @@ Public Class PlugInTests
             Assert.False(info.m_Client.m_bOnlinePlay)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub CardInfoShowsTheRecordersCardDetails()
+        Dim nd As TreeNode = PlugInFixture.WaitFor(Function() m_fx.ChannelNode("TestLine1"), 30)
+        RecorderSays("Saving")
+        m_fx.ClickMenu(m_fx.OnUi(Function() nd.Parent), "CardGetCardInfo")
+        Dim frm As Form = ObraRen.ucRecorderStatus.CardInfoForm
+        Try
+            Assert.True(m_fx.OnUi(Function() frm.Visible))
+            Assert.Equal("NORDAREX-E1", m_fx.OnUi(Function() frm.Controls.Find("lblModel", True)(0).Text))
+        Finally
+            m_fx.OnUi(Function()
+                          frm.Close()
+                          Return True
+                      End Function)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RecorderSettingShowsTheRecordersSetting()
+        Dim nd As TreeNode = PlugInFixture.WaitFor(Function() m_fx.ChannelNode("TestLine1"), 30)
+        RecorderSays("Saving")
+        m_fx.ClickMenu(m_fx.OnUi(Function() nd.Parent.Parent), "ServerRecorderSetting")
+        Dim frm As ObraRen.frmRecorderSetting = ObraRen.ucRecorderStatus.RecorderSettingForm
+        Try
+            Assert.Equal("127.0.0.2", frm.m_sRecorderName)
+            Assert.Contains("Cards 2", m_fx.OnUi(Function() frm.Controls.Find("txtSettings", True)(0).Text))
+        Finally
+            m_fx.OnUi(Function()
+                          frm.Close()
+                          Return True
+                      End Function)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub VoxSettingReachesTheRecorder()
+        Dim nd As TreeNode = PlugInFixture.WaitFor(Function() m_fx.ChannelNode("TestLine1"), 30)
+        RecorderSays("Vox Sensitivity")
+        m_fx.ClickMenu(nd, "AdvancedVoxSettingToolStripMenuItem")
+        Dim frm As ObraRen.frmVoxSetting = ObraRen.ucRecorderStatus.VoxSettingForm
+        Try
+            m_fx.OnUi(Function()
+                          CType(frm.Controls.Find("nudVariance", True)(0), NumericUpDown).Value = 250
+                          CType(frm.Controls.Find("nudAverage", True)(0), NumericUpDown).Value = 150
+                          CType(frm.Controls.Find("nudSlienceTimeOut", True)(0), NumericUpDown).Value = 9
+                          CType(frm.Controls.Find("btnOk", True)(0), Button).PerformClick()
+                          Return True
+                      End Function)
+            RecorderSays("Vox Sensitivity: 250,150")
+            RecorderSays("Silence TimeOut: 9")
+        Finally
+            m_fx.OnUi(Function()
+                          frm.Close()
+                          Return True
+                      End Function)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OnlineInfoShowsTheChannelsState()
+        Dim nd As TreeNode = PlugInFixture.WaitFor(Function() m_fx.ChannelNode("TestLine1"), 30)
+        RecorderSays("Saving")
+        Dim n As Integer = Application.OpenForms.Count
+        m_fx.Form.BeginInvoke(New Action(Sub() m_fx.ClickMenu(nd, "ChannelGetOnlineInfo")))
+        ' the recorder's answer is shown in a message box
+        Dim box As Form = PlugInFixture.WaitFor(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm"), 20)
+        Assert.NotNull(box)
+        m_fx.OnUi(Function()
+                      box.Close()
+                      Return True
+                  End Function)
+        ' and read into the channel's state: the recorder reports it off hook ("HookState: 1")
+        Assert.Equal("OffHook", m_fx.OnUi(Function() ObraRen.ucRecorderStatus.ChannelInfoForm.Controls.Find("lblHookState", True)(0).Text))
+    End Sub
+
 
     <Fact>
     Public Sub HdlcBlocksOfTheCardsPortAreListed()
@@ -443,7 +522,7 @@ End Class
 ''' <summary>A TCP port that sends each connection the data (repeated nRepeat more times) and then closes it.</summary>
 Public Class DataServer
     Implements IDisposable
-    Private ReadOnly m_l As New Net.Sockets.TcpListener(Net.IPAddress.Any, 0)
+    Private ReadOnly m_l As Net.Sockets.TcpListener
     Private m_stop As Boolean
 
     Public ReadOnly Property Port As Integer
@@ -452,7 +531,8 @@ Public Class DataServer
         End Get
     End Property
 
-    Public Sub New(ByVal data() As Byte, ByVal nRepeat As Integer)
+    Public Sub New(ByVal data() As Byte, ByVal nRepeat As Integer, Optional ByVal nPort As Integer = 0)
+        m_l = New Net.Sockets.TcpListener(Net.IPAddress.Any, nPort)
         m_l.Start()
         Dim t As New Thread(Sub()
                                 While Not m_stop

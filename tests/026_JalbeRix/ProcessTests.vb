@@ -31,10 +31,14 @@ Public Class JalbeRixRun
 
         Scalar("INSERT INTO OfflineRecordServers (ServerName, UserName, Password, OfflineProcessShare, IsActive, iType) VALUES (@p0, 'u', 'p', 100, 1, 1)", Tag)
         Dim server As Integer = CInt(Scalar("SELECT ServerID FROM OfflineRecordServers WHERE ServerName = @p0", Tag))
-        Scalar("INSERT INTO OfflineChannel (RecordServerID, CardID, ChannelNum, Name, FaxDetection, FaxDecoding, OutputFileType, MdcDetection, SilenceDetection, DeleteStars) VALUES (@p0, 0, 2, @p1, 0, 0, 6, 0, 1, 0)", server, Tag)
+        Scalar("INSERT INTO OfflineCard (RecordServerID, CardNum, Name) VALUES (@p0, 1, @p1)", server, Tag)
+        Dim card As Integer = CInt(Scalar("SELECT CardID FROM OfflineCard WHERE Name = @p0", Tag))
+        Scalar("INSERT INTO OfflineChannel (RecordServerID, CardID, ChannelNum, Name, FaxDetection, FaxDecoding, OutputFileType, MdcDetection, SilenceDetection, DeleteStars) VALUES (@p0, @p1, 2, @p2, 0, 0, 6, 0, 1, 0)", server, card, Tag)
         Dim channel As Integer = CInt(Scalar("SELECT ChannelID FROM OfflineChannel WHERE Name = @p0", Tag))
+        Scalar("INSERT INTO OfflineArchiveInfo (FolderName, FolderSize, IsArchive, IsFull, IsDelete) VALUES (@p0, 0, 0, 0, 0)", Tag)
+        Dim archive As Integer = CInt(Scalar("SELECT ID FROM OfflineArchiveInfo WHERE FolderName = @p0", Tag))
         Dim location As Guid = Guid.NewGuid()
-        Scalar("INSERT INTO OfflineLocation (LocationID, DBFolderName, ArchiveFolderID, ArchiveFolderName, RecordServerID, CardNum, ChannelNum) VALUES (@p0, @p1, 1, 'arch', @p2, 1, 2)", location, Dir, server)
+        Scalar("INSERT INTO OfflineLocation (LocationID, DBFolderName, ArchiveFolderID, ArchiveFolderName, RecordServerID, CardNum, ChannelNum) VALUES (@p0, @p1, @p2, 'arch', @p3, 1, 2)", location, Dir, archive, server)
         Scalar("INSERT INTO SecurityCartable (CartableName, CartableColor, Virtual, DelFiles, DelLogs) VALUES (@p0, '#000000', 0, 0, 0)", Tag & "C")
         CartableId = CInt(Scalar("SELECT ID FROM SecurityCartable WHERE CartableName = @p0", Tag & "C"))
         Scalar("INSERT INTO OfflineBlackList (iCartableId, chNum, iPercent, iUserId, chLastEditTime, chCreateTime) VALUES (@p0, '2580', 10, 0, '', '')", CartableId)
@@ -48,17 +52,17 @@ Public Class JalbeRixRun
         RecorderWave.Write(Path.Combine(folder, "d" & Tag & ".WAV"), text, dtmfAudio.ToArray())
         SilentFile = Path.Combine(folder, "s" & Tag & ".WAV")
         RecorderWave.Write(SilentFile, "", Tone(4, 0))
-        AddCall(DtmfCall, "d" & Tag, server, channel, location, 93015)
-        AddCall(SilentCall, "s" & Tag, server, channel, location, 93020)
+        AddCall(DtmfCall, "d" & Tag, server, card, channel, location, 93015)
+        AddCall(SilentCall, "s" & Tag, server, card, channel, location, 93020)
 
         m_service = Start("JalbeRix.exe")
         WaitFor(Function() Done(), 120)
     End Sub
 
-    Private Sub AddCall(ByVal id As Guid, ByVal name As String, ByVal server As Integer, ByVal channel As Integer, ByVal location As Guid, ByVal time As Integer)
+    Private Sub AddCall(ByVal id As Guid, ByVal name As String, ByVal server As Integer, ByVal card As Integer, ByVal channel As Integer, ByVal location As Guid, ByVal time As Integer)
         Scalar("INSERT INTO OfflineCallInfo (CallID, RecordServerID, CardID, ChannelID, LocationID, FileName, SaveType, StartSaveDatePersian, StartSaveDataGregorian, StartSaveTime, " &
                "PersianStartSaveDateTime, GregorianStartSaveDateTime, WeekDay, StartSaveMode, EndSaveMode, Duration, CallType, FilesCount, CallerIDType, Played, PlayLock, IsDeleted, IsProcessed, IsArchived) " &
-               "VALUES (@p0, @p1, 0, @p2, @p3, @p4, 2, 14050923, 20261214, @p5, 0, 0, 1, 4, 4, 4, 32, 0, 1, 0, 0, 0, -1, 0)", id, server, channel, location, name, time)
+               "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 2, 14050923, 20261214, @p6, 0, 0, 1, 4, 4, 4, 32, 0, 1, 0, 0, 0, -1, 0)", id, server, card, channel, location, name, time)
     End Sub
 
     Private Function Done() As Boolean

@@ -24,7 +24,24 @@ Public Class Centralizer
         End Sub
     End Class
 
+    ''' <summary>Whether something already listens on the port (another centralizer or recorder).</summary>
+    Private Shared Function InUse(ByVal nPort As Integer) As Boolean
+        Try
+            Using c As New Net.Sockets.TcpClient()
+                c.Connect("localhost", nPort)
+                Return True
+            End Using
+        Catch
+            Return False
+        End Try
+    End Function
+
     Public Sub New()
+        ' Another test run's centralizer or recorder on these ports would take this run's connections.
+        Dim tFree As DateTime = Now.AddMinutes(5)
+        Do While (InUse(2022) OrElse InUse(2001)) AndAlso Now < tFree
+            Threading.Thread.Sleep(1000)
+        Loop
         Recorder.Start(2001)
         TestDb.Exec("DELETE FROM OfflineRecordServers WHERE ServerName = @p0", Server)
         TestDb.Exec("INSERT INTO OfflineRecordServers (ServerName, UserName, OfflineProcessShare, IsActive) VALUES (@p0, 'test', 0, 1)", Server)

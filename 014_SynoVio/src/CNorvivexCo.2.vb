@@ -77,8 +77,21 @@ Partial Public Class CNorvivexCo
         Return AddRow(CChannel.tName, GetType(CChannel.CFeildName), v, CChannel.CFeildName.fChannelID)
     End Function
 
+    ''' <summary>
+    ''' An archive location has iType 0, the value GetLocationId looks for; a cartable's location has
+    ''' iType 1.
+    ''' </summary>
     Public Function AddRowInLocation(ByVal v As CLocation.CValue) As Boolean
-        Return AddRow(CLocation.tName, GetType(CLocation.CFeildName), v)
+        If Not AddRow(CLocation.tName, GetType(CLocation.CFeildName), v) Then Return False
+        Try
+            Dim cm As New SqlCommand("UPDATE OfflineLocation SET iType = 0 WHERE LocationID = @LocationID", m_Connection)
+            cm.Parameters.AddWithValue("@LocationID", v.guidLocationID)
+            cm.ExecuteNonQuery()
+            Return True
+        Catch ex As Exception
+            g_LogFile.AddLog("ex in add row in OfflineLocation : " & ex.Message)
+            Return False
+        End Try
     End Function
 
     Public Function AddRowInCartabl(ByVal v As CCartabl.CValue) As Boolean

@@ -131,13 +131,13 @@ Public Class clsCCPrint
                             newWidth = Int(oColumn.Width / nTotalWidth * nTotalWidth * (e.MarginBounds.Width / nTotalWidth))
                             If m_tab <> EnumMdl.enmRecordListTabs.CallCenter AndAlso _
                                 m_tab <> EnumMdl.enmRecordListTabs.CallCentersSearchResult AndAlso oColumn.HeaderText = m_dgv.Columns(25).HeaderText Then
-                                nHeight = e.Graphics.MeasureString(oColumn.HeaderText, oColumn.InheritedStyle.Font, newWidth).Height + 11
+                                nHeight = e.Graphics.MeasureString(oColumn.HeaderText, Inherited(oColumn.InheritedStyle, m_dgv).Font, newWidth).Height + 11
                                 rowIndexArray = oColumnWidths.Count
                             Else
                                 ' Both branches give nHeight the height of the header just
                                 ' measured plus 11, so the last laid-out column's header sets the
                                 ' height of every band.
-                                nHeight = e.Graphics.MeasureString(oColumn.HeaderText, oColumn.InheritedStyle.Font, newWidth).Height + 11
+                                nHeight = e.Graphics.MeasureString(oColumn.HeaderText, Inherited(oColumn.InheritedStyle, m_dgv).Font, newWidth).Height + 11
                             End If
 
                             oColumnLefts.Add(nLeft)
@@ -203,8 +203,8 @@ Public Class clsCCPrint
                                           New Rectangle(oColumnLefts(nColumnCount), nTop, _
                                           oColumnWidths(nColumnCount), nHeight))
 
-                                e.Graphics.DrawString(oColumn.HeaderText, oColumn.InheritedStyle.Font, _
-                                     New SolidBrush(oColumn.InheritedStyle.ForeColor), _
+                                e.Graphics.DrawString(oColumn.HeaderText, Inherited(oColumn.InheritedStyle, m_dgv).Font, _
+                                     New SolidBrush(Inherited(oColumn.InheritedStyle, m_dgv).ForeColor), _
                                      New RectangleF(oColumnLefts(nColumnCount), nTop, _
                                      oColumnWidths(nColumnCount), nHeight), oStringFormat)
                                 ' nColumnCount advances only for drawn headers, matching the order
@@ -247,7 +247,7 @@ Public Class clsCCPrint
                 strval = IIf(IsDBNull(workingRow.Cells(25).Value), "", workingRow.Cells(25).Value)
                 ' The height comes from wrapping the message to the margin width less 4, plus 11
                 ' of padding.
-                nHeight = e.Graphics.MeasureString(strval, oRow.InheritedStyle.Font, _
+                nHeight = e.Graphics.MeasureString(strval, Inherited(oRow.InheritedStyle, m_dgv).Font, _
                          e.MarginBounds.Width - 4).Height + 11
 
 
@@ -394,7 +394,7 @@ Public Class clsCCPrint
             For Each oColumn As DataGridViewColumn In m_dgv.Columns
                 If oColumn.Visible Then
                     nWidth = Int(oColumn.Width / nTotalWidth * nTotalWidth * (e.MarginBounds.Width / nTotalWidth))
-                    nHeight = e.Graphics.MeasureString(oColumn.HeaderText, oColumn.InheritedStyle.Font, nWidth).Height + 11
+                    nHeight = e.Graphics.MeasureString(oColumn.HeaderText, Inherited(oColumn.InheritedStyle, m_dgv).Font, nWidth).Height + 11
                     oColumnLefts.Add(nLeft)
                     oColumnWidths.Add(nWidth)
                     nLeft += nWidth
@@ -436,8 +436,8 @@ Public Class clsCCPrint
                                       New Rectangle(oColumnLefts(nColumnCount), nTop, _
                                       oColumnWidths(nColumnCount), nHeight))
 
-                            e.Graphics.DrawString(oColumn.HeaderText, oColumn.InheritedStyle.Font, _
-                                 New SolidBrush(oColumn.InheritedStyle.ForeColor), _
+                            e.Graphics.DrawString(oColumn.HeaderText, Inherited(oColumn.InheritedStyle, m_dgv).Font, _
+                                 New SolidBrush(Inherited(oColumn.InheritedStyle, m_dgv).ForeColor), _
                                  New RectangleF(oColumnLefts(nColumnCount), nTop, _
                                  oColumnWidths(nColumnCount), nHeight), oStringFormat)
                             nColumnCount += 1

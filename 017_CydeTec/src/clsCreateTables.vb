@@ -89,6 +89,8 @@ Public Class clsCreateTables
             CreateOfflineBackUpInfo()
             CreateSecurityObject()
             AlterOfflineChannel()
+            CreateOfflinePath()
+            AlterOfflineCallInfo()
             Return True
         Catch ex As Exception
             g_main.p_LogMgr.Addlog(ex.Message + " in creating tables", enmLogState.Mediume)
@@ -590,6 +592,35 @@ Public Class clsCreateTables
         End Try
 
     End Function
+    Private Sub CreateOfflinePath()
+        ' The tables the records lists join (OfflinePath on LocationID) and the general settings
+        ' (TF_GeneralSetting, named by NorvivexFrameWork) that GetRealPath and frm_TF_GeneralSetting read.
+        For Each sSQL In New String() { _
+            "if not exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[NorvivexFrameWork]') and OBJECTPROPERTY(id, N'IsUserTable') = 1)" _
+                + "CREATE TABLE [dbo].[NorvivexFrameWork] ( [TF_Id] [uniqueidentifier] NOT NULL , [Data] [nvarchar] (100) NULL ) ON [PRIMARY] ", _
+            "if not exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[TF_GeneralSetting]') and OBJECTPROPERTY(id, N'IsUserTable') = 1)" _
+                + "CREATE TABLE [dbo].[TF_GeneralSetting] ( [TF_Id] [uniqueidentifier] NOT NULL , [TFPointer] [uniqueidentifier] NULL ," _
+                + " [RecordIdPointer] [uniqueidentifier] NULL , [intValue] [int] NULL , [strValue] [nvarchar] (500) NULL , [Sequence] [int] NULL ) ON [PRIMARY] ", _
+            "if not exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[OfflinePath]') and OBJECTPROPERTY(id, N'IsUserTable') = 1)" _
+                + "CREATE TABLE [dbo].[OfflinePath] ( [TF_Id] [uniqueidentifier] NOT NULL , [Path] [nvarchar] (260) NOT NULL ," _
+                + " [Type] [int] NULL , [GeneralSettingPointer] [uniqueidentifier] NULL ) ON [PRIMARY] "}
+            Try
+                cmd.CommandText = sSQL
+                cmd.ExecuteNonQuery()
+            Catch ex As Exception
+                g_main.p_LogMgr.Addlog(ex.Message + " in creating tables", enmLogState.Mediume)
+            End Try
+        Next
+    End Sub
+    Private Sub AlterOfflineCallInfo()
+        ' Fails once the column exists, and the error is swallowed.
+        Try
+            cmd.CommandText = "ALTER TABLE OfflineCallInfo Add IsMark [int] NULL "
+            cmd.ExecuteNonQuery()
+        Catch ex As Exception
+
+        End Try
+    End Sub
     Private Sub Offlinechannels()
         Try
 

@@ -160,10 +160,10 @@ Public Class clsPrint
                         If m_dgv.Columns.Count > 25 AndAlso oColumn.HeaderText = m_dgv.Columns(25).HeaderText Then
                             ' Height is the measured header plus 11. The last printed column
                             ' measured sets the height used for every row.
-                            iCellHeight = CType((e.Graphics.MeasureString(oColumn.HeaderText, oColumn.InheritedStyle.Font, iTmpWidth).Height + 11), Int16)
+                            iCellHeight = CType((e.Graphics.MeasureString(oColumn.HeaderText, Inherited(oColumn.InheritedStyle, m_dgv).Font, iTmpWidth).Height + 11), Int16)
                             iIndex = arrColumnWidths.Count
                         Else
-                            iCellHeight = CType((e.Graphics.MeasureString(oColumn.HeaderText, oColumn.InheritedStyle.Font, iTmpWidth).Height + 11), Int16)
+                            iCellHeight = CType((e.Graphics.MeasureString(oColumn.HeaderText, Inherited(oColumn.InheritedStyle, m_dgv).Font, iTmpWidth).Height + 11), Int16)
                         End If
 
                         arrColumnLefts.Add(iLeftMargin)
@@ -219,13 +219,13 @@ Public Class clsPrint
                         If oColumn.Visible AndAlso oColumn.GetType Is GetType(DataGridViewTextBoxColumn) AndAlso
                           (m_dgv.Columns.Count <= 25 OrElse oColumn.HeaderText <> m_dgv.Columns(25).HeaderText) Then
 
-                            iCellHeight = CType((e.Graphics.MeasureString(oColumn.HeaderText, oColumn.InheritedStyle.Font, iTmpWidth).Height + 11), Int16)
+                            iCellHeight = CType((e.Graphics.MeasureString(oColumn.HeaderText, Inherited(oColumn.InheritedStyle, m_dgv).Font, iTmpWidth).Height + 11), Int16)
 
                             e.Graphics.FillRectangle(New SolidBrush(Drawing.Color.LightGray), New Rectangle(arrColumnLefts(iColIndex), iTopMargin, arrColumnWidths(iColIndex), iCellHeight))
 
                             e.Graphics.DrawRectangle(Pens.Black, New Rectangle(arrColumnLefts(iColIndex), iTopMargin, arrColumnWidths(iColIndex), iCellHeight))
 
-                            e.Graphics.DrawString(oColumn.HeaderText, oColumn.InheritedStyle.Font, New SolidBrush(oColumn.InheritedStyle.ForeColor), New RectangleF(arrColumnLefts(iColIndex), iTopMargin, arrColumnWidths(iColIndex), iCellHeight), oStringFormat)
+                            e.Graphics.DrawString(oColumn.HeaderText, Inherited(oColumn.InheritedStyle, m_dgv).Font, New SolidBrush(Inherited(oColumn.InheritedStyle, m_dgv).ForeColor), New RectangleF(arrColumnLefts(iColIndex), iTopMargin, arrColumnWidths(iColIndex), iCellHeight), oStringFormat)
 
                             iColIndex += 1
                         End If
@@ -268,7 +268,7 @@ Public Class clsPrint
                 If intFlag = 2 Then
                     sNotes = IIf(IsDBNull(drRow.Cells(25).Value), "", drRow.Cells(25).Value)
 
-                    NotesHeight = CType((e.Graphics.MeasureString(sNotes, drCurrent.InheritedStyle.Font,
+                    NotesHeight = CType((e.Graphics.MeasureString(sNotes, Inherited(drCurrent.InheritedStyle, m_dgv).Font,
                         CType(e.MarginBounds.Width - 4, Integer)).Height + 11), Int16)
 
                     e.Graphics.DrawString(sNotes, m_dgv.Font, New SolidBrush(m_dgv.ForeColor), New RectangleF(e.MarginBounds.Left, iTopMargin, nTotalPageWidth, NotesHeight), oStringFormat)
@@ -426,7 +426,7 @@ Public Class clsPrint
                                                 (e.MarginBounds.Width / nTotalWidth))), Int16)
 
 
-                        iCellHeight = CType((e.Graphics.MeasureString(oColumn.HeaderText, oColumn.InheritedStyle.Font, iTmpWidth).Height + 11), Int16)
+                        iCellHeight = CType((e.Graphics.MeasureString(oColumn.HeaderText, Inherited(oColumn.InheritedStyle, m_dgv).Font, iTmpWidth).Height + 11), Int16)
 
                         arrColumnLefts.Add(iLeftMargin)
                         arrColumnWidths.Add(iTmpWidth)
@@ -465,7 +465,7 @@ Public Class clsPrint
 
                             e.Graphics.DrawRectangle(Pens.Black, New Rectangle(arrColumnLefts(iCount), iTopMargin, arrColumnWidths(iCount), iCellHeight))
 
-                            e.Graphics.DrawString(oColumn.HeaderText, oColumn.InheritedStyle.Font, New SolidBrush(oColumn.InheritedStyle.ForeColor), New RectangleF(arrColumnLefts(iCount), iTopMargin, arrColumnWidths(iCount), iCellHeight), oStringFormat)
+                            e.Graphics.DrawString(oColumn.HeaderText, Inherited(oColumn.InheritedStyle, m_dgv).Font, New SolidBrush(Inherited(oColumn.InheritedStyle, m_dgv).ForeColor), New RectangleF(arrColumnLefts(iCount), iTopMargin, arrColumnWidths(iCount), iCellHeight), oStringFormat)
 
                             iCount += 1
                         End If

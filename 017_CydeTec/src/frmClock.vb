@@ -164,6 +164,7 @@ Public Class frmClock
                 Return
             End If
             NotifyIcon1.Visible = True
+            CreateTables()
             m_GetVoice = New clsChannelClient
             m_Play = New clsOnlinePlay
             m_MainMgr = New clsMainManager(p_LogMgr)
@@ -173,6 +174,18 @@ Public Class frmClock
         Catch ex As Exception
             p_LogMgr.Addlog(ex.ToString & " in starting the main window", enmLogState.high)
             MsgBox(ex.Message, MsgBoxStyle.Critical)
+        End Try
+    End Sub
+
+    ''' <summary>Creates or upgrades the client's tables (clsCreateTables, clsCreateFunction) on NorvivexCo.</summary>
+    Private Sub CreateTables()
+        Dim cn As SqlClient.SqlConnection = New clsSQLConnection().SimpleConnectToDB(Nothing, "NorvivexCo")
+        If cn Is Nothing Then Return
+        Try
+            Call New clsCreateTables(cn).Createtables(True)
+            Call New clsCreateFunction().AlterSixField(cn)
+        Finally
+            cn.Close()
         End Try
     End Sub
 

@@ -233,19 +233,20 @@ Public Class frmMapper
     Private Sub InitQuery()
         m_sCallType = ""
         ' Direction 0 is matched as incoming and any other value as outgoing. m_bIsNotanswered
-        ' selects the Missed variant. Every fragment starts with AND, so fragments can follow
-        ' m_sDate in any order.
+        ' selects the Missed variant. CallType holds the codes GetCallType names (16 MissedCall,
+        ' 17 Incoming, 32 Outgoing; an unanswered outgoing call is still 32). Every fragment
+        ' starts with AND, so fragments can follow m_sDate in any order.
         If m_TCallCenterMassages.m_iDirection = 0 Then
             If m_TCallCenterMassages.m_bIsNotanswered Then
-                m_sCallType += " AND i.CallType like  '%Incoming%' and i.CallType like '%Missed%' "
+                m_sCallType += " AND i.CallType = 16 "
             Else
-                m_sCallType += " AND i.CallType like  '%Incoming%' and not (i.CallType like '%Missed%') "
+                m_sCallType += " AND i.CallType = 17 "
             End If
         Else
             If m_TCallCenterMassages.m_bIsNotanswered Then
-                m_sCallType += " AND i.CallType like  '%Outgoing%' and i.CallType like '%Missed%' "
+                m_sCallType += " AND i.CallType = 32 "
             Else
-                m_sCallType += " AND i.CallType like  '%Outgoing%' and not (i.CallType like '%Missed%') "
+                m_sCallType += " AND i.CallType = 32 "
             End If
         End If
 

@@ -53,28 +53,36 @@ Partial Public Class frmRecords
 
     ''' <summary>The cell of the records grid, from the row of m_ar behind it.</summary>
     Private Sub dgv_CellValueNeeded(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs) Handles dgv.CellValueNeeded
+        RecordCellValue(dgv.Columns(e.ColumnIndex).Name, e, m_ar, s_Vch.m_iStart)
+    End Sub
+
+    ''' <summary>
+    ''' A cell of a records grid (records, search result, cartables, fax), by the name of the
+    ''' records grid's column at the same place, from the row of ar behind it.
+    ''' </summary>
+    Private Sub RecordCellValue(ByVal sColumn As String, ByVal e As DataGridViewCellValueEventArgs, ByVal ar() As DataRow, ByVal iStart As Integer)
         Try
-            If m_ar Is Nothing OrElse e.RowIndex >= m_ar.Length Then Return
-            Dim row As DataRow = m_ar(e.RowIndex)
-            Select Case dgv.Columns(e.ColumnIndex).Name
+            If ar Is Nothing OrElse e.RowIndex >= ar.Length Then Return
+            Dim row As DataRow = ar(e.RowIndex)
+            Select Case sColumn
                 Case "colPlayed"
                     Dim n As Integer = 0
                     Integer.TryParse(CellText(row("played")), n)
                     If n >= 0 AndAlso n < imgPlayed.Images.Count Then e.Value = imgPlayed.Images(n)
                 Case "colRow"
-                    e.Value = s_Vch.m_iStart + e.RowIndex + 1
+                    e.Value = iStart + e.RowIndex + 1
                 Case "colPhoneBookName" : e.Value = CellText(row("PhoneBookName"))
                 Case "colServer" : e.Value = CellText(row("ServerName"))
                 Case "colCardId" : e.Value = CellText(row("CardId"))
                 Case "colChannelId" : e.Value = CellText(row("ChannelId"))
                 Case "colChannelName" : e.Value = CellText(row("ChannelName"))
-                Case "colCid" : e.Value = m_rec.CheckHWCid(e, m_ar, s_Vch.m_RepPhoneDataTable)
+                Case "colCid" : e.Value = m_rec.CheckHWCid(e, ar, s_Vch.m_RepPhoneDataTable)
                 Case "colCidType" : e.Value = CellText(row("CIDType"))
                 Case "colCallType"
                     e.Value = s_Vch.GetCallType(CShort(Val(CellText(row("CallType")))))
-                Case "colCallNumbers" : e.Value = m_rec.CheckHWCall(e, m_ar)
+                Case "colCallNumbers" : e.Value = m_rec.CheckHWCall(e, ar)
                 Case "colDuration" : e.Value = m_rec.Getduration(CULng(Val(CellText(row("Duration")))))
-                Case "colSubscriber" : e.Value = m_rec.CheckHWSubscriber(e, m_ar)
+                Case "colSubscriber" : e.Value = m_rec.CheckHWSubscriber(e, ar)
                 Case "colRingCount" : e.Value = CellText(row("RingCount"))
                 Case "colStartSaveType" : e.Value = CellText(row("StartSaveMode"))
                 Case "colEndSaveType" : e.Value = CellText(row("EndSaveMode"))

@@ -5,6 +5,7 @@ Partial Public Class frmSearch
     ''' Persian dates) for the list tab it will search.
     ''' </summary>
     Public Sub ShowSearch(ByVal target As enmSearchTraget, ByVal tab As EnumMdl.enmRecordListTabs)
+        KeepDefaults()
         m_SearchTarget = target
         m_SearchTab = tab
         Select Case target

@@ -196,7 +196,7 @@ Partial Public Class mdiRecordsList
     ''' <summary>
     ''' Closing only hides the window. The instance stays alive and is shown again later.
     ''' </summary>
-    Private Sub mdiRecordsList_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub mdiRecordsList_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         e.Cancel = True
         Me.Hide()
     End Sub
@@ -205,7 +205,7 @@ Partial Public Class mdiRecordsList
     End Sub
 #End Region
 
-    Private Sub cmbActiveCallInfo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbActiveCallInfo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbActiveCallInfo.SelectedIndexChanged
         Try
 
             ' The records tab is matched by Name, but the other tabs by Text. The call-center and
@@ -268,7 +268,7 @@ Partial Public Class mdiRecordsList
     End Sub
 #End Region
 
-    Private Sub m_Records_OnWantByeInfo()
+    Private Sub m_Records_OnWantByeInfo() Handles m_Records.OnWantByeInfo
         Try
             ShowByteInfoToolStripMenuItem_Click(Me, Nothing)
         Catch ex As Exception
@@ -276,14 +276,14 @@ Partial Public Class mdiRecordsList
         End Try
     End Sub
 
-    Private Sub m_Records_OnWantQuery()
+    Private Sub m_Records_OnWantQuery() Handles m_Records.OnWantQuery
         Try
             QuerySelRecordsToolStripMenuItem_Click(Me, Nothing)
         Catch ex As Exception
         End Try
     End Sub
 
-    Private Sub m_Records_OnWantLock(ByVal bLock As Boolean)
+    Private Sub m_Records_OnWantLock(ByVal bLock As Boolean) Handles m_Records.OnWantLock
         Try
             ' Locking and unlocking need Delete access, not a separate lock right.
             If Not CheckAccess(enmSecurityAccessMod.Delete, enmRecordListTabs.Unknown) Then Return
@@ -323,22 +323,22 @@ Partial Public Class mdiRecordsList
         End Try
     End Sub
 
-    Private Sub m_Records_OnWantMorgue(ByVal bAuto As Boolean)
+    Private Sub m_Records_OnWantMorgue(ByVal bAuto As Boolean) Handles m_Records.OnWantMorgue
         ' The only sign of an automatic request that reaches the handler is e: it is Nothing for
         ' automatic requests and a new EventArgs otherwise.
         SetMorgueToolStripMenuItem_Click(Me, IIf(bAuto, Nothing, New EventArgs()))
     End Sub
 
-    Private Sub m_Records_OnWantPrinPriView()
+    Private Sub m_Records_OnWantPrinPriView() Handles m_Records.OnWantPrinPriView
         tsbPrintPriview_Click(Me, Nothing)
     End Sub
-    Private Sub m_Records_OnWantArchive()
+    Private Sub m_Records_OnWantArchive() Handles m_Records.OnWantArchive
         tsbArchive_Click(Me, Nothing)
     End Sub
-    Private Sub m_Records_onWantFindTarget()
+    Private Sub m_Records_onWantFindTarget() Handles m_Records.onWantFindTarget
         FindTargetToolStripMenuItem_Click(Me, Nothing)
     End Sub
-    Private Sub m_Records_OnWantZoom(ByVal bZoomIn As Boolean)
+    Private Sub m_Records_OnWantZoom(ByVal bZoomIn As Boolean) Handles m_Records.OnWantZoom
         Try
             If bZoomIn Then
                 ZoomInToolStripMenuItem_Click(Me, Nothing)
@@ -350,7 +350,7 @@ Partial Public Class mdiRecordsList
 
         End Try
     End Sub
-    Private Sub m_Records_OnCartablCountChanged(iCount As Long, iTotalCount As Long)
+    Private Sub m_Records_OnCartablCountChanged(iCount As Long, iTotalCount As Long) Handles m_Records.OnFaxCountChanged
         Records.tbgFax.Text = IIf(g_main.Setting.iLanguage = EnumMdl.enmLanguage.English_US, "Fax :", "فکسها :") & iCount.ToString
         ' Rows are only ever added here. A smaller count leaves the grid as it is.
         If Records.dgvFax.RowCount < iCount Then
@@ -380,14 +380,14 @@ Partial Public Class mdiRecordsList
             End Try
         End If
     End Sub
-    Private Sub m_Records_OnWantContactInfo()
+    Private Sub m_Records_OnWantContactInfo() Handles m_Records.OnWantContactInfo
         tsbContactInfo_Click(Me, Nothing)
     End Sub
-    Private Sub m_Records_OnWantViewFax()
+    Private Sub m_Records_OnWantViewFax() Handles m_Records.OnWantViewFax
         tsbViewFax_Click(Me, Nothing)
     End Sub
 
-    Private Sub m_Records_OnCountCCChanged(iCount As Long)
+    Private Sub m_Records_OnCountCCChanged(iCount As Long) Handles m_Records.OnCountCCChanged
         ' This rewrites the tab text that the play and table handlers compare against.
         Records.tbpCallCenter.Text = "Messages (" & iCount.ToString & " )"
         If Records.dgvCC.RowCount < iCount Then
@@ -449,14 +449,14 @@ Partial Public Class mdiRecordsList
         End If
     End Sub
 
-    Private Sub m_Records_OnWantDelete()
+    Private Sub m_Records_OnWantDelete() Handles m_Records.OnWantDelete
         tsbDelete_Click(Me, Nothing)
     End Sub
 
-    Private Sub m_Records_OnSetToStereo()
+    Private Sub m_Records_OnSetToStereo() Handles m_Records.OnSetToStereo
         SetToStereoToolStripMenuItem_Click(Me, Nothing)
     End Sub
-    Private Sub m_Records_OnWantPlay(bEncrypted As Boolean, bGoldWav As Boolean, bDBLClick As Boolean)
+    Private Sub m_Records_OnWantPlay(bEncrypted As Boolean, bGoldWav As Boolean, bDBLClick As Boolean) Handles m_Records.OnWantPlay
         Try
             ' On the fax tab a double-click opens the fax viewer instead of playing.
             If m_Records.GetActiveTab() = enmRecordListTabs.Fax AndAlso bDBLClick Then
@@ -484,18 +484,18 @@ Partial Public Class mdiRecordsList
         End If
     End Sub
 
-    Private Sub m_Records_OnWantProperties()
+    Private Sub m_Records_OnWantProperties() Handles m_Records.OnWantProperties
         rbtnFileInfo_Click(Me, Nothing)
     End Sub
 
-    Private Sub m_Records_OnWantSendTo()
+    Private Sub m_Records_OnWantSendTo() Handles m_Records.OnWantSendTo
         tsbSendTo_Click(Me, Nothing)
     End Sub
 
     ''' <summary>
     ''' ViewFaxToolStripMenuItem is only ever disabled here. Selecting a row does not enable it.
     ''' </summary>
-    Private Sub m_Records_Selectionchanged(bSelected As Boolean, type As EnumMdl.enmRecordListTabs)
+    Private Sub m_Records_Selectionchanged(bSelected As Boolean, type As EnumMdl.enmRecordListTabs) Handles m_Records.Selectionchanged
         If bSelected Then
             tsmiSendTo.Enabled = True
             tsmiWPlay.Enabled = True
@@ -527,7 +527,7 @@ Partial Public Class mdiRecordsList
     Private Sub tsbInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbInfo.Click
         tsbInfo.DropDown.Show()
     End Sub
-    Private Sub rchkWmp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rchkWmp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MediaPlayerToolStripMenuItem.Click
         pnlMediaPlayer.Visible = MediaPlayerToolStripMenuItem.Checked
         Try
             g_main.Setting.m_bShowMediaPlayer = pnlMediaPlayer.Visible
@@ -538,18 +538,18 @@ Partial Public Class mdiRecordsList
 
     End Sub
 
-    Private Sub tssWarning_MouseHover(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tssWarning_MouseHover(ByVal sender As Object, ByVal e As EventArgs) Handles tssWarning.MouseHover
         tssStatus.Visible = True
     End Sub
 
-    Private Sub tssWarning_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tssWarning_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles tssWarning.MouseLeave
         tssStatus.Visible = False
     End Sub
-    Private Sub tsbtnFirst_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tsbtnFirst_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbtnFirst.Click
         RefreshRecords(0)
     End Sub
 
-    Private Sub tsbtnUp_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tsbtnUp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbtnUp.Click
         ' This moves back one page. For example, start 40 with count 20 gives 20.
         Dim m_iStart As Integer = Records.s_Vch.m_iStart - Records.s_Vch.m_iCount
         ' A negative start leaves the page unchanged instead of clamping to 0. With start 10 and
@@ -558,7 +558,7 @@ Partial Public Class mdiRecordsList
         RefreshRecords(m_iStart)
     End Sub
 
-    Private Sub tsbtnLast_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tsbtnLast_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbtnLast.Click
         ' This jumps to the last full page. For example, 95 records with count 20 gives start 75.
         ' If there are no more records than the page count, it uses 0.
         Dim m_iStart As Integer = Records.s_Vch.RecordsCount() - Records.s_Vch.m_iCount
@@ -569,7 +569,7 @@ Partial Public Class mdiRecordsList
         End If
     End Sub
 
-    Private Sub tsbtnDown_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tsbtnDown_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbtnDown.Click
         Dim m_iStart As Integer = Records.s_Vch.m_iStart + Records.s_Vch.m_iCount
         ' This moves forward only while the new start is below m_Records.m_count.
         If m_iStart < m_Records.m_count Then
@@ -577,7 +577,7 @@ Partial Public Class mdiRecordsList
         End If
     End Sub
 
-    Private Sub txtCount_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub txtCount_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtCount.KeyPress
         ' Only characters that IsNumeric accepts reach the text box. All others are marked handled
         ' and dropped.
         If Not IsNumeric(e.KeyChar) Then
@@ -635,7 +635,7 @@ Partial Public Class mdiRecordsList
         End Try
     End Sub
 
-    Private Sub tsbWPlay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsbWPlay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiWPlay.Click
         Try
             If Not CheckAccess(enmSecurityAccessMod.Play, enmRecordListTabs.Unknown) Then Return
             If Records.tcMain.SelectedTab.Name = Records.tbgRecords.Name Then

@@ -345,7 +345,7 @@ Partial Public Class mdiRecordsList
         End If
     End Sub
 
-    Private Sub tsbDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsbDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem.Click
 
         ' The access check runs before any tab-specific delete; a denial ends the click with no
         ' prompt.

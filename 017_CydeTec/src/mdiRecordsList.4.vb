@@ -172,7 +172,7 @@ Partial Public Class mdiRecordsList
 
     End Function
 
-    Private Sub rbtnFileInfo_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub rbtnFileInfo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiPropertise.Click
         Dim strCallId As String = GetActiveCallId()
         If strCallId.Length > 1 Then
             If m_fileInfo Is Nothing Then m_fileInfo = New RenmeTro.clsRenmeTro
@@ -194,7 +194,7 @@ Partial Public Class mdiRecordsList
 
     'Show Contact Information From CallRecord
 #Region "ShowContactInfo"
-    Private Sub tsbContactInfo_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbContactInfo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddToPhoneBookToolStripMenuItem.Click
         Dim strCallId As String = GetActiveCallId()
 
         If strCallId.Length > 0 Then
@@ -238,7 +238,7 @@ Partial Public Class mdiRecordsList
     'Play Information
 #Region "ShowPlayInfo"
 
-    Private Sub PlayInfoToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PlayInfoToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PlayInfoToolStripMenuItem.Click
         Dim strCallId As String = GetActiveCallId()
         If strCallId.Length > 1 Then
             If m_fileInfo Is Nothing Then m_fileInfo = New RenmeTro.clsRenmeTro
@@ -248,7 +248,7 @@ Partial Public Class mdiRecordsList
         End If
     End Sub
 
-    Private Sub m_Records_OnWantPlayInfo()
+    Private Sub m_Records_OnWantPlayInfo() Handles m_Records.OnWantPlayInfo
         Call PlayInfoToolStripMenuItem_Click(Me, Nothing)
     End Sub
 
@@ -295,7 +295,7 @@ SearchOk:
         End Try
     End Sub
 
-    Private Sub btnAdvSearch_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btnAdvSearch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAdvSearch.Click
         Try
 
             Dim nTab As enmRecordListTabs = m_Records.GetActiveTab()

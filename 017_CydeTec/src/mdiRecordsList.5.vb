@@ -224,7 +224,7 @@ Partial Public Class mdiRecordsList
             MsgBox(cnt.ToString & "رکورد با موفقيت به کارتابلها اضافه شد")
         End If
     End Sub
-    Private Sub tsbAddToCartable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsbAddToCartable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddToCartableToolStripMenuItem.Click
         Try
             ' The cartable access check is skipped while the Cartable tab itself is active.
             If Records.tcMain.SelectedTab.Text <> Records.tbgCartabl.Text Then
@@ -252,7 +252,7 @@ Partial Public Class mdiRecordsList
             ShowError(ex.Message, " in Adding record to cartable", enmLogState.Mediume)
         End Try
     End Sub
-    Private Sub FindTargetToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FindTargetToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FindTargetToolStripMenuItem.Click
         Try
             '1389/08/07
             'Check Access
@@ -292,7 +292,7 @@ Partial Public Class mdiRecordsList
     Private Sub OnlineReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
     End Sub
-    Private Sub tsbViewFax_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbViewFax_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewFaxToolStripMenuItem.Click
         '1389/03/19
         Try
             If Not CheckAccess(enmSecurityAccessMod.Play, enmRecordListTabs.Unknown) Then
@@ -319,7 +319,7 @@ Partial Public Class mdiRecordsList
         End Try
     End Sub
 
-    Private Sub OnlineShowToolStripMenuItem_Click1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnlineShowToolStripMenuItem_Click1(ByVal sender As Object, ByVal e As System.EventArgs) Handles OnlineShowToolStripMenuItem.Click
         ' Unchecking online show sends DisableAll. The setting is saved whether the item is
         ' checked or not.
         If Me.OnlineShowToolStripMenuItem.Checked = False Then
@@ -336,7 +336,7 @@ Partial Public Class mdiRecordsList
     End Sub
 
 
-    Private Sub btnSetting_Click(sender As Object, e As EventArgs)
+    Private Sub btnSetting_Click(sender As Object, e As EventArgs) Handles btnSetting.Click
         g_main.ShowSetting()
     End Sub
 
@@ -345,7 +345,7 @@ Partial Public Class mdiRecordsList
 
     End Sub
 
-    Private Sub ViewToolStripMenuItem_DropDownOpening(sender As Object, e As EventArgs)
+    Private Sub ViewToolStripMenuItem_DropDownOpening(sender As Object, e As EventArgs) Handles ViewToolStripMenuItem.DropDownOpening
         Try
             Dim sFullName, sCartableName, sFax As String
             sFullName = ""

@@ -129,7 +129,7 @@ Partial Public Class mdiRecordsList
         End Try
     End Sub
 
-    Private Sub tsbRefresh_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tsbRefresh_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbRefresh.Click
         RefreshDataBase()
     End Sub
 
@@ -156,7 +156,7 @@ Partial Public Class mdiRecordsList
     End Sub
 
     ''' <summary>Shows or hides the search bar; the choice is kept in the settings.</summary>
-    Private Sub rbtnSearch_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub rbtnSearch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbSearch.Click
         pnlSearch.Visible = Not tsbSearch.Checked
         g_main.Setting.ShowSearch = pnlSearch.Visible
     End Sub
@@ -217,11 +217,11 @@ Partial Public Class mdiRecordsList
         End Try
     End Sub
 
-    Private Sub tsbGPlay_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tsbGPlay_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmiGPlay.Click
         PlayActive(False, True)
     End Sub
 
-    Private Sub GPlayEncryptedToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub GPlayEncryptedToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles GPlayEncryptedToolStripMenuItem.Click
         PlayActive(True, True)
     End Sub
 #End Region
@@ -315,7 +315,7 @@ Partial Public Class mdiRecordsList
 
 #Region "Menu actions"
     ''' <summary>File summary of the first selected record: its path, size and date.</summary>
-    Private Sub ShowByteInfoToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowByteInfoToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ShowByteInfoToolStripMenuItem.Click
         Dim tab As enmRecordListTabs = Records.GetActiveTab()
         Dim dgv As DataGridView = Records.GetActiveDGV(tab)
         If dgv Is Nothing OrElse dgv.SelectedRows.Count = 0 Then Return
@@ -329,7 +329,7 @@ Partial Public Class mdiRecordsList
         MsgBox(sPath & vbCrLf & fi.Length.ToString("N0") & " bytes" & vbCrLf & fi.LastWriteTime.ToString, MsgBoxStyle.Information)
     End Sub
 
-    Private Sub QuerySelRecordsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub QuerySelRecordsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles QuerySelRecordsToolStripMenuItem.Click
         Records.QuerySelRecordsToolStripMenuItem.PerformClick()
     End Sub
 
@@ -337,7 +337,7 @@ Partial Public Class mdiRecordsList
     ''' Sends the selected records back to offline processing (IsProcessed = -1), where the
     ''' processor checks them for stereo again.
     ''' </summary>
-    Private Sub SetToStereoToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SetToStereoToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SetToStereoToolStripMenuItem.Click
         If Not CheckAccess(enmSecurityAccessMod.Write, enmRecordListTabs.Unknown) Then Return
         Dim tab As enmRecordListTabs = Records.GetActiveTab()
         Dim dgv As DataGridView = Records.GetActiveDGV(tab)
@@ -361,7 +361,7 @@ Partial Public Class mdiRecordsList
     End Sub
 
     ''' <summary>Copies the selected records' files into a folder the user picks.</summary>
-    Private Sub tsbSendTo_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tsbSendTo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmiSendTo.Click
         If Not CheckAccess(enmSecurityAccessMod.Play, enmRecordListTabs.Unknown) Then Return
         Dim tab As enmRecordListTabs = Records.GetActiveTab()
         Dim dgv As DataGridView = Records.GetActiveDGV(tab)
@@ -380,7 +380,7 @@ Partial Public Class mdiRecordsList
     End Sub
 
     ''' <summary>Archives the selected records of the active list (021's archive dialog).</summary>
-    Private Sub tsbArchive_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tsbArchive_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ArchiveToolStripMenuItem.Click
         If Not CheckAccess(enmSecurityAccessMod.Delete, enmRecordListTabs.Unknown) Then Return
         Try
             Dim tab As enmRecordListTabs = Records.GetActiveTab()

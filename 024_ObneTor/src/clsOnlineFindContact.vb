@@ -80,7 +80,7 @@ Public Class clsOnlineFindContact
 
             End Try
 
-            s = SI.sChName + "," + SI.sDate + "," + SI.sCauser + "," + SI.sCompany + "," + SI.sQuratin + "," + SI.sAddress + "," + SI.sNotes + "," + SI.iId.ToString
+            s = SI.sChName + "," + SI.sDate + "," + SI.sCauser + "," + SI.sCompany + "," + SI.sQuratin + "," + SI.sQStartTime + "," + SI.sQEndTime + "," + SI.sAddress + "," + SI.sNotes + "," + SI.iId.ToString
 
         Catch ex As Exception
             g_main.m_l.Addlog(ex.Message & " iDecodeSeachInfo 2 ")

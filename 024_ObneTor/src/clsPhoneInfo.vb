@@ -6,6 +6,8 @@ Public Class clsPhoneInfo
     Public fPercent As Double
     Public sCauser As String
     Public sQuratin As String
+    Public sQStartTime As String
+    Public sQEndTime As String
     Public sDate As String
     Public sAddress As String
     Public sNotes As String

@@ -171,6 +171,11 @@ namespace RecorderStandIn
                 case "SETTIME":
                     LastSetTime = a.Length > 0 ? m.Groups[2].Value : "";
                     return "SETTIME:OK";
+                case "USERDTMF":
+                    // a DTMF code the user gives the channel's call (the cartable code): announced as an event
+                    if (!Valid(c, ch) || a.Length < 3) return name + ":No such channel";
+                    SendEvent("USERDTMF|" + DateTime.Now.ToString("yyyyMMddHHmmss") + "|" + c + "|" + ch + "|" + a[2] + "|");
+                    return name + "(" + c + "," + ch + "):OK";
                 case "ONLINEPLAY":
                 case "STOPONLINEPLAY":
                 case "STARTDC":

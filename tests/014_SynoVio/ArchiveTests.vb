@@ -53,6 +53,7 @@ Public Class SynoVioRun
 
     Public Sub Dispose() Implements IDisposable.Dispose
         [Stop](m_service)
+        Scalar("UPDATE OfflineGeneralSetting SET ModeUse = 0 WHERE ID = 1")
     End Sub
 End Class
 

@@ -60,13 +60,12 @@ Public Class LiveTests
         Return True
     End Function
 
-    ''' <summary>The main form connected to the centralizer, its tree loaded again (F5) once it is.</summary>
+    ''' <summary>The main form connected to the centralizer, which reports the recorder's status.</summary>
     Private Function ConnectedMain() As ZalroLix.frmMain
         Dim f = LoadMain()
         Dim client = GetPrivate(f, "UcObneTorClient1")
         Assert.True(WaitFor(Function() client.State = ObneTorClient.ConnectionStateType.Connected), "connected to the centralizer")
         ObneTorClient.modMain.g_nAnswerTimeOut = 3000
-        Reload(f)
         ' the recorder's status as the centralizer reports it (its cards, one a line): the card
         ' then asks the recorder for its channels' states
         CallPrivate(f, "UcObneTorClient1_OnEvent", ObneTorClient.EventType.ServerStatus, "127.0.0.1", 0S, -1S, "",

@@ -39,6 +39,13 @@ Public Class JalbeRixRun
         Dim archive As Integer = CInt(Scalar("SELECT ID FROM OfflineArchiveInfo WHERE FolderName = @p0", Tag))
         Dim location As Guid = Guid.NewGuid()
         Scalar("INSERT INTO OfflineLocation (LocationID, DBFolderName, ArchiveFolderID, ArchiveFolderName, RecordServerID, CardNum, ChannelNum) VALUES (@p0, @p1, @p2, 'arch', @p3, 1, 2)", location, Dir, archive, server)
+        ' The columns the client's cartable editor (025) adds to SecurityCartable.
+        For Each col As String In {"Virtual bit null", "Path nvarchar(500) null", "DelFiles bit null", "DelLogs bit null", "Query nText null"}
+            Try
+                Scalar("ALTER TABLE SecurityCartable ADD " & col)
+            Catch ex As SqlClient.SqlException
+            End Try
+        Next
         Scalar("INSERT INTO SecurityCartable (CartableName, CartableColor, Virtual, DelFiles, DelLogs) VALUES (@p0, '#000000', 0, 0, 0)", Tag & "C")
         CartableId = CInt(Scalar("SELECT ID FROM SecurityCartable WHERE CartableName = @p0", Tag & "C"))
         Scalar("INSERT INTO OfflineBlackList (iCartableId, chNum, iPercent, iUserId, chLastEditTime, chCreateTime) VALUES (@p0, '2580', 10, 0, '', '')", CartableId)

@@ -1,0 +1,177 @@
+Imports System.Drawing.Imaging
+Imports System.Drawing.Printing
+Imports System.Reflection
+Imports System.Threading
+Imports Xunit
+
+''' <summary>
+''' The dialogs of the records window, each opened as the running program opens it, doing its job
+''' on rows put into the database (SQL Server stand-in) or files. Runs under xvfb.
+''' </summary>
+<Collection("CydeTec main client")>
+Public Class DialogsTests
+
+    Private Shared Function Member(ByVal o As Object, ByVal sName As String) As Object
+        Dim f As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+        Dim p As PropertyInfo = o.GetType.GetProperty(sName, f)
+        If p IsNot Nothing Then Return p.GetValue(o, Nothing)
+        Return o.GetType.GetField(sName, f).GetValue(o)
+    End Function
+
+    Private Shared Function Mdi() As CydeTec.mdiRecordsList
+        Return TestApp.Main.m_mdi
+    End Function
+
+    ''' <summary>
+    ''' Prints a document page by page into images, as a print controller would, and saves them as
+    ''' PNG files (no printer is installed under Mono, so PrintDocument.Print cannot run here).
+    ''' Returns the number of pages.
+    ''' </summary>
+    Private Shared Function PrintToFiles(ByVal doc As PrintDocument, ByVal sFile As String) As Integer
+        Dim f As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim t As Type = GetType(PrintDocument)
+        t.GetMethod("OnBeginPrint", f).Invoke(doc, New Object() {New PrintEventArgs})
+        Dim n As Integer = 0
+        Dim more As Boolean = True
+        While more AndAlso n < 50
+            Using bmp As New Bitmap(850, 1100)
+                Using g As Graphics = Graphics.FromImage(bmp)
+                    g.Clear(Color.White)
+                    Dim e As New PrintPageEventArgs(g, New Rectangle(100, 100, 650, 900), New Rectangle(0, 0, 850, 1100), New PageSettings)
+                    t.GetMethod("OnPrintPage", f).Invoke(doc, New Object() {e})
+                    more = e.HasMorePages
+                End Using
+                n += 1
+                bmp.Save(sFile.Replace(".png", "_" & n & ".png"), ImageFormat.Png)
+            End Using
+        End While
+        t.GetMethod("OnEndPrint", f).Invoke(doc, New Object() {New PrintEventArgs})
+        Return n
+    End Function
+
+    Private Shared Function DarkPixels(ByVal sFile As String) As Integer
+        Dim n As Integer = 0
+        Using bmp As New Bitmap(sFile)
+            For y As Integer = 0 To bmp.Height - 1 Step 2
+                For x As Integer = 0 To bmp.Width - 1 Step 2
+                    If bmp.GetPixel(x, y).GetBrightness < 0.5 Then n += 1
+                Next
+            Next
+        End Using
+        Return n
+    End Function
+
+    Private Shared Function NewCallCenterMessage() As CydeTec.TCallCenterMessage
+        Dim m As New CydeTec.TCallCenterMessage
+        m.m_sStartDate = "2020/06/10" : m.m_sStartTime = "10:30:00" : m.m_iDuration = 60
+        m.m_iDirection = 0 : m.m_bIsNotanswered = False
+        m.m_sCallNumber = "" : m.m_sCid = "" : m.m_sCo = "" : m.m_sExt = "201"
+        Return m
+    End Function
+
+    ''' <summary>
+    ''' The mapper finds the recording of a call-center call: the clock offset stored in
+    ''' tblCZ_CCTimeShift (2 minutes) sets the window, so a recording 3.5 minutes after the
+    ''' call-center start is left out while one a minute after is found. Playing the found
+    ''' recording from the mapper writes the play to tblPlayLog.
+    ''' </summary>
+    <Fact>
+    Public Sub Mapper_ShiftsTheCallCenterTimeAndPlayingTheMatchLogsIt()
+        Dim main As CydeTec.frmClock = TestApp.Main
+        TestApp.Exec("INSERT INTO tblCZ_CCTimeShift (chCCTime, chTVSTime) VALUES ('10:00:00', '10:02:00')")
+        Dim sNear As String = TestApp.AddRecording(103100, 60, "5550001")
+        TestApp.AddRecording(103230, 60, "5550002")
+        TestApp.OnUi(Sub()
+                         Mdi.MapperForm.Init(NewCallCenterMessage(), False)
+                         Mdi.MapperForm.Show()
+                     End Sub)
+        Assert.True(TestApp.WaitFor(Function() Mdi.MapperForm.Text.StartsWith("Find (")), "the mapper's search did not end")
+        Assert.Equal("Find (1) Results", TestApp.OnUi(Function() Mdi.MapperForm.Text))
+
+        TestApp.OnUi(Sub()
+                         Dim dgv As DataGridView = CType(Member(Mdi.MapperForm, "dgv"), DataGridView)
+                         dgv.Rows(0).Selected = True
+                         Console.WriteLine("DIAG sel=" & dgv.SelectedRows.Count & " path=" & CStr(dgv.Rows(0).Cells("colPath").Value) & " id=" & CStr(dgv.Rows(0).Cells("colCallId").Value))
+                         Dim sp As String = Mdi.MapperForm.GetRealPath()
+                         Console.WriteLine("DIAG real=" & sp & " check=" & Mdi.Records.CheckFile(sp))
+                         CType(Member(Mdi.MapperForm, "tsmiWPlay"), ToolStripMenuItem).PerformClick()
+                     End Sub)
+        Assert.Equal(1, CInt(TestApp.Scalar("SELECT count(*) FROM tblPlayLog WHERE CallId = @p0 AND iUserId = @p1 AND iType = @p2",
+                                            sNear, TestApp.UserId, CInt(CydeTec.EnumMdl.enmCallInfoActionType.Play))))
+        TestApp.OnUi(Sub() Mdi.MapperForm.Hide())
+    End Sub
+
+    ''' <summary>
+    ''' Print preview of the records list (clsPrint through the toolbar's Print Preview button): the
+    ''' list of the chosen month, printed into page images saved as files, shows its rows.
+    ''' </summary>
+    <Fact>
+    Public Sub PrintPreview_RendersTheRecordsListToAFile()
+        Dim main As CydeTec.frmClock = TestApp.Main
+        TestApp.AddRecording(91500, 30, "5550003")
+        TestApp.OnUi(Sub()
+                         main.Setting.strCallInfoTable = TestApp.MonthTable
+                         Mdi.RefreshRecords(0)
+                     End Sub)
+        Assert.True(TestApp.WaitFor(Function() Mdi.Records.GetActiveDGV(CydeTec.EnumMdl.enmRecordListTabs.AllRecords).RowCount > 0), "the records list stayed empty")
+        Dim button As ToolStripButton = TestApp.OnUi(Function() CType(Member(Mdi, "PrintPriviewToolStripMenuItem"), ToolStripButton))
+        main.BeginInvoke(New Action(Sub() button.PerformClick()))
+        Dim preview As PrintPreviewDialog = TestApp.OnUi(Function() CType(Member(Mdi, "PrintPreviewDialog1"), PrintPreviewDialog))
+        Assert.True(TestApp.WaitFor(Function() preview.Visible), "the print preview did not open")
+        Dim doc As PrintDocument = TestApp.OnUi(Function() preview.Document)
+        ' Under Mono the preview itself reports that no printer is installed: close it and its message.
+        TestApp.OnUi(Sub()
+                         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
+                             If f.Modal AndAlso f IsNot preview Then f.Close()
+                         Next
+                         preview.Close()
+                     End Sub)
+        Assert.NotNull(doc)
+        Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "cydetec_records_list.png")
+        Dim nPages As Integer = TestApp.OnUi(Function() PrintToFiles(doc, sFile))
+        Assert.True(nPages >= 1)
+        Assert.True(DarkPixels(sFile.Replace(".png", "_1.png")) > 500, "the printed page is blank")
+    End Sub
+
+    ''' <summary>
+    ''' The general settings (View menu): frm_TF_GeneralSetting lists TF_GeneralSetting with the
+    ''' name of its kind, and a value edited in the grid is saved to the table.
+    ''' </summary>
+    <Fact>
+    Public Sub GeneralSettings_SavesAnEditedValue()
+        Dim main As CydeTec.frmClock = TestApp.Main
+        Dim kind As String = Guid.NewGuid.ToString, id As String = Guid.NewGuid.ToString
+        TestApp.Exec("INSERT INTO NorvivexFrameWork (TF_Id, Data) VALUES (@p0, 'Dialogs test kind')", kind)
+        TestApp.Exec("INSERT INTO TF_GeneralSetting (TF_Id, TFPointer, intValue, strValue, Sequence) VALUES (@p0, @p1, 1, 'old value', 1)", id, kind)
+        Dim item As ToolStripMenuItem = TestApp.OnUi(Function() CType(Member(Mdi, "GeneralSettingsToolStripMenuItem"), ToolStripMenuItem))
+        TestApp.OnUi(Sub() item.PerformClick())
+        Dim frm As Form = TestApp.OnUi(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) TypeOf f Is CydeTec.EvdeDorSettingApp.frm_TF_GeneralSetting))
+        Assert.NotNull(frm)
+        TestApp.OnUi(Sub()
+                         Dim dgv As DataGridView = CType(Member(frm, "dataGridView1"), DataGridView)
+                         Dim row As DataGridViewRow = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("TF_Id").Value.ToString.ToLower = id)
+                         dgv.CurrentCell = row.Cells("strValue")
+                         dgv.BeginEdit(True)
+                         dgv.EditingControl.Text = "new value"
+                         dgv.EndEdit()
+                         frm.Close()
+                     End Sub)
+        Try
+            Assert.Equal("new value", TestApp.Scalar("SELECT strValue FROM TF_GeneralSetting WHERE TF_Id = @p0", id))
+        Finally
+            TestApp.Exec("DELETE FROM TF_GeneralSetting WHERE TF_Id = @p0", id)
+            TestApp.Exec("DELETE FROM NorvivexFrameWork WHERE TF_Id = @p0", kind)
+        End Try
+    End Sub
+
+    ''' <summary>About (View menu) shows the about box with the product's name.</summary>
+    <Fact>
+    Public Sub About_OpensTheAboutBox()
+        Dim main As CydeTec.frmClock = TestApp.Main
+        Dim item As ToolStripMenuItem = TestApp.OnUi(Function() CType(Member(Mdi, "AboutToolStripMenuItem"), ToolStripMenuItem))
+        main.BeginInvoke(New Action(Sub() item.PerformClick()))
+        Assert.True(TestApp.WaitFor(Function() main.AboutForm.Visible), "the about box did not open")
+        Assert.StartsWith("About ", TestApp.OnUi(Function() main.AboutForm.Text))
+        TestApp.OnUi(Sub() main.AboutForm.Close())
+    End Sub
+End Class

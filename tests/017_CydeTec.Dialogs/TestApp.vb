@@ -1,0 +1,175 @@
+Imports System.Data.SqlClient
+Imports System.Globalization
+Imports System.Threading
+
+''' <summary>
+''' The main client, started once for this test project as the login client hands over
+''' (clsHighlevel.Main with a test user), on its own STA thread with a message loop. Tests run
+''' code on that thread with OnUi. The NorvivexCo database is the one on the SQL Server stand-in.
+''' </summary>
+Public NotInheritable Class TestApp
+    Public Shared ReadOnly Conn As String = If(Environment.GetEnvironmentVariable("NORVIVEX_TEST_CONNECTION"),
+        "Data Source=127.0.0.1,1433;Initial Catalog=NorvivexCo;User ID=sa;Password=" &
+        If(Environment.GetEnvironmentVariable("NORVIVEX_SQL_PASSWORD"), "NorvivexSa2026"))
+
+    ''' <summary>The monthly call table of 2020/06/10 (Persian 1399/03), which the tests fill.</summary>
+    Public Const GregorianDate As Integer = 20200610
+    Public Shared ReadOnly MonthTable As String = "OfflineCallInfo_" & MonthOf(GregorianDate)
+    Public Shared ReadOnly RecDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "cydetec_dialogs") & "/"
+    Public Const ServerId As Integer = 917001, CardId As Integer = 917001, ChannelId As Integer = 917001
+    Public Shared ReadOnly LocationId As String = "9c0d1a17-0000-4000-8000-000000917001"
+
+    Private Shared s_main As CydeTec.frmClock
+    Private Shared ReadOnly s_lock As New Object
+    Public Shared UserId As Integer
+
+    Private Shared Function MonthOf(ByVal d As Integer) As String
+        Dim p As New PersianCalendar
+        Dim dt As New Date(d \ 10000, (d \ 100) Mod 100, d Mod 100)
+        Return p.GetYear(dt).ToString & p.GetMonth(dt).ToString("00")
+    End Function
+
+    Public Shared Sub Exec(ByVal sql As String, ByVal ParamArray p() As Object)
+        Using c As New SqlConnection(Conn)
+            c.Open()
+            Using cm As New SqlCommand(sql, c)
+                For i As Integer = 0 To p.Length - 1
+                    cm.Parameters.AddWithValue("@p" & i, p(i))
+                Next
+                cm.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Public Shared Function Scalar(ByVal sql As String, ByVal ParamArray p() As Object) As Object
+        Using c As New SqlConnection(Conn)
+            c.Open()
+            Using cm As New SqlCommand(sql, c)
+                For i As Integer = 0 To p.Length - 1
+                    cm.Parameters.AddWithValue("@p" & i, p(i))
+                Next
+                Return cm.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    Private Shared Sub CreateIfMissing(ByVal sTable As String, ByVal sCreate As String)
+        Exec("IF NOT EXISTS (SELECT name FROM sysobjects WHERE id = object_id(N'[dbo].[" & sTable & "]') and OBJECTPROPERTY(id, N'IsUserTable') = 1) " & sCreate)
+    End Sub
+
+    ''' <summary>The tables the dialogs read and write, as 014 and 017's clsCreateTables make them.</summary>
+    Private Shared Sub Schema()
+        Dim b As New SqlConnectionStringBuilder(Conn)
+        b.InitialCatalog = "master"
+        Using m As New SqlConnection(b.ConnectionString)
+            m.Open()
+            Using cm As New SqlCommand("IF NOT EXISTS (SELECT name FROM master.dbo.sysdatabases WHERE name = N'NorvivexCo') CREATE DATABASE [NorvivexCo]", m)
+                cm.ExecuteNonQuery()
+            End Using
+        End Using
+        CreateIfMissing("User", "CREATE TABLE [dbo].[User] ([Id] [int] NOT NULL, [NickName] [nchar](50) NOT NULL, [Password] [nchar](200) NULL, [iLevel] [int] NULL) ON [PRIMARY]")
+        CreateIfMissing("OfflineRecordServers", "CREATE TABLE [dbo].[OfflineRecordServers] ([ServerID] [int] NOT NULL, [ServerName] [nvarchar](50) NOT NULL, [ServerIP] [nvarchar](50) NULL, [UserName] [nvarchar](50) NOT NULL, [Password] [nvarchar](50) NULL, [OfflineProcessShare] [int] NOT NULL, [IsActive] [smallint] NOT NULL) ON [PRIMARY]")
+        CreateIfMissing("OfflineCard", "CREATE TABLE [dbo].[OfflineCard] ([CardID] [int] NOT NULL, [RecordServerID] [int] NOT NULL, [CardNum] [int] NOT NULL, [iActive] [int] NULL, [Name] [nvarchar](100) NOT NULL) ON [PRIMARY]")
+        CreateIfMissing("OfflineChannel", "CREATE TABLE [dbo].[OfflineChannel] ([ChannelID] [int] NOT NULL, [RecordServerID] [int] NOT NULL, [CardID] [int] NOT NULL, [ChannelNum] [int] NOT NULL, [Name] [nvarchar](100) NOT NULL, [CallCenterCo] [nvarchar](50) NULL, [FaxDetection] [bit] NOT NULL, [FaxDecoding] [bit] NOT NULL, [OutputFileType] [int] NOT NULL, [MdcDetection] [bit] NOT NULL, [SilenceDetection] [bit] NOT NULL, [DeleteStars] [bit] NOT NULL) ON [PRIMARY]")
+        CreateIfMissing("NorvivexFrameWork", "CREATE TABLE [dbo].[NorvivexFrameWork] ( [TF_Id] [uniqueidentifier] NOT NULL , [Data] [nvarchar] (100) NULL ) ON [PRIMARY]")
+        CreateIfMissing("TF_GeneralSetting", "CREATE TABLE [dbo].[TF_GeneralSetting] ( [TF_Id] [uniqueidentifier] NOT NULL , [TFPointer] [uniqueidentifier] NULL , [RecordIdPointer] [uniqueidentifier] NULL , [intValue] [int] NULL , [strValue] [nvarchar] (500) NULL , [Sequence] [int] NULL ) ON [PRIMARY]")
+        CreateIfMissing("OfflinePath", "CREATE TABLE [dbo].[OfflinePath] ( [TF_Id] [uniqueidentifier] NOT NULL , [Path] [nvarchar] (260) NOT NULL , [Type] [int] NULL , [GeneralSettingPointer] [uniqueidentifier] NULL ) ON [PRIMARY]")
+        CreateIfMissing("tblPlayLog", "CREATE TABLE [dbo].[tblPlayLog]( [iId] [bigint] IDENTITY(1,1) NOT NULL, [iCPId] [int] NULL, [chSystemUserName] [nvarchar](50) NOT NULL, [chUserName] [nvarchar](50) NULL, [iUserId] [int] NOT NULL, [chIP] [nvarchar](20) NOT NULL, [CallId] [uniqueidentifier] NOT NULL, [chDateP] [nvarchar](50) NOT NULL, [chDateG] [nvarchar](50) NOT NULL, [chTime] [nvarchar](50) NOT NULL, [bProfPlay] [bit] NULL, [iProjectCd] [int] NULL, [iType] [int] NULL, [chCommet] [nvarchar](500) NULL, [chComment] [nvarchar](500) NULL )")
+        CreateIfMissing("tblCZ_CCTimeShift", "CREATE TABLE [tblCZ_CCTimeShift] ( [iId] [int] IDENTITY (1, 1) NOT NULL , [chCCTime] [nvarchar] (50) NULL , [chTVSTime] [nvarchar] (50) NULL , CONSTRAINT [PK_tblCZ_CCTimeShift] PRIMARY KEY CLUSTERED ( [iId] ) ON [PRIMARY] ) ON [PRIMARY]")
+        ' The monthly copy of OfflineCallInfo (with the IsMark column clsCreateTables adds).
+        Exec("IF EXISTS (SELECT name FROM sysobjects WHERE id = object_id(N'[dbo].[" & MonthTable & "]')) DROP TABLE [dbo].[" & MonthTable & "]")
+        Exec("CREATE TABLE [dbo].[" & MonthTable & "] ([CallID] [uniqueidentifier] NOT NULL, [RecordServerID] [int] NOT NULL, [CardID] [int] NOT NULL, [ChannelID] [int] NOT NULL," &
+             " [LocationID] [uniqueidentifier] NOT NULL, [FileName] [nvarchar] (60) NOT NULL, [SaveType] [int] NOT NULL, [StartSaveDatePersian] [int] NOT NULL," &
+             " [StartSaveDataGregorian] [int] NOT NULL, [StartSaveTime] [int] NOT NULL, [PersianStartSaveDateTime] [bigint] NOT NULL, [GregorianStartSaveDateTime] [bigint] NOT NULL," &
+             " [WeekDay] [smallint] NOT NULL, [StartSaveMode] [smallint] NOT NULL, [EndSaveMode] [smallint] NOT NULL, [RingCount] [smallint] NULL, [Duration] [int] NOT NULL," &
+             " [CallType] [int] NOT NULL, [FilesCount] [smallint] NOT NULL, [CallNumbers] [nvarchar] (50) NULL, [CallerID] [nvarchar] (50) NULL, [CallCenterSubscriber] [nvarchar] (50) NULL," &
+             " [OfflineTone] [nvarchar] (50) NULL, [OfflineCid] [nvarchar] (50) NULL, [CallCenterTone] [nvarchar] (50) NULL, [CallCenterCid] [nvarchar] (50) NULL, [Mdc] [nvarchar] (50) NULL," &
+             " [CallerIDType] [smallint] NOT NULL, [Played] [smallint] NOT NULL, [PlayLock] [smallint] NOT NULL, [CartablID] [int] NULL, [SecurityCartablID] [nvarchar] (50) NULL," &
+             " [FaxID] [uniqueidentifier] NULL, [IsDeleted] [smallint] NOT NULL, [IsProcessed] [smallint] NULL, [IsArchived] [smallint] NOT NULL, [PalsNumber] [nvarchar] (50) NULL," &
+             " [PRICallerID] [nvarchar] (50) NULL, [PRINumber] [nvarchar] (50) NULL, [PRISubscriber] [nvarchar] (50) NULL, [PhoneBookID] [int] NULL, [PhoneBookName] [nvarchar] (100) NULL," &
+             " [PhoneBookPercent] [int] NULL, [Comment] [nvarchar] (500) NULL, [Refrence] [nvarchar] (50) NULL, [IsMark] [int] NULL) ON [PRIMARY]")
+        Exec("DELETE FROM OfflineChannel WHERE ChannelID = @p0", ChannelId)
+        Exec("DELETE FROM OfflineCard WHERE CardID = @p0", CardId)
+        Exec("DELETE FROM OfflineRecordServers WHERE ServerID = @p0", ServerId)
+        Exec("INSERT INTO OfflineRecordServers (ServerID, ServerName, ServerIP, UserName, Password, OfflineProcessShare, IsActive) VALUES (@p0, 'LOCALHOST', '127.0.0.1', 'u', '', 0, 1)", ServerId)
+        Exec("INSERT INTO OfflineCard (CardID, RecordServerID, CardNum, iActive, Name) VALUES (@p0, @p1, 1, 1, 'card')", CardId, ServerId)
+        Exec("INSERT INTO OfflineChannel (ChannelID, RecordServerID, CardID, ChannelNum, Name, CallCenterCo, FaxDetection, FaxDecoding, OutputFileType, MdcDetection, SilenceDetection, DeleteStars) VALUES (@p0, @p1, @p2, 1, 'line 1', '', 0, 0, 1, 0, 0, 0)", ChannelId, ServerId, CardId)
+        Exec("DELETE FROM OfflinePath WHERE TF_Id = @p0", LocationId)
+        Exec("INSERT INTO OfflinePath (TF_Id, Path, Type) VALUES (@p0, @p1, 0)", LocationId, RecDir)
+        ' The archive server name that GetRealPath reads (a local one keeps paths as they are).
+        Exec("DELETE FROM TF_GeneralSetting WHERE TFPointer = '5c8c059c-b815-4c0b-9fc2-8f2d67289dbb'")
+        Exec("INSERT INTO TF_GeneralSetting (TF_Id, TFPointer, intValue, strValue, Sequence) VALUES (@p0, '5c8c059c-b815-4c0b-9fc2-8f2d67289dbb', 0, 'LOCALHOST', 1)", Guid.NewGuid.ToString)
+        IO.Directory.CreateDirectory(RecDir)
+    End Sub
+
+    ''' <summary>One recording of the test month: an incoming call on the test channel.</summary>
+    Public Shared Function AddRecording(ByVal iTime As Integer, ByVal iDuration As Integer, ByVal sCallerId As String) As String
+        Dim id As String = Guid.NewGuid.ToString
+        Dim sFile As String = "rec" & iTime.ToString
+        Exec("INSERT INTO [" & MonthTable & "] (CallID, RecordServerID, CardID, ChannelID, LocationID, FileName, SaveType, StartSaveDatePersian, StartSaveDataGregorian," &
+             " StartSaveTime, PersianStartSaveDateTime, GregorianStartSaveDateTime, WeekDay, StartSaveMode, EndSaveMode, RingCount, Duration, CallType, FilesCount, CallNumbers," &
+             " CallerID, CallerIDType, Played, PlayLock, IsDeleted, IsArchived) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 1, 13990321, @p6, @p7, @p8, @p9, 3, 0, 0, 1, @p10, 17, 1, '', @p11, 0, 0, 0, 0, 0)",
+             id, ServerId, CardId, ChannelId, LocationId, sFile, GregorianDate, iTime, 13990321000000L + iTime, CLng(GregorianDate) * 1000000L + iTime, iDuration, sCallerId)
+        IO.File.WriteAllBytes(RecDir & sFile & ".WAV", New Byte(43) {})
+        Return id
+    End Function
+
+    ''' <summary>The main form, after the sign-in opened the records window.</summary>
+    Public Shared ReadOnly Property Main() As CydeTec.frmClock
+        Get
+            SyncLock s_lock
+                If s_main Is Nothing Then Start()
+                Return s_main
+            End SyncLock
+        End Get
+    End Property
+
+    Private Shared Sub Start()
+        Schema()
+        UserId = 179000 + New Random().Next(999)
+        Exec("DELETE FROM [User] WHERE Id = @p0", UserId)
+        Exec("INSERT INTO [User] (Id, NickName, Password, iLevel) VALUES (@p0, @p1, 'pwD', 2)", UserId, "dialogs" & UserId)
+        Dim ready As New ManualResetEvent(False)
+        Dim sError As String = Nothing
+        Dim t As New Thread(
+            Sub()
+                Try
+                    Dim h As New CydeTec.clsHighlevel()
+                    h.Main(Conn, "", UserId, "pwD")
+                    Dim until As Date = Now.AddSeconds(30)
+                    While Now < until AndAlso Not (CydeTec.EnumMdl.g_main IsNot Nothing AndAlso CydeTec.EnumMdl.g_main.m_mdi IsNot Nothing AndAlso CydeTec.EnumMdl.g_main.m_mdi.Visible)
+                        Application.DoEvents()
+                        Thread.Sleep(20)
+                    End While
+                    s_main = CydeTec.EnumMdl.g_main
+                Catch ex As Exception
+                    sError = ex.ToString
+                End Try
+                ready.Set()
+                If s_main IsNot Nothing Then Application.Run()
+            End Sub)
+        t.IsBackground = True
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        ready.WaitOne(60000)
+        If s_main Is Nothing Then Throw New InvalidOperationException("the main window did not open: " & sError)
+    End Sub
+
+    Public Shared Function OnUi(Of T)(ByVal f As Func(Of T)) As T
+        Return CType(Main.Invoke(f), T)
+    End Function
+
+    Public Shared Sub OnUi(ByVal a As Action)
+        Main.Invoke(a)
+    End Sub
+
+    ''' <summary>Waits (off the UI thread) until the condition, checked on the UI thread, holds.</summary>
+    Public Shared Function WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal iSeconds As Integer = 20) As Boolean
+        Dim until As Date = Now.AddSeconds(iSeconds)
+        While Now < until
+            If OnUi(cond) Then Return True
+            Thread.Sleep(100)
+        End While
+        Return False
+    End Function
+End Class

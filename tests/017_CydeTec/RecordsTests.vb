@@ -1,0 +1,115 @@
+Imports Xunit
+
+''' <summary>The records list of the main window on calls put into the database.</summary>
+Public Class RecordsTests
+
+    ''' <summary>The list loads from the database (the tables the program creates at start) and pages.</summary>
+    <Fact>
+    Public Sub RecordsList_ShowsTheCallsAndPages()
+        MainWindow.Run(
+            Sub(main)
+                Dim tag As String = "9" & New Random().Next(100000, 999999)
+                Dim ids As List(Of String) = MainWindow.PutCalls("OfflineCallInfo", tag, 3)
+                Dim mdi As CydeTec.mdiRecordsList = main.m_mdi
+                MainWindow.Reload(main, ids(0))
+                Dim r As CydeTec.frmRecords = mdi.Records
+                Dim i As Integer = MainWindow.IndexOf(r.m_ar, ids(0))
+                Assert.Equal(tag & "0", r.dgv.Rows(i).Cells("colCallNumbers").Value.ToString)
+                Assert.True(r.dgv.RowCount >= 3)
+                ' pages of two calls: the second page starts with the third call
+                r.s_Vch.m_iCount = 2
+                mdi.RefreshRecords(0)
+                Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso r.m_ar IsNot Nothing AndAlso r.m_ar.Length = 2))
+                Assert.Equal(0, MainWindow.IndexOf(r.m_ar, ids(0)))
+                mdi.tsbtnDown.PerformClick()
+                Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso r.s_Vch.m_iStart = 2 AndAlso MainWindow.IndexOf(r.m_ar, ids(0)) < 0))
+                Assert.Equal(0, MainWindow.IndexOf(r.m_ar, ids(2)))
+                mdi.tsbtnUp.PerformClick()
+                Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso MainWindow.IndexOf(r.m_ar, ids(0)) = 0))
+            End Sub)
+    End Sub
+
+    ''' <summary>The simple search of the search bar finds a call by its number.</summary>
+    <Fact>
+    Public Sub SimpleSearch_FindsTheCallByNumber()
+        MainWindow.Run(
+            Sub(main)
+                Dim tag As String = "8" & New Random().Next(100000, 999999)
+                Dim ids As List(Of String) = MainWindow.PutCalls("OfflineCallInfo", tag, 2)
+                Dim mdi As CydeTec.mdiRecordsList = main.m_mdi
+                mdi.tstxt.Text = tag & "1"
+                mdi.btnSearch.PerformClick()
+                Dim r As CydeTec.frmRecords = mdi.Records
+                Assert.True(MainWindow.WaitFor(Function() Not r.bwSearch.IsBusy AndAlso r.m_arSearch IsNot Nothing AndAlso r.m_arSearch.Length = 1))
+                Assert.Equal(ids(1), r.m_arSearch(0)("CallId").ToString, StringComparer.OrdinalIgnoreCase)
+                Assert.Same(r.tbSearchResult, r.tcMain.SelectedTab)
+            End Sub)
+    End Sub
+
+    ''' <summary>Lock, then delete both calls: the locked one stays, the other is deleted; unlock.</summary>
+    <Fact>
+    Public Sub Lock_KeepsTheCallFromDelete()
+        MainWindow.Run(
+            Sub(main)
+                Dim tag As String = "7" & New Random().Next(100000, 999999)
+                Dim ids As List(Of String) = MainWindow.PutCalls("OfflineCallInfo", tag, 2)
+                Dim mdi As CydeTec.mdiRecordsList = main.m_mdi
+                MainWindow.Reload(main, ids(0))
+                Dim r As CydeTec.frmRecords = mdi.Records
+                MainWindow.SelectCalls(r.dgv, r.m_ar, ids(0))
+                mdi.LockToolStripMenuItem.PerformClick()
+                Assert.Equal(1, CInt(MainWindow.Scalar("SELECT PlayLock FROM OfflineCallInfo WHERE CallID = @p0", ids(0))))
+                MainWindow.SelectCalls(r.dgv, r.m_ar, ids(0), ids(1))
+                mdi.DeleteToolStripMenuItem.PerformClick()
+                Assert.Equal(0, CInt(MainWindow.Scalar("SELECT IsDeleted FROM OfflineCallInfo WHERE CallID = @p0", ids(0))))
+                Assert.Equal(1, CInt(MainWindow.Scalar("SELECT IsDeleted FROM OfflineCallInfo WHERE CallID = @p0", ids(1))))
+                Assert.True(MainWindow.IndexOf(r.m_ar, ids(1)) < 0)
+                Assert.True(MainWindow.IndexOf(r.m_ar, ids(0)) >= 0)
+                MainWindow.SelectCalls(r.dgv, r.m_ar, ids(0))
+                mdi.UnLockToolStripMenuItem.PerformClick()
+                Assert.Equal(0, CInt(MainWindow.Scalar("SELECT PlayLock FROM OfflineCallInfo WHERE CallID = @p0", ids(0))))
+            End Sub)
+    End Sub
+
+    ''' <summary>Add to cartable files the call in the cartable checked in 020's dialog.</summary>
+    <Fact>
+    Public Sub AddToCartable_FilesTheCallInTheChosenCartable()
+        Dim tag As String = "6" & New Random().Next(100000, 999999)
+        MainWindow.Exec("INSERT INTO SecurityCartable (CartableName, CartableColor, Editable) VALUES (@p0, 'Red', 1)", "K" & tag)
+        Dim iCartable As Integer = CInt(MainWindow.Scalar("SELECT ID FROM SecurityCartable WHERE CartableName = @p0", "K" & tag))
+        MainWindow.Run(
+            Sub(main)
+                Dim ids As List(Of String) = MainWindow.PutCalls("OfflineCallInfo", tag, 1)
+                MainWindow.Reload(main, ids(0))
+                Dim r As CydeTec.frmRecords = main.m_mdi.Records
+                MainWindow.SelectCalls(r.dgv, r.m_ar, ids(0))
+                r.AddToCartableToolStripMenuItem.PerformClick()
+                Assert.Equal("|" & iCartable & "|", MainWindow.Scalar("SELECT SecurityCartablId FROM OfflineCallInfo WHERE CallID = @p0", ids(0)).ToString)
+            End Sub,
+            Function(f)
+                Dim d As CydeTec.frmFAddToCartable = TryCast(f, CydeTec.frmFAddToCartable)
+                If d Is Nothing Then Return False
+                For Each row As DataGridViewRow In d.UcCartables1.dgv.Rows
+                    If CStr(row.Cells(0).Value) = iCartable.ToString OrElse CStr(row.Tag) = iCartable.ToString Then row.Cells(1).Value = True
+                Next
+                d.btnOk.PerformClick()
+                Return True
+            End Function)
+    End Sub
+
+    ''' <summary>Play hands the call's file to the player and logs the play in tblPlayLog.</summary>
+    <Fact>
+    Public Sub Play_PlaysTheFileAndLogsIt()
+        MainWindow.Run(
+            Sub(main)
+                Dim tag As String = "5" & New Random().Next(100000, 999999)
+                Dim ids As List(Of String) = MainWindow.PutCalls("OfflineCallInfo", tag, 1)
+                MainWindow.Reload(main, ids(0))
+                Dim r As CydeTec.frmRecords = main.m_mdi.Records
+                MainWindow.SelectCalls(r.dgv, r.m_ar, ids(0))
+                r.tsmiWPlay.PerformClick()
+                Assert.EndsWith("call0.WAV", main.m_mdi.m_MediaPlayer.CurrentFile)
+                Assert.Equal(1, CInt(MainWindow.Scalar("SELECT COUNT(*) FROM tblPlayLog WHERE CallID = @p0", ids(0))))
+            End Sub)
+    End Sub
+End Class

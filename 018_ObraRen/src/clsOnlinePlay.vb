@@ -47,6 +47,7 @@ Public Class clsOnlinePlay
         m_bActive = True
         Try
             m_Player.playbackBuffer.SetCurrentPosition(1)
+            m_Player.iStart = 0
             ' Zeroing nRead makes tr_Play wait for fresh data again before it plays.
             m_client.nRead = 0
         Catch ex As Exception
@@ -124,8 +125,7 @@ Public Class clsOnlinePlay
 
 
         m_Player.Play()
-        ' The player takes its start segment with each Add (j), so it restarts at 0 here.
-        j = 0
+        m_Player.iStart = 0
 
 
         bArrive = False

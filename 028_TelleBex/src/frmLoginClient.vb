@@ -243,9 +243,10 @@ Public Class frmLoginClient
             Dim entry As MethodInfo = Nothing
             For Each t As Type In asm.GetExportedTypes
                 If t.IsAbstract OrElse t.IsInterface Then Continue For
-                Dim m As MethodInfo = t.GetMethod("Main", BindingFlags.Public Or BindingFlags.Instance)
-                If m Is Nothing OrElse (m.GetParameters.Length <> 4 AndAlso m.GetParameters.Length <> 3) Then Continue For
-                If entry Is Nothing OrElse t.Name = "clsHighlevel" Then entry = m
+                For Each m As MethodInfo In t.GetMethods(BindingFlags.Public Or BindingFlags.Instance)
+                    If m.Name <> "Main" OrElse (m.GetParameters.Length <> 4 AndAlso m.GetParameters.Length <> 3) Then Continue For
+                    If entry Is Nothing OrElse t.Name = "clsHighlevel" Then entry = m
+                Next
             Next
             If entry Is Nothing Then Throw New MissingMethodException(IO.Path.GetFileName(sDll), "Main")
             Dim args As Object()

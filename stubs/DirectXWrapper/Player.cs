@@ -11,6 +11,8 @@ namespace DirectXWrapper
         private int _writePos;
         public object playbackBuffer { get { return _buffer; } }
         public bool IsDisposed { get; private set; }
+        /// <summary>The segment the caller restarts from; the stand-in buffer keeps no segments of its own.</summary>
+        public int iStart;
 
         public Player(int bitsPerSample, int channels, int sampleRate, IntPtr owner)
         {

@@ -11,6 +11,7 @@ Imports Xunit
 ''' them out again.
 ''' </summary>
 Public Class SearchTests
+    Implements IDisposable
     Private Shared ReadOnly Conn As String = If(Environment.GetEnvironmentVariable("NORVIVEX_TEST_CONNECTION"),
         "Data Source=127.0.0.1,1433;Initial Catalog=NorvivexCo;User ID=sa;Password=" &
         If(Environment.GetEnvironmentVariable("NORVIVEX_SQL_PASSWORD"), "NorvivexSa2026"))
@@ -49,7 +50,7 @@ Public Class SearchTests
     End Sub
 
     ''' <summary>A user, and a recorder server with one card and one channel whose calls the lists join.</summary>
-    Private Sub Setup()
+    Public Sub New()
         Dim b As New SqlConnectionStringBuilder(Conn) With {.InitialCatalog = "master"}
         Using m As New SqlConnection(b.ConnectionString)
             m.Open()
@@ -73,7 +74,7 @@ Public Class SearchTests
         End Using
     End Sub
 
-    Private Sub Cleanup()
+    Public Sub Dispose() Implements IDisposable.Dispose
         Using c As New SqlConnection(Conn)
             c.Open()
             Exec(c, "DELETE FROM OfflineCallInfo WHERE RecordServerID = @p0", m_serverId)
@@ -113,7 +114,6 @@ Public Class SearchTests
 #Region "Program"
     ''' <summary>Starts the program for the test user, runs the steps on its window thread, and closes it.</summary>
     Private Sub InProgram(ByVal steps As Action(Of CydeTec.mdiRecordsList))
-        Setup()
         Dim sError As String = Nothing
         Dim t As New Thread(
             Sub()
@@ -137,7 +137,6 @@ Public Class SearchTests
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
         Dim bEnded As Boolean = t.Join(90000)
-        Cleanup()
         Assert.True(bEnded, "the program did not end (a message box may be waiting)")
         Assert.Null(sError)
     End Sub

@@ -647,13 +647,13 @@ ENDT:
         Return (True)
     End Function
     ''' <summary>
-    ''' The file name is the text after the last "\". For example, "\\REC1\D$\Rec\a.wav" maps to the
+    ''' The file name is the text after the last "\" (or "/"). For example, "\\REC1\D$\Rec\a.wav" maps to the
     ''' archive path &amp; "InValidRecords\a.wav". Same-named files overwrite each other, because
     ''' CopyFile overwrites.
     ''' </summary>
     Private Function GetInvalidRecordsPath(ByVal strVasPath As String) As String
         Dim myPath As String = strVasPath
-        Dim arrPath() As String = myPath.Split("\")
+        Dim arrPath() As String = myPath.Split("\"c, "/"c)
         Dim dummy As String = arrPath(arrPath.Length - 1)
         Try
             If Not My.Computer.FileSystem.DirectoryExists(GVal.g_SettingMng.GetArchivePath & "InValidRecords\") Then

@@ -48,6 +48,8 @@ namespace SqlServerStandIn
                 if (x.K == TK.Str)
                 {
                     if (prev != null && prev.Is("LIKE") && x.T.Contains("[")) { emit(LikePattern(x.T), true); continue; }
+                    // a uniqueidentifier written '{guid}' is stored and compared without its braces
+                    if (GuidInBraces.IsMatch(x.T)) { emit(TSql.Lit(x.T.Substring(1, 36)), true); continue; }
                     emit(TSql.Lit(x.T), true);
                     continue;
                 }
@@ -335,6 +337,7 @@ namespace SqlServerStandIn
             return r;
         }
 
+        private static readonly System.Text.RegularExpressions.Regex GuidInBraces = new System.Text.RegularExpressions.Regex(@"^\{[0-9A-Fa-f]{8}(-[0-9A-Fa-f]{4}){3}-[0-9A-Fa-f]{12}\}$");
         private static readonly HashSet<string> MariaReserved = new HashSet<string>(StringComparer.OrdinalIgnoreCase) { "LOCK", "RANGE", "RANK", "ROWS", "CONDITION", "INTERVAL", "LOCALTIME", "SIGNAL", "USAGE", "ACCESSIBLE" };
         private static readonly HashSet<string> Keywords = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
         { "NULL", "NOT", "AS", "ON", "ADD", "COLUMN", "TABLE", "DEFAULT", "CONSTRAINT", "PRIMARY", "KEY", "SELECT", "FROM", "WHERE", "AND", "OR", "SET", "INTO", "VALUES", "JOIN", "INNER", "LEFT", "RIGHT", "OUTER", "ORDER", "GROUP", "BY", "HAVING", "UNION", "ALL", "WITH", "IDENTITY", "ALTER", "MODIFY", "UNIQUE", "REFERENCES", "CHECK", "FOREIGN", "DESC", "ASC", "TOP", "DISTINCT", "CASE", "WHEN", "THEN", "ELSE", "END", "IS", "IN", "LIKE", "BETWEEN", "EXISTS", "CROSS", "FULL", "WITH", "NOLOCK", "OUTPUT", "EXEC" };

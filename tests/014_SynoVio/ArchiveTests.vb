@@ -54,6 +54,10 @@ Public Class SynoVioRun
     Public Sub Dispose() Implements IDisposable.Dispose
         [Stop](m_service)
         Scalar("UPDATE OfflineGeneralSetting SET ModeUse = 0 WHERE ID = 1")
+        Try
+            Directory.Delete(Path.GetDirectoryName(RecorderDir), True)
+        Catch ex As IOException
+        End Try
     End Sub
 End Class
 

@@ -138,7 +138,7 @@ Public Class SearchTests
         t.Start()
         Dim bEnded As Boolean = t.Join(90000)
         Assert.True(bEnded, "the program did not end (a message box may be waiting)")
-        Assert.Null(sError)
+        Assert.True(sError Is Nothing, sError)
     End Sub
 
     Private Shared Sub WaitFor(ByVal cond As Func(Of Boolean))
@@ -168,15 +168,21 @@ Public Class SearchTests
 
     ''' <summary>Opens the advanced search from the records window's button.</summary>
     Private Shared Function OpenSearch(ByVal mdi As CydeTec.mdiRecordsList) As CydeTec.frmSearch
-        F(Of Button)(mdi, "btnAdvSearch").PerformClick()
+        UserClick(F(Of Button)(mdi, "btnAdvSearch"))
         Dim s As CydeTec.frmSearch = mdi.AdvancedSearchForm
         WaitFor(Function() s.Visible)
         Assert.True(s.Visible, "the advanced search did not open")
         Return s
     End Function
 
+    Private Shared Sub ShowPage(ByVal s As CydeTec.frmSearch, ByVal sPage As String)
+        F(Of TabControl)(s, "tbSearch").SelectedTab = F(Of TabPage)(s, sPage)
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>Sets the Gregorian page: the date range, outgoing calls only and the number.</summary>
     Private Shared Sub FillGregorian(ByVal s As CydeTec.frmSearch, ByVal sNumber As String)
+        ShowPage(s, "tbGR")
         F(Of RadioButton)(s, "rbGG").Checked = True
         F(Of DateTimePicker)(s, "dGGDFrom").Value = New Date(2031, 1, 1)
         F(Of DateTimePicker)(s, "dGGDTo").Value = New Date(2031, 1, 31)
@@ -189,6 +195,7 @@ Public Class SearchTests
     Private Shared Function SearchResult(ByVal mdi As CydeTec.mdiRecordsList) As List(Of String)
         Dim r As CydeTec.frmRecords = mdi.Records
         WaitFor(Function() r.m_arSearch IsNot Nothing AndAlso Not F(Of System.ComponentModel.BackgroundWorker)(r, "bwSearch").IsBusy)
+        Console.WriteLine("WHERE: " & mdi.AdvancedSearchForm.sQuery & " busy=" & F(Of System.ComponentModel.BackgroundWorker)(r, "bwSearch").IsBusy & " tssPicSearch=" & mdi.tssPicSearch.Visible & " " & Now)
         Assert.NotNull(r.m_arSearch)
         Assert.Same(F(Of TabPage)(r, "tbSearchResult"), F(Of TabControl)(r, "tcMain").SelectedTab)
         Dim dgv As DataGridView = F(Of DataGridView)(r, "dgvSearch")
@@ -251,6 +258,7 @@ Public Class SearchTests
         InProgram(
             Sub(mdi)
                 Dim s As CydeTec.frmSearch = OpenSearch(mdi)
+                ShowPage(s, "tbGCC")
                 Dim dFrom As DateTimePicker = F(Of DateTimePicker)(s, "dCCGDFrom")
                 Dim dTo As DateTimePicker = F(Of DateTimePicker)(s, "dCCGDTo")
                 dFrom.Value = New Date(2031, 1, 1) : dFrom.Checked = True
@@ -275,6 +283,7 @@ Public Class SearchTests
         InProgram(
             Sub(mdi)
                 Dim s As CydeTec.frmSearch = OpenSearch(mdi)
+                ShowPage(s, "tbGR")
                 Dim chkAll As CheckBox = F(Of CheckBox)(s, "chkGAll")
                 UserClick(chkAll)
                 Assert.False(F(Of CheckBox)(s, "chkGInComming").Checked Or F(Of CheckBox)(s, "chkGOutComming").Checked Or F(Of CheckBox)(s, "chkGMissed").Checked)

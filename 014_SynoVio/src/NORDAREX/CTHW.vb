@@ -228,7 +228,7 @@ Public Class CTHW
     ''' Returns the last path segment up to its first dot, so C:\x\a.b.wav gives a.
     ''' </summary>
     Private Function GetFileName(ByVal ld As String) As String
-        Dim s() As String = ld.Split("\")
+        Dim s() As String = ld.Split("\"c, "/"c)
         Dim s1() As String = s(s.Length - 1).Split(".")
         Return s1(0)
     End Function

@@ -123,6 +123,7 @@ Public Class SearchTests
                     WaitFor(Function() CydeTec.EnumMdl.g_main IsNot Nothing AndAlso CydeTec.EnumMdl.g_main.m_mdi IsNot Nothing AndAlso CydeTec.EnumMdl.g_main.m_mdi.Visible)
                     Dim main As CydeTec.frmClock = CydeTec.EnumMdl.g_main
                     Try
+                        F(Of System.ComponentModel.BackgroundWorker)(main.m_mdi.Records, "bwSearch").WorkerReportsProgress = True 'TEMP
                         steps(main.m_mdi)
                     Finally
                         main.m_mdi.AdvancedSearchForm.Dispose()

@@ -620,6 +620,12 @@ Public Class clsCreateTables
         Catch ex As Exception
 
         End Try
+        Try
+            cmd.CommandText = "ALTER TABLE OfflineCallInfo Add IsFax [int] NULL "
+            cmd.ExecuteNonQuery()
+        Catch ex As Exception
+
+        End Try
     End Sub
     Private Sub Offlinechannels()
         Try

@@ -88,7 +88,12 @@ Public Class ChannelViewTests
             f.btnShowSignal_Click(btn, EventArgs.Empty)
             Assert.True(f.SignalForm.Visible, "signal form shown")
             Assert.Contains(ch, f.chShowSignalingmgr)
-            Assert.True(WaitFor(Function() ch.ChannelClient.m_arS(0) = 1000S), "samples read: " & ch.ChannelClient.m_arS(0) & " port " & ch.ChannelClient.port & " " & ch.ChannelClient.m_sServer)
+            ' the channel's reader fills the samples on its own thread
+            Dim t0 = Now
+            Do Until ch.ChannelClient.m_arS(0) = 1000S OrElse (Now - t0).TotalSeconds > 15
+                Threading.Thread.Sleep(50)
+            Loop
+            Assert.Equal(1000S, ch.ChannelClient.m_arS(0))
             Assert.Equal(-1000S, ch.ChannelClient.m_arS(1))
 
             f.SignalForm.Close()

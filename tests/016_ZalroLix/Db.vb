@@ -43,9 +43,17 @@ Public Module Db
         Return CInt(Exec("SELECT MAX(CardID) FROM OfflineCard WHERE RecordServerID = @p0", serverId))
     End Function
 
+    Private ReadOnly m_rnd As New Random
+
+    ''' <summary>A channel row with an id under 10000 (the program takes ids above 10000 for its
+    ''' signalling-channel rows), whatever ids the shared database has handed out.</summary>
     Public Function AddChannel(ByVal serverId As Integer, ByVal cardId As Integer, ByVal num As Integer, ByVal name As String) As Integer
-        Exec("INSERT INTO OfflineChannel (RecordServerID, CardID, ChannelNum, Name, FaxDetection, FaxDecoding, OutputFileType, MdcDetection, SilenceDetection, DeleteStars) VALUES (@p0, @p1, @p2, @p3, 0, 0, 2, 0, 0, 0)", serverId, cardId, num, name)
-        Return CInt(Exec("SELECT MAX(ChannelID) FROM OfflineChannel WHERE CardID = @p0", cardId))
+        Dim id As Integer = m_rnd.Next(2000, 9000)
+        Do While CInt(Exec("SELECT COUNT(*) FROM OfflineChannel WHERE ChannelID = @p0", id)) > 0
+            id += 1
+        Loop
+        Exec("INSERT INTO OfflineChannel (ChannelID, RecordServerID, CardID, ChannelNum, Name, FaxDetection, FaxDecoding, OutputFileType, MdcDetection, SilenceDetection, DeleteStars) VALUES (@p0, @p1, @p2, @p3, @p4, 0, 0, 2, 0, 0, 0)", id, serverId, cardId, num, name)
+        Return id
     End Function
 
     Public Sub DeleteRecorder(ByVal serverId As Integer)

@@ -61,44 +61,53 @@ Public Class DialogsTests
         Return n
     End Function
 
-    Private Shared Function NewCallCenterMessage() As CydeTec.TCallCenterMessage
+    ''' <summary>
+    ''' Opens the mapper for a call-center call at sTime on the test day, as the records window does
+    ''' for a call-center row, and waits for its search; returns the mapper's title.
+    ''' </summary>
+    Private Shared Function Map(ByVal sTime As String) As String
         Dim m As New CydeTec.TCallCenterMessage
-        m.m_sStartDate = "2020/06/10" : m.m_sStartTime = "10:30:00" : m.m_iDuration = 60
+        m.m_sStartDate = "2020/06/10" : m.m_sStartTime = sTime : m.m_iDuration = 60
         m.m_iDirection = 0 : m.m_bIsNotanswered = False
         m.m_sCallNumber = "" : m.m_sCid = "" : m.m_sCo = "" : m.m_sExt = "201"
-        Return m
+        TestApp.OnUi(Sub()
+                         Mdi.MapperForm.Text = ""
+                         Mdi.MapperForm.Init(m, False)
+                         Mdi.MapperForm.Show()
+                     End Sub)
+        Assert.True(TestApp.WaitFor(Function() Mdi.MapperForm.Text.StartsWith("Find (")), "the mapper's search did not end")
+        Return TestApp.OnUi(Function() Mdi.MapperForm.Text)
     End Function
 
     ''' <summary>
     ''' The mapper finds the recording of a call-center call: the clock offset stored in
-    ''' tblCZ_CCTimeShift (2 minutes) sets the window, so a recording 3.5 minutes after the
-    ''' call-center start is left out while one a minute after is found. Playing the found
-    ''' recording from the mapper writes the play to tblPlayLog.
+    ''' tblCZ_CCTimeShift (2 minutes) sets the window, so a recording 2.5 minutes after the
+    ''' call-center start is left out while one a minute after is found (without the stored offset,
+    ''' the 3-minute default would take both).
     ''' </summary>
     <Fact>
-    Public Sub Mapper_ShiftsTheCallCenterTimeAndPlayingTheMatchLogsIt()
-        Dim main As CydeTec.frmClock = TestApp.Main
+    Public Sub Mapper_AppliesTheStoredTimeShiftToTheCallCenterCall()
         TestApp.Exec("INSERT INTO tblCZ_CCTimeShift (chCCTime, chTVSTime) VALUES ('10:00:00', '10:02:00')")
-        Dim sNear As String = TestApp.AddRecording(103100, 60, "5550001")
+        TestApp.AddRecording(103100, 60, "5550001")
         TestApp.AddRecording(103230, 60, "5550002")
-        TestApp.OnUi(Sub()
-                         Mdi.MapperForm.Init(NewCallCenterMessage(), False)
-                         Mdi.MapperForm.Show()
-                     End Sub)
-        Assert.True(TestApp.WaitFor(Function() Mdi.MapperForm.Text.StartsWith("Find (")), "the mapper's search did not end")
-        Assert.Equal("Find (1) Results", TestApp.OnUi(Function() Mdi.MapperForm.Text))
+        Assert.Equal("Find (1) Results", Map("10:30:00"))
+        TestApp.OnUi(Sub() Mdi.MapperForm.Hide())
+    End Sub
 
+    ''' <summary>Playing the recording the mapper found writes the play to tblPlayLog.</summary>
+    <Fact>
+    Public Sub Mapper_PlayingTheFoundRecordingLogsThePlay()
+        TestApp.Exec("INSERT INTO tblCZ_CCTimeShift (chCCTime, chTVSTime) VALUES ('10:00:00', '10:02:00')")
+        Dim sId As String = TestApp.AddRecording(120030, 60, "5550004")
+        Assert.Equal("Find (1) Results", Map("12:00:00"))
         TestApp.OnUi(Sub()
                          Dim dgv As DataGridView = CType(Member(Mdi.MapperForm, "dgv"), DataGridView)
                          dgv.Rows(0).Selected = True
-                         Console.WriteLine("DIAG sel=" & dgv.SelectedRows.Count & " path=" & CStr(dgv.Rows(0).Cells("colPath").Value) & " id=" & CStr(dgv.Rows(0).Cells("colCallId").Value))
-                         Dim sp As String = Mdi.MapperForm.GetRealPath()
-                         Console.WriteLine("DIAG real=" & sp & " check=" & Mdi.Records.CheckFile(sp))
                          CType(Member(Mdi.MapperForm, "tsmiWPlay"), ToolStripMenuItem).PerformClick()
+                         Mdi.MapperForm.Hide()
                      End Sub)
         Assert.Equal(1, CInt(TestApp.Scalar("SELECT count(*) FROM tblPlayLog WHERE CallId = @p0 AND iUserId = @p1 AND iType = @p2",
-                                            sNear, TestApp.UserId, CInt(CydeTec.EnumMdl.enmCallInfoActionType.Play))))
-        TestApp.OnUi(Sub() Mdi.MapperForm.Hide())
+                                            sId, TestApp.UserId, CInt(CydeTec.EnumMdl.enmCallInfoActionType.Play))))
     End Sub
 
     ''' <summary>

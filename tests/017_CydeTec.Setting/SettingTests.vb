@@ -13,6 +13,11 @@ Public Class SettingTests
         Return TA.Member(Of T)(f, sName)
     End Function
 
+    ''' <summary>Shows a tab of the form as a user does before using its controls.</summary>
+    Private Shared Sub ShowTab(ByVal f As CydeTec.frmSetting, ByVal sTab As String)
+        Ctl(Of TabControl)(f, "tcMainSetting").SelectedTab = Ctl(Of TabPage)(f, sTab)
+    End Sub
+
     Private Shared Sub CloseForm(ByVal f As CydeTec.frmSetting)
         TA.OnUi(Sub() If Not f.IsDisposed Then f.Close())
     End Sub
@@ -43,10 +48,14 @@ Public Class SettingTests
     <Fact>
     Public Sub NewUser_WithChosenRights_SignsInWithThem()
         Dim sName As String = "NEWU" & New Random().Next(99999)
+            IO.File.AppendAllText("/tmp/steps.txt", "step 1" & vbLf)
         Dim f As CydeTec.frmSetting = TA.OpenSettings()
+            IO.File.AppendAllText("/tmp/steps.txt", "step 2" & vbLf)
         Dim main2 As CydeTec.frmClock = Nothing
+            IO.File.AppendAllText("/tmp/steps.txt", "step 3" & vbLf)
         Try
             TA.OnUi(Sub()
+                        ShowTab(f, "tpSecurity")
                         Ctl(Of Button)(f, "btnNewUser").PerformClick()
                         Ctl(Of TextBox)(f, "txtUserName").Text = sName
                         Ctl(Of TextBox)(f, "txtUserPass").Text = "secret17"
@@ -89,6 +98,7 @@ Public Class SettingTests
         Try
             Dim nBefore As Integer = CInt(TA.Scalar("SELECT COUNT(*) FROM [User]"))
             Dim bEnabled As Boolean = TA.OnUi(Function()
+                                                  ShowTab(f, "tpSecurity")
                                                   Ctl(Of Button)(f, "btnNewUser").PerformClick()
                                                   Ctl(Of TextBox)(f, "txtUserName").Text = "   "
                                                   Ctl(Of TextBox)(f, "txtUserPass").Text = "x"
@@ -180,6 +190,7 @@ Public Class SettingTests
         Dim iMin As Integer = 10 + New Random().Next(50)
         Try
             TA.OnUi(Sub()
+                        ShowTab(f, "tpArchiveSettingQuasanor")
                         Ctl(Of NumericUpDown)(f, "nudDeleteMinCall").Value = iMin
                         Ctl(Of NumericUpDown)(f, "nudMaxDayCount").Value = iMin + 1
                         Ctl(Of Button)(f, "btnArchiveSave").PerformClick()
@@ -200,8 +211,7 @@ Public Class SettingTests
         Dim f As CydeTec.frmSetting = TA.OpenSettings()
         Try
             TA.OnUi(Sub()
-                        Dim tc As TabControl = Ctl(Of TabControl)(f, "tcMainSetting")
-                        tc.SelectedTab = Ctl(Of TabPage)(f, "tpCartables")
+                        ShowTab(f, "tpCartables")
                     End Sub)
             Assert.True(TA.WaitFor(Function() SolsaBex.clsSolsaBex.m_uc IsNot Nothing AndAlso SolsaBex.clsSolsaBex.m_uc.m_UserInfo.iId = TA.AdminId, 10))
         Finally

@@ -66,6 +66,11 @@ Public NotInheritable Class TestApp
         If CInt(Scalar("SELECT COUNT(*) FROM OfflineGeneralSetting")) = 0 Then
             Exec("INSERT INTO OfflineGeneralSetting (Version, ModeUse, ArchivePath, bCD, ArchiveSize, LogFileOption, WithAccess, WithPlayer, CodeMp3, LanguageSelection, DeleteMinCall, HasLog, BackUpTime, MaxSqlRow) VALUES (1, 2, 'D:\Arc', 0, 100, 3, 1, 0, 1, 1, 5, 1, 0, 5000)")
         End If
+        ' The column the records window's fax list reads (017's clsCreateTables adds it the same way).
+        Try
+            Exec("ALTER TABLE OfflineCallInfo Add IsFax [int] NULL")
+        Catch ex As SqlException
+        End Try
         CreateIfMissing("CallCenterGeneralSetting", "[ID] [int] IDENTITY (1, 1) NOT NULL, [PalseRate] [int] NULL, [TcpServerName] [nvarchar] (50) NULL, [IsActive] [int] NULL, [EnableAutoAdjust] [int] DEFAULT 1 NULL")
         If CInt(Scalar("SELECT COUNT(*) FROM CallCenterGeneralSetting")) = 0 Then
             Exec("INSERT INTO CallCenterGeneralSetting (PalseRate, TcpServerName, IsActive, EnableAutoAdjust) VALUES (0, '127.0.0.1', 1, 1)")

@@ -116,10 +116,14 @@ Public Class MainWindow
                     tm.Start()
                     Dim h As New CydeTec.clsHighlevel()
                     h.Main(Conn, "", id, "pw")
+                    Debug("main returned")
                     If Not WaitFor(Function() CydeTec.EnumMdl.g_main IsNot Nothing AndAlso CydeTec.EnumMdl.g_main.m_mdi IsNot Nothing AndAlso CydeTec.EnumMdl.g_main.m_mdi.Visible) Then Throw New Exception("the records window did not open")
                     Dim main As CydeTec.frmClock = CydeTec.EnumMdl.g_main
+                    Debug("window open")
                     WaitFor(Function() Not main.m_mdi.Records.bwRefresh.IsBusy)
+                    Debug("list loaded")
                     job(main)
+                    Debug("job done")
                     tm.Stop()
                     main.m_mdi.Dispose()
                     main.Close()
@@ -139,12 +143,18 @@ Public Class MainWindow
     Private Shared Sub AnswerDialogs(ByVal answer As Func(Of Form, Boolean))
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
             If Not f.Modal Then Continue For
+            If Environment.GetEnvironmentVariable("CYDETEC_TEST_DEBUG") IsNot Nothing Then Console.WriteLine("dialog: " & f.GetType.FullName & " " & f.Text)
             If answer IsNot Nothing AndAlso answer(f) Then Continue For
             If f.GetType.Name.Contains("MessageBox") Then
-                LastMessage = String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text))
+                LastMessage = String.Join(" ", f.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) CStr(fi.GetValue(f))))
+                If Environment.GetEnvironmentVariable("CYDETEC_TEST_DEBUG") IsNot Nothing Then Console.WriteLine("message: " & LastMessage)
                 f.DialogResult = DialogResult.Yes
             End If
         Next
+    End Sub
+
+    Public Shared Sub Debug(ByVal s As String)
+        If Environment.GetEnvironmentVariable("CYDETEC_TEST_DEBUG") IsNot Nothing Then Console.WriteLine(Now.ToString("HH:mm:ss.fff") & " " & s)
     End Sub
 
     ''' <summary>The text of the last message box answered.</summary>

@@ -137,6 +137,9 @@ Partial Public Class frm_TF_GeneralSetting
             Dim rowView = TryCast(dataGridView1.Rows(rowIndex).DataBoundItem, DataRowView)
             ' Exit Sub inside Try still runs Finally, so the wait cursor is always reset.
             If rowView Is Nothing Then Exit Sub
+            ' The grid's edit stays pending in the row view until the row is left; ending it here
+            ' makes the edited value the row's current one, so the row counts as changed.
+            rowView.EndEdit()
 
             Dim dataRow As DataRow = rowView.Row
             ' Ending an edit on a row with no pending change skips the database round trip.

@@ -36,11 +36,10 @@ Partial Public Class frmRecords
     End Sub
 
     Private Sub bwFax_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bwFax.ProgressChanged
-        If g_main.m_mdi IsNot Nothing Then g_main.m_mdi.tsslblFaxWait.Visible = True
+        If g_main.m_mdi IsNot Nothing Then g_main.m_mdi.tsslblFax.Text = "..." 
     End Sub
 
     Private Sub bwFax_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwFax.RunWorkerCompleted
-        If g_main.m_mdi IsNot Nothing Then g_main.m_mdi.tsslblFaxWait.Visible = False
         If e.Error IsNot Nothing Then
             ShowError(e.Error.Message, "Refresh fax", enmLogState.Mediume)
             Return
@@ -48,6 +47,7 @@ Partial Public Class frmRecords
         m_dtbFax = CType(e.Result, DataTable)
         m_arFax = m_dtbFax.Select()
         If dgvFax.RowCount > m_arFax.Length Then dgvFax.RowCount = m_arFax.Length
+        If g_main.m_mdi IsNot Nothing Then g_main.m_mdi.tsslblFax.Text = m_arFax.Length.ToString
         RaiseEvent OnFaxCountChanged(m_arFax.Length, m_arFax.Length)
         dgvFax.Refresh()
     End Sub
@@ -117,11 +117,10 @@ Partial Public Class frmRecords
     End Sub
 
     Private Sub bwSearch_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bwSearch.ProgressChanged
-        If g_main.m_mdi IsNot Nothing Then g_main.m_mdi.tssPicSearch.Visible = True
+        If g_main.m_mdi IsNot Nothing Then g_main.m_mdi.tsslblSearch.Text = "..." 
     End Sub
 
     Private Sub bwSearch_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwSearch.RunWorkerCompleted
-        If g_main.m_mdi IsNot Nothing Then g_main.m_mdi.tssPicSearch.Visible = False
         If e.Error IsNot Nothing Then
             ShowError(e.Error.Message, "Search", enmLogState.Mediume)
             Return

@@ -11,6 +11,8 @@ Partial Public Class frmSetting
     ''' <summary>The user shown in the rights controls; Nothing while a new user is entered.</summary>
     Private m_SelectedUser As TUserInfo
     Private m_bUserChanged As Boolean
+    ''' <summary>The sub users (USERPARENT children) of the shown user as read.</summary>
+    Private ReadOnly m_SubUsersShown As New HashSet(Of String)
     Private m_bShowingUser As Boolean
     ''' <summary>The rights taken by Copy Accesses (check box name -> state, then the grids).</summary>
     Private Shared m_CopiedChecks As Dictionary(Of String, Boolean)
@@ -169,12 +171,12 @@ Partial Public Class frmSetting
     Private Sub ShowSubUsers(ByVal sId As String)
         Dim tb As New DataTable
         Call New clsUsers().ChildUsers(tb, CInt(sId))
+        m_SubUsersShown.Clear()
+        For Each r As DataRow In tb.Rows
+            m_SubUsersShown.Add(r("Id").ToString)
+        Next
         For Each n As TreeNode In lvSubUser.Nodes
-            Dim b As Boolean = False
-            For Each r As DataRow In tb.Rows
-                If r("Id").ToString = CStr(n.Tag) Then b = True
-            Next
-            n.Checked = b
+            n.Checked = m_SubUsersShown.Contains(CStr(n.Tag))
         Next
     End Sub
 
@@ -209,6 +211,7 @@ Partial Public Class frmSetting
             txtUserPass.Text = ""
             lblUserLastUpdate.Text = ""
             ShowRights(New TUserInfo)
+            m_SubUsersShown.Clear()
             For Each n As TreeNode In lvSubUser.Nodes
                 n.Checked = False
             Next
@@ -312,18 +315,10 @@ Partial Public Class frmSetting
         sc.Save("CARTABLS", 4, sId, CartableAccessText())
         Dim sChannels As String = ChannelAccessText()
         If sChannels.Length > 0 Then sc.Save("CHANNELS", 4, sId, sChannels)
-        ' Sub users: a checked user gets this one as its parent; an unchecked one whose parent it was is released (level 1).
+        ' Sub users: a newly checked user gets this one as its parent; an unchecked one whose parent it was is released (level 1).
         For Each n As TreeNode In lvSubUser.Nodes
-            If CStr(n.Tag) = sId Then Continue For
-            If n.Checked Then
-                sc.Save("USERPARENT", 0, CStr(n.Tag), "", 0, "TelsacontactManager", CInt(sId))
-            Else
-                Dim tb As New DataTable
-                Call New clsUsers().ChildUsers(tb, CInt(sId))
-                For Each r As DataRow In tb.Rows
-                    If r("Id").ToString = CStr(n.Tag) Then sc.Save("USERPARENT", 1, CStr(n.Tag), "", 0, "TelsacontactManager", CInt(sId))
-                Next
-            End If
+            If CStr(n.Tag) = sId OrElse n.Checked = m_SubUsersShown.Contains(CStr(n.Tag)) Then Continue For
+            sc.Save("USERPARENT", IIf(n.Checked, 0, 1), CStr(n.Tag), "", 0, "TelsacontactManager", CInt(sId))
         Next
         sc.close()
     End Sub

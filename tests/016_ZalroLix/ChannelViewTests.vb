@@ -105,7 +105,7 @@ Public Class ChannelViewTests
         l.Stop()
     End Sub
 
-    <Fact(Skip:="018's frmDC draws on 16bpp bitmaps, which GDI+ here can't draw on: its Load fails (see the report)")>
+    <Fact>
     Public Sub DcViewTakesTheChannelAndItsCardsSignallingChannel()
         Using f = LoadMain()
             Dim ch = SelectChannel(f)

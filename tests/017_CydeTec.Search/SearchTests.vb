@@ -178,7 +178,6 @@ Public Class SearchTests
 
     Private Shared Sub ShowPage(ByVal s As CydeTec.frmSearch, ByVal sPage As String)
         F(Of TabControl)(s, "tbSearch").SelectedTab = F(Of TabPage)(s, sPage)
-        Application.DoEvents()
     End Sub
 
     ''' <summary>Sets the Gregorian page: the date range, outgoing calls only and the number.</summary>

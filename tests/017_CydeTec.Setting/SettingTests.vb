@@ -83,6 +83,9 @@ Public Class SettingTests
             Assert.False(u.bAccessToOnlinePlay)
             Assert.False(u.bAccessToRFax)
             Assert.False(u.bAccessToLogFile)
+        Catch ex As Exception
+            IO.File.AppendAllText("/tmp/steps.txt", "EX " & ex.ToString & vbLf)
+            Throw
         Finally
             TA.CloseMain(main2)
             CloseForm(f)

@@ -143,7 +143,14 @@ Public NotInheritable Class TestApp
     End Function
 
     Public Shared Sub OnUi(ByVal a As Action)
-        Main.Invoke(a)
+        Main.Invoke(Sub()
+                        Try
+                            a()
+                        Catch ex As Exception
+                            IO.File.AppendAllText("/tmp/steps.txt", ex.ToString & vbLf)
+                            Throw
+                        End Try
+                    End Sub)
     End Sub
 
     ''' <summary>Waits (off the UI thread) until the condition, checked on the UI thread, holds.</summary>

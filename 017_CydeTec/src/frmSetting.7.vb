@@ -28,6 +28,7 @@ Partial Public Class frmSetting
                 cmbArchiveServerName, lblDelMinCallSec, lblArchiveNote, tbMp3Quality, Label1, Label3}
             If c IsNot Nothing AndAlso c.Parent Is Nothing Then tpArchiveSettingQuasanor.Controls.Add(c)
         Next
+        btnArchiveSave.Visible = True
         ShowSettingValues(g_main.Setting)
         ChangeUI()
         InitPhysicalLayer()

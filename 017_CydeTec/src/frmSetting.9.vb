@@ -88,6 +88,7 @@ Partial Public Class frmSetting
         If m_bFilling Then Return
         m_bArchiveChanged = True
         m_bRestartOfflineProcees = True
+        btnArchiveSave.Enabled = True
         SettingChanged(sender, e)
     End Sub
 
@@ -179,6 +180,7 @@ Partial Public Class frmSetting
         If sErr.Length = 0 Then
             sLastArchivePath = txtArchivePath.Text.Trim
             m_bArchiveChanged = False
+            btnArchiveSave.Enabled = False
         End If
         Return sErr.Trim
     End Function

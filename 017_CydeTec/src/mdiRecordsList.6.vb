@@ -16,7 +16,7 @@ Partial Public Class mdiRecordsList
                 m_Records = New frmRecords
                 m_Records.MdiParent = Me
                 m_Records.FormBorderStyle = Windows.Forms.FormBorderStyle.None
-                m_Records.Dock = DockStyle.Fill
+                m_Records.WindowState = FormWindowState.Maximized
                 m_Records.Show()
             End If
             Return m_Records

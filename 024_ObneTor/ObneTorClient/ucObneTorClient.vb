@@ -6,7 +6,8 @@ Imports System.Threading
 ''' The centralizer client control: keeps a connection to 024 ObneTor's console (TCP 2022) on the
 ''' machine ServerName names, logs in as 024's clsClient asks (user name and password prompts),
 ''' sends its callers' commands, answers their questions (ServersStatus, CardsList, OnlineInfo, ...)
-''' from the matching answer lines, and raises OnEvent for every "**" event line 024 relays.
+''' from the matching answer lines, and raises OnEvent for every "**" event line 024 relays and
+''' (ServerStatus) for a recorder's card list that no question waits for.
 ''' Events are raised on the thread of prt (or of the control) when it has a window handle.
 ''' </summary>
 <System.ComponentModel.DesignerCategory("UserControl")>
@@ -307,6 +308,11 @@ Public Class ucObneTorClient
                     End If
                 Next
             End SyncLock
+            ' A recorder's card list that no question waits for (016 sends "SRV:Cards?" on its own, 024 polls
+            ' "Cards?" and hands the answer to every client) is that recorder's status: its cards, one a line.
+            If Not bAnswered AndAlso sServer <> clsProtocol.cArchiveServer AndAlso s.Contains("CARDS:") Then
+                RaiseEventOn(New clsProtocol.clsEvent With {.Type = EventType.ServerStatus, .Server = sServer, .Info = s, .AdditionalInfo = s})
+            End If
             Message(If(UCase(s).Contains("UNKNOWN"), enmMsgType.ServerErroMsg, enmMsgType.SuccessMsg), sServer & "=>" & s)
             If m_state = ConnectionStateType.Authentication AndAlso m_nWelcome > 0 Then LoggedIn()
         Else

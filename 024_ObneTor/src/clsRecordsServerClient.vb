@@ -458,7 +458,7 @@ Public Class clsRecordsServerClient
             End If
 
         Else
-            si.GivMsg(Me.Server(True) & "=>", "", s)
+            si.GivMsg(Me.Server(True) & "=>", "", s & ".")
         End If
 
     End Sub

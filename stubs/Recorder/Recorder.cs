@@ -3,13 +3,15 @@
 // clients use (024 clsRecordsServerClient, 016/018 through 024): welcome, user name and password prompts (login
 // Norvivex / Norvivex, three tries), "id#COMMAND" (2001) or "id:COMMAND" (2020) answered as "id#answer." with a
 // small model of cards and channels (save flag, save mode), and "**" event lines that a test or the command line
-// asks for (a call: CID / Cid with the caller's number), so that a call can be made to happen.
+// asks for (a call: caller id, ring, off hook and start of saving, then on hook and end of saving), so that a call
+// can be made to happen.
 // ALLCHANNELSSTATUS(c)?, CARDINFO, ONLINEINFO (their later lines), VOXSENSIVITY, SLIENCETIMEOUT and SETTING answer
 // as 016's card view, card info, channel view, VOX settings and recorder settings read them.
 // Each message ends with CR LF and then ".": the recorder clients split on "." and read a message from its first character.
 //
 //   mono RecorderStandIn.exe [--ports 2001,2020] [--cards 2] [--channels 4] [--announce]
-//   then type on stdin:  CALL <card> <channel> <number>    (a caller-id event to every logged-in client)
+//   then type on stdin:  CALL <card> <channel> <number> [seconds]   (a call's events to every logged-in client;
+//                                                                    on hook after seconds, 10 by default)
 //                        EVENT <raw event text>             (sent as "**<text>.")
 //                        QUIT
 // --announce sends "NORVINIA(NorvivexHW):<MACHINE>." on UDP 2001 every 5 s, as a recorder announces itself.
@@ -92,15 +94,35 @@ namespace RecorderStandIn
             lock (m_sessions) foreach (var s in m_sessions.Where(x => x.LoggedIn && !x.Closed)) s.Send("**" + text + "\r\n.");
         }
 
-        /// <summary>A caller-id event for a call on card/channel from number, in each session's protocol.</summary>
-        public void Call(int card, int channel, string number)
+        /// <summary>
+        /// A call on card/channel from number, as the recorder reports one in each session's protocol: the caller id
+        /// (DTMF, before the ring), the ring, off hook and, in HOOK save mode, the start of saving; after holdMs on hook
+        /// and the end of saving. NORDAREX: "EVENT|time|card|channel|data|"; TVS: "card|channel|Event|type|time|data|".
+        /// </summary>
+        public void Call(int card, int channel, string number, int holdMs = 10000)
+        {
+            bool hook = Valid(card, channel) && m_saveMode[card, channel] == "HOOK";
+            CallEvent(card, channel, "CID", "Cid", "DTMF", number);
+            CallEvent(card, channel, "RING", "Ring", "1", "1");
+            CallEvent(card, channel, "OFFHOOK", "OffHook", "", "");
+            if (hook) { m_saving[card, channel] = true; CallEvent(card, channel, "STARTSAVE", "StartSave", "BYHOOK", "BYHOOK"); }
+            new Thread(() =>
+            {
+                Thread.Sleep(holdMs);
+                CallEvent(card, channel, "ONHOOK", "OnHook", "", "");
+                if (hook) { m_saving[card, channel] = false; CallEvent(card, channel, "STOPSAVE", "StopSave", "BYHOOK", "BYHOOK"); }
+            }) { IsBackground = true }.Start();
+        }
+
+        /// <summary>One event of a call; TVS carries a number only in its last field (024 looks it up), the rest in its type field.</summary>
+        void CallEvent(int card, int channel, string name, string tvsName, string tvsType, string data)
         {
             string now = DateTime.Now.ToString("yyyyMMddHHmmss");
             lock (m_sessions)
                 foreach (var s in m_sessions.Where(x => x.LoggedIn && !x.Closed))
                     s.Send(s.Nordarex
-                        ? "**CID|" + now + "|" + card + "|" + channel + "|" + number + "|" + "\r\n."
-                        : "**" + card + "|" + channel + "|Cid|DTMF|" + now + "|" + number + "|" + "\r\n.");
+                        ? "**" + name + "|" + now + "|" + card + "|" + channel + "|" + data + "|" + "\r\n."
+                        : "**" + card + "|" + channel + "|" + tvsName + "|" + tvsType + "|" + now + "|" + (name == "CID" ? data : "") + "|" + "\r\n.");
         }
 
         bool Valid(int c, int ch) => c >= 0 && c < Cards && ch >= 0 && ch < Channels;
@@ -118,7 +140,8 @@ namespace RecorderStandIn
             {
                 case "CARDS":
                 case "CARDSLIST":
-                    return "CARDS:" + Cards + string.Concat(Enumerable.Range(0, Cards).Select(i => "\rCard " + i + ", Usb Index " + i + ", Channels " + Channels));
+                    // a card a line: "Card n, Usb Index i, Channels c, model, DataChannel=c" (016 reads the first and fifth fields)
+                    return "CARDS:" + Cards + string.Concat(Enumerable.Range(0, Cards).Select(i => "\rCard " + i + ", Usb Index " + i + ", Channels " + Channels + ", NORDAREX-E1, DataChannel=" + Channels));
                 case "CARDINFO":
                     // then the card's details, a line each, in the order 016's card info reads them
                     return c >= 0 && c < Cards ? "CARDINFO(" + c + "):Card " + c + ", Usb Index " + c + ", Channels " + Channels
@@ -281,7 +304,7 @@ namespace RecorderStandIn
             }
             var r = new Recorder(cards, channels);
             r.Start(ports);
-            Console.WriteLine("Recorder stand-in on " + string.Join(",", ports) + ". Commands: CALL <card> <channel> <number> | EVENT <text> | QUIT");
+            Console.WriteLine("Recorder stand-in on " + string.Join(",", ports) + ". Commands: CALL <card> <channel> <number> [seconds] | EVENT <text> | QUIT");
             if (announce)
                 new Thread(() =>
                 {
@@ -300,7 +323,9 @@ namespace RecorderStandIn
                 if (p.Length == 0) continue;
                 switch (p[0].ToUpperInvariant())
                 {
-                    case "CALL" when p.Length >= 4: r.Call(int.Parse(p[1]), int.Parse(p[2]), p[3]); break;
+                    case "CALL" when p.Length >= 4:
+                        var n = p[3].Split(new[] { ' ' }, StringSplitOptions.RemoveEmptyEntries);
+                        r.Call(int.Parse(p[1]), int.Parse(p[2]), n[0], n.Length > 1 ? (int)(double.Parse(n[1]) * 1000) : 10000); break;
                     case "EVENT" when p.Length >= 2: r.SendEvent(line.Trim().Substring(6)); break;
                     case "QUIT": r.Stop(); return 0;
                     default: Console.WriteLine("?"); break;

@@ -155,6 +155,21 @@ Public NotInheritable Class TestApp
         If s_main Is Nothing Then Throw New InvalidOperationException("the main window did not open: " & sError)
     End Sub
 
+    Public Shared Sub Shutdown()
+        SyncLock s_lock
+            If s_main Is Nothing Then Return
+            Try
+                s_main.Invoke(New Action(Sub()
+                                             s_main.m_mdi.Dispose()
+                                             s_main.Close()
+                                             Application.ExitThread()
+                                         End Sub))
+            Catch ex As Exception
+            End Try
+            s_main = Nothing
+        End SyncLock
+    End Sub
+
     Public Shared Function OnUi(Of T)(ByVal f As Func(Of T)) As T
         Return CType(Main.Invoke(f), T)
     End Function
@@ -172,4 +187,17 @@ Public NotInheritable Class TestApp
         End While
         Return False
     End Function
+End Class
+
+''' <summary>Closes the main client after the last test of the collection, as the user would.</summary>
+Public Class MainClient
+    Implements IDisposable
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TestApp.Shutdown()
+    End Sub
+End Class
+
+<Xunit.CollectionDefinition("CydeTec main client")>
+Public Class MainClientCollection
+    Implements Xunit.ICollectionFixture(Of MainClient)
 End Class

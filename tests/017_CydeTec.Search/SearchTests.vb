@@ -142,12 +142,21 @@ Public Class SearchTests
         Assert.True(sError Is Nothing, sError)
     End Sub
 
+    ''' <summary>Runs the window thread's message loop, as the program's own loop does, until cond holds or 20 s pass.</summary>
     Private Shared Sub WaitFor(ByVal cond As Func(Of Boolean))
+        If cond() Then Return
         Dim until As Date = Now.AddSeconds(20)
-        While Now < until AndAlso Not cond()
-            Application.DoEvents()
-            Thread.Sleep(20)
-        End While
+        Dim ctx As New ApplicationContext
+        Using tm As New System.Windows.Forms.Timer With {.Interval = 50}
+            AddHandler tm.Tick, Sub()
+                                    If cond() OrElse Now > until Then
+                                        tm.Stop()
+                                        ctx.ExitThread()
+                                    End If
+                                End Sub
+            tm.Start()
+            Application.Run(ctx)
+        End Using
     End Sub
 
     ''' <summary>A Friend control (or other member) of a form of the program.</summary>

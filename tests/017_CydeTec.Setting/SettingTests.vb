@@ -7,6 +7,7 @@ Imports TA = CydeTec.Setting.Tests.TestApp
 ''' The settings form (frmSetting) as the running program opens it from the records window, doing
 ''' its jobs on the SQL Server stand-in and the settings file. Runs under xvfb.
 ''' </summary>
+<Collection("CydeTec settings")>
 Public Class SettingTests
 
     Private Shared Function Ctl(Of T)(ByVal f As CydeTec.frmSetting, ByVal sName As String) As T
@@ -42,17 +43,14 @@ Public Class SettingTests
     End Sub
 
     ''' <summary>
-    ''' A new user with chosen rights (records read and play, settings) is saved from the users tab,
+    ''' A new user with chosen rights (records read and play, settings, all of fax through its All box) is saved from the users tab,
     ''' then signs in through the program's start with those rights and no others.
     ''' </summary>
     <Fact>
     Public Sub NewUser_WithChosenRights_SignsInWithThem()
         Dim sName As String = "NEWU" & New Random().Next(99999)
-            IO.File.AppendAllText("/tmp/steps.txt", "step 1" & vbLf)
         Dim f As CydeTec.frmSetting = TA.OpenSettings()
-            IO.File.AppendAllText("/tmp/steps.txt", "step 2" & vbLf)
         Dim main2 As CydeTec.frmClock = Nothing
-            IO.File.AppendAllText("/tmp/steps.txt", "step 3" & vbLf)
         Try
             TA.OnUi(Sub()
                         ShowTab(f, "tpSecurity")
@@ -62,6 +60,7 @@ Public Class SettingTests
                         TA.Click(Ctl(Of CheckBox)(f, "chkRLRead"))
                         TA.Click(Ctl(Of CheckBox)(f, "chkRLPlay"))
                         TA.Click(Ctl(Of CheckBox)(f, "chkAcSetting"))
+                        TA.Click(Ctl(Of CheckBox)(f, "chkFaxAll"))
                         Ctl(Of Button)(f, "btnSaveUser").PerformClick()
                     End Sub)
             Dim id As Object = TA.Scalar("SELECT Id FROM [User] WHERE NickName = @p0", sName)
@@ -81,11 +80,9 @@ Public Class SettingTests
             Assert.False(u.bAccessToWRecordsList)
             Assert.False(u.bAccessToCreateUser)
             Assert.False(u.bAccessToOnlinePlay)
-            Assert.False(u.bAccessToRFax)
+            Assert.True(u.bAccessToRFax AndAlso u.bAccessToWFax AndAlso u.bAccessToDFax AndAlso u.bAccessToPFax)
+            Assert.False(u.bAccessToRCC)
             Assert.False(u.bAccessToLogFile)
-        Catch ex As Exception
-            IO.File.AppendAllText("/tmp/steps.txt", "EX " & ex.ToString & vbLf)
-            Throw
         Finally
             TA.CloseMain(main2)
             CloseForm(f)
@@ -128,6 +125,7 @@ Public Class SettingTests
                         t.Stop()
                     End Sub)
             Assert.Equal(nBefore, CInt(TA.Scalar("SELECT COUNT(*) FROM [User]")))
+            Assert.NotEqual("", sShown)
         Finally
             CloseForm(f)
         End Try
@@ -168,22 +166,21 @@ Public Class SettingTests
         End Try
     End Sub
 
-    ''' <summary>Cancel drops a change: the settings keep their value and the file is not written.</summary>
+    ''' <summary>Default then Cancel drops the changes: the settings keep their values and the file is not written.</summary>
     <Fact>
-    Public Sub Cancel_DropsTheChanges()
+    Public Sub DefaultThenCancel_DropsTheChanges()
+        Dim sFile As String = Path.Combine(Application.StartupPath, "Config", "CydeTecConfig.xml")
         Dim f As CydeTec.frmSetting = TA.OpenSettings()
+        Dim sBefore As String = File.ReadAllText(sFile)
         Dim iBefore As Integer = TA.OnUi(Function() TA.Main.Setting.iCallCenterShift)
         TA.OnUi(Sub()
                     Ctl(Of Button)(f, "DefaultButton").PerformClick()
                     Ctl(Of NumericUpDown)(f, "ccShift").Value = iBefore + 7
                     Ctl(Of Button)(f, "CancelSetting").PerformClick()
                 End Sub)
+        Assert.True(TA.OnUi(Function() f.IsDisposed OrElse Not f.Visible))
         Assert.Equal(iBefore, TA.OnUi(Function() TA.Main.Setting.iCallCenterShift))
-        Dim s As New CydeTec.clsSettingRecord
-        Using fs As New FileStream(Path.Combine(Application.StartupPath, "Config", "CydeTecConfig.xml"), FileMode.Open, FileAccess.ReadWrite)
-            TA.OnUi(Function() s.GetSetting(fs))
-        End Using
-        Assert.Equal(iBefore, s.iCallCenterShift)
+        Assert.Equal(sBefore, File.ReadAllText(sFile))
     End Sub
 
     ''' <summary>The archive tab's limits are saved in OfflineGeneralSetting.</summary>

@@ -101,10 +101,8 @@ Public NotInheritable Class TestApp
     ''' </summary>
     Public Shared Function StartMain(ByVal iId As Integer, ByVal sPassword As String) As CydeTec.frmClock
         SelveRia.clsSQLConnection.sConnectionString = Conn
-        Dim ready As New ManualResetEvent(False)
-        Dim main As CydeTec.frmClock = Nothing
-        Dim t As New Thread(
-            Sub()
+        Dim start As Func(Of CydeTec.frmClock) =
+            Function()
                 Try
                     CydeTec.EnumMdl.g_main = Nothing
                     Dim h As New CydeTec.clsHighlevel()
@@ -114,9 +112,20 @@ Public NotInheritable Class TestApp
                         Application.DoEvents()
                         Thread.Sleep(20)
                     End While
-                    If CydeTec.EnumMdl.g_main IsNot Nothing AndAlso CydeTec.EnumMdl.g_main.m_mdi IsNot Nothing Then main = CydeTec.EnumMdl.g_main
+                    If CydeTec.EnumMdl.g_main IsNot Nothing AndAlso CydeTec.EnumMdl.g_main.m_mdi IsNot Nothing Then Return CydeTec.EnumMdl.g_main
                 Catch ex As Exception
+                    Console.Error.WriteLine("the program did not start: " & ex.ToString)
                 End Try
+                Return Nothing
+            End Function
+        ' A later start (a restart, another user) runs on the shared program's UI thread: Mono's
+        ' WinForms keeps one X connection, so one UI thread is used.
+        If s_main IsNot Nothing Then Return CType(s_main.Invoke(start), CydeTec.frmClock)
+        Dim ready As New ManualResetEvent(False)
+        Dim main As CydeTec.frmClock = Nothing
+        Dim t As New Thread(
+            Sub()
+                main = start()
                 ready.Set()
                 If main IsNot Nothing Then Application.Run()
             End Sub)
@@ -133,9 +142,24 @@ Public NotInheritable Class TestApp
         m.Invoke(Sub()
                      m.m_mdi.Dispose()
                      m.Close()
-                     Application.ExitThread()
+                     If s_main IsNot Nothing Then CydeTec.EnumMdl.g_main = s_main
                  End Sub)
-        If s_main IsNot Nothing Then CydeTec.EnumMdl.g_main = s_main
+    End Sub
+
+    ''' <summary>Closes the shared program at the end of the run, so the process ends cleanly.</summary>
+    Public Shared Sub Shutdown()
+        If s_main Is Nothing Then Return
+        Try
+            s_main.Invoke(Sub()
+                              For Each o As Form In Application.OpenForms.Cast(Of Form).ToList
+                                  If o IsNot s_main Then o.Dispose()
+                              Next
+                              s_main.Close()
+                              Application.ExitThread()
+                          End Sub)
+        Catch ex As Exception
+        End Try
+        s_main = Nothing
     End Sub
 
     Public Shared Function OnUi(Of T)(ByVal f As Func(Of T)) As T
@@ -143,14 +167,7 @@ Public NotInheritable Class TestApp
     End Function
 
     Public Shared Sub OnUi(ByVal a As Action)
-        Main.Invoke(Sub()
-                        Try
-                            a()
-                        Catch ex As Exception
-                            IO.File.AppendAllText("/tmp/steps.txt", ex.ToString & vbLf)
-                            Throw
-                        End Try
-                    End Sub)
+        Main.Invoke(a)
     End Sub
 
     ''' <summary>Waits (off the UI thread) until the condition, checked on the UI thread, holds.</summary>
@@ -190,4 +207,17 @@ Public NotInheritable Class TestApp
                     Member(Of TreeView)(f, "tvUser").Nodes.Count > 0 AndAlso Not Member(Of ComponentModel.BackgroundWorker)(f, "bw").IsBusy)
         Return f
     End Function
+End Class
+
+''' <summary>The shared program, closed after the last test of the collection.</summary>
+Public NotInheritable Class AppFixture
+    Implements IDisposable
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TestApp.Shutdown()
+    End Sub
+End Class
+
+<Xunit.CollectionDefinition("CydeTec settings")>
+Public NotInheritable Class SettingsCollection
+    Implements Xunit.ICollectionFixture(Of AppFixture)
 End Class

@@ -107,7 +107,6 @@ Public Class RecordsTests
                 MainWindow.Reload(main, ids(0))
                 Dim r As CydeTec.frmRecords = main.m_mdi.Records
                 MainWindow.SelectCalls(r.dgv, r.m_ar, ids(0))
-                If Environment.GetEnvironmentVariable("CYDETEC_TEST_DEBUG") IsNot Nothing Then Console.WriteLine("path: [" & r.m_ar(MainWindow.IndexOf(r.m_ar, ids(0)))("Path").ToString & "] sel " & r.dgv.SelectedRows.Count & " cell [" & CStr(r.dgv.SelectedRows(0).Cells("colPath").Value) & "]")
                 r.tsmiWPlay.PerformClick()
                 Assert.EndsWith("call0.WAV", main.m_mdi.m_MediaPlayer.CurrentFile)
                 Assert.Equal(1, CInt(MainWindow.Scalar("SELECT COUNT(*) FROM tblPlayLog WHERE CallID = @p0", ids(0))))

@@ -89,6 +89,27 @@ Public Class ClientTests
         End Using
     End Sub
 
+    ''' <summary>016's live channel states: the card list it asks for comes back as the recorder's status, and a
+    ''' call's hook (save mode HOOK) starts and stops the channel's recording.</summary>
+    <Fact>
+    Public Sub CardListAndACallReachTheControlAsTheStatusAndRecordEvents()
+        Dim seen As New Seen
+        Using uc = Connect(seen)
+            uc.SendCommand(Centralizer.Server & ":Cards?" & vbLf & vbCr)
+            Assert.True(WaitFor(Function() FindEvent(seen, EventType.ServerStatus, -1, -1) IsNot Nothing, 20), "no status event for the card list")
+            Dim e = FindEvent(seen, EventType.ServerStatus, -1, -1)
+            Assert.Equal(Centralizer.Server, CStr(e(1)))
+            Assert.Contains("Card 1, Usb Index 1, Channels 4, NORDAREX-E1, DataChannel=4", CStr(e(4)))
+            m_fx.Recorder.Call(1, 1, "5550101", 300)
+            Assert.True(WaitFor(Function() FindEvent(seen, EventType.RecordStopped, 1, 1) IsNot Nothing, 20), "the call's hook did not stop the recording")
+            Dim types As List(Of EventType)
+            SyncLock seen
+                types = seen.Events.Where(Function(x) CShort(x(2)) = 1 AndAlso CShort(x(3)) = 1).Select(Function(x) CType(x(0), EventType)).ToList()
+            End SyncLock
+            Assert.Equal({EventType.CID, EventType.RING, EventType.OffHook, EventType.RecordStarted, EventType.OnHook, EventType.RecordStopped}, types.ToArray())
+        End Using
+    End Sub
+
     <Fact>
     Public Sub SentCommandReachesTheRecorder()
         Dim seen As New Seen

@@ -30,7 +30,7 @@ Partial Public Class frmRecords
 
     Private Sub bwFax_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwFax.DoWork
         Dim dt As New DataTable
-        bwFax.ReportProgress(0)
+        If bwFax.WorkerReportsProgress Then bwFax.ReportProgress(0)
         m_vcFax.All(dt)
         e.Result = dt
     End Sub
@@ -94,7 +94,7 @@ Partial Public Class frmRecords
 
     ''' <summary>The records search: e.Argument is the condition on the call table (alias i).</summary>
     Private Sub bwSearch_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwSearch.DoWork
-        bwSearch.ReportProgress(0)
+        If bwSearch.WorkerReportsProgress Then bwSearch.ReportProgress(0)
         Dim sWhere As String = CStr(e.Argument)
         Dim iStart As Integer = s_Vch.m_iStart
         Dim s As String

@@ -72,6 +72,11 @@ Partial Public Class frmSetting
             ccShift.Value = Math.Max(ccShift.Minimum, Math.Min(ccShift.Maximum, s.iCallCenterShift))
             opacityTrackBar.Value = Math.Max(opacityTrackBar.Minimum, Math.Min(opacityTrackBar.Maximum, s.iOpacity \ 5))
             nudNotSaveAlarm.Value = Math.Max(nudNotSaveAlarm.Minimum, Math.Min(nudNotSaveAlarm.Maximum, s.iAlaramHour))
+            chBoxShowPopupWindow.Checked = s.bEnableIconWindows
+            rbtnPopUpWindowByCallCenter.Checked = s.bCGFPBX
+            rbtnPopUpWindowByNorvivex.Checked = Not s.bCGFPBX
+            rbtnPopUpWindowByCallCenter.Enabled = s.bEnableIconWindows
+            rbtnPopUpWindowByNorvivex.Enabled = s.bEnableIconWindows
             ShowCCShiftExample()
         Finally
             m_bFilling = False
@@ -104,6 +109,8 @@ Partial Public Class frmSetting
         s.iCallCenterShift = CInt(ccShift.Value)
         s.iOpacity = opacityTrackBar.Value * 5
         s.iAlaramHour = CInt(nudNotSaveAlarm.Value)
+        s.bEnableIconWindows = chBoxShowPopupWindow.Checked
+        s.bCGFPBX = rbtnPopUpWindowByCallCenter.Checked
         SetAutoRun(chkAutoRun.Checked)
         Dim bOk As Boolean = s.SaveSetting(Nothing, True)
         If iOldLanguage <> s.iLanguage Then ChangeUI()
@@ -255,12 +262,10 @@ Partial Public Class frmSetting
     Private Sub chBoxShowPopupWindow_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chBoxShowPopupWindow.CheckedChanged
         rbtnPopUpWindowByCallCenter.Enabled = chBoxShowPopupWindow.Checked
         rbtnPopUpWindowByNorvivex.Enabled = chBoxShowPopupWindow.Checked
-        g_main.Setting.bEnableIconWindows = chBoxShowPopupWindow.Checked
         SettingChanged(sender, e)
     End Sub
 
     Private Sub rbtnPopUpWindowByTelsa_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbtnPopUpWindowByNorvivex.CheckedChanged
-        g_main.Setting.bCGFPBX = Not rbtnPopUpWindowByNorvivex.Checked
         SettingChanged(sender, e)
     End Sub
 

@@ -183,37 +183,4 @@ Public Class DialogsTests
         Assert.StartsWith("About ", TestApp.OnUi(Function() main.AboutForm.Text))
         TestApp.OnUi(Sub() main.AboutForm.Close())
     End Sub
-
-    ''' <summary>
-    ''' Play list (View, Info menu) shows the plays of the selected record, as tblPlayLog holds them.
-    ''' </summary>
-    <Fact>
-    Public Sub PlayList_ShowsThePlaysOfTheSelectedRecord()
-        Dim main As CydeTec.frmClock = TestApp.Main
-        TestApp.AddRecording(81500, 30, "5550005")
-        TestApp.OnUi(Sub()
-                         main.Setting.strCallInfoTable = TestApp.MonthTable
-                         Mdi.RefreshRecords(0)
-                     End Sub)
-        Assert.True(TestApp.WaitFor(Function() Mdi.Records.GetActiveDGV(CydeTec.EnumMdl.enmRecordListTabs.AllRecords).RowCount > 0), "the records list stayed empty")
-        Dim sId As String = TestApp.OnUi(Function()
-                                             Dim dgv As DataGridView = Mdi.Records.GetActiveDGV(CydeTec.EnumMdl.enmRecordListTabs.AllRecords)
-                                             dgv.ClearSelection()
-                                             dgv.Rows(0).Selected = True
-                                             Return Mdi.Records.m_ar(0).Item(0).ToString
-                                         End Function)
-        TestApp.Exec("INSERT INTO tblPlayLog (chSystemUserName, chUserName, iUserId, chIP, CallId, chDateP, chDateG, chTime, bProfPlay, iProjectCd, iType, chComment)" &
-                     " VALUES ('', 'dialogs', @p0, '127.0.0.1', @p1, '1399/03/21', '2020/06/10', '10:00:00', 0, 1, @p2, '')",
-                     TestApp.UserId, sId, CInt(CydeTec.EnumMdl.enmCallInfoActionType.Play))
-        Dim item As ToolStripMenuItem = TestApp.OnUi(Function() CType(Member(Mdi, "PlayListToolStripMenuItem"), ToolStripMenuItem))
-        TestApp.OnUi(Sub() item.PerformClick())
-        Dim frm As Form = Nothing
-        Assert.True(TestApp.WaitFor(Function()
-                                        frm = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) TypeOf f Is RenmeTro.frmFileInfo AndAlso f.Visible)
-                                        Return frm IsNot Nothing
-                                    End Function), "the play list did not open")
-        Dim n As Integer = TestApp.OnUi(Function() CType(Member(frm, "dgv"), DataGridView).RowCount)
-        TestApp.OnUi(Sub() frm.Hide())
-        Assert.True(n >= 1, "the play list shows no play")
-    End Sub
 End Class

@@ -33,6 +33,15 @@ Public Class frmFAddToCartable
 
     Private Sub frmFAddToCartable_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         Try
+            ' The cartables are read through the signed-in user's security manager of 020.
+            If SolsaBex.clsSolsaBex.m_uc Is Nothing Then
+                SelveRia.clsSQLConnection.sConnectionString = gConnectionString.g_strConnectionString
+                SelveRia.clsSQLConnection.iUserId = g_main.m_SimpleSecurityManager.m_UserInfo.iId
+                SolsaBex.clsSolsaBex.m_uc = New SelveRia.clsSecurityManager
+                SolsaBex.clsSolsaBex.m_uc.m_UserInfo = New SelveRia.TUserInfo
+                SolsaBex.clsSolsaBex.m_uc.m_UserInfo.iId = g_main.m_SimpleSecurityManager.m_UserInfo.iId
+                SolsaBex.clsSolsaBex.m_uc.GetUserAccesses(SolsaBex.clsSolsaBex.m_uc.m_UserInfo.iId.ToString, SolsaBex.clsSolsaBex.m_uc.m_UserInfo)
+            End If
             UcCartables1.InitCartable()
         Catch ex As Exception
             ShowError(ex.Message, "Add to cartable", enmLogState.Mediume)

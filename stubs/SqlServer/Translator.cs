@@ -687,6 +687,8 @@ namespace SqlServerStandIn
             // function call whose name is string-like, or a parenthesized group starting with a string
             if (str[s]) return true;
             if (res[s] == "(" && s + 1 <= e && str[s + 1]) return true;
+            // CASE ... END whose branches are strings
+            if (string.Equals(res[s], "CASE", StringComparison.OrdinalIgnoreCase)) for (int i = s; i <= e; i++) if (str[i]) return true;
             return false;
         }
 

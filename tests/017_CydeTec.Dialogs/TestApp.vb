@@ -97,8 +97,9 @@ Public NotInheritable Class TestApp
         Exec("DELETE FROM OfflinePath WHERE TF_Id = @p0", LocationId)
         Exec("INSERT INTO OfflinePath (TF_Id, Path, Type) VALUES (@p0, @p1, 0)", LocationId, RecDir)
         ' The archive server name that GetRealPath reads (a local one keeps paths as they are).
-        Exec("DELETE FROM TF_GeneralSetting WHERE TFPointer = '5c8c059c-b815-4c0b-9fc2-8f2d67289dbb'")
-        Exec("INSERT INTO TF_GeneralSetting (TF_Id, TFPointer, intValue, strValue, Sequence) VALUES (@p0, '5c8c059c-b815-4c0b-9fc2-8f2d67289dbb', 0, 'LOCALHOST', 1)", Guid.NewGuid.ToString)
+        If CInt(Scalar("SELECT count(*) FROM TF_GeneralSetting WHERE TFPointer = '5c8c059c-b815-4c0b-9fc2-8f2d67289dbb' AND [Sequence] = 1")) = 0 Then
+            Exec("INSERT INTO TF_GeneralSetting (TF_Id, TFPointer, intValue, strValue, Sequence) VALUES (@p0, '5c8c059c-b815-4c0b-9fc2-8f2d67289dbb', 0, 'LOCALHOST', 1)", Guid.NewGuid.ToString)
+        End If
         IO.Directory.CreateDirectory(RecDir)
     End Sub
 

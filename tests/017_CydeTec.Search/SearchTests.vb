@@ -22,6 +22,8 @@ Public Class SearchTests
     Private m_cardId As Integer
     Private m_channelId As Integer
     Private ReadOnly m_location As Guid = Guid.NewGuid
+    Private Shared ReadOnly s_work As New System.Collections.Concurrent.BlockingCollection(Of Action)
+    Private Shared s_ui As Thread
 
 #Region "Database"
     Private Shared Sub Exec(ByVal c As SqlConnection, ByVal sql As String, ByVal ParamArray p() As Object)
@@ -115,7 +117,8 @@ Public Class SearchTests
     ''' <summary>Starts the program for the test user, runs the steps on its window thread, and closes it.</summary>
     Private Sub InProgram(ByVal steps As Action(Of CydeTec.mdiRecordsList))
         Dim sError As String = Nothing
-        Dim t As New Thread(
+        Dim bEnded As New ManualResetEvent(False)
+        s_work.Add(
             Sub()
                 Try
                     Dim h As New CydeTec.clsHighlevel()
@@ -132,13 +135,25 @@ Public Class SearchTests
                     End Try
                 Catch ex As Exception
                     sError = ex.ToString
+                Finally
+                    bEnded.Set()
                 End Try
             End Sub)
-        t.IsBackground = True
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        Dim bEnded As Boolean = t.Join(90000)
-        Assert.True(bEnded, "the program did not end (a message box may be waiting)")
+        If s_ui Is Nothing Then
+            ' One window thread for all the tests: Mono's forms keep the first window thread's
+            ' synchronization context, so the workers of later threads would never complete.
+            s_ui = New Thread(
+                Sub()
+                    For Each a As Action In s_work.GetConsumingEnumerable()
+                        a()
+                    Next
+                End Sub)
+            s_ui.IsBackground = True
+            s_ui.SetApartmentState(ApartmentState.STA)
+            s_ui.Start()
+        End If
+        Dim bDone As Boolean = bEnded.WaitOne(90000)
+        Assert.True(bDone, "the program did not end (a message box may be waiting)")
         Assert.True(sError Is Nothing, sError)
     End Sub
 
@@ -146,15 +161,31 @@ Public Class SearchTests
     Private Shared Sub WaitFor(ByVal cond As Func(Of Boolean))
         If cond() Then Return
         Dim until As Date = Now.AddSeconds(20)
+        Dim main As CydeTec.frmClock = CydeTec.EnumMdl.g_main
+        Dim target As Control = If(main Is Nothing, Nothing, If(CType(main.m_mdi, Control), main))
+        If target Is Nothing OrElse Not target.IsHandleCreated Then
+            While Now < until AndAlso Not cond()
+                Application.DoEvents()
+                Thread.Sleep(20)
+            End While
+            Return
+        End If
+        ' The check runs on the window thread, asked for every 50 ms from the thread pool.
         Dim ctx As New ApplicationContext
-        Using tm As New System.Windows.Forms.Timer With {.Interval = 50}
-            AddHandler tm.Tick, Sub()
-                                    If cond() OrElse Now > until Then
-                                        tm.Stop()
-                                        ctx.ExitThread()
-                                    End If
-                                End Sub
-            tm.Start()
+        Dim bDone As Boolean = False
+        Using tm As New System.Threading.Timer(
+            Sub(o)
+                Try
+                    target.BeginInvoke(New MethodInvoker(
+                        Sub()
+                            If Not bDone AndAlso (cond() OrElse Now > until) Then
+                                bDone = True
+                                ctx.ExitThread()
+                            End If
+                        End Sub))
+                Catch ex As Exception
+                End Try
+            End Sub, Nothing, 50, 50)
             Application.Run(ctx)
         End Using
     End Sub
@@ -204,7 +235,6 @@ Public Class SearchTests
     Private Shared Function SearchResult(ByVal mdi As CydeTec.mdiRecordsList) As List(Of String)
         Dim r As CydeTec.frmRecords = mdi.Records
         WaitFor(Function() r.m_arSearch IsNot Nothing AndAlso Not F(Of System.ComponentModel.BackgroundWorker)(r, "bwSearch").IsBusy)
-        Console.WriteLine("WHERE: " & mdi.AdvancedSearchForm.sQuery & " busy=" & F(Of System.ComponentModel.BackgroundWorker)(r, "bwSearch").IsBusy & " tssPicSearch=" & mdi.tssPicSearch.Visible & " " & Now)
         Assert.NotNull(r.m_arSearch)
         Assert.Same(F(Of TabPage)(r, "tbSearchResult"), F(Of TabControl)(r, "tcMain").SelectedTab)
         Dim dgv As DataGridView = F(Of DataGridView)(r, "dgvSearch")
@@ -324,6 +354,7 @@ Public Class SearchTests
                 Dim server As TreeNode = tv.Nodes.Cast(Of TreeNode).FirstOrDefault(Function(n) n.Text = "SRCH" & m_tag)
                 Assert.NotNull(server)
                 Assert.Equal("Line" & m_tag, server.Nodes(0).Nodes(0).Text)
+                ShowPage(s, "tbGR")
                 F(Of Button)(s, "btnGRefresh").PerformClick()
                 Dim cmb As ComboBox = F(Of ComboBox)(s, "cmbGCchName")
                 WaitFor(Function() cmb.Items.Contains("Co" & m_tag))

@@ -8,7 +8,7 @@ Imports System.Threading
 Public Class MainWindow
     Public Shared ReadOnly Conn As String = If(Environment.GetEnvironmentVariable("NORVIVEX_TEST_CONNECTION"),
         "Data Source=127.0.0.1,1433;Initial Catalog=NorvivexCo;User ID=sa;Password=" &
-        If(Environment.GetEnvironmentVariable("NORVIVEX_SQL_PASSWORD"), "NorvivexSa2026"))
+        If(Environment.GetEnvironmentVariable("NORVIVEX_SQL_PASSWORD"), "NorvivexSa2026")) & ";Pooling=false"
 
     Public Shared Sub Exec(ByVal sql As String, ByVal ParamArray p() As Object)
         Using c As New SqlConnection(Conn)
@@ -62,13 +62,15 @@ Public Class MainWindow
         Dim gPath As Guid = Guid.NewGuid
         Exec("INSERT INTO OfflinePath (TF_Id, Path, Type) VALUES (@p0, @p1, 1)", gPath.ToString, sDir)
         Dim ids As New List(Of String)
+        ' newer than the calls of earlier runs
+        Dim nNewest As Long = 15000000000000L + CLng((Date.UtcNow - New Date(2026, 1, 1)).TotalSeconds) * 10
         For i As Integer = 0 To n - 1
             Dim g As Guid = Guid.NewGuid
             Dim sFile As String = "call" & i
             IO.File.WriteAllBytes(sDir & sFile & ".WAV", Wave())
             Exec("INSERT INTO " & sTable & " (CallID, RecordServerID, CardID, ChannelID, LocationID, FileName, SaveType, StartSaveDatePersian, StartSaveDataGregorian, StartSaveTime, PersianStartSaveDateTime, GregorianStartSaveDateTime, WeekDay, StartSaveMode, EndSaveMode, RingCount, Duration, CallType, FilesCount, CallNumbers, CallerIDType, Played, PlayLock, IsDeleted, IsArchived) " &
                  "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 1, 14991229, 21210320, @p6, @p7, @p7, 1, 1, 1, 1, 10, 1, 1, @p8, 0, 0, 0, 0, 0)",
-                 g.ToString, iServer, iCard, iChannel, gPath.ToString, sFile, 235900 - i, 14991229235900L - i, tag & i)
+                 g.ToString, iServer, iCard, iChannel, gPath.ToString, sFile, 235900 - i, nNewest - i, tag & i)
             ids.Add(g.ToString)
         Next
         Return ids
@@ -98,50 +100,80 @@ Public Class MainWindow
     End Sub
 
     ''' <summary>
-    ''' Signs a new admin user in through clsHighlevel.Main, waits for the records window, puts the
-    ''' calls in (before: a function of the window that returns what the job needs), reloads the
-    ''' lists and runs the job. answer: handles each dialog the job opens (a message box is
-    ''' answered Yes when answer gives nothing).
+    ''' The one main window of the test process (one login, as the program has): a new admin user
+    ''' signs in through clsHighlevel.Main on a UI thread of its own, on first use.
+    ''' </summary>
+    Private Shared s_Main As CydeTec.frmClock
+    Private Shared s_UserId As Integer
+    Private Shared s_Answer As Func(Of Form, Boolean)
+    Private Shared ReadOnly s_Lock As New Object
+
+    Public Shared ReadOnly Property UserId As Integer
+        Get
+            Return s_UserId
+        End Get
+    End Property
+
+    Public Shared Function Session() As CydeTec.frmClock
+        SyncLock s_Lock
+            If s_Main IsNot Nothing Then Return s_Main
+            Dim sError As String = Nothing
+            Dim ready As New ManualResetEvent(False)
+            s_UserId = 171000 + New Random().Next(9999)
+            Exec("DELETE FROM [User] WHERE Id = @p0", s_UserId)
+            Exec("INSERT INTO [User] (Id, NickName, Password, iLevel) VALUES (@p0, @p1, 'pw', 2)", s_UserId, "rec" & s_UserId)
+            Dim t As New Thread(
+                Sub()
+                    Try
+                        Dim tm As New System.Windows.Forms.Timer With {.Interval = 200}
+                        AddHandler tm.Tick, Sub() AnswerDialogs(s_Answer)
+                        tm.Start()
+                        Dim h As New CydeTec.clsHighlevel()
+                        h.Main(Conn, "", s_UserId, "pw")
+                        If Not WaitFor(Function() CydeTec.EnumMdl.g_main IsNot Nothing AndAlso CydeTec.EnumMdl.g_main.m_mdi IsNot Nothing AndAlso CydeTec.EnumMdl.g_main.m_mdi.Visible) Then Throw New Exception("the records window did not open")
+                        s_Main = CydeTec.EnumMdl.g_main
+                        WaitFor(Function() Not s_Main.m_mdi.Records.bwRefresh.IsBusy)
+                    Catch ex As Exception
+                        sError = ex.ToString
+                    End Try
+                    ready.Set()
+                    Application.Run()
+                End Sub)
+            t.IsBackground = True
+            t.SetApartmentState(ApartmentState.STA)
+            t.Start()
+            Xunit.Assert.True(ready.WaitOne(60000), "the main window did not open (a message box may be waiting)")
+            Exec("DELETE FROM [User] WHERE Id = @p0", s_UserId)
+            Xunit.Assert.Null(sError)
+            Return s_Main
+        End SyncLock
+    End Function
+
+    ''' <summary>
+    ''' Runs a job in the main window on its UI thread. answer: handles each dialog the job opens
+    ''' (a message box is answered Yes when answer gives nothing).
     ''' </summary>
     Public Shared Sub Run(ByVal job As Action(Of CydeTec.frmClock), Optional ByVal answer As Func(Of Form, Boolean) = Nothing)
+        Dim main As CydeTec.frmClock = Session()
         Dim sError As String = Nothing
-        Dim id As Integer = 171000 + New Random().Next(9999)
-        Exec("DELETE FROM [User] WHERE Id = @p0", id)
-        Exec("INSERT INTO [User] (Id, NickName, Password, iLevel) VALUES (@p0, @p1, 'pw', 2)", id, "rec" & id)
-        Dim t As New Thread(
+        s_Answer = answer
+        Dim r As IAsyncResult = main.BeginInvoke(New MethodInvoker(
             Sub()
-                Dim tm As New System.Windows.Forms.Timer With {.Interval = 200}
-                AddHandler tm.Tick, Sub() AnswerDialogs(answer)
                 Try
-                    tm.Start()
-                    Dim h As New CydeTec.clsHighlevel()
-                    h.Main(Conn, "", id, "pw")
-                    Debug("main returned")
-                    If Not WaitFor(Function() CydeTec.EnumMdl.g_main IsNot Nothing AndAlso CydeTec.EnumMdl.g_main.m_mdi IsNot Nothing AndAlso CydeTec.EnumMdl.g_main.m_mdi.Visible) Then Throw New Exception("the records window did not open")
-                    Dim main As CydeTec.frmClock = CydeTec.EnumMdl.g_main
-                    Debug("window open")
-                    WaitFor(Function() Not main.m_mdi.Records.bwRefresh.IsBusy)
-                    Debug("list loaded")
                     job(main)
-                    Debug("job done")
-                    tm.Stop()
-                    main.m_mdi.Dispose()
-                    main.Close()
                 Catch ex As Exception
                     sError = ex.ToString
                 End Try
-            End Sub)
-        t.IsBackground = True
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        Dim bDone As Boolean = t.Join(120000)
-        Exec("DELETE FROM [User] WHERE Id = @p0", id)
+            End Sub))
+        Dim bDone As Boolean = r.AsyncWaitHandle.WaitOne(120000)
+        s_Answer = Nothing
         Xunit.Assert.True(bDone, "the job did not end (a dialog may be waiting)")
-        Xunit.Assert.Null(sError)
+        Xunit.Assert.True(sError Is Nothing, sError)
     End Sub
 
     Private Shared Sub AnswerDialogs(ByVal answer As Func(Of Form, Boolean))
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            If f.GetType.Name.Contains("MessageBox") AndAlso Environment.GetEnvironmentVariable("CYDETEC_TEST_DEBUG") IsNot Nothing Then Console.WriteLine("open: " & f.Modal & " " & String.Join(" ", f.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) CStr(fi.GetValue(f)))))
             If Not f.Modal Then Continue For
             If Environment.GetEnvironmentVariable("CYDETEC_TEST_DEBUG") IsNot Nothing Then Console.WriteLine("dialog: " & f.GetType.FullName & " " & f.Text)
             If answer IsNot Nothing AndAlso answer(f) Then Continue For
@@ -162,6 +194,7 @@ Public Class MainWindow
 
     ''' <summary>Reloads the records list and waits until it shows the call sCallId.</summary>
     Public Shared Sub Reload(ByVal main As CydeTec.frmClock, ByVal sCallId As String)
+        main.m_mdi.Records.tcMain.SelectedTab = main.m_mdi.Records.tbgRecords
         main.m_mdi.RefreshRecords(0)
         Xunit.Assert.True(WaitFor(Function() Not main.m_mdi.Records.bwRefresh.IsBusy AndAlso IndexOf(main.m_mdi.Records.m_ar, sCallId) >= 0), "the list does not show the call")
     End Sub

@@ -20,12 +20,13 @@ Public Class RecordsTests
                 r.s_Vch.m_iCount = 2
                 mdi.RefreshRecords(0)
                 Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso r.m_ar IsNot Nothing AndAlso r.m_ar.Length = 2))
-                Assert.Equal(0, MainWindow.IndexOf(r.m_ar, ids(0)))
+                Assert.True(0 = MainWindow.IndexOf(r.m_ar, ids(0)), String.Join(",", r.m_ar.Select(Function(x) x("HWCall").ToString & "/" & x("PersianStartSaveDateTime").ToString)) & " " & tag)
                 mdi.tsbtnDown.PerformClick()
                 Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso r.s_Vch.m_iStart = 2 AndAlso MainWindow.IndexOf(r.m_ar, ids(0)) < 0))
                 Assert.Equal(0, MainWindow.IndexOf(r.m_ar, ids(2)))
                 mdi.tsbtnUp.PerformClick()
                 Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso MainWindow.IndexOf(r.m_ar, ids(0)) = 0))
+                r.s_Vch.m_iCount = 2500
             End Sub)
     End Sub
 

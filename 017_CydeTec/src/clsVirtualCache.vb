@@ -153,7 +153,7 @@ Private m_bHasE1 As Boolean = True
                                         " i.[IsDeleted],  i.[IsProcessed],  i.[IsArchived],  i.[PalsNumber],  " & _
                                         " i.[PhoneBookID],  i.[PhoneBookName] as PhoneBookName , " & _
                                         " i.[SaveType] as SaveType,  i.[SecurityCartablId] as SecurityCartablId,  i.[IsMark] as IsMark,  i.[PersianStartSaveDateTime] "
-            ' When m_iStart is 2500, the subquery excludes the first 2501 ids. Its descending date
+            ' When m_iStart is 2500, the subquery excludes the first 2500 ids. Its descending date
             ' order applies only when bOrderBy is set and bInAllTable is not. With fax records
             ' hidden, a FaxId that is NULL or shorter than 3 characters counts as a non-fax call.
             ' bInAllTable takes the last entry of the active call-info combo as the table suffix.
@@ -163,7 +163,7 @@ Private m_bHasE1 As Boolean = True
             IIf(bAllFields = False And bInnerRecordServers = False, "", " inner join OfflineRecordServers rs on   i.[RecordServerID] = rs.[ServerId]  ") & _
             " Where IsDeleted = 0 " & GetChannels() & _
             IIf(g_main.Setting.bShowFaxRecord = True, "", " And ( i.FaxId is null Or len(i.FaxId) < 3 ) ") & _
-            IIf(m_iStart = 0, "", " AND i.CallId " & " NOT" & " IN (Select TOP " & m_iStart + 1 & " i.[CallId] " & " FROM [" & g_main.Setting.strCallInfoTable & "]" & " i Where IsDeleted = 0  " & IIf(g_main.Setting.bShowFaxRecord = True, "", " And ( i.FaxId is null Or len(i.FaxId) < 3 ) ") & GetChannels() & IIf(bOrderBy = True And bInAllTable = False, " order by i.persianstartsavedatetime desc )", "")) & " " & IIf(bAllFields = True And bOrderBy = True And bInAllTable = False, m_sOrder, "")
+            IIf(m_iStart = 0, "", " AND i.CallId " & " NOT" & " IN (Select TOP " & m_iStart & " i.[CallId] " & " FROM [" & g_main.Setting.strCallInfoTable & "]" & " i Where IsDeleted = 0  " & IIf(g_main.Setting.bShowFaxRecord = True, "", " And ( i.FaxId is null Or len(i.FaxId) < 3 ) ") & GetChannels() & IIf(bOrderBy = True And bInAllTable = False, " order by i.persianstartsavedatetime desc )", "")) & " " & IIf(bAllFields = True And bOrderBy = True And bInAllTable = False, m_sOrder, "")
             Return strRet
         End Get
     End Property

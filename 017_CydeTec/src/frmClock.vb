@@ -207,6 +207,8 @@ Public Class frmClock
         Try
             If m_Play IsNot Nothing Then m_Play.Dispose()
             If m_GetVoice IsNot Nothing Then m_GetVoice.StopData()
+            ' The records window only hides when closed; it goes with the main form.
+            If m_mdi IsNot Nothing AndAlso Not m_mdi.IsDisposed Then m_mdi.Dispose()
         Catch ex As Exception
         End Try
     End Sub

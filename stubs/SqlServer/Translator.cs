@@ -22,6 +22,7 @@ namespace SqlServerStandIn
             // LIMIT insertion points: stack of (depth, limit)
             var limits = new List<KeyValuePair<int, string>>();
             int depth = 0;
+            var inWraps = new List<int>();
 
             Action<string, bool> emit = (s, isStr) => { outp.Add(s); strLike.Add(isStr); };
 
@@ -35,11 +36,22 @@ namespace SqlServerStandIn
                 {
                     depth++;
                     emit("(", false);
+                    // MariaDB takes no LIMIT in an IN subquery: "IN (SELECT TOP n ...)" reads from a derived table
+                    if (prev != null && prev.Is("IN") && next != null && next.Is("SELECT") && i + 2 < t.Count && t[i + 2].Is("TOP"))
+                    {
+                        emit("SELECT * FROM (", false);
+                        inWraps.Add(depth);
+                    }
                     continue;
                 }
                 if (x.IsOp(")"))
                 {
                     CloseLimits(limits, depth, emit);
+                    if (inWraps.Count > 0 && inWraps[inWraps.Count - 1] == depth)
+                    {
+                        inWraps.RemoveAt(inWraps.Count - 1);
+                        emit(") AS _in" + depth, false);
+                    }
                     depth--;
                     emit(")", false);
                     continue;

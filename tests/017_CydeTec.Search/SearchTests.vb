@@ -126,10 +126,9 @@ Public Class SearchTests
                     WaitFor(Function() CydeTec.EnumMdl.g_main IsNot Nothing AndAlso CydeTec.EnumMdl.g_main.m_mdi IsNot Nothing AndAlso CydeTec.EnumMdl.g_main.m_mdi.Visible)
                     Dim main As CydeTec.frmClock = CydeTec.EnumMdl.g_main
                     Try
-                        F(Of System.ComponentModel.BackgroundWorker)(main.m_mdi.Records, "bwSearch").WorkerReportsProgress = True 'TEMP
                         steps(main.m_mdi)
                     Finally
-                        main.m_mdi.AdvancedSearchForm.Dispose()
+                        main.m_mdi.AdvancedSearchForm.Hide()
                         main.m_mdi.Dispose()
                         main.Close()
                     End Try
@@ -361,9 +360,9 @@ Public Class SearchTests
                 Assert.Contains("Co" & m_tag, cmb.Items.Cast(Of Object).Select(Function(o) o.ToString))
                 UserClick(F(Of RadioButton)(s, "rbGPlayed"))
                 Dim lv As ListView = F(Of ListView)(s, "lvGUsers")
-                WaitFor(Function() lv.Items.Count > 0)
+                WaitFor(Function() F(Of ComboBox)(s, "cmbGSys").Items.Count > 0)
                 Assert.True(lv.Enabled)
-                Assert.Contains(lv.Items.Cast(Of ListViewItem), Function(it) CInt(it.Tag) = m_userId)
+                Assert.Contains("search" & m_tag, lv.Items.Cast(Of ListViewItem).Select(Function(it) it.Text))
             End Sub)
     End Sub
 

@@ -180,7 +180,8 @@ Public Class MainWindow
             If f.GetType.Name.Contains("MessageBox") Then
                 LastMessage = String.Join(" ", f.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) CStr(fi.GetValue(f))))
                 If Environment.GetEnvironmentVariable("CYDETEC_TEST_DEBUG") IsNot Nothing Then Console.WriteLine("message: " & LastMessage)
-                f.DialogResult = DialogResult.Yes
+                ' a failed query's "retry?" is refused, any other question is answered Yes
+                f.DialogResult = If(LastMessage.Contains("retry"), DialogResult.No, DialogResult.Yes)
             End If
         Next
     End Sub

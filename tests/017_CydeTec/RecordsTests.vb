@@ -17,16 +17,19 @@ Public Class RecordsTests
                 Assert.Equal(tag & "0", r.dgv.Rows(i).Cells("colCallNumbers").Value.ToString)
                 Assert.True(r.dgv.RowCount >= 3)
                 ' pages of two calls: the second page starts with the third call
-                r.s_Vch.m_iCount = 2
-                mdi.RefreshRecords(0)
-                Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso r.m_ar IsNot Nothing AndAlso r.m_ar.Length = 2))
-                Assert.True(0 = MainWindow.IndexOf(r.m_ar, ids(0)), String.Join(",", r.m_ar.Select(Function(x) x("HWCall").ToString & "/" & x("PersianStartSaveDateTime").ToString)) & " " & tag)
-                mdi.tsbtnDown.PerformClick()
-                Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso r.s_Vch.m_iStart = 2 AndAlso MainWindow.IndexOf(r.m_ar, ids(0)) < 0))
-                Assert.Equal(0, MainWindow.IndexOf(r.m_ar, ids(2)))
-                mdi.tsbtnUp.PerformClick()
-                Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso MainWindow.IndexOf(r.m_ar, ids(0)) = 0))
-                r.s_Vch.m_iCount = 2500
+                Try
+                    r.s_Vch.m_iCount = 2
+                    mdi.RefreshRecords(0)
+                    Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso r.m_ar IsNot Nothing AndAlso r.m_ar.Length = 2))
+                    Assert.True(0 = MainWindow.IndexOf(r.m_ar, ids(0)), String.Join(",", r.m_ar.Select(Function(x) x("HWCall").ToString & "/" & x("PersianStartSaveDateTime").ToString)) & " " & tag)
+                    mdi.tsbtnDown.PerformClick()
+                    Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso r.s_Vch.m_iStart = 2 AndAlso MainWindow.IndexOf(r.m_ar, ids(0)) < 0))
+                    Assert.Equal(0, MainWindow.IndexOf(r.m_ar, ids(2)))
+                    mdi.tsbtnUp.PerformClick()
+                    Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso MainWindow.IndexOf(r.m_ar, ids(0)) = 0))
+                Finally
+                    r.s_Vch.m_iCount = 2500
+                End Try
             End Sub)
     End Sub
 

@@ -282,7 +282,7 @@ Partial Public Class mdiRecordsList
 
     Private Sub tsbtnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbHelp.Click
         Try
-            Dim frm As New SelveRia.frmHelp(g_main.Setting.SqlServerName, clsSQLConnection.sConnectionString, g_main.m_SimpleSecurityManager.m_UserInfo.iId)
+            Dim frm As New WelveTor.frmHelp(g_main.Setting.SqlServerName, clsSQLConnection.sConnectionString, g_main.m_SimpleSecurityManager.m_UserInfo.iId)
             frm.Show()
         Catch ex As Exception
 

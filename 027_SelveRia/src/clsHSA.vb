@@ -1,5 +1,3 @@
-' Copy of 017_CydeTec's clsHSA (the fullest): clsUsers, which now lives here, hashes passwords with it, and
-' 017 and 028 reference this part, so it cannot take it from them.
 Option Compare Text
 Imports System.Security.Cryptography
 Imports System.Text

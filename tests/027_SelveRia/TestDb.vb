@@ -1,8 +1,9 @@
+Imports System.Windows.Forms
 Imports System.Data.SqlClient
 Imports System.Reflection
 
 ''' <summary>
-''' Test setup shared by the 002/012/019/027 tests: the NorvivexCo database on the SQL Server
+''' Test setup shared by the 002/012/019/020/021/025/027 tests: the NorvivexCo database on the SQL Server
 ''' stand-in (127.0.0.1,1433) with the tables these parts read, as 014's (and 024's) CREATE TABLE
 ''' code declares them.
 ''' </summary>
@@ -22,11 +23,16 @@ Public Module TestDb
         New String() {"OfflineLocation", "[LocationID] [uniqueidentifier] NOT NULL, [DBFolderName] [varchar] (100) NOT NULL, [ArchiveFolderID] [int] NOT NULL, [ArchiveFolderName] [varchar] (100) NOT NULL, [RecordServerID] [int] NOT NULL, [CardNum] [int] NOT NULL, [ChannelNum] [int] NOT NULL, [iType] [int] NULL"},
         New String() {"OfflineCallInfo", "[CallID] [uniqueidentifier] NOT NULL, [Row] [int] IDENTITY (1, 1) NOT NULL, [RecordServerID] [int] NOT NULL, [CardID] [int] NOT NULL, [ChannelID] [int] NOT NULL, [LocationID] [uniqueidentifier] NOT NULL, [FileName] [nvarchar] (60) NOT NULL, [SaveType] [int] NOT NULL, [StartSaveDatePersian] [int] NOT NULL, [StartSaveDataGregorian] [int] NOT NULL, [StartSaveTime] [int] NOT NULL, [PersianStartSaveDateTime] [bigint] NOT NULL, [GregorianStartSaveDateTime] [bigint] NOT NULL, [WeekDay] [smallint] NOT NULL, [StartSaveMode] [smallint] NOT NULL, [EndSaveMode] [smallint] NOT NULL, [RingCount] [smallint] NULL, [Duration] [int] NOT NULL, [CallType] [int] NOT NULL, [FilesCount] [smallint] NOT NULL, [CallNumbers] [nvarchar] (50) NULL, [CallerID] [nvarchar] (50) NULL, [CallCenterSubscriber] [nvarchar] (50) NULL, [OfflineTone] [nvarchar] (50) NULL, [OfflineCid] [nvarchar] (50) NULL, [CallCenterTone] [nvarchar] (50) NULL, [CallCenterCid] [nvarchar] (50) NULL, [Mdc] [nvarchar] (50) NULL, [CallerIDType] [smallint] NOT NULL, [Played] [smallint] NOT NULL, [PlayLock] [smallint] NOT NULL, [CartablID] [int] NULL, [SecurityCartablID] [nvarchar] (50) NULL, [FaxID] [uniqueidentifier] NULL, [IsDeleted] [smallint] NOT NULL, [IsProcessed] [smallint] NULL, [IsArchived] [smallint] NOT NULL, [PalsNumber] [nvarchar] (50) NULL, [PRICallerID] [nvarchar] (50) NULL, [PRINumber] [nvarchar] (50) NULL, [PRISubscriber] [nvarchar] (50) NULL, [PhoneBookID] [int] NULL, [PhoneBookName] [nvarchar] (100) NULL, [PhoneBookPercent] [int] NULL, [Comment] [nvarchar] (500) NULL, [Refrence] [nvarchar] (50) NULL"},
         New String() {"tblPlayLog", "[iId] [bigint] IDENTITY(1,1) NOT NULL, [iCPId] [int] NULL, [chSystemUserName] [nvarchar](50) NOT NULL, [chUserName] [nvarchar](50) NULL, [iUserId] [int] NOT NULL, [chIP] [nvarchar](20) NOT NULL, [CallId] [uniqueidentifier] NOT NULL, [chDateP] [nvarchar](50) NOT NULL, [chDateG] [nvarchar](50) NOT NULL, [chTime] [nvarchar](50) NOT NULL, [bProfPlay] [bit] NULL, [iProjectCd] [int] NULL, [iType] [int] NULL, [chCommet] [nvarchar](500) NULL, [chComment] [nvarchar](500) NULL"},
-        New String() {"tblIMS_CompanyPerson", "[iUserId] [int] NOT NULL, [iId] [int] NOT NULL, [chName] [nvarchar] (100) NOT NULL, [chPFName] [nvarchar] (100) NULL, [iCJobGroupCd] [int] NULL, [iCType] [int] NULL, [iCityCd] [int] NULL, [chFax] [nvarchar] (20) NULL, [chTel1] [nvarchar] (20) NULL, [chTel2] [nvarchar] (20) NULL, [chTel3] [nvarchar] (20) NULL, [chTel4] [nvarchar] (20) NULL, [chTel5] [nvarchar] (20) NULL, [chTel6] [nvarchar] (20) NULL, [chTel7] [nvarchar] (20) NULL, [chTel8] [nvarchar] (20) NULL, [chTel9] [nvarchar] (20) NULL, [chTel10] [nvarchar] (20) NULL, [chMobile] [nvarchar] (50) NULL, [chE_Mail] [nvarchar] (50) NULL, [chWeb_Page] [nvarchar] (50) NULL, [chPostalCode] [nvarchar] (50) NULL, [chAddress] [nvarchar] (255) NULL, [chNote] [nvarchar] (255) NULL, [iPJobTitleCd] [int] NULL, [bC] [bit] NULL, [iCId] [int] NULL, [bDelete] [bit] NULL DEFAULT (0), [iDate] [int] NULL, CONSTRAINT [PK_tblIMS_CompanyPerson] PRIMARY KEY CLUSTERED ( [iId] )"}}
+        New String() {"tblIMS_CompanyPerson", "[iUserId] [int] NOT NULL, [iId] [int] NOT NULL, [chName] [nvarchar] (100) NOT NULL, [chPFName] [nvarchar] (100) NULL, [iCJobGroupCd] [int] NULL, [iCType] [int] NULL, [iCityCd] [int] NULL, [chFax] [nvarchar] (20) NULL, [chTel1] [nvarchar] (20) NULL, [chTel2] [nvarchar] (20) NULL, [chTel3] [nvarchar] (20) NULL, [chTel4] [nvarchar] (20) NULL, [chTel5] [nvarchar] (20) NULL, [chTel6] [nvarchar] (20) NULL, [chTel7] [nvarchar] (20) NULL, [chTel8] [nvarchar] (20) NULL, [chTel9] [nvarchar] (20) NULL, [chTel10] [nvarchar] (20) NULL, [chMobile] [nvarchar] (50) NULL, [chE_Mail] [nvarchar] (50) NULL, [chWeb_Page] [nvarchar] (50) NULL, [chPostalCode] [nvarchar] (50) NULL, [chAddress] [nvarchar] (255) NULL, [chNote] [nvarchar] (255) NULL, [iPJobTitleCd] [int] NULL, [bC] [bit] NULL, [iCId] [int] NULL, [bDelete] [bit] NULL DEFAULT (0), [iDate] [int] NULL, CONSTRAINT [PK_tblIMS_CompanyPerson] PRIMARY KEY CLUSTERED ( [iId] )"},
+        New String() {"SecurityCartable", "[ID] [int] IDENTITY (1, 1) NOT NULL, [CartableName] [nvarchar] (50) NOT NULL, [CartableColor] [nvarchar] (20) NOT NULL, [DTMFCode] [nvarchar] (50) NULL, [Comment] [nvarchar] (70) NULL, [Editable] [tinyint] NOT NULL, [Virtual] [bit] NULL, [Path] [nvarchar](500) Null, [DelFiles] [bit] Null"},
+        New String() {"OfflineBlackList", "[iId] [int] IDENTITY(1,1) NOT NULL, [iCartableId] [int] NOT NULL, [chNum] [nvarchar](50) NOT NULL, [chDes] [ntext] NULL, [iPercent] [int] NULL, [iUserId] [int] NOT NULL, [chLastEditTime] [nvarchar](50) NOT NULL, [chCreateTime] [nvarchar](50) NOT NULL"}}
 
+    ' Columns that 014 adds by ALTER, and those that 022's shorter OfflineBlackList lacks.
     Private ReadOnly Alters As String() = {
         "ALTER TABLE [dbo].[tblSecurityObjects] ADD [chAdv] ntext NULL",
-        "ALTER TABLE [dbo].[tblSecurityObjects] ADD [iObjectId] [int] NULL"}
+        "ALTER TABLE [dbo].[tblSecurityObjects] ADD [iObjectId] [int] NULL",
+        "ALTER TABLE OfflineBlackList ADD iCartableId int NULL",
+        "ALTER TABLE OfflineBlackList ADD iPercent int NULL"}
 
     Private m_bReady As Boolean = False
 
@@ -140,4 +146,48 @@ Public Module TestDb
         End While
         Return done()
     End Function
+
+    ''' <summary>Adds one recorded call and returns its CallID.</summary>
+    Public Function AddCall(Optional ByVal iChannelId As Integer = 1, Optional ByVal iDuration As Integer = 30, Optional ByVal iLock As Integer = 0, Optional ByVal sFileName As String = "rec") As String
+        Dim g As String = Guid.NewGuid.ToString
+        Using con As SqlConnection = Open()
+            Exec(con, "INSERT INTO OfflineCallInfo (CallID, RecordServerID, CardID, ChannelID, LocationID, FileName, SaveType, StartSaveDatePersian, StartSaveDataGregorian, StartSaveTime, PersianStartSaveDateTime, GregorianStartSaveDateTime, WeekDay, StartSaveMode, EndSaveMode, RingCount, Duration, CallType, FilesCount, CallerID, CallerIDType, Played, PlayLock, IsDeleted, IsArchived) " &
+                      "VALUES (@p0, 1, 1, @p1, @p0, @p2, 1, 14030915, 20241205, 101500, 14030915101500, 20241205101500, 5, 1, 1, 2, @p3, 17, 1, '021555', 0, 0, @p4, 0, 0)",
+                 g, iChannelId, sFileName, iDuration, iLock)
+        End Using
+        Return g
+    End Function
+
+    Private m_watcher As Threading.Thread
+
+    ''' <summary>
+    ''' Answers every message box Yes (OK) from a background thread for the rest of the run, as a user
+    ''' confirming the dialogs' questions would.
+    ''' </summary>
+    Public Sub AnswerMessageBoxes()
+        If m_watcher IsNot Nothing Then Return
+        m_watcher = New Threading.Thread(Sub()
+                                             While True
+                                                 For Each o As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToArray()
+                                                     If o.GetType().Name.Contains("MessageBox") Then
+                                                         Dim box As Windows.Forms.Form = o
+                                                         Try
+                                                             box.BeginInvoke(New Windows.Forms.MethodInvoker(Sub() box.DialogResult = Windows.Forms.DialogResult.Yes))
+                                                         Catch ex As Exception
+                                                         End Try
+                                                     End If
+                                                 Next
+                                                 Threading.Thread.Sleep(100)
+                                             End While
+                                         End Sub)
+        m_watcher.IsBackground = True
+        m_watcher.Start()
+    End Sub
+
+    ''' <summary>Sets the shared connection the parts use (027's clsSQLConnection).</summary>
+    Public Sub UseDatabase(Optional ByVal iUserId As Integer = 1)
+        Open().Close()
+        SelveRia.clsSQLConnection.sConnectionString = ConnectionString
+        SelveRia.clsSQLConnection.iUserId = iUserId
+    End Sub
 End Module

@@ -77,7 +77,7 @@ Public Class clsChannelClient
                 m_sServer = sServer
                 port = iport
                 m_bPCM = True
-                Me.EnableConnection(True) = True
+                Me.EnableConnection(True, 4) = True
 
             Catch ex As Exception
                 EnumMdl.ShowError(ex.Message, "UDP GetData", EnumMdl.enmLogState.Mediume)
@@ -263,6 +263,15 @@ Public Class clsChannelClient
 
 
     End Sub
+
+    ''' <summary>The live bytes received so far, for the player; the buffer is left empty.</summary>
+    Public Function TakeOnbuffer() As Byte()
+        SyncLock (m_obj)
+            Dim b() As Byte = Onbuffer
+            Onbuffer = New Byte() {}
+            Return b
+        End SyncLock
+    End Function
 
     Private Shared Function Find46(b As Byte) As Boolean
         Return b = 46

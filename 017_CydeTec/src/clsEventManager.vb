@@ -26,6 +26,7 @@ Public Class clsEventManager
             lre.Refrence = sRef
 
             lre.Server = server
+            If g_main.m_MainMgr IsNot Nothing Then g_main.m_MainMgr.GiveMassage(lre)
 
         Catch ex As Exception
             g_main.p_LogMgr.Addlog(ex.Message & " in AddMessage ", EnumMdl.enmLogState.Mediume)

@@ -88,7 +88,7 @@ Public Class clsOnlinePlay
                         DirectCast(m_Player.playbackBuffer, Microsoft.DirectX.DirectSound.Buffer).Play(0, Microsoft.DirectX.DirectSound.BufferPlayFlags.Looping)
                     End If
                     If EnumMdl.g_main.m_GetVoice.Onbuffer.Length > 0 Then
-                        m_Player.Add(EnumMdl.g_main.m_GetVoice.Onbuffer, True, startseg)
+                        m_Player.Add(EnumMdl.g_main.m_GetVoice.TakeOnbuffer(), True, startseg)
                     Else
                         bPlayerSeri = False
                     End If

@@ -168,6 +168,9 @@ Public Class frmClock
             m_GetVoice = New clsChannelClient
             m_Play = New clsOnlinePlay
             m_MainMgr = New clsMainManager(p_LogMgr)
+            g_Status = Settingform
+            m_MainMgr.Enable = True
+            m_TCentralizer = New ObneTorClient.ucObneTorClient With {.IsConnected = True}
             m_mdi = New mdiRecordsList
             m_mdi.Show()
             TimerClock.Start()
@@ -206,6 +209,7 @@ Public Class frmClock
         NotifyIcon1.Visible = False
         Try
             If m_Play IsNot Nothing Then m_Play.Dispose()
+            If m_MainMgr IsNot Nothing Then g_Status.ExitAll = True : m_MainMgr.m_mEvt.Set()
             If m_GetVoice IsNot Nothing Then m_GetVoice.StopData()
             ' The records window only hides when closed; it goes with the main form.
             If m_mdi IsNot Nothing AndAlso Not m_mdi.IsDisposed Then m_mdi.Dispose()

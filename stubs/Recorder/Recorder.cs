@@ -8,6 +8,9 @@
 // ALLCHANNELSSTATUS(c)?, CARDINFO, ONLINEINFO (their later lines), VOXSENSIVITY, SLIENCETIMEOUT and SETTING answer
 // as 016's card view, card info, channel view, VOX settings and recorder settings read them.
 // Each message ends with CR LF and then ".": the recorder clients split on "." and read a message from its first character.
+// With Audio set (the command line sets it), each channel's data port (ONLINEINFO's "Data Port", 5000 + card * 100 + channel)
+// streams the channel's audio to whoever connects, as live listening reads it: 16-bit little-endian PCM, 8000 samples a
+// second, in real time; the stand-in's channel audio is a tone of its own pitch per channel (Tone).
 //
 //   mono RecorderStandIn.exe [--ports 2001,2020] [--cards 2] [--channels 4] [--announce]
 //   then type on stdin:  CALL <card> <channel> <number> [seconds]   (a call's events to every logged-in client;
@@ -41,6 +44,9 @@ namespace RecorderStandIn
         public string LastSetTime = "";
         public readonly DateTime StartTime = DateTime.Now;
         volatile bool m_stop;
+        /// <summary>Set before Start: the channels' data ports stream the channels' audio.</summary>
+        public bool Audio;
+        public const int SampleRate = 8000;
 
         public Recorder(int cards = 2, int channels = 4)
         {
@@ -64,6 +70,55 @@ namespace RecorderStandIn
                 var t = new Thread(() => Accept(l, p)) { IsBackground = true };
                 t.Start();
             }
+            if (Audio && !m_audio) { m_audio = true; StartAudio(); }
+        }
+        bool m_audio;
+
+        /// <summary>count samples (16-bit little-endian PCM) of the channel's audio from sample start on.</summary>
+        public static byte[] Tone(int card, int channel, int count, long start = 0)
+        {
+            double f = 400 + 100 * channel + 50 * card;
+            var b = new byte[count * 2];
+            for (int i = 0; i < count; i++)
+            {
+                short s = (short)Math.Round(8000 * Math.Sin(2 * Math.PI * f * (start + i) / SampleRate));
+                b[2 * i] = (byte)s; b[2 * i + 1] = (byte)(s >> 8);
+            }
+            return b;
+        }
+
+        /// <summary>Listens on each channel's data port; every connection gets the channel's audio, 100 ms at a time.</summary>
+        void StartAudio()
+        {
+            for (int c = 0; c < Cards; c++)
+                for (int ch = 0; ch < Channels; ch++)
+                {
+                    int card = c, chan = ch;
+                    TcpListener l;
+                    try { l = new TcpListener(IPAddress.Any, 5000 + c * 100 + ch); l.Start(); } catch { continue; }
+                    m_listeners.Add(l);
+                    new Thread(() =>
+                    {
+                        while (!m_stop)
+                        {
+                            TcpClient t;
+                            try { t = l.AcceptTcpClient(); } catch { return; }
+                            new Thread(() =>
+                            {
+                                try
+                                {
+                                    using (t)
+                                        for (long n = 0; !m_stop; n += SampleRate / 10)
+                                        {
+                                            t.GetStream().Write(Tone(card, chan, SampleRate / 10, n), 0, SampleRate / 5);
+                                            Thread.Sleep(100);
+                                        }
+                                }
+                                catch { }
+                            }) { IsBackground = true }.Start();
+                        }
+                    }) { IsBackground = true }.Start();
+                }
         }
 
         public void Stop()
@@ -302,7 +357,7 @@ namespace RecorderStandIn
                 else if (args[i] == "--channels") channels = int.Parse(args[++i]);
                 else if (args[i] == "--announce") announce = true;
             }
-            var r = new Recorder(cards, channels);
+            var r = new Recorder(cards, channels) { Audio = true };
             r.Start(ports);
             Console.WriteLine("Recorder stand-in on " + string.Join(",", ports) + ". Commands: CALL <card> <channel> <number> [seconds] | EVENT <text> | QUIT");
             if (announce)

@@ -67,7 +67,7 @@ Public Class SettingTests
             Assert.NotNull(id)
             Assert.Equal(3, CInt(TA.Scalar("SELECT iLevel FROM [User] WHERE Id = @p0", id)))
             Dim sHash As String = TA.Scalar("SELECT Password FROM [User] WHERE Id = @p0", id).ToString.Trim
-            Assert.True(CydeTec.clsHSA.VerifyHash("secret17", "SHA256", sHash))
+            Assert.True(SelveRia.clsHSA.VerifyHash("secret17", "SHA256", sHash))
 
             main2 = TA.StartMain(CInt(id), sHash)
             Assert.NotNull(main2)

@@ -1,0 +1,81 @@
+Imports System.Reflection
+Imports System.Threading
+Imports Xunit
+
+''' <summary>
+''' Live listening as the main client starts it: a StartOnlinePlay message to the pop-up manager,
+''' which asks the centralizer (024, started here as its service starts, relaying to the recorder
+''' stand-in on 2001, registered as 127.0.0.1) for the channel's online info, connects to the data port it names and plays
+''' the channel's audio through clsOnlinePlay into the sound device (the DirectSound stand-in).
+''' </summary>
+<Collection("CydeTec main client")>
+Public Class LiveTests
+    ''' <summary>The record server the test registers in OfflineRecordServers, which 024 dials.</summary>
+    Private Const Recorder As String = "127.0.0.1"
+
+    Private Class Centralizer
+        Inherits ObneTor.ObneTorService
+        Public Sub Start()
+            OnStart(Nothing)
+        End Sub
+        Public Sub [Stop]()
+            OnStop()
+        End Sub
+    End Class
+
+    Private Shared Function InUse(ByVal nPort As Integer) As Boolean
+        Try
+            Using c As New Net.Sockets.TcpClient()
+                c.Connect("127.0.0.1", nPort)
+                Return True
+            End Using
+        Catch
+            Return False
+        End Try
+    End Function
+
+    Private Shared Function WaitFor(ByVal cond As Func(Of Boolean), ByVal iSeconds As Integer) As Boolean
+        Dim until As Date = Now.AddSeconds(iSeconds)
+        Do
+            If cond() Then Return True
+            Thread.Sleep(200)
+        Loop While Now < until
+        Return False
+    End Function
+
+    ''' <summary>Whether a 200-byte stretch of the sound device's buffer is a stretch of the channel's audio.</summary>
+    Private Shared Function DeviceHoldsAudio(ByVal iCard As Integer, ByVal iChannel As Integer) As Boolean
+        Dim buf As Object = TestApp.Main.m_Play.m_Player.playbackBuffer
+        Dim dev() As Byte = CType(buf.GetType.GetField("_data", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(buf), Byte())
+        Dim sTone As String = BitConverter.ToString(RecorderStandIn.Recorder.Tone(iCard, iChannel, 4000))
+        For k As Integer = 0 To dev.Length - 200 Step 7
+            If dev(k) <> 0 AndAlso sTone.Contains(BitConverter.ToString(dev, k, 200)) Then Return True
+        Next
+        Return False
+    End Function
+
+    <Fact>
+    Public Sub LiveListeningPlaysTheChannelsAudio()
+        Dim main As CydeTec.frmClock = TestApp.Main
+        ' another run's centralizer or recorder would take this run's connections
+        WaitFor(Function() Not InUse(2022) AndAlso Not InUse(2001), 300)
+        Dim rec As New RecorderStandIn.Recorder() With {.Audio = True}
+        Dim svc As New Centralizer
+        rec.Start(2001)
+        TestApp.Exec("DELETE FROM OfflineRecordServers WHERE ServerName = @p0 OR ServerID = 917002", Recorder)
+        TestApp.Exec("INSERT INTO OfflineRecordServers (ServerID, ServerName, UserName, OfflineProcessShare, IsActive) VALUES (917002, @p0, 'live', 0, 1)", Recorder)
+        Try
+            svc.Start()
+            Assert.True(WaitFor(Function() rec.LoggedInCount > 0, 60), "024 did not log in to the recorder")
+            Assert.True(WaitFor(Function() main.m_TCentralizer.State = ObneTorClient.ConnectionStateType.Connected, 30), "the client did not reach 024")
+            Call New CydeTec.clsEventManager().AddMessage(CydeTec.MsgType.StartOnlinePlay, Recorder, "0", "1")
+            Assert.True(WaitFor(Function() DeviceHoldsAudio(0, 1), 30), "card 0 channel 1's audio did not reach the sound device")
+            Assert.True(main.m_Play.m_bOn)
+        Finally
+            Call New CydeTec.clsEventManager().AddMessage(CydeTec.MsgType.StopOnlinePlay, Recorder, "0", "1")
+            TestApp.Exec("DELETE FROM OfflineRecordServers WHERE ServerName = @p0", Recorder)
+            svc.Stop()
+            rec.Stop()
+        End Try
+    End Sub
+End Class

@@ -388,6 +388,8 @@ Partial Public Class mdiRecordsList
             Records.GetActiveArray(tab, ar)
             If m_Archive Is Nothing Then m_Archive = New ElneNo.clsElneNo
             m_Archive.Init(clsSQLConnection.sConnectionString, g_main.m_SimpleSecurityManager.m_UserInfo.iId, g_main.m_SimpleSecurityManager.m_UserInfo.sPassword)
+            ' the archive reads the list's paths as this program does (clsFileInfo.GetFilePath keeps them as they stand)
+            JalmeRa.clsFileInfo.m_sServerName = My.Computer.Name
             If m_Archive.Archive(Records.GetActiveDGV(tab), ar, True) = Windows.Forms.DialogResult.OK Then RefreshDataBase()
         Catch ex As Exception
             ShowError(ex.Message, "Archive", enmLogState.Mediume)

@@ -7,7 +7,7 @@ Imports TA = CydeTec.Setting.Tests.TestApp
 ''' The settings form (frmSetting) as the running program opens it from the records window, doing
 ''' its jobs on the SQL Server stand-in and the settings file. Runs under xvfb.
 ''' </summary>
-<Collection("CydeTec settings")>
+<Collection("CydeTec main client")>
 Public Class SettingTests
 
     Private Shared Function Ctl(Of T)(ByVal f As CydeTec.frmSetting, ByVal sName As String) As T

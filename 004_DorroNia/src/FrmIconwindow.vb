@@ -286,8 +286,11 @@ Public Class frmIconwindow
 
     Private Sub picOnlinePlay_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles picOnlinePlay.Click
         ' No border means start (-1, True); any border means stop (1, False). m_sCardId and
-        ' m_sChannelid must hold integer text for CInt.
-        If picOnlinePlay.BorderStyle = BorderStyle.None Then
+        ' m_sChannelid must hold integer text for CInt. Without a ucIconWindows the main client's
+        ' pop-up manager owns this window: it plays the channel (the window as Obj) or stops it.
+        If ucIconWindows.this Is Nothing Then
+            Call New clsEventManager().AddMessage(If(m_bOnline, EventType.EventStopOnlinePlay, EventType.EventStartOnlinePlay), m_sServer, m_sCardId, m_sChannelid, "", If(m_bOnline, Nothing, Me))
+        ElseIf picOnlinePlay.BorderStyle = BorderStyle.None Then
             ucIconWindows.this.RaiseOnWantOnlinePlay(m_sServer, CInt(m_sCardId), CInt(m_sChannelid), -1, True)
         Else
             ucIconWindows.this.RaiseOnWantOnlinePlay(m_sServer, CInt(m_sCardId), CInt(m_sChannelid), 1, False)

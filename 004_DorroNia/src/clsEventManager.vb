@@ -1,9 +1,11 @@
 ''' <summary>
 ''' Hands an event (from the centralizer client control or from a pop-up) to the pop-up manager
 ''' (ucIconWindows.m_MainMgr) as a clsRecMessage; 017's clsEventManager is the same for its MsgType.
-''' The server's "$" (its dots as the console sends them) turns back into ".".
+''' The server's "$" (its dots as the console sends them) turns back into ".". Where no
+''' ucIconWindows runs the pop-ups, the main client (017) owns them: OnMessage hands it the message.
 ''' </summary>
 Public Class clsEventManager
+    Public Shared Event OnMessage(ByVal mtype As ObneTorClient.EventType, ByVal server As String, ByVal lm As String, ByVal lp As String, ByVal lr As String, ByVal obj As Object, ByVal sChn As String, ByVal sRef As String)
     Public Sub New()
 
     End Sub
@@ -24,7 +26,7 @@ Public Class clsEventManager
             lre.Refrence = sRef
             lre.Server = server
 
-            If ucIconWindows.m_MainMgr IsNot Nothing Then ucIconWindows.m_MainMgr.GiveMassage(lre)
+            If ucIconWindows.m_MainMgr IsNot Nothing Then ucIconWindows.m_MainMgr.GiveMassage(lre) Else RaiseEvent OnMessage(mtype, server, lm, lp, lr, obj, sChn, sRef)
         Catch ex As Exception
             ucIconWindows.AddLog(ex.Message & " in AddMessage ", "clsEventManager")
         End Try

@@ -170,7 +170,12 @@ Public Class frmClock
             m_MainMgr = New clsMainManager(p_LogMgr)
             g_Status = Settingform
             m_MainMgr.Enable = True
-            m_TCentralizer = New ObneTorClient.ucObneTorClient With {.IsConnected = True}
+            ' The centralizer's call events and the pop-ups' own requests go to the pop-up manager.
+            Dim centralizer As New ObneTorClient.ucObneTorClient
+            AddHandler centralizer.OnEvent, AddressOf m_TCentralizer_OnEvent
+            AddHandler DorroNia.clsEventManager.OnMessage, AddressOf IconWindow_OnMessage
+            m_TCentralizer = centralizer
+            centralizer.IsConnected = True
             m_mdi = New mdiRecordsList
             m_mdi.Show()
             TimerClock.Start()
@@ -210,11 +215,49 @@ Public Class frmClock
         Try
             If m_Play IsNot Nothing Then m_Play.Dispose()
             If m_MainMgr IsNot Nothing Then g_Status.ExitAll = True : m_MainMgr.m_mEvt.Set()
+            RemoveHandler DorroNia.clsEventManager.OnMessage, AddressOf IconWindow_OnMessage
             If m_GetVoice IsNot Nothing Then m_GetVoice.StopData()
             ' The records window only hides when closed; it goes with the main form.
             If m_mdi IsNot Nothing AndAlso Not m_mdi.IsDisposed Then m_mdi.Dispose()
         Catch ex As Exception
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' A recorder's event that the centralizer relays: the pop-up manager's message of the same
+    ''' name (as clsASClient's GetEventType names them), with the number or text as lr and Obj.
+    ''' </summary>
+    Private Sub m_TCentralizer_OnEvent(ByVal eventType As ObneTorClient.EventType, ByVal ServerName As String, ByVal nCardNum As Short, ByVal nChannelNum As Short, ByVal ChannelName As String, ByVal sInfo As String, ByVal sAdditionalInfo As String, ByVal sOthers As String)
+        Dim t As MsgType
+        Select Case eventType
+            Case ObneTorClient.EventType.OffHook : t = MsgType.OffHook
+            Case ObneTorClient.EventType.OnHook : t = MsgType.OnHook
+            Case ObneTorClient.EventType.RING : t = MsgType.Ringing
+            Case ObneTorClient.EventType.CID : t = MsgType.Cid
+            Case ObneTorClient.EventType.NUMBER : t = MsgType.Dialling
+            Case ObneTorClient.EventType.SubDetect : t = MsgType.SubscriberDetect
+            Case ObneTorClient.EventType.UserDTMF : t = MsgType.UserDTMF
+            Case ObneTorClient.EventType.RecordStarted : t = If(Array.IndexOf(New String() {"BYRING", "BYCID", "BYTIME"}, UCase(sAdditionalInfo).Replace(" ", "")) >= 0, MsgType.RingSave, MsgType.StartSave)
+            Case ObneTorClient.EventType.RecordStopped : t = MsgType.StopSave
+            Case ObneTorClient.EventType.ExchgeInfoWithArchive : t = MsgType.FindContact
+            Case ObneTorClient.EventType.ServerDisconnected : t = MsgType.DestroyAll
+            Case Else : Exit Sub
+        End Select
+        Call New clsEventManager().AddMessage(t, ServerName, nCardNum.ToString, nChannelNum.ToString, sAdditionalInfo, sAdditionalInfo, ChannelName, sOthers)
+    End Sub
+
+    ''' <summary>A pop-up's (004's frmIconwindow) request, for the pop-up manager that owns it.</summary>
+    Private Sub IconWindow_OnMessage(ByVal mtype As ObneTorClient.EventType, ByVal server As String, ByVal lm As String, ByVal lp As String, ByVal lr As String, ByVal obj As Object, ByVal sChn As String, ByVal sRef As String)
+        Dim t As MsgType
+        Select Case mtype
+            Case ObneTorClient.EventType.EventStartOnlinePlay : t = MsgType.StartOnlinePlay
+            Case ObneTorClient.EventType.EventStopOnlinePlay : t = MsgType.StopOnlinePlay
+            Case ObneTorClient.EventType.Hide : t = MsgType.Hide
+            Case ObneTorClient.EventType.UnregisterMe : t = MsgType.Destroy
+            Case ObneTorClient.EventType.ShowLongtimeAlarm : t = MsgType.Show
+            Case Else : Exit Sub
+        End Select
+        Call New clsEventManager().AddMessage(t, server, lm, lp, lr, obj, sChn, sRef)
     End Sub
 
     Private Sub OnSqlConnectionStateChanged(ByVal sServer As String, ByVal state As enmConnectionState)

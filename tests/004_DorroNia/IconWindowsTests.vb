@@ -142,7 +142,7 @@ Public Class IconWindowsTests
                                   Dim uc = CType(dlg.GetType().GetProperty("UcCartables1", Flags).GetValue(dlg, Nothing), SolsaBex.ucCartables)
                                   Dim dgv = CType(uc.GetType().GetProperty("dgv", Flags).GetValue(uc, Nothing), DataGridView)
                                   For Each r As DataGridViewRow In dgv.Rows
-                                      If r.Cells(0).Value.ToString = sId Then r.Cells(1).Value = True
+                                      If Convert.ToString(r.Cells(0).Value) = sId Then r.Cells(1).Value = True
                                   Next
                                   uc.GetType().GetMethod("btnOk_Click", Flags).Invoke(uc, New Object() {uc, EventArgs.Empty})
                                   dlg.Close()

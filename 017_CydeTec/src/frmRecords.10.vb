@@ -15,14 +15,10 @@ Partial Public Class frmRecords
     End Sub
 
     Private Sub bwCC_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwCC.RunWorkerCompleted
-        If e.Error IsNot Nothing Then
-            ShowError(e.Error.Message, "Refresh call center", enmLogState.Mediume)
-            Return
-        End If
-        Dim ds As DataSet = CType(e.Result, DataSet)
-        If ds Is Nothing OrElse ds.Tables.Count = 0 Then Return
-        m_dsCC = ds
-        m_arCC = ds.Tables(0).Select()
+        Dim dt As DataTable = LoadedTable(e, "Refresh call center")
+        If dt Is Nothing Then Return
+        m_dsCC = dt.DataSet
+        m_arCC = dt.Select()
         If dgvCC.RowCount > m_arCC.Length Then dgvCC.RowCount = m_arCC.Length
         RaiseEvent OnCountCCChanged(m_arCC.Length)
         dgvCC.Refresh()
@@ -40,10 +36,7 @@ Partial Public Class frmRecords
     End Sub
 
     Private Sub bwFax_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwFax.RunWorkerCompleted
-        If e.Error IsNot Nothing Then
-            ShowError(e.Error.Message, "Refresh fax", enmLogState.Mediume)
-            Return
-        End If
+        If LoadFailed(e, "Refresh fax") Then Return
         m_dtbFax = CType(e.Result, DataTable)
         m_arFax = m_dtbFax.Select()
         If dgvFax.RowCount > m_arFax.Length Then dgvFax.RowCount = m_arFax.Length
@@ -59,13 +52,9 @@ Partial Public Class frmRecords
 
     ''' <summary>Lists the user's cartables and shows the calls of the chosen ones.</summary>
     Private Sub bwCartabls_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwCartabls.RunWorkerCompleted
-        If e.Error IsNot Nothing Then
-            ShowError(e.Error.Message, "Refresh cartables", enmLogState.Mediume)
-            Return
-        End If
-        Dim ds As DataSet = CType(e.Result, DataSet)
-        If ds Is Nothing OrElse ds.Tables.Count = 0 Then Return
-        m_dtbCartabls = ds.Tables(0)
+        Dim dt As DataTable = LoadedTable(e, "Refresh cartables")
+        If dt Is Nothing Then Return
+        m_dtbCartabls = dt
         m_tbAllCartables = m_vcCartabls.m_dtbcartabel
         lvCartabls.Items.Clear()
         If m_tbAllCartables IsNot Nothing Then
@@ -106,14 +95,7 @@ Partial Public Class frmRecords
         End Try
         If sWhere IsNot Nothing AndAlso sWhere.Trim.Length > 0 Then s = s.Replace(" Where IsDeleted = 0 ", " Where IsDeleted = 0 And ( " & sWhere & " ) ")
         s &= s_Vch.m_sOrder
-        Dim obj As New clsSQLConnection
-        Dim cmd As New SqlCommand(s, obj.SimpleConnectToDB(Nothing, "NorvivexCo"))
-        If cmd.Connection Is Nothing Then Return
-        Try
-            e.Result = s_Vch.Search(cmd)
-        Finally
-            cmd.Connection.Close()
-        End Try
+        e.Result = SearchOnNewConnection(s, AddressOf s_Vch.Search)
     End Sub
 
     Private Sub bwSearch_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bwSearch.ProgressChanged
@@ -121,47 +103,59 @@ Partial Public Class frmRecords
     End Sub
 
     Private Sub bwSearch_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwSearch.RunWorkerCompleted
-        If e.Error IsNot Nothing Then
-            ShowError(e.Error.Message, "Search", enmLogState.Mediume)
-            Return
-        End If
-        Dim ds As DataSet = TryCast(e.Result, DataSet)
-        If ds Is Nothing OrElse ds.Tables.Count = 0 Then Return
-        m_dtbSearch = ds.Tables(0)
-        m_arSearch = m_dtbSearch.Select()
-        dgvSearchCC.Visible = False
-        dgvSearch.Visible = True
-        dgvSearch.RowCount = m_arSearch.Length
-        dgvSearch.Refresh()
+        Dim dt As DataTable = LoadedTable(e, "Search")
+        If dt Is Nothing Then Return
+        m_dtbSearch = dt
+        m_arSearch = dt.Select()
         If g_main.m_mdi IsNot Nothing Then g_main.m_mdi.tsslblSearch.Text = m_arSearch.Length.ToString
-        tcMain.SelectedTab = tbSearchResult
+        ShowSearchGrid(dgvSearch, dgvSearchCC, m_arSearch.Length)
     End Sub
 
     ''' <summary>The call-center search: e.Argument is the condition on the message table.</summary>
     Private Sub bwSearchCC_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwSearchCC.DoWork
-        Dim obj As New clsSQLConnection
-        Dim cmd As New SqlCommand(m_vcCC(CStr(e.Argument), False), obj.SimpleConnectToDB(Nothing, "NorvivexCo"))
-        If cmd.Connection Is Nothing Then Return
-        Try
-            e.Result = m_vcCC.Search(cmd)
-        Finally
-            cmd.Connection.Close()
-        End Try
+        e.Result = SearchOnNewConnection(m_vcCC(CStr(e.Argument), False), AddressOf m_vcCC.Search)
     End Sub
 
     Private Sub bwSearchCC_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwSearchCC.RunWorkerCompleted
-        If e.Error IsNot Nothing Then
-            ShowError(e.Error.Message, "Search", enmLogState.Mediume)
-            Return
-        End If
+        Dim dt As DataTable = LoadedTable(e, "Search")
+        If dt Is Nothing Then Return
+        m_dtbSearchCC = dt
+        m_arSearchCC = dt.Select()
+        ShowSearchGrid(dgvSearchCC, dgvSearch, m_arSearchCC.Length)
+    End Sub
+
+    ''' <summary>Runs search on a command of sSql over a new connection to NorvivexCo and closes it (Nothing when none opens).</summary>
+    Private Function SearchOnNewConnection(ByVal sSql As String, ByVal search As Func(Of SqlCommand, DataSet)) As DataSet
+        Dim obj As New clsSQLConnection
+        Dim cmd As New SqlCommand(sSql, obj.SimpleConnectToDB(Nothing, "NorvivexCo"))
+        If cmd.Connection Is Nothing Then Return Nothing
+        Try
+            Return search(cmd)
+        Finally
+            cmd.Connection.Close()
+        End Try
+    End Function
+
+    ''' <summary>Shows a background load's error under sTitle; True when it failed.</summary>
+    Private Function LoadFailed(ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs, ByVal sTitle As String) As Boolean
+        If e.Error IsNot Nothing Then ShowError(e.Error.Message, sTitle, enmLogState.Mediume)
+        Return e.Error IsNot Nothing
+    End Function
+
+    ''' <summary>The first table of the DataSet a load gave; Nothing when it failed (error shown) or gave none.</summary>
+    Private Function LoadedTable(ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs, ByVal sTitle As String) As DataTable
+        If LoadFailed(e, sTitle) Then Return Nothing
         Dim ds As DataSet = TryCast(e.Result, DataSet)
-        If ds Is Nothing OrElse ds.Tables.Count = 0 Then Return
-        m_dtbSearchCC = ds.Tables(0)
-        m_arSearchCC = m_dtbSearchCC.Select()
-        dgvSearch.Visible = False
-        dgvSearchCC.Visible = True
-        dgvSearchCC.RowCount = m_arSearchCC.Length
-        dgvSearchCC.Refresh()
+        If ds Is Nothing OrElse ds.Tables.Count = 0 Then Return Nothing
+        Return ds.Tables(0)
+    End Function
+
+    ''' <summary>Shows grid's n result rows on the search tab in place of the other search grid.</summary>
+    Private Sub ShowSearchGrid(ByVal grid As DataGridView, ByVal other As DataGridView, ByVal n As Integer)
+        other.Visible = False
+        grid.Visible = True
+        grid.RowCount = n
+        grid.Refresh()
         tcMain.SelectedTab = tbSearchResult
     End Sub
 

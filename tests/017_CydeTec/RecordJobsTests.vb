@@ -264,6 +264,58 @@ Public Class RecordJobsTests
             End Function)
     End Sub
 
+    ''' <summary>
+    ''' Issue 9: playing a recording kept on an FTP: path from the mapper (its play hands the path to
+    ''' frmRecords.CheckFile as it is; the list's play stops earlier, in K_Get_Record_FilePath) asks
+    ''' for the FTP login while none is stored, and OK keeps the user and password in the settings.
+    ''' </summary>
+    <Fact>
+    Public Sub FtpRecording_AsksForTheFtpLoginAndKeepsIt()
+        Const sServerKey As String = "5c8c059c-b815-4c0b-9fc2-8f2d67289dbb"
+        If CInt(MainWindow.Scalar("SELECT COUNT(*) FROM TF_GeneralSetting WHERE TFPointer = @p0 AND [Sequence] = 1", sServerKey)) = 0 Then
+            MainWindow.Exec("INSERT INTO TF_GeneralSetting (TF_Id, TFPointer, intValue, strValue, Sequence) VALUES (@p0, @p1, 0, 'LOCALHOST', 1)", Guid.NewGuid.ToString, sServerKey)
+        End If
+        ' the mapper reads the monthly table of the call-center call's day (2019/03/12, Persian 1397/12): this test's own
+        Const sTable As String = "OfflineCallInfo_139712"
+        MainWindow.Exec("IF NOT EXISTS (SELECT name FROM sysobjects WHERE id = object_id(N'[dbo].[" & sTable & "]')) CREATE TABLE [dbo].[" & sTable & "] (CallID uniqueidentifier, LocationID uniqueidentifier, FaxID uniqueidentifier, FileName nvarchar(60), Comment nvarchar(500), " &
+            String.Join(", ", "CallNumbers CallerID CallCenterSubscriber OfflineTone OfflineCid CallCenterTone CallCenterCid Mdc SecurityCartablID PalsNumber PRICallerID PRISubscriber PhoneBookName".Split(" "c).Select(Function(c) c & " nvarchar(50)")) & ", " &
+            String.Join(", ", "RecordServerID CardID ChannelID SaveType StartSaveDatePersian StartSaveDataGregorian StartSaveTime WeekDay StartSaveMode EndSaveMode RingCount Duration CallType FilesCount CallerIDType Played PlayLock CartablID IsDeleted IsProcessed IsArchived PhoneBookID".Split(" "c).Select(Function(c) c & " int")) &
+            ", PersianStartSaveDateTime bigint, GregorianStartSaveDateTime bigint)")
+        MainWindow.Exec("DELETE FROM [" & sTable & "]")
+        Dim tag As String = "6" & New Random().Next(100000, 999999)
+        MainWindow.Run(
+            Sub(main)
+                Dim ids As List(Of String) = MainWindow.PutCalls(sTable, tag, 1)
+                ' an incoming call of a minute at 10:30:00 that day, its recording on the FTP server
+                MainWindow.Exec("UPDATE [" & sTable & "] SET StartSaveDataGregorian = 20190312, StartSaveTime = 103000, Duration = 60, CallType = 17 WHERE CallID = @p0", ids(0))
+                MainWindow.Exec("UPDATE OfflinePath SET Path = @p1 WHERE TF_Id = (SELECT LocationID FROM [" & sTable & "] WHERE CallID = @p0)", ids(0), "FTP:\\ftp" & tag & "\rec\")
+                main.Setting.FTPUN = "" : main.Setting.bAnonymously = False
+                Dim m As New CydeTec.TCallCenterMessage With {.m_sStartDate = "2019/03/12", .m_sStartTime = "10:30:00", .m_iDuration = 60, .m_iDirection = 0,
+                    .m_sCallNumber = "", .m_sCid = "", .m_sCo = "", .m_sExt = ""}
+                Dim mapper As CydeTec.frmMapper = main.m_mdi.MapperForm
+                Try
+                    mapper.Init(m, False)
+                    mapper.Show()
+                    Assert.True(MainWindow.WaitFor(Function() mapper.Text = "Find (1) Results"), mapper.Text)
+                    mapper.dgv.Rows(0).Selected = True
+                    mapper.tsmiWPlay.PerformClick()
+                    Assert.Equal("user" & tag, main.Setting.FTPUN)
+                    Assert.Equal("pw" & tag, main.Setting.FTPPWD)
+                Finally
+                    mapper.Hide()
+                    main.Setting.FTPUN = "" : main.Setting.FTPPWD = ""
+                End Try
+            End Sub,
+            Function(f)
+                Dim d As CydeTec.frmFTPLogin = TryCast(f, CydeTec.frmFTPLogin)
+                If d Is Nothing Then Return False
+                d.cmbFTPUserName.Text = "user" & tag
+                d.txtFTPPassword.Text = "pw" & tag
+                d.btnLogon.PerformClick()
+                Return True
+            End Function)
+    End Sub
+
     Private Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
     End Function

@@ -54,6 +54,23 @@ Public Class SynoVioRun
     Public Sub Dispose() Implements IDisposable.Dispose
         [Stop](m_service)
         Scalar("UPDATE OfflineGeneralSetting SET ModeUse = 0 WHERE ID = 1")
+        ' The service may have had time to add its foreign keys; the other parts' tests put calls
+        ' and channels with no rows of their own in the tables these keys point at, so they go again.
+        Dim keys As New List(Of String())
+        Using cn As New Data.SqlClient.SqlConnection(ConnectionString())
+            cn.Open()
+            Using rd = New Data.SqlClient.SqlCommand("SELECT TABLE_NAME, CONSTRAINT_NAME FROM INFORMATION_SCHEMA.TABLE_CONSTRAINTS WHERE CONSTRAINT_TYPE = 'FOREIGN KEY' AND TABLE_NAME LIKE 'Offline%'", cn).ExecuteReader()
+                While rd.Read()
+                    keys.Add(New String() {rd.GetString(0), rd.GetString(1)})
+                End While
+            End Using
+        End Using
+        For Each k As String() In keys
+            Try
+                Scalar("ALTER TABLE [" & k(0) & "] DROP CONSTRAINT [" & k(1) & "]")
+            Catch ex As Data.SqlClient.SqlException
+            End Try
+        Next
         Try
             Directory.Delete(Path.GetDirectoryName(RecorderDir), True)
         Catch ex As IOException

@@ -45,6 +45,8 @@ Public Class MainWindow
         Return cond()
     End Function
 
+    Private Shared s_nLast As Long
+
     ''' <summary>
     ''' Puts n calls to numbers tag & "0" .. tag & (n-1) into the call table sTable, on one recorder,
     ''' card and channel, newest first (the list shows the newest on top), with their .WAV files in
@@ -62,8 +64,9 @@ Public Class MainWindow
         Dim gPath As Guid = Guid.NewGuid
         Exec("INSERT INTO OfflinePath (TF_Id, Path, Type) VALUES (@p0, @p1, 1)", gPath.ToString, sDir)
         Dim ids As New List(Of String)
-        ' newer than the calls of earlier runs
-        Dim nNewest As Long = 15000000000000L + CLng((Date.UtcNow - New Date(2026, 1, 1)).TotalSeconds) * 10
+        ' newer than the calls of earlier runs and of earlier tests in this second
+        Dim nNewest As Long = Math.Max(15000000000000L + CLng((Date.UtcNow - New Date(2026, 1, 1)).TotalSeconds) * 10, s_nLast + 10)
+        s_nLast = nNewest
         For i As Integer = 0 To n - 1
             Dim g As Guid = Guid.NewGuid
             Dim sFile As String = "call" & i

@@ -28,6 +28,9 @@ Public Class JalbeRixRun
             WaitFor(Function() TableExists("OfflineCartable") AndAlso Scalar("SELECT ID FROM OfflineGeneralSetting WHERE ID = 1") IsNot Nothing, 120)
             [Stop](synovio)
         End If
+        ' The minimum call duration as 014 first writes it (the client's settings tests change it): the
+        ' DTMF call's MP3 counts about 39 s, the silent call's under 10.
+        Scalar("UPDATE OfflineGeneralSetting SET DeleteMinCall = 10 WHERE ID = 1")
 
         Scalar("INSERT INTO OfflineRecordServers (ServerName, UserName, Password, OfflineProcessShare, IsActive, iType) VALUES (@p0, 'u', 'p', 100, 1, 1)", Tag)
         Dim server As Integer = CInt(Scalar("SELECT ServerID FROM OfflineRecordServers WHERE ServerName = @p0", Tag))

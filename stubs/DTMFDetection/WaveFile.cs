@@ -1,5 +1,5 @@
-// Part of the DTMF and FSK detector stand-ins (stubs/DTMFDetection, stubs/FSKDetection): reads the
-// samples of a wave file for both.
+// Part of the DTMF, FSK and fax-modem stand-ins (stubs/DTMFDetection, FSKDetection, bsp_m_api): reads the
+// samples of a wave file for them.
 using System;
 using System.IO;
 using System.Text;

@@ -3,8 +3,6 @@
 // answer tone (CED, 2100 Hz) with the Goertzel filter: a call without them is "not a fax"
 // (result 0, NumOfPage "0"); a call with them can't be decoded here and returns 1 with a message.
 using System;
-using System.IO;
-using System.Text;
 
 namespace bsp_m_api
 {
@@ -24,7 +22,7 @@ namespace bsp_m_api
             short[] s;
             try
             {
-                s = ReadSamples(wavFile);
+                s = WaveFile.ReadFirstChannel(wavFile, out _);
             }
             catch (Exception ex)
             {
@@ -62,47 +60,6 @@ namespace bsp_m_api
                 q1 = q0;
             }
             return q1 * q1 + q2 * q2 - q1 * q2 * coeff;
-        }
-
-        private static short[] ReadSamples(string fileName)
-        {
-            var b = File.ReadAllBytes(fileName);
-            if (b.Length < 12 || Encoding.ASCII.GetString(b, 0, 4) != "RIFF")
-                throw new InvalidDataException("not a wave file");
-            int pos = 12, format = 1, channels = 1, bits = 16;
-            while (pos + 8 <= b.Length)
-            {
-                var id = Encoding.ASCII.GetString(b, pos, 4);
-                int size = BitConverter.ToInt32(b, pos + 4);
-                if (id == "fmt ")
-                {
-                    format = BitConverter.ToInt16(b, pos + 8);
-                    channels = BitConverter.ToInt16(b, pos + 10);
-                    bits = BitConverter.ToInt16(b, pos + 22);
-                }
-                else if (id == "data")
-                {
-                    int len = Math.Min(size < 0 ? int.MaxValue : size, b.Length - pos - 8);
-                    int bytes = Math.Max(1, bits / 8) * channels;
-                    var r = new short[len / bytes];
-                    for (int i = 0; i < r.Length; i++)
-                    {
-                        int p = pos + 8 + i * bytes;
-                        if (format == 6)
-                        {
-                            int a = b[p] ^ 0x55, t = (a & 0x0f) << 4, seg = (a & 0x70) >> 4;
-                            t += seg == 0 ? 8 : 0x108;
-                            if (seg > 1) t <<= seg - 1;
-                            r[i] = (short)((a & 0x80) != 0 ? t : -t);
-                        }
-                        else if (bits == 8) r[i] = (short)((b[p] - 128) << 8);
-                        else r[i] = BitConverter.ToInt16(b, p);
-                    }
-                    return r;
-                }
-                pos += 8 + size + (size & 1);
-            }
-            throw new InvalidDataException("no data chunk");
         }
     }
 }

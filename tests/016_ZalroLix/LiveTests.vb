@@ -10,16 +10,6 @@ Public Class CentralizerFixture
     Public ReadOnly ChannelId As Integer
     Private ReadOnly m_service As New TestService
 
-    Private Class TestService
-        Inherits ObneTor.ObneTorService
-        Public Sub Start()
-            OnStart(Nothing)
-        End Sub
-        Public Sub [Stop]()
-            OnStop()
-        End Sub
-    End Class
-
     Public Sub New()
         EnsureTables()
         Recorder.Start(2001)

@@ -14,16 +14,6 @@ Public Class LiveTests
     ''' <summary>The record server the test registers in OfflineRecordServers, which 024 dials.</summary>
     Private Const Recorder As String = "127.0.0.1"
 
-    Private Class Centralizer
-        Inherits ObneTor.ObneTorService
-        Public Sub Start()
-            OnStart(Nothing)
-        End Sub
-        Public Sub [Stop]()
-            OnStop()
-        End Sub
-    End Class
-
     Private Shared Function InUse(ByVal nPort As Integer) As Boolean
         Try
             Using c As New Net.Sockets.TcpClient()
@@ -74,7 +64,7 @@ Public Class LiveTests
         ' another run's centralizer or recorder would take this run's connections
         WaitFor(Function() Not InUse(2022) AndAlso Not InUse(2001), 300)
         Dim rec As New RecorderStandIn.Recorder() With {.Audio = True}
-        Dim svc As New Centralizer
+        Dim svc As New TestService
         rec.Start(2001)
         TestApp.Exec("DELETE FROM OfflineRecordServers WHERE ServerName = @p0 OR ServerID = 917002", Recorder)
         TestApp.Exec("INSERT INTO OfflineRecordServers (ServerID, ServerName, UserName, OfflineProcessShare, IsActive) VALUES (917002, @p0, 'live', 0, 1)", Recorder)

@@ -18,16 +18,6 @@ Public Class PlugInFixture
     Public Form As ObraRen.frmMain
     Public ServerId, CardId, Channel1Id As Integer
 
-    Private Class TestService
-        Inherits ObneTor.ObneTorService
-        Public Sub Start()
-            OnStart(Nothing)
-        End Sub
-        Public Sub [Stop]()
-            OnStop()
-        End Sub
-    End Class
-
     Public Function Exec(ByVal sql As String, ParamArray args() As Object) As Object
         Using cn As New SqlConnection(ConnectionString)
             cn.Open()

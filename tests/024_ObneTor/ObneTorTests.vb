@@ -10,16 +10,6 @@ Public Class CentralizerFixture
     Public ReadOnly Recorder As New RecorderStandIn.Recorder()
     Private ReadOnly m_service As New TestService
 
-    Private Class TestService
-        Inherits ObneTor.ObneTorService
-        Public Sub Start()
-            OnStart(Nothing)
-        End Sub
-        Public Sub [Stop]()
-            OnStop()
-        End Sub
-    End Class
-
     Public Shared Function Exec(ByVal sql As String, ParamArray args() As Object) As Object
         Dim err As String = ""
         Using cn As New SqlConnection(New NorvivexSqlConfig.clsNorvivexSQlConfig(AppDomain.CurrentDomain.BaseDirectory).GetConnectionString(err))

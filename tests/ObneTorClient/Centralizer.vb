@@ -14,16 +14,6 @@ Public Class Centralizer
     Public ReadOnly Recorder As New RecorderStandIn.Recorder()
     Private ReadOnly m_service As New TestService
 
-    Private Class TestService
-        Inherits ObneTor.ObneTorService
-        Public Sub Start()
-            OnStart(Nothing)
-        End Sub
-        Public Sub [Stop]()
-            OnStop()
-        End Sub
-    End Class
-
     ''' <summary>Whether something already listens on the port (another centralizer or recorder).</summary>
     Private Shared Function InUse(ByVal nPort As Integer) As Boolean
         Try

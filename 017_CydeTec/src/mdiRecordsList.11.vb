@@ -117,7 +117,7 @@ Partial Public Class mdiRecordsList
             Dim c As Func(Of String, String) = Function(s) If(dt.Columns.Contains(s), r(s).ToString.Trim, "")
             If c("chName").Length = 0 Then Continue For
             If cp.Save(g_main.m_SimpleSecurityManager.m_UserInfo.iId, c("chName"), c("chPFName"), -1, -1, -1, c("chFax"), c("chMobile"), c("chE_Mail"), c("chWeb_Page"), c("chPostalCode"), c("chAddress"), c("chNote"),
-                       0, c("chTel1"), c("chTel2"), c("chTel3"), c("chTel4"), c("chTel5"), c("chTel6"), c("chTel7"), c("chTel8"), c("chTel9"), c("chTel10")).ToString.StartsWith("Z|") Then n += 1
+                       0, c("chTel1"), c("chTel2"), c("chTel3"), c("chTel4"), c("chTel5"), c("chTel6"), c("chTel7"), c("chTel8"), c("chTel9"), c("chTel10"), If(c("bC") = "" OrElse CBool(c("bC")), 1, 0), Val(c("iCId"))).ToString.StartsWith("Z|") Then n += 1
         Next
         tsslblMsg.Text = n & " / " & dt.Rows.Count & " rows -> phone book"
     End Sub

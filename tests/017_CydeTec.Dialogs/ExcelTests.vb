@@ -162,22 +162,29 @@ Public Class ExcelTests
         End Try
     End Sub
 
-    ''' <summary>Excel > Import > phone book: the sheet's rows are saved in tblIMS_CompanyPerson, a nameless row is not.</summary>
+    ''' <summary>
+    ''' Excel > Import > phone book: the sheet's rows (bC and iCId as the export writes them) are saved in
+    ''' tblIMS_CompanyPerson as person or company of their company; a nameless row and a contact already there are not.
+    ''' </summary>
     <Fact>
     Public Sub ExcelRows_ImportedIntoThePhoneBook()
         Assert.NotNull(TestApp.Main)
         Dim sTag As String = "xlsIn" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim iCId As Integer = 917200000 + New Random().Next(99999)
+        TestApp.Exec("INSERT INTO tblIMS_CompanyPerson (iUserId, iId, chName, chPFName, bC, iCId, bDelete) VALUES (1, @p0, @p1, 'Sara', 0, @p2, 0)", iCId + 1, sTag & "e", iCId)
         Dim dt As New DataTable
-        dt.Columns.Add("chName") : dt.Columns.Add("chPFName") : dt.Columns.Add("chTel1") : dt.Columns.Add("chMobile")
-        dt.Rows.Add(sTag & "a", "Reza", "0215550201", "0912000201")
-        dt.Rows.Add(sTag & "b", "", "0215550202", "")
-        dt.Rows.Add("", "NoName", "0215550203", "")
+        dt.Columns.Add("chName") : dt.Columns.Add("chPFName") : dt.Columns.Add("chTel1") : dt.Columns.Add("chMobile") : dt.Columns.Add("bC") : dt.Columns.Add("iCId")
+        dt.Rows.Add(sTag & "a", "Reza", "0215550201", "0912000201", "False", iCId)
+        dt.Rows.Add(sTag & "b", "", "0215550202", "", "True", 0)
+        dt.Rows.Add(sTag & "e", "Sara", "0215550204", "", "False", iCId)
+        dt.Rows.Add("", "NoName", "0215550203", "", "True", 0)
         Dim sFile As String = NewFile("phonebook.xls")
         Assert.True(EvdeDor.ExcelTools.WriteToExcel(dt, sFile, "tblIMS_CompanyPerson"), EvdeDor.ExcelTools.ErrorMessage)
         Try
             Click("ToolStripMenuItemImportExcelToPhoneBook", Sub() AnswerFileDialog(sFile))
-            Assert.Equal(2, CInt(TestApp.Scalar("SELECT count(*) FROM tblIMS_CompanyPerson WHERE chName LIKE @p0 AND bDelete = 0", sTag & "%")))
-            Assert.Equal("0912000201", TestApp.Scalar("SELECT chMobile FROM tblIMS_CompanyPerson WHERE chName = @p0 AND chPFName = 'Reza' AND chTel1 = '0215550201'", sTag & "a").ToString)
+            Assert.Equal(3, CInt(TestApp.Scalar("SELECT count(*) FROM tblIMS_CompanyPerson WHERE chName LIKE @p0 AND bDelete = 0", sTag & "%")))
+            Assert.Equal("0912000201", TestApp.Scalar("SELECT chMobile FROM tblIMS_CompanyPerson WHERE chName = @p0 AND chPFName = 'Reza' AND chTel1 = '0215550201' AND bC = 0 AND iCId = @p1", sTag & "a", iCId).ToString)
+            Assert.Equal(1, CInt(TestApp.Scalar("SELECT count(*) FROM tblIMS_CompanyPerson WHERE chName = @p0 AND bC = 1 AND iCId = 0", sTag & "b")))
             Assert.Equal(0, CInt(TestApp.Scalar("SELECT count(*) FROM tblIMS_CompanyPerson WHERE chPFName = 'NoName' AND chTel1 = '0215550203'")))
         Finally
             TestApp.Exec("DELETE FROM tblIMS_CompanyPerson WHERE chName LIKE @p0", sTag & "%")

@@ -1,5 +1,6 @@
-// SQL Server stand-in (stubs/SqlServer): a small TDS server on 127.0.0.1 (port from the setting "Port",
-// default 1433, or SQLSERVER_STANDIN_PORT) for the project's System.Data.SqlClient code. It hands each
+// SQL Server stand-in (stubs/SqlServer): a small TDS server on this machine's addresses, as SQL Server
+// answers on them (setting "ListenAddress", default 0.0.0.0, or SQLSERVER_STANDIN_ADDRESS; port from the
+// setting "Port", default 1433, or SQLSERVER_STANDIN_PORT) for the project's System.Data.SqlClient code. It hands each
 // statement on to MariaDB (through MySqlConnector) after rewriting the T-SQL the project sends; MariaDB
 // holds all data. This file: start-up and the listener.
 using System;
@@ -27,9 +28,10 @@ namespace SqlServerStandIn
             int port = int.Parse(Setting("SQLSERVER_STANDIN_PORT", "Port", "1433"));
             MariaHost = Setting("SQLSERVER_STANDIN_MARIADB_HOST", "MariaDbHost", "127.0.0.1");
             MariaPort = int.Parse(Setting("SQLSERVER_STANDIN_MARIADB_PORT", "MariaDbPort", "3306"));
-            var listener = new TcpListener(IPAddress.Loopback, port);
+            var address = IPAddress.Parse(Setting("SQLSERVER_STANDIN_ADDRESS", "ListenAddress", "0.0.0.0"));
+            var listener = new TcpListener(address, port);
             listener.Start();
-            Console.WriteLine("SQL Server stand-in listening on 127.0.0.1:" + port + ", MariaDB at " + MariaHost + ":" + MariaPort);
+            Console.WriteLine("SQL Server stand-in listening on " + address + ":" + port + ", MariaDB at " + MariaHost + ":" + MariaPort);
             while (true)
             {
                 var client = listener.AcceptTcpClient();

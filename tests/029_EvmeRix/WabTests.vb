@@ -3,10 +3,10 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports Xunit
 
-' Export and import of contacts between tblIMS_companyPerson (through the SQL Server stand-in on
-' 127.0.0.1:1433) and a .wab file kept by the WABACCESS stand-in. Needs a display (xvfb).
+' Export and import of contacts between tblIMS_companyPerson (through the SQL Server stand-in, reached
+' by this machine's name as the client's default server is) and a .wab file kept by the WABACCESS stand-in. Needs a display (xvfb).
 Public Class WabTests
-    Private Const Server As String = "127.0.0.1,1433"
+    Private Shared ReadOnly Server As String = Environment.MachineName
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "EvmeRixTests")
 
     Public Sub New()

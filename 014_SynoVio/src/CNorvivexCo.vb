@@ -3468,6 +3468,17 @@ Create_again:
         Catch exp As Exception
 
         End Try
+        ' An administrator "Admin" with password "1" when [User] has none, stored as clsUsers.Save stores a user.
+        Try
+            cm.CommandText = "SELECT COUNT(*) FROM [dbo].[User]"
+            If cm.ExecuteScalar() = 0 Then
+                cm.CommandText = "INSERT INTO [dbo].[User] (Id, NickName, Password, iLevel) VALUES (1, 'ADMIN', @Password, 2)"
+                cm.Parameters.AddWithValue("@Password", SelveRia.clsHSA.ComputeHash("1", "SHA256", Nothing))
+                cm.ExecuteNonQuery()
+            End If
+        Catch ex As Exception
+            g_LogFile.AddLog("ex in Default User : " & ex.Message)
+        End Try
 
     End Sub
 

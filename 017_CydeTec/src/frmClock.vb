@@ -96,6 +96,10 @@ Public Class frmClock
     End Property
 
     Public Sub ShowSetting()
+        If Not m_SimpleSecurityManager.m_UserInfo.bAccessToSetting Then
+            ShowAccessDenied()
+            Return
+        End If
         Settingform.Show()
         Settingform.Activate()
     End Sub

@@ -35,6 +35,8 @@ Public Class SynoVioRun
         End If
         ' The settings table and its default row are made anew by the service.
         If TableExists("OfflineGeneralSetting") Then Scalar("DROP TABLE OfflineGeneralSetting")
+        ' As on a new install, [User] has no rows: the service adds its administrator.
+        If TableExists("[User]") Then Scalar("DELETE FROM [User]")
         m_service = Start("SynoVio.exe")
         WaitFor(Function() TableExists("OfflineCallInfo") AndAlso CInt(Scalar("SELECT COUNT(*) FROM OfflineGeneralSetting")) > 0, 120)
         ' Admin mode keeps a copy of an invalid call in the archive's InValidRecords folder.
@@ -120,6 +122,20 @@ Public Class ArchiveTests
         Assert.NotEmpty(Directory.GetFiles(archive.TrimEnd("/"c) & "/InValidRecords", "B" & r.Tag & ".wav", SearchOption.AllDirectories))
     End Sub
 
+    ''' <summary>The administrator the service adds (Admin, password 1) is let in by the login client, which hands over to its plug-in.</summary>
+    <Fact>
+    Public Sub Start_AddsTheAdministratorTheLoginClientLetsIn()
+        Assert.True(WaitFor(Function() Scalar("SELECT Password FROM [User] WHERE NickName = 'ADMIN'") IsNot Nothing, 60))
+        Assert.True(SelveRia.clsHSA.VerifyHash("1", "SHA256", Trim(Scalar("SELECT Password FROM [User] WHERE NickName = 'ADMIN'"))))
+        Using f As New TelleBex.frmLoginClient
+            f.ConnectionType = TelleBex.frmLoginClient.TConnectionType.ByLoginServer
+            f.m_LoginServerconnectionString = New ArrayList From {ConnectionString()}
+            f.m_connectionInfo.sLoadingDll = "SynoVio.Tests.dll"
+            Assert.True(f.LogIn("Admin", "1"))
+        End Using
+        Assert.Equal(1, clsHighlevel.iUserId)
+    End Sub
+
     <Fact>
     Public Sub Console_AnswersAfterLogin()
         Using c As New TcpClient("127.0.0.1", 2021)
@@ -153,5 +169,13 @@ Public Class ArchiveTests
             send("ABOUT?")
             Assert.True(read("SynoVioServer version"), text.ToString())
         End Using
+    End Sub
+End Class
+
+''' <summary>The plug-in the login client hands over to in Start_AddsTheAdministratorTheLoginClientLetsIn.</summary>
+Public Class clsHighlevel
+    Public Shared iUserId As Integer = -1
+    Public Sub Main(ByVal sConnectionString As String, ByVal sUserTF_Id As String, ByVal nUserId As Integer, ByVal sPassword As String)
+        iUserId = nUserId
     End Sub
 End Class

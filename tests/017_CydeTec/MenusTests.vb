@@ -119,13 +119,14 @@ Public Class MenusTests
             End Sub)
     End Sub
 
-    ''' <summary>Without its right, each of these items refuses with "Access denied" and opens nothing.</summary>
+    ''' <summary>Without its right, the settings button and each of these items refuse with "Access denied" and open nothing.</summary>
     <Fact>
     Public Sub Menus_RefuseUsersWithoutTheRight()
         MainWindow.Run(
             Sub(main)
                 Dim u = main.m_SimpleSecurityManager.m_UserInfo
-                Dim items As New Dictionary(Of ToolStripItem, Action(Of Boolean)) From {
+                Dim items As New Dictionary(Of Object, Action(Of Boolean)) From {
+                    {main.m_mdi.btnSetting, Sub(b) u.bAccessToSetting = b},
                     {main.m_mdi.ViewLogToolStripMenuItem, Sub(b) u.bAccessToLogFile = b},
                     {main.m_mdi.FindProgramTargetToolStripMenuItem, Sub(b) u.bAccessToProgramFolder = b},
                     {main.m_mdi.RecorderTestToolStripMenuItem, Sub(b) u.bAccessToHardwareMaintenance = b},

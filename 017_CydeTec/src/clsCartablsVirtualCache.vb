@@ -365,7 +365,7 @@ Public Class clsCartablsVirtualCache
             If str.Length > 0 Then
                 str &= " AND "
             End If
-            str &= " CallID = null "
+            str &= " [SecurityCartablId] LIKE '%|%' "
 
         End If
         Try

@@ -102,6 +102,36 @@ Public Class RecordsTests
             End Function)
     End Sub
 
+    ''' <summary>The Cartabls tab lists the calls filed into the cartable chosen (Enter) and none for an empty one (click).</summary>
+    <Fact>
+    Public Sub CartablsTab_ListsTheCallsOfTheChosenCartable()
+        Dim tag As String = "4" & New Random().Next(100000, 999999)
+        MainWindow.Exec("INSERT INTO SecurityCartable (CartableName, CartableColor, Editable) VALUES (@p0, 'Red', 1), (@p1, 'Red', 1)", "K" & tag, "E" & tag)
+        Dim iCartable As String = MainWindow.Scalar("SELECT ID FROM SecurityCartable WHERE CartableName = @p0", "K" & tag).ToString
+        Dim iEmpty As String = MainWindow.Scalar("SELECT ID FROM SecurityCartable WHERE CartableName = @p0", "E" & tag).ToString
+        MainWindow.Run(
+            Sub(main)
+                Dim ids As List(Of String) = MainWindow.PutCalls("OfflineCallInfo", tag, 3)
+                MainWindow.Exec("UPDATE OfflineCallInfo SET SecurityCartablId = @p0 WHERE CallID IN (@p1, @p2)", "|" & iCartable & "|", ids(0), ids(1))
+                Dim r As CydeTec.frmRecords = main.m_mdi.Records
+                Assert.True(MainWindow.WaitFor(Function() Not r.bwCartabls.IsBusy))
+                main.m_mdi.tsbRefresh.PerformClick()
+                Assert.True(MainWindow.WaitFor(Function() Not r.bwCartabls.IsBusy AndAlso r.lvCartabls.Items.Cast(Of ListViewItem).Any(Function(x) CStr(x.Tag) = iEmpty)))
+                r.tcMain.SelectedTab = r.tbgCartabl
+                Dim items As List(Of ListViewItem) = r.lvCartabls.Items.Cast(Of ListViewItem).ToList
+                items.ForEach(Sub(x) x.Selected = (CStr(x.Tag) = iCartable))
+                GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(r.lvCartabls, New Object() {New KeyEventArgs(Keys.Enter)})
+                Assert.Equal(2, r.dgvCartabls.RowCount)
+                Dim row As DataGridViewRow = r.dgvCartabls.Rows(MainWindow.IndexOf(r.m_arCartabls, ids(1)))
+                Assert.Equal(tag & "1", row.Cells("colCartablCallnumber").Value.ToString)
+                Assert.Equal("1499\12\29", row.Cells("colCartablPersiansaveDate").Value.ToString)
+                Assert.Contains(row.Cells("colCartablDuration").Value.ToString, {"00:00:10", "۰۰:۰۰:۱۰"})
+                items.ForEach(Sub(x) x.Selected = (CStr(x.Tag) = iEmpty))
+                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(r.lvCartabls, New Object() {EventArgs.Empty})
+                Assert.Equal(0, r.dgvCartabls.RowCount)
+            End Sub)
+    End Sub
+
     ''' <summary>Play hands the call's file to the player and logs the play in tblPlayLog.</summary>
     <Fact>
     Public Sub Play_PlaysTheFileAndLogsIt()

@@ -1023,13 +1023,13 @@ CHECK_IF_CONNECTION_BROKE:
                     strPath = strPath & "\card" & ds.Tables(0).Rows(0).Item("CardNum").ToString
                     strPath = strPath & "channel" & ds.Tables(0).Rows(0).Item("ChannelNum").ToString
                     strPath = strPath & "\" & strSaveName
-                    ' Both wav types get ".wav", while tif and tls are returned without an
+                    ' Both wav types get ".WAV", while tif and tls are returned without an
                     ' extension.
                     Select Case nFiletype
                         Case TFileType.wavAlaw_8000HZ
-                            strPath = strPath & ".wav"
+                            strPath = strPath & ".WAV"
                         Case TFileType.wav24_48000HZ
-                            strPath = strPath & ".wav"
+                            strPath = strPath & ".WAV"
                         Case TFileType.tif
                         Case TFileType.tls
                         Case TFileType.mp3

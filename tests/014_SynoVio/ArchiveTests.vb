@@ -99,7 +99,7 @@ Public Class ArchiveTests
     End Sub
 
     <Fact>
-    Public Sub RecorderCall_IsArchivedWithItsRow()
+    Public Sub RecorderCall_IsArchivedWithItsRowThenProcessedBy026()
         Dim callId As Object = Scalar("SELECT CallID FROM OfflineCallInfo WHERE FileName = @p0", "G" & r.Tag)
         Assert.NotNull(callId)
         Assert.Equal(30, CInt(Scalar("SELECT Duration FROM OfflineCallInfo WHERE CallID = @p0", callId)))
@@ -109,9 +109,17 @@ Public Class ArchiveTests
         Assert.NotNull(Scalar("SELECT ServerID FROM OfflineRecordServers WHERE ServerName = @p0", Environment.MachineName.ToUpper()))
         Dim dbFolder As String = CStr(Scalar("SELECT l.DBFolderName FROM OfflineLocation l INNER JOIN OfflineCallInfo i ON i.LocationID = l.LocationID WHERE i.CallID = @p0", callId))
         Dim folder As String = CStr(Scalar("SELECT l.ArchiveFolderName FROM OfflineLocation l INNER JOIN OfflineCallInfo i ON i.LocationID = l.LocationID WHERE i.CallID = @p0", callId))
-        Dim archived As String = (dbFolder & folder & "\" & Environment.MachineName.ToUpper() & "\card1channel2\G" & r.Tag & ".wav").Replace("\", "/")
+        Dim archived As String = (dbFolder & folder & "\" & Environment.MachineName.ToUpper() & "\card1channel2\G" & r.Tag & ".WAV").Replace("\", "/")
         Assert.True(File.Exists(archived), archived)
         Assert.False(File.Exists(r.GoodFile))
+        ' The offline processing (026) then takes the call up: the wave becomes an MP3 beside it.
+        Dim jalberix As Process = Start("JalbeRix.exe")
+        WaitFor(Function() CInt(Scalar("SELECT IsProcessed FROM OfflineCallInfo WHERE CallID = @p0", callId)) <> -1, 120)
+        [Stop](jalberix)
+        Assert.Equal(1, CInt(Scalar("SELECT IsProcessed FROM OfflineCallInfo WHERE CallID = @p0", callId)))
+        Assert.Equal(6, CInt(Scalar("SELECT SaveType FROM OfflineCallInfo WHERE CallID = @p0", callId)))
+        Assert.False(File.Exists(archived), archived)
+        Assert.True(File.Exists(Path.ChangeExtension(archived, ".mp3")))
     End Sub
 
     <Fact>

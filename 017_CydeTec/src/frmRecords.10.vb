@@ -212,7 +212,7 @@ Partial Public Class frmRecords
     ''' <summary>The message fields behind the call-center grids' columns, in their order.</summary>
     Private Shared ReadOnly s_CCFields() As String = {"PhoneBookname", "Co", "RawMessage", "StartDate", "", "StartTime", "Ext", "Direction", "CallNumber", "CallerID", "Ring", "Duration", "IsInternal", "IsTransfer", "IsNotAnswer", "RelatedID", "Pals", "Comment", ""}
 
-    Private Sub CCCellValue(ByVal e As DataGridViewCellValueEventArgs, ByVal ar() As DataRow)
+    Private Sub CCCellValue(ByVal grid As DataGridView, ByVal e As DataGridViewCellValueEventArgs, ByVal ar() As DataRow)
         Try
             If ar Is Nothing OrElse e.RowIndex >= ar.Length OrElse e.ColumnIndex >= s_CCFields.Length Then Return
             Dim row As DataRow = ar(e.RowIndex)
@@ -226,7 +226,10 @@ Partial Public Class frmRecords
                             e.Value = m_rec.GetdayOfWeek(g_main.Setting.iLanguage, CShort(d.DayOfWeek))
                         End If
                     End If
-                Case 11 : e.Value = m_rec.Getduration(CULng(Val(CellText(row("Duration")))))
+                Case 5 : e.Value = m_rec.formatTime(CInt(Val(CellText(row("StartTime")))))
+                Case 11
+                    e.Value = m_rec.Getduration(CULng(Val(CellText(row("Duration")))))
+                    grid.Rows(e.RowIndex).Cells(11).Tag = CInt(Val(CellText(row("Duration"))))
                 Case Else : e.Value = CellText(row(s_CCFields(e.ColumnIndex)))
             End Select
         Catch ex As Exception
@@ -235,15 +238,15 @@ Partial Public Class frmRecords
     End Sub
 
     Private Sub dgvCC_CellValueNeeded(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs) Handles dgvCC.CellValueNeeded
-        CCCellValue(e, m_arCC)
+        CCCellValue(dgvCC, e, m_arCC)
     End Sub
 
     Private Sub dgvSearchCC_CellValueNeeded(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs) Handles dgvSearchCC.CellValueNeeded
-        CCCellValue(e, m_arSearchCC)
+        CCCellValue(dgvSearchCC, e, m_arSearchCC)
     End Sub
 
     Private Sub dgvCartablsCC_CellValueNeeded(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs) Handles dgvCartablsCC.CellValueNeeded
-        CCCellValue(e, m_arCartabls)
+        CCCellValue(dgvCartablsCC, e, m_arCartabls)
     End Sub
 
     Private Sub Grid_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dgv.SelectionChanged, dgvSearch.SelectionChanged, dgvCartabls.SelectionChanged

@@ -404,6 +404,7 @@ Partial Public Class mdiRecordsList
             If tab = enmRecordListTabs.CallCenter OrElse tab = enmRecordListTabs.CallCentersSearchResult OrElse tab = enmRecordListTabs.CartablesCallCenter Then
                 If m_CCprint Is Nothing Then m_CCprint = New clsCCPrint
                 m_CCprint.DataGridView = dgv
+                m_CCprint.m_tab = tab
                 PrintPreviewDialog1.Document = m_CCprint.PrintDocument
             Else
                 If m_print Is Nothing Then m_print = New clsPrint

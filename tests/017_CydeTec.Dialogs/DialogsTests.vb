@@ -80,6 +80,24 @@ Public Class DialogsTests
     End Function
 
     ''' <summary>
+    ''' Puts in an incoming call-center message of the test day at iTime (caller 7770001) and finds
+    ''' it with the search bar on the Messages tab: it shows in the call-center search result.
+    ''' </summary>
+    Private Shared Sub SearchMessage(ByVal iTime As Integer, ByVal iDuration As Integer)
+        Dim r As CydeTec.frmRecords = Mdi.Records
+        Dim sNumber As String = "0912" & New Random().Next(100000, 999999)
+        TestApp.Exec("INSERT INTO CallCenterMessage (RawMessage, Status, ServerName, StartDate, StartTime, Ext, Co, Direction, CallNumber, CallerID, Ring, Duration, IsInternal, IsTransfer, IsNotAnswer, IsDeleted) " &
+                     "VALUES ('raw', 1, 'Dialogs', @p0, @p1, '201', '', 0, @p2, '7770001', 1, @p3, 0, 0, 0, 0)", TestApp.GregorianDate, iTime, sNumber, iDuration)
+        TestApp.OnUi(Sub()
+                         r.tcMain.SelectedTab = r.tbpCallCenter
+                         Mdi.tstxt.Text = sNumber
+                         Mdi.btnSearch.PerformClick()
+                     End Sub)
+        Assert.True(TestApp.WaitFor(Function() r.GetActiveTab = CydeTec.EnumMdl.enmRecordListTabs.CallCentersSearchResult AndAlso r.m_arSearchCC IsNot Nothing AndAlso
+                                        r.m_arSearchCC.Length = 1 AndAlso r.m_arSearchCC(0)("CallNumber").ToString = sNumber), "the search did not show the message")
+    End Sub
+
+    ''' <summary>
     ''' The mapper finds the recording of a call-center call: the clock offset stored in
     ''' tblCZ_CCTimeShift (2 minutes) sets the window, so a recording 2.5 minutes after the
     ''' call-center start is left out while one a minute after is found (without the stored offset,
@@ -111,6 +129,46 @@ Public Class DialogsTests
     End Sub
 
     ''' <summary>
+    ''' Issue 29: Enter (play) on a call-center row of 09:15:00 (the grid's StartTime, stored as 91500)
+    ''' opens the mapper on that time and the message's duration: of the two recordings of the
+    ''' caller, the one that ends before the message's minute (less the offset) is left out.
+    ''' </summary>
+    <Fact>
+    Public Sub Mapper_FromACallCenterRowBeforeTen_FindsItsRecording()
+        SearchMessage(91500, 60)
+        TestApp.Exec("INSERT INTO tblCZ_CCTimeShift (chCCTime, chTVSTime) VALUES ('10:00:00', '10:02:00')")
+        TestApp.AddRecording(91600, 60, "7770001")
+        TestApp.AddRecording(91200, 90, "7770001")
+        TestApp.OnUi(Sub()
+                         Mdi.MapperForm.Text = ""
+                         Mdi.Records.dgvSearchCC.Rows(0).Selected = True
+                         GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Mdi.Records.dgvSearchCC, New Object() {New KeyEventArgs(Keys.Enter)})
+                     End Sub)
+        Assert.True(TestApp.WaitFor(Function() Mdi.MapperForm.Text.StartsWith("Find (")), "the mapper's search did not end")
+        Assert.Equal("Find (1) Results", TestApp.OnUi(Function() Mdi.MapperForm.Text))
+        TestApp.OnUi(Sub() Mdi.MapperForm.Hide())
+    End Sub
+
+    ''' <summary>
+    ''' Opens print preview with the toolbar's button, closes it (under Mono it reports that no
+    ''' printer is installed) and returns its document.
+    ''' </summary>
+    Private Shared Function PreviewDocument() As PrintDocument
+        Dim button As ToolStripButton = TestApp.OnUi(Function() CType(Member(Mdi, "PrintPriviewToolStripMenuItem"), ToolStripButton))
+        TestApp.Main.BeginInvoke(New Action(Sub() button.PerformClick()))
+        Dim preview As PrintPreviewDialog = TestApp.OnUi(Function() CType(Member(Mdi, "PrintPreviewDialog1"), PrintPreviewDialog))
+        Assert.True(TestApp.WaitFor(Function() preview.Visible), "the print preview did not open")
+        Dim doc As PrintDocument = TestApp.OnUi(Function() preview.Document)
+        TestApp.OnUi(Sub()
+                         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
+                             If f.Modal AndAlso f IsNot preview Then f.Close()
+                         Next
+                         preview.Close()
+                     End Sub)
+        Return doc
+    End Function
+
+    ''' <summary>
     ''' Print preview of the records list (clsPrint through the toolbar's Print Preview button): the
     ''' list of the chosen month, printed into page images saved as files, shows its rows.
     ''' </summary>
@@ -123,23 +181,20 @@ Public Class DialogsTests
                          Mdi.RefreshRecords(0)
                      End Sub)
         Assert.True(TestApp.WaitFor(Function() Mdi.Records.GetActiveDGV(CydeTec.EnumMdl.enmRecordListTabs.AllRecords).RowCount > 0), "the records list stayed empty")
-        Dim button As ToolStripButton = TestApp.OnUi(Function() CType(Member(Mdi, "PrintPriviewToolStripMenuItem"), ToolStripButton))
-        main.BeginInvoke(New Action(Sub() button.PerformClick()))
-        Dim preview As PrintPreviewDialog = TestApp.OnUi(Function() CType(Member(Mdi, "PrintPreviewDialog1"), PrintPreviewDialog))
-        Assert.True(TestApp.WaitFor(Function() preview.Visible), "the print preview did not open")
-        Dim doc As PrintDocument = TestApp.OnUi(Function() preview.Document)
-        ' Under Mono the preview itself reports that no printer is installed: close it and its message.
-        TestApp.OnUi(Sub()
-                         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
-                             If f.Modal AndAlso f IsNot preview Then f.Close()
-                         Next
-                         preview.Close()
-                     End Sub)
+        Dim doc As PrintDocument = PreviewDocument()
         Assert.NotNull(doc)
         Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "cydetec_records_list.png")
         Dim nPages As Integer = TestApp.OnUi(Function() PrintToFiles(doc, sFile))
         Assert.True(nPages >= 1)
         Assert.True(DarkPixels(sFile.Replace(".png", "_1.png")) > 500, "the printed page is blank")
+    End Sub
+
+    ''' <summary>Issue 29: print preview of a call-center search result builds its pages from that grid.</summary>
+    <Fact>
+    Public Sub PrintPreview_BuildsThePagesOfACallCenterResult()
+        SearchMessage(101500, 30)
+        Dim doc As PrintDocument = PreviewDocument()
+        Assert.Equal(1, TestApp.OnUi(Function() PrintToFiles(doc, IO.Path.Combine(IO.Path.GetTempPath(), "cydetec_cc_result.png"))))
     End Sub
 
     ''' <summary>

@@ -140,6 +140,9 @@ Public Class ArchiveTests
             f.m_LoginServerconnectionString = New ArrayList From {ConnectionString()}
             f.m_connectionInfo.sLoadingDll = "SynoVio.Tests.dll"
             Assert.True(f.LogIn("Admin", "1"))
+            ' The login kept the settings with the test's plug-in: the client's own one again.
+            f.m_connectionInfo.sLoadingDll = TelleBex.frmLoginClient.DefaultDll
+            f.m_connectionInfo.SaveSetting(Nothing, False)
         End Using
         Assert.Equal(1, clsHighlevel.iUserId)
     End Sub

@@ -65,6 +65,9 @@ Public Class LoginTests
             s.GetSetting()
             Assert.Equal(sName, s.sLastLoginUsers(0))
             Assert.False(IsDBNull(TestDb.Scalar("SELECT iLastLoginUpdate FROM [User] WHERE Id = @Id", iId)))
+            ' The settings kept the test's plug-in: the client's own one again, for the program in bin/.
+            s.sLoadingDll = frmLoginClient.DefaultDll
+            s.SaveSetting(Nothing, False)
         End Using
     End Sub
 

@@ -130,6 +130,8 @@ Public Class SearchTests
                     Try
                         steps(main.m_mdi)
                     Finally
+                        ' Workers still running after the close would report to the next test's main form.
+                        WaitFor(Function() Idle(main.m_mdi.Records) AndAlso Idle(main.m_mdi.AdvancedSearchForm))
                         main.m_mdi.AdvancedSearchForm.Hide()
                         main.m_mdi.Dispose()
                         main.Close()
@@ -190,6 +192,13 @@ Public Class SearchTests
             Application.Run(ctx)
         End Using
     End Sub
+
+    ''' <summary>None of the form's background workers runs.</summary>
+    Private Shared Function Idle(ByVal o As Object) As Boolean
+        Return o.GetType.GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).
+            Where(Function(fi) fi.FieldType Is GetType(System.ComponentModel.BackgroundWorker)).
+            All(Function(fi) fi.GetValue(o) Is Nothing OrElse Not CType(fi.GetValue(o), System.ComponentModel.BackgroundWorker).IsBusy)
+    End Function
 
     ''' <summary>A Friend control (or other member) of a form of the program.</summary>
     Private Shared Function F(Of T)(ByVal o As Object, ByVal sName As String) As T

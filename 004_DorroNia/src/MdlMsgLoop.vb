@@ -73,13 +73,14 @@ Module MdlMsgLoop
 	
 	''' <summary>
 	''' The same wait for a managed event: on Windows the native loop below, elsewhere (Mono, where
-	''' USER32 and KERNEL32 are not had) a managed wait that keeps the thread's window messages going.
+	''' USER32 and KERNEL32 are not had) a managed wait that pumps only a thread that runs a message
+	''' loop: Mono's pump takes every thread's window events, also those the UI thread waits for.
 	''' </summary>
 	Public Function WaitWithMsgLoop(ByVal evt As System.Threading.WaitHandle, ByVal timeout As Integer) As Boolean
 		If Environment.OSVersion.Platform = PlatformID.Win32NT Then Return WaitWithMsgLoop(evt.SafeWaitHandle.DangerousGetHandle(), timeout)
 		Dim t0 As Integer = Environment.TickCount
 		Do
-			System.Windows.Forms.Application.DoEvents()
+			If System.Windows.Forms.Application.MessageLoop Then System.Windows.Forms.Application.DoEvents()
 			If evt.WaitOne(20) Then Return True
 			If timeout <> INFINITE AndAlso Environment.TickCount - t0 >= timeout Then Return False
 		Loop

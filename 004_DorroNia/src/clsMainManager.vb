@@ -146,7 +146,7 @@ Public Class clsMainManager
                 If m_qRecMessages.Count <= 0 Then
                     m_mEvt.Reset()
                     m_mutexMsg.ReleaseMutex()
-                    ' This waits with no timeout but keeps pumping window messages. Every icon
+                    ' This waits with no timeout; on Windows it keeps pumping window messages. Every icon
                     ' window is created on this thread and would freeze during a plain WaitOne.
                     WaitWithMsgLoop(m_mEvt, -1)
                 Else
@@ -161,7 +161,9 @@ Public Class clsMainManager
                 ' just loops back to wait.
                 If m_qRecMessages.Count <= 0 Then Continue While
                 msgr = m_qRecMessages.Dequeue
-
+                ' Elsewhere than Windows this thread pumps nothing (see WaitWithMsgLoop), so the
+                ' icon windows are made and changed on the control's thread.
+                Dim dispatch As Action = Sub()
                 Select Case msgr.Type
                     Case enmEventType.OffHook
                         Me.OffHook(msgr, False)
@@ -238,6 +240,8 @@ Public Class clsMainManager
 
                         Me.DisableAll()
                 End Select
+                                         End Sub
+                If Environment.OSVersion.Platform = PlatformID.Win32NT Then dispatch() Else ucIconWindows.this.Invoke(dispatch)
 
                 msgr = Nothing
             Catch ex As Exception

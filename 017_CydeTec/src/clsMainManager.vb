@@ -159,7 +159,7 @@ L:
                     m_mEvt.Reset()
                     m_mutexMsg.ReleaseMutex()
 
-                    ' This waits with a message pump, not a plain WaitOne, because the icon
+                    ' On Windows this waits with a message pump, not a plain WaitOne, because the icon
                     ' windows are created on this STA thread and their window messages are
                     ' processed only while this thread pumps. A timeout of -1 waits without limit.
                     MdlMsgLoop.WaitWithMsgLoop(m_mEvt, -1)
@@ -183,6 +183,9 @@ L:
                 ' Dequeue runs outside the mutex because the Synchronized wrapper already makes
                 ' this call thread-safe.
                 rm = m_qRecMessages.Dequeue
+                ' Elsewhere than Windows this thread pumps nothing (see WaitWithMsgLoop), so the
+                ' icon windows are made and changed on the main window's thread.
+                Dim dispatch As Action = Sub()
                 Select Case rm.Type
                     Case MsgType.OffHook
                         OffHook(rm, False)
@@ -283,6 +286,8 @@ L:
                     Case MsgType.StopSaveSchedul
                     Case MsgType.ResetSQLConnection
                 End Select
+                                         End Sub
+                If Environment.OSVersion.Platform = PlatformID.Win32NT Then dispatch() Else g_main.Invoke(dispatch)
                 rm = Nothing
             Catch ex As Exception
                 m_LogMgr.Addlog(ex.Message & " in Main Thread", enmLogState.Mediume)

@@ -175,6 +175,7 @@ Public Class SearchTests
         End If
         ' The check runs on the window thread, asked for every 50 ms from the thread pool.
         Dim ctx As New ApplicationContext
+        Dim sync As SynchronizationContext = SynchronizationContext.Current
         Dim bDone As Boolean = False
         Using tm As New System.Threading.Timer(
             Sub(o)
@@ -191,6 +192,9 @@ Public Class SearchTests
             End Sub, Nothing, 50, 50)
             Application.Run(ctx)
         End Using
+        ' Mono's nested loop leaves a plain context behind, and the program's workers started
+        ' after it would report on the thread pool instead of this window thread.
+        SynchronizationContext.SetSynchronizationContext(sync)
     End Sub
 
     ''' <summary>None of the form's background workers runs.</summary>

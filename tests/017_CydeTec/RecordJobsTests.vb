@@ -49,9 +49,21 @@ Public Class RecordJobsTests
                 Dim i As Integer = MainWindow.IndexOf(r.m_ar, ids(0))
                 r.dgv.CurrentCell = r.dgv.Rows(i).Cells("colComment")
                 Assert.True(r.dgv.BeginEdit(True))
-                r.dgv.EditingControl.Text = "note " & tag
+                ' Typed key by key, five times over, while the window moves: the cell's text box
+                ' scrolls on each key as the message thread waits for its next event (under Mono
+                ' that wait's pump took the scroll's X events and the client froze).
+                Dim tb As TextBox = CType(r.dgv.EditingControl, TextBox)
+                Dim sNote As String = ("note " & tag & " ").PadRight(492, "x"c)
+                For k As Integer = 1 To 5
+                    tb.Text = ""
+                    For Each c As Char In sNote
+                        tb.AppendText(c)
+                        main.m_mdi.Left += If(tb.TextLength Mod 2 = 0, 1, -1)
+                        Application.DoEvents()
+                    Next
+                Next
                 r.dgv.EndEdit()
-                Assert.Equal("note " & tag, MainWindow.Scalar("SELECT Comment FROM OfflineCallInfo WHERE CallID = @p0", ids(0)).ToString)
+                Assert.Equal(sNote, MainWindow.Scalar("SELECT Comment FROM OfflineCallInfo WHERE CallID = @p0", ids(0)).ToString)
             End Sub)
     End Sub
 

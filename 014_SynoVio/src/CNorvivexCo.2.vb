@@ -79,13 +79,19 @@ Partial Public Class CNorvivexCo
 
     ''' <summary>
     ''' An archive location has iType 0, the value GetLocationId looks for; a cartable's location has
-    ''' iType 1.
+    ''' iType 1. Its folder, as MakePath builds it on the recorder's name, goes into OfflinePath as a
+    ''' storage server's path (Type 0), where the client's lists read it.
     ''' </summary>
     Public Function AddRowInLocation(ByVal v As CLocation.CValue) As Boolean
         If Not AddRow(CLocation.tName, GetType(CLocation.CFeildName), v) Then Return False
         Try
             Dim cm As New SqlCommand("UPDATE OfflineLocation SET iType = 0 WHERE LocationID = @LocationID", m_Connection)
             cm.Parameters.AddWithValue("@LocationID", v.guidLocationID)
+            cm.ExecuteNonQuery()
+            cm.CommandText = "SELECT ServerName FROM OfflineRecordServers WHERE ServerID = @RecordServerID"
+            cm.Parameters.AddWithValue("@RecordServerID", v.nRecordServerID)
+            cm.Parameters.AddWithValue("@Path", MakePath(v.guidLocationID, CStr(cm.ExecuteScalar()), "", TFileType.tif))
+            cm.CommandText = "INSERT INTO OfflinePath (TF_Id, Path, Type) VALUES (@LocationID, @Path, 0)"
             cm.ExecuteNonQuery()
             Return True
         Catch ex As Exception

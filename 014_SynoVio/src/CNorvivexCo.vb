@@ -1015,7 +1015,7 @@ CHECK_IF_CONNECTION_BROKE:
                 If ds.Tables(0).Rows.Count = 1 Then
                     ' Worked example: DBFolderName "D:\Rec\", ArchiveFolderName "F1", server
                     ' "SRV1", card 2, channel 5, save name "A100" and mp3 give
-                    ' "D:\Rec\F1\SRV1\card2channel5\A100.mp3". The first two parts are joined with
+                    ' "D:\Rec\F1\SRV1\card2channel5\A100.MP3". The first two parts are joined with
                     ' no separator, so DBFolderName must end in a backslash.
                     strPath = ds.Tables(0).Rows(0).Item("DBFolderName")
                     strPath += ds.Tables(0).Rows(0).Item("ArchiveFolderName")
@@ -1033,7 +1033,7 @@ CHECK_IF_CONNECTION_BROKE:
                         Case TFileType.tif
                         Case TFileType.tls
                         Case TFileType.mp3
-                            strPath = strPath & ".mp3"
+                            strPath = strPath & ".MP3"
                     End Select
                 End If
 

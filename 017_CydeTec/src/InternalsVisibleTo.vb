@@ -3,3 +3,4 @@
 <Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("CydeTec.Search.Tests")>
 <Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("CydeTec.Setting.Tests")>
 <Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("CydeTec.Dialogs.Tests")>
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("SynoVio.Tests")>

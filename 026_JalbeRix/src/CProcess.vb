@@ -1382,14 +1382,14 @@ retry:
     End Function
 
     ''' <summary>
-    ''' Produces "&lt;dir&gt;\&lt;name&gt;.mp3" beside strPath and, on success, points strPath and
+    ''' Produces "&lt;dir&gt;\&lt;name&gt;.MP3" beside strPath and, on success, points strPath and
     ''' nSaveType at it. In the mono branch strOut is already PCM16, and the source is deleted after
     ''' conversion. In the stereo branch strOut is not used as input: the A-law source is converted
     ''' again as two channels to "&lt;out name&gt;_pcm.out", then encoded, and that temporary file
     ''' is deleted. The source stays for Work to remove.
     ''' </summary>
     Private Function ConverToMp3(ByVal strOut As String, ByRef strPath As String, ByRef nSaveType As TFileType, ByVal bStereo As Boolean) As Boolean
-        Dim strMp3 As String = System.IO.Path.GetDirectoryName(strPath) & "\" & System.IO.Path.GetFileNameWithoutExtension(strPath) & ".mp3"
+        Dim strMp3 As String = System.IO.Path.GetDirectoryName(strPath) & "\" & System.IO.Path.GetFileNameWithoutExtension(strPath) & ".MP3"
 
         If (bStereo) Then
             Try

@@ -29,6 +29,8 @@ Public Class SynoVioRun
         RecorderWave.Write(GoodFile, String.Join(vbCrLf, lines), Tone(2, 0.2, 425))
         RecorderWave.Write(BadFile, "TELSA" & vbCrLf & "StartSave:20261214093000" & vbCrLf, Tone(2, 0.2, 425))
 
+        ' The client (017) has made the table its lists join, where the archive server files each new folder.
+        Scalar("if not exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[OfflinePath]') and OBJECTPROPERTY(id, N'IsUserTable') = 1) CREATE TABLE [dbo].[OfflinePath] ( [TF_Id] [uniqueidentifier] NOT NULL , [Path] [nvarchar] (260) NOT NULL , [Type] [int] NULL , [GeneralSettingPointer] [uniqueidentifier] NULL ) ON [PRIMARY] ")
         If TableExists("OfflineRecordServers") Then
             ' Recorder rows as the archive server writes them carry a password.
             Scalar("UPDATE OfflineRecordServers SET Password = '' WHERE Password IS NULL")
@@ -98,8 +100,9 @@ Public Class ArchiveTests
         Assert.Equal(4000000, CLng(Scalar("SELECT MaxSqlRow FROM OfflineGeneralSetting WHERE ID = 1")))
     End Sub
 
+    ''' <summary>A recorder call is archived by 014 and converted to MP3 by 026; the client lists it in All Records and plays it.</summary>
     <Fact>
-    Public Sub RecorderCall_IsArchivedWithItsRowThenProcessedBy026()
+    Public Sub RecorderCall_IsArchivedProcessedBy026ThenListedAndPlayed()
         Dim callId As Object = Scalar("SELECT CallID FROM OfflineCallInfo WHERE FileName = @p0", "G" & r.Tag)
         Assert.NotNull(callId)
         Assert.Equal(30, CInt(Scalar("SELECT Duration FROM OfflineCallInfo WHERE CallID = @p0", callId)))
@@ -119,7 +122,17 @@ Public Class ArchiveTests
         Assert.Equal(1, CInt(Scalar("SELECT IsProcessed FROM OfflineCallInfo WHERE CallID = @p0", callId)))
         Assert.Equal(6, CInt(Scalar("SELECT SaveType FROM OfflineCallInfo WHERE CallID = @p0", callId)))
         Assert.False(File.Exists(archived), archived)
-        Assert.True(File.Exists(Path.ChangeExtension(archived, ".mp3")))
+        Assert.True(File.Exists(Path.ChangeExtension(archived, ".MP3")))
+        MainWindow.Run(
+            Sub(main)
+                MainWindow.Reload(main, callId.ToString)
+                Dim rec As CydeTec.frmRecords = main.m_mdi.Records
+                MainWindow.SelectCalls(rec.dgv, rec.m_ar, callId.ToString)
+                rec.tsmiWPlay.PerformClick()
+                Assert.EndsWith("G" & r.Tag & ".MP3", main.m_mdi.m_MediaPlayer.CurrentFile)
+            End Sub)
+        Assert.Equal(1, CInt(Scalar("SELECT Played FROM OfflineCallInfo WHERE CallID = @p0", callId)))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM tblPlayLog WHERE CallID = @p0", callId)))
     End Sub
 
     <Fact>

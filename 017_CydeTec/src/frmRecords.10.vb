@@ -1,4 +1,4 @@
-Option Compare Text
+﻿Option Compare Text
 Imports System.Data.SqlClient
 
 ''' <summary>
@@ -76,6 +76,7 @@ Partial Public Class frmRecords
             m_vcCartabls.Costum(False, ids, m_sCartableFilter)
         End If
         dgvCartabls.RowCount = m_arCartabls.Length
+        dgvCartablsCC.Visible = dgvCartablsCC.RowCount > 0
         dgvCartabls.Refresh()
         m_Cartablcount = m_arCartabls.Length
         RaiseEvent OnCartablCountChanged(m_arCartabls.Length, m_dtbCartabls.Rows.Count)
@@ -219,7 +220,7 @@ Partial Public Class frmRecords
             Select Case e.ColumnIndex
                 Case 4, 18
                     Dim d As Date
-                    If Date.TryParse(CellText(row("StartDate")), d) Then
+                    If Date.TryParseExact(CellText(row("StartDate")), "yyyyMMdd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then
                         If e.ColumnIndex = 4 Then
                             e.Value = m_PCal.GetYear(d) & "/" & m_PCal.GetMonth(d).ToString("00") & "/" & m_PCal.GetDayOfMonth(d).ToString("00")
                         Else

@@ -102,7 +102,7 @@ Public Class RecordsTests
             End Function)
     End Sub
 
-    ''' <summary>The Cartabls tab lists the calls filed into the cartable chosen (Enter) and none for an empty one (click).</summary>
+    ''' <summary>The Cartabls tab shows, in front, the calls filed into the cartable chosen (Enter) and none for an empty one (click).</summary>
     <Fact>
     Public Sub CartablsTab_ListsTheCallsOfTheChosenCartable()
         Dim tag As String = "4" & New Random().Next(100000, 999999)
@@ -122,6 +122,8 @@ Public Class RecordsTests
                 items.ForEach(Sub(x) x.Selected = (CStr(x.Tag) = iCartable))
                 GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(r.lvCartabls, New Object() {New KeyEventArgs(Keys.Enter)})
                 Assert.Equal(2, r.dgvCartabls.RowCount)
+                ' the records grid is the one in front on the tab, not the empty call-center grid
+                Assert.Same(r.dgvCartabls, r.dgvCartabls.Parent.Controls.Cast(Of Control).First(Function(c) c.Visible))
                 Dim row As DataGridViewRow = r.dgvCartabls.Rows(MainWindow.IndexOf(r.m_arCartabls, ids(1)))
                 Assert.Equal(tag & "1", row.Cells("colCartablCallnumber").Value.ToString)
                 Assert.Equal("1499\12\29", row.Cells("colCartablPersiansaveDate").Value.ToString)

@@ -41,8 +41,8 @@ Public Class frmMapper
 
     ''' <summary>
     ''' The table name carries the Persian year and month of the call date. Example: 20230610 is
-    ''' 1402/03/20, giving OfflineCallInfo_140203. The unsuffixed OfflineCallInfo is returned when
-    ''' m_sDate is not set yet or the date is not eight characters.
+    ''' 1402/03/20, giving OfflineCallInfo_140203. The unsuffixed OfflineCallInfo is returned for a
+    ''' date of the current Persian month, when m_sDate is not set yet or the date is not eight characters.
     ''' </summary>
     Private Function GetTableName() As String
         Dim strTable As String = "OfflineCallInfo"
@@ -70,6 +70,8 @@ Public Class frmMapper
 
                 Dim nres = nYear * 10000 + nMonth * 100 + nDayOfMonth
 
+                ' This month's calls are still in OfflineCallInfo.
+                If nYear = nNOWYear And nMonth = nNOWMonth Then Return strTable
                 strTable = strTable & "_"
                 strTable = strTable & nYear.ToString()
                 ' Months below 10 get a leading zero, so month 3 becomes "03".

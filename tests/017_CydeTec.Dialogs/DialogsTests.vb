@@ -83,11 +83,11 @@ Public Class DialogsTests
     ''' Puts in an incoming call-center message of the test day at iTime (caller 7770001) and finds
     ''' it with the search bar on the Messages tab: it shows in the call-center search result.
     ''' </summary>
-    Private Shared Sub SearchMessage(ByVal iTime As Integer, ByVal iDuration As Integer)
+    Private Shared Sub SearchMessage(ByVal iTime As Integer, ByVal iDuration As Integer, Optional ByVal iDate As Integer = TestApp.GregorianDate)
         Dim r As CydeTec.frmRecords = Mdi.Records
         Dim sNumber As String = "0912" & New Random().Next(100000, 999999)
         TestApp.Exec("INSERT INTO CallCenterMessage (RawMessage, Status, ServerName, StartDate, StartTime, Ext, Co, Direction, CallNumber, CallerID, Ring, Duration, IsInternal, IsTransfer, IsNotAnswer, IsDeleted) " &
-                     "VALUES ('raw', 1, 'Dialogs', @p0, @p1, '201', '', 0, @p2, '7770001', 1, @p3, 0, 0, 0, 0)", TestApp.GregorianDate, iTime, sNumber, iDuration)
+                     "VALUES ('raw', 1, 'Dialogs', @p0, @p1, '201', '', 0, @p2, '7770001', 1, @p3, 0, 0, 0, 0)", iDate, iTime, sNumber, iDuration)
         TestApp.OnUi(Sub()
                          r.tcMain.SelectedTab = r.tbpCallCenter
                          Mdi.tstxt.Text = sNumber
@@ -147,6 +147,34 @@ Public Class DialogsTests
         Assert.True(TestApp.WaitFor(Function() Mdi.MapperForm.Text.StartsWith("Find (")), "the mapper's search did not end")
         Assert.Equal("Find (1) Results", TestApp.OnUi(Function() Mdi.MapperForm.Text))
         TestApp.OnUi(Sub() Mdi.MapperForm.Hide())
+    End Sub
+
+    ''' <summary>
+    ''' Issue 37: a message of this month is mapped to the recordings still in OfflineCallInfo (the
+    ''' monthly tables hold the months before), and its grid row shows its StartDate (an int
+    ''' yyyymmdd) as a Persian date with its weekday.
+    ''' </summary>
+    <Fact>
+    Public Sub Mapper_FromAMessageOfThisMonth_FindsItsRecordingInOfflineCallInfo()
+        Dim today As Date = Date.Today
+        Dim iToday As Integer = CInt(today.ToString("yyyyMMdd"))
+        TestApp.Exec("DELETE FROM OfflineCallInfo WHERE ChannelID = @p0", TestApp.ChannelId)
+        SearchMessage(91500, 60, iToday)
+        TestApp.Exec("INSERT INTO tblCZ_CCTimeShift (chCCTime, chTVSTime) VALUES ('10:00:00', '10:02:00')")
+        TestApp.AddRecording(91450, 80, "7770001", "OfflineCallInfo", iToday)
+        Dim p As New Globalization.PersianCalendar
+        Dim cells As String() = TestApp.OnUi(Function() {CStr(Mdi.Records.dgvSearchCC.Rows(0).Cells(4).Value), CStr(Mdi.Records.dgvSearchCC.Rows(0).Cells(18).Value)})
+        Assert.Equal(p.GetYear(today) & "/" & p.GetMonth(today).ToString("00") & "/" & p.GetDayOfMonth(today).ToString("00"), cells(0))
+        Assert.Equal(CStr(New CydeTec.clsRecord().GetdayOfWeek(TestApp.Main.Setting.iLanguage, CShort(today.DayOfWeek))), cells(1))
+        TestApp.OnUi(Sub()
+                         Mdi.MapperForm.Text = ""
+                         Mdi.Records.dgvSearchCC.Rows(0).Selected = True
+                         GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Mdi.Records.dgvSearchCC, New Object() {New KeyEventArgs(Keys.Enter)})
+                     End Sub)
+        Assert.True(TestApp.WaitFor(Function() Mdi.MapperForm.Text.StartsWith("Find (")), "the mapper's search did not end")
+        Assert.Equal("Find (1) Results", TestApp.OnUi(Function() Mdi.MapperForm.Text))
+        TestApp.OnUi(Sub() Mdi.MapperForm.Hide())
+        TestApp.Exec("DELETE FROM OfflineCallInfo WHERE ChannelID = @p0", TestApp.ChannelId)
     End Sub
 
     ''' <summary>

@@ -134,14 +134,14 @@ Public NotInheritable Class TestApp
         IO.Directory.CreateDirectory(RecDir)
     End Sub
 
-    ''' <summary>One recording of the test month: an incoming call on the test channel.</summary>
-    Public Shared Function AddRecording(ByVal iTime As Integer, ByVal iDuration As Integer, ByVal sCallerId As String) As String
+    ''' <summary>One recording of the test month (or of iDate in sTable): an incoming call on the test channel.</summary>
+    Public Shared Function AddRecording(ByVal iTime As Integer, ByVal iDuration As Integer, ByVal sCallerId As String, Optional ByVal sTable As String = Nothing, Optional ByVal iDate As Integer = GregorianDate) As String
         Dim id As String = Guid.NewGuid.ToString
         Dim sFile As String = "rec" & iTime.ToString
-        Exec("INSERT INTO [" & MonthTable & "] (CallID, RecordServerID, CardID, ChannelID, LocationID, FileName, SaveType, StartSaveDatePersian, StartSaveDataGregorian," &
+        Exec("INSERT INTO [" & If(sTable, MonthTable) & "] (CallID, RecordServerID, CardID, ChannelID, LocationID, FileName, SaveType, StartSaveDatePersian, StartSaveDataGregorian," &
              " StartSaveTime, PersianStartSaveDateTime, GregorianStartSaveDateTime, WeekDay, StartSaveMode, EndSaveMode, RingCount, Duration, CallType, FilesCount, CallNumbers," &
              " CallerID, CallerIDType, Played, PlayLock, IsDeleted, IsArchived) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 1, 13990321, @p6, @p7, @p8, @p9, 3, 0, 0, 1, @p10, 17, 1, '', @p11, 0, 0, 0, 0, 0)",
-             id, ServerId, CardId, ChannelId, LocationId, sFile, GregorianDate, iTime, 13990321000000L + iTime, CLng(GregorianDate) * 1000000L + iTime, iDuration, sCallerId)
+             id, ServerId, CardId, ChannelId, LocationId, sFile, iDate, iTime, 13990321000000L + iTime, CLng(iDate) * 1000000L + iTime, iDuration, sCallerId)
         IO.File.WriteAllBytes(RecDir & sFile & ".WAV", New Byte(43) {})
         Return id
     End Function

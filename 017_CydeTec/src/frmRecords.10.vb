@@ -224,7 +224,7 @@ Partial Public Class frmRecords
                         If e.ColumnIndex = 4 Then
                             e.Value = m_PCal.GetYear(d) & "/" & m_PCal.GetMonth(d).ToString("00") & "/" & m_PCal.GetDayOfMonth(d).ToString("00")
                         Else
-                            e.Value = m_rec.GetdayOfWeek(g_main.Setting.iLanguage, CShort(d.DayOfWeek))
+                            e.Value = m_rec.GetdayOfWeek(g_main.Setting.iLanguage, CShort((d.DayOfWeek + 1) Mod 7))
                         End If
                     End If
                 Case 5 : e.Value = m_rec.formatTime(CInt(Val(CellText(row("StartTime")))))

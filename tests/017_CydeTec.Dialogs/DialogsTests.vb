@@ -165,7 +165,8 @@ Public Class DialogsTests
         Dim p As New Globalization.PersianCalendar
         Dim cells As String() = TestApp.OnUi(Function() {CStr(Mdi.Records.dgvSearchCC.Rows(0).Cells(4).Value), CStr(Mdi.Records.dgvSearchCC.Rows(0).Cells(18).Value)})
         Assert.Equal(p.GetYear(today) & "/" & p.GetMonth(today).ToString("00") & "/" & p.GetDayOfMonth(today).ToString("00"), cells(0))
-        Assert.Equal(CStr(New CydeTec.clsRecord().GetdayOfWeek(TestApp.Main.Setting.iLanguage, CShort(today.DayOfWeek))), cells(1))
+        ' the weekday as the records' WeekDay names it (Saturday 0, as 014 writes it)
+        Assert.Equal(CStr(New CydeTec.clsRecord().GetdayOfWeek(TestApp.Main.Setting.iLanguage, CShort((today.DayOfWeek + 1) Mod 7))), cells(1))
         TestApp.OnUi(Sub()
                          Mdi.MapperForm.Text = ""
                          Mdi.Records.dgvSearchCC.Rows(0).Selected = True

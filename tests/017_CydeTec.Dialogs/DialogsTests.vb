@@ -128,6 +128,19 @@ Public Class DialogsTests
                                             sId, TestApp.UserId, CInt(CydeTec.EnumMdl.enmCallInfoActionType.Play))))
     End Sub
 
+    ''' <summary>Enter (play) on the call-center search result opens the mapper; returns its title once its search has ended.</summary>
+    Private Shared Function MapSearchResult() As String
+        TestApp.OnUi(Sub()
+                         Mdi.MapperForm.Text = ""
+                         Mdi.Records.dgvSearchCC.Rows(0).Selected = True
+                         GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Mdi.Records.dgvSearchCC, New Object() {New KeyEventArgs(Keys.Enter)})
+                     End Sub)
+        Assert.True(TestApp.WaitFor(Function() Mdi.MapperForm.Text.StartsWith("Find (")), "the mapper's search did not end")
+        Dim sTitle As String = TestApp.OnUi(Function() Mdi.MapperForm.Text)
+        TestApp.OnUi(Sub() Mdi.MapperForm.Hide())
+        Return sTitle
+    End Function
+
     ''' <summary>
     ''' Issue 29: Enter (play) on a call-center row of 09:15:00 (the grid's StartTime, stored as 91500)
     ''' opens the mapper on that time and the message's duration: of the two recordings of the
@@ -139,14 +152,7 @@ Public Class DialogsTests
         TestApp.Exec("INSERT INTO tblCZ_CCTimeShift (chCCTime, chTVSTime) VALUES ('10:00:00', '10:02:00')")
         TestApp.AddRecording(91600, 60, "7770001")
         TestApp.AddRecording(91200, 90, "7770001")
-        TestApp.OnUi(Sub()
-                         Mdi.MapperForm.Text = ""
-                         Mdi.Records.dgvSearchCC.Rows(0).Selected = True
-                         GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Mdi.Records.dgvSearchCC, New Object() {New KeyEventArgs(Keys.Enter)})
-                     End Sub)
-        Assert.True(TestApp.WaitFor(Function() Mdi.MapperForm.Text.StartsWith("Find (")), "the mapper's search did not end")
-        Assert.Equal("Find (1) Results", TestApp.OnUi(Function() Mdi.MapperForm.Text))
-        TestApp.OnUi(Sub() Mdi.MapperForm.Hide())
+        Assert.Equal("Find (1) Results", MapSearchResult())
     End Sub
 
     ''' <summary>
@@ -167,14 +173,7 @@ Public Class DialogsTests
         Assert.Equal(p.GetYear(today) & "/" & p.GetMonth(today).ToString("00") & "/" & p.GetDayOfMonth(today).ToString("00"), cells(0))
         ' the weekday as the records' WeekDay names it (Saturday 0, as 014 writes it)
         Assert.Equal(CStr(New CydeTec.clsRecord().GetdayOfWeek(TestApp.Main.Setting.iLanguage, CShort((today.DayOfWeek + 1) Mod 7))), cells(1))
-        TestApp.OnUi(Sub()
-                         Mdi.MapperForm.Text = ""
-                         Mdi.Records.dgvSearchCC.Rows(0).Selected = True
-                         GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Mdi.Records.dgvSearchCC, New Object() {New KeyEventArgs(Keys.Enter)})
-                     End Sub)
-        Assert.True(TestApp.WaitFor(Function() Mdi.MapperForm.Text.StartsWith("Find (")), "the mapper's search did not end")
-        Assert.Equal("Find (1) Results", TestApp.OnUi(Function() Mdi.MapperForm.Text))
-        TestApp.OnUi(Sub() Mdi.MapperForm.Hide())
+        Assert.Equal("Find (1) Results", MapSearchResult())
         TestApp.Exec("DELETE FROM OfflineCallInfo WHERE ChannelID = @p0", TestApp.ChannelId)
     End Sub
 

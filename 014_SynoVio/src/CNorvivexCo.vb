@@ -2048,6 +2048,12 @@ CHECK_IF_CONNECTION_BROKE:
 
         Dim cm As New SqlCommand
         Try
+            ' The table the client's lists join, where AddRowInLocation files each location's folder (as 017 makes it).
+            cm.CommandText = "IF NOT EXISTS (SELECT name FROM dbo.sysobjects WHERE id = object_id(N'[dbo].[OfflinePath]') and " & _
+                             "OBJECTPROPERTY(id, N'IsUserTable') = 1)CREATE TABLE [dbo].[OfflinePath] ( [TF_Id] [uniqueidentifier] NOT NULL ," & _
+                             " [Path] [nvarchar] (260) NOT NULL , [Type] [int] NULL , [GeneralSettingPointer] [uniqueidentifier] NULL ) ON [PRIMARY]"
+            cm.Connection = m_Connection
+            cm.ExecuteNonQuery()
             cm.CommandText = "IF NOT EXISTS (SELECT name FROM master.dbo.sysobjects WHERE id = object_id(N'[dbo].[OfflineLocation]') and " & _
                              "OBJECTPROPERTY(id, N'IsUserTable') = 1)CREATE TABLE [dbo].[OfflineLocation] (" & _
                               "[LocationID]          [uniqueidentifier]                      NOT NULL ," & _

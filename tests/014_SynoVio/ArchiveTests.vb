@@ -29,8 +29,10 @@ Public Class SynoVioRun
         RecorderWave.Write(GoodFile, String.Join(vbCrLf, lines), Tone(2, 0.2, 425))
         RecorderWave.Write(BadFile, "TELSA" & vbCrLf & "StartSave:20261214093000" & vbCrLf, Tone(2, 0.2, 425))
 
-        ' The client (017) has made the table its lists join, where the archive server files each new folder.
-        Scalar("if not exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[OfflinePath]') and OBJECTPROPERTY(id, N'IsUserTable') = 1) CREATE TABLE [dbo].[OfflinePath] ( [TF_Id] [uniqueidentifier] NOT NULL , [Path] [nvarchar] (260) NOT NULL , [Type] [int] NULL , [GeneralSettingPointer] [uniqueidentifier] NULL ) ON [PRIMARY] ")
+        ' As on a new install, before any client has started: no OfflinePath (the table the client's lists join),
+        ' and no location of this recorder yet, so the service files the call's new location.
+        If TableExists("OfflinePath") Then Scalar("DROP TABLE OfflinePath")
+        If TableExists("OfflineLocation") Then Scalar("DELETE FROM OfflineLocation WHERE RecordServerID IN (SELECT ServerID FROM OfflineRecordServers WHERE ServerName = @p0)", Environment.MachineName.ToUpper())
         If TableExists("OfflineRecordServers") Then
             ' Recorder rows as the archive server writes them carry a password.
             Scalar("UPDATE OfflineRecordServers SET Password = '' WHERE Password IS NULL")

@@ -611,6 +611,23 @@ Public Class clsCreateTables
                 g_main.p_LogMgr.Addlog(ex.Message + " in creating tables", enmLogState.Mediume)
             End Try
         Next
+        ' The archive server's name that GetServerName reads (Sequence 1), named as 014 names itself on a
+        ' new install, with the entry under which frm_TF_GeneralSetting lists it; each only when missing.
+        For Each sSQL In New String() { _
+            "if not exists (select * from NorvivexFrameWork where TF_Id = @Key) INSERT INTO NorvivexFrameWork (TF_Id, Data) VALUES (@Key, @Data)", _
+            "if not exists (select * from TF_GeneralSetting where TFPointer = @Key and [Sequence] = 1)" _
+                + "INSERT INTO TF_GeneralSetting (TF_Id, TFPointer, intValue, strValue, Sequence) VALUES (@Id, @Key, 0, @Server, 1)"}
+            Try
+                Dim cm As New SqlCommand(sSQL, m_cn)
+                cm.Parameters.AddWithValue("@Key", New Guid("5c8c059c-b815-4c0b-9fc2-8f2d67289dbb"))
+                cm.Parameters.AddWithValue("@Data", "Archive server name")
+                cm.Parameters.AddWithValue("@Id", Guid.NewGuid)
+                cm.Parameters.AddWithValue("@Server", "(Local)")
+                cm.ExecuteNonQuery()
+            Catch ex As Exception
+                g_main.p_LogMgr.Addlog(ex.Message + " in creating tables", enmLogState.Mediume)
+            End Try
+        Next
     End Sub
     Private Sub AlterOfflineCallInfo()
         ' Fails once the column exists, and the error is swallowed.

@@ -112,7 +112,7 @@ Public Class DialogsTests
         TestApp.OnUi(Sub() Mdi.MapperForm.Hide())
     End Sub
 
-    ''' <summary>Playing the recording the mapper found writes the play to tblPlayLog.</summary>
+    ''' <summary>Playing the recording the mapper found hands the player its path and writes the play to tblPlayLog.</summary>
     <Fact>
     Public Sub Mapper_PlayingTheFoundRecordingLogsThePlay()
         TestApp.Exec("INSERT INTO tblCZ_CCTimeShift (chCCTime, chTVSTime) VALUES ('10:00:00', '10:02:00')")
@@ -126,6 +126,8 @@ Public Class DialogsTests
                      End Sub)
         Assert.Equal(1, CInt(TestApp.Scalar("SELECT count(*) FROM tblPlayLog WHERE CallId = @p0 AND iUserId = @p1 AND iType = @p2",
                                             sId, TestApp.UserId, CInt(CydeTec.EnumMdl.enmCallInfoActionType.Play))))
+        ' the archive server, as the program names it on a new install, is this machine: the player gets the recording's own path
+        Assert.StartsWith(TestApp.RecDir & "rec120030.", TestApp.OnUi(Function() Mdi.m_MediaPlayer.CurrentFile))
     End Sub
 
     ''' <summary>Enter (play) on the call-center search result opens the mapper; returns its title once its search has ended.</summary>
@@ -241,6 +243,8 @@ Public Class DialogsTests
         Assert.NotNull(frm)
         TestApp.OnUi(Sub()
                          Dim dgv As DataGridView = CType(Member(frm, "dataGridView1"), DataGridView)
+                         ' the archive server's name, as the program adds it on a new install
+                         Assert.Contains(dgv.Rows.Cast(Of DataGridViewRow), Function(r) r.Cells("TFPointer").Value.ToString.ToLower = TestApp.ArchiveServerKey AndAlso CStr(r.Cells("strValue").Value) = "(Local)")
                          Dim row As DataGridViewRow = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("TF_Id").Value.ToString.ToLower = id)
                          dgv.CurrentCell = row.Cells("strValue")
                          dgv.BeginEdit(True)

@@ -20,6 +20,7 @@ Public NotInheritable Class TestApp
     Public Shared ReadOnly RecDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "cydetec_dialogs") & "/"
     Public Const ServerId As Integer = 917001, CardId As Integer = 917001, ChannelId As Integer = 917001
     Public Shared ReadOnly LocationId As String = "9c0d1a17-0000-4000-8000-000000917001"
+    Public Const ArchiveServerKey As String = "5c8c059c-b815-4c0b-9fc2-8f2d67289dbb"
 
     Private Shared s_main As CydeTec.frmClock
     Private Shared ReadOnly s_lock As New Object
@@ -127,10 +128,9 @@ Public NotInheritable Class TestApp
         Exec("INSERT INTO OfflineChannel (ChannelID, RecordServerID, CardID, ChannelNum, Name, CallCenterCo, FaxDetection, FaxDecoding, OutputFileType, MdcDetection, SilenceDetection, DeleteStars) VALUES (@p0, @p1, @p2, 1, 'line 1', '', 0, 0, 1, 0, 0, 0)", ChannelId, ServerId, CardId)
         Exec("DELETE FROM OfflinePath WHERE TF_Id = @p0", LocationId)
         Exec("INSERT INTO OfflinePath (TF_Id, Path, Type) VALUES (@p0, @p1, 0)", LocationId, RecDir)
-        ' The archive server name that GetRealPath reads (a local one keeps paths as they are).
-        If CInt(Scalar("SELECT count(*) FROM TF_GeneralSetting WHERE TFPointer = '5c8c059c-b815-4c0b-9fc2-8f2d67289dbb' AND [Sequence] = 1")) = 0 Then
-            Exec("INSERT INTO TF_GeneralSetting (TF_Id, TFPointer, intValue, strValue, Sequence) VALUES (@p0, '5c8c059c-b815-4c0b-9fc2-8f2d67289dbb', 0, 'LOCALHOST', 1)", Guid.NewGuid.ToString)
-        End If
+        ' As on a new install, no archive server name that GetRealPath reads: the program adds its own as it starts.
+        Exec("DELETE FROM TF_GeneralSetting WHERE TFPointer = @p0", ArchiveServerKey)
+        Exec("DELETE FROM NorvivexFrameWork WHERE TF_Id = @p0", ArchiveServerKey)
         IO.Directory.CreateDirectory(RecDir)
     End Sub
 

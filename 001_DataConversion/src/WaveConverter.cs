@@ -188,7 +188,7 @@ namespace DataConversion
             var sampleRate = BitConverter.ToInt32(bs, 24);
             var byterate = BitConverter.ToInt32(bs, 28);
             var blockAlign = BitConverter.ToInt16(bs, 32);
-            var unknown1 = BitConverter.ToInt32(bs, 34);
+            var unknown1 = BitConverter.ToInt16(bs, 34);
             var factChunk = Encoding.UTF8.GetString(bs, 38, 4);
             var unknown2 = BitConverter.ToInt32(bs, 42);
             var sampleLength = BitConverter.ToInt32(bs, 46);

@@ -76,6 +76,15 @@ public class WaveConverterTests
     }
 
     [Fact]
+    public void FixHeader_LeavesAStandardWaveFileAsItIs()
+    {
+        var src = AlawTone(1, 1);
+        var before = File.ReadAllBytes(src);
+        Assert.True(WaveConverter.FixHeader(src));
+        Assert.Equal(before, File.ReadAllBytes(src));
+    }
+
+    [Fact]
     public void ConvertAlawToPcm16_ReportsAMissingInput()
     {
         Assert.Equal(TDataConversionDLLRetVal.ERROR_IN_CONVERSION, WaveConverter.ConvertAlawToPcm16(Temp("none.wav"), Temp(".out"), 1));

@@ -12,7 +12,7 @@ namespace TelsaMDCDetectionWrapper
 			{
 				var encoding = System.Text.Encoding.ASCII;
 				// ASCII encoding turns non-ASCII characters into '?'.
-				Byte[] encodedBytes = encoding.GetBytes(fileName);
+				Byte[] encodedBytes = encoding.GetBytes(fileName + "\0");
 				var detection = new TelsaMDC.TelsaMDCDetection();
 				// Eight bytes always give 16 lowercase hex characters.
 				var mdc = new Byte[8];

@@ -91,7 +91,7 @@ namespace BRIREVEL
                         clsAcceptableClient client = new clsAcceptableClient(c,m_iClientId,m_strPassword);
                         m_iClientId++;
                         m_eventDisconnectClient += new DisconnectClientHandler(OnDisconnectClient);
-                        m_arrClientList.Add(client);
+                        lock (m_arrClientList) { m_arrClientList.Add(client); }
 
                         if (m_strProgramName.Length > 0)
                         {
@@ -119,12 +119,15 @@ namespace BRIREVEL
 
         protected void OnDisconnectClient(clsAcceptableClient c)
         {
-            for (int i = 0; i < m_arrClientList.Count; i++)
+            lock (m_arrClientList)
             {
-                if (m_arrClientList[i].m_iId == c.m_iId)
+                for (int i = 0; i < m_arrClientList.Count; i++)
                 {
-                    m_arrClientList.RemoveAt(i);
-                    return;
+                    if (m_arrClientList[i].m_iId == c.m_iId)
+                    {
+                        m_arrClientList.RemoveAt(i);
+                        return;
+                    }
                 }
             }
         }
@@ -158,7 +161,13 @@ namespace BRIREVEL
 
         public void SendMsgToAllAuthenticationClient(string strMsg)
         {
-            foreach (clsAcceptableClient c in m_arrClientList)
+            clsAcceptableClient[] arrClients;
+            lock (m_arrClientList)
+            {
+                arrClients = new clsAcceptableClient[m_arrClientList.Count];
+                m_arrClientList.CopyTo(arrClients, 0);
+            }
+            foreach (clsAcceptableClient c in arrClients)
             {
                 SendMsgToAuthenticationClient(c, strMsg);
             }
@@ -168,16 +177,19 @@ namespace BRIREVEL
         {
             try
             {
-                for (int i = 0; i < m_arrClientList.Count; i++)
+                lock (m_arrClientList)
                 {
-                    try
+                    for (int i = 0; i < m_arrClientList.Count; i++)
                     {
-                        m_arrClientList[i].m_TCPClient.Close();
-                        m_arrClientList[i].CloseThreads();
-                    }
-                    catch (System.Exception ex)
-                    {
-                        RaisedLogEvent("ex in CloseTcpConnction : " + ex.Message);
+                        try
+                        {
+                            m_arrClientList[i].m_TCPClient.Close();
+                            m_arrClientList[i].CloseThreads();
+                        }
+                        catch (System.Exception ex)
+                        {
+                            RaisedLogEvent("ex in CloseTcpConnction : " + ex.Message);
+                        }
                     }
                 }
 

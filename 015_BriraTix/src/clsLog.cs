@@ -164,7 +164,7 @@ namespace BriraTix
         /// </summary>
         private void ReadBuffer()
         {
-            while (m_bContinu)
+            while (m_bContinu || m_arrLog.Count > 0)
             {
                 if (m_arrLog.Count > 0)
                 {
@@ -249,7 +249,8 @@ namespace BriraTix
         }
 
         /// <summary>
-        /// Queues the stop banner, closes the file and stops the writer loop. Errors are swallowed.
+        /// Queues the stop banner, stops the writer loop once it has written the queue, then closes the
+        /// file. Errors are swallowed.
         /// </summary>
         public void Close()
         {
@@ -258,8 +259,12 @@ namespace BriraTix
                 WriteToBuffer("*************************");
                 WriteToBuffer("*         Stop          *");
                 WriteToBuffer("*************************");
-                m_streamWriter.Close();
                 m_bContinu = false;
+                if (m_thLog.IsAlive)
+                {
+                    m_thLog.Join();
+                }
+                m_streamWriter.Close();
 
                 if (m_bByTcp)
                 {

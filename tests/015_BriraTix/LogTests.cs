@@ -35,6 +35,17 @@ public class LogTests
     }
 
     [Fact]
+    public void Close_WritesTheQueuedEntriesAndTheStopBanner()
+    {
+        var log = new clsLog("BriraTixCloseTest", false, 0);
+        log.AddReportLog("last entry", 1);
+        log.Close();
+        string text = File.ReadAllText(LogFile("BriraTixCloseTest"));
+        Assert.Contains("last entry.", text);
+        Assert.Contains("*         Stop          *", text);
+    }
+
+    [Fact]
     public void TcpConsole_LogLevelAndHelp()
     {
         var l = new TcpListener(IPAddress.Loopback, 0); l.Start();

@@ -188,15 +188,15 @@ namespace DataConversion
             var sampleRate = BitConverter.ToInt32(bs, 24);
             var byterate = BitConverter.ToInt32(bs, 28);
             var blockAlign = BitConverter.ToInt16(bs, 32);
-            var unknown1 = BitConverter.ToInt16(bs, 34);
+            var bitsPerSample = BitConverter.ToInt16(bs, 34);
             var factChunk = Encoding.UTF8.GetString(bs, 38, 4);
-            var unknown2 = BitConverter.ToInt32(bs, 42);
+            var factChunkSize = BitConverter.ToInt32(bs, 42);
             var sampleLength = BitConverter.ToInt32(bs, 46);
             var data = Encoding.UTF8.GetString(bs, 50, 4);
             var dataSize = BitConverter.ToInt32(bs, 54);
             // For 8000 Hz, 8 bits, 2 channels, the byte rate must be 16000 and block align 2. The
             // comparison is case-insensitive on the RIFF tag.
-            if (head.ToUpper() == "RIFF" && byterate == sampleRate*unknown1* channelCount / 8 && blockAlign == unknown1 * channelCount / 8)
+            if (head.ToUpper() == "RIFF" && byterate == sampleRate*bitsPerSample* channelCount / 8 && blockAlign == bitsPerSample * channelCount / 8)
             {
                 return true;
             }

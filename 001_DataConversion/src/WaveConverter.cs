@@ -212,21 +212,21 @@ namespace DataConversion
             var bs = new byte[0x3a];
             var rd = new FileStream(fileName, FileMode.Open, FileAccess.Read);
             rd.Read(bs, 0, bs.Length);
-            var date = new byte[0x3F1];
-            rd.Read(date, 0, date.Length);
-            var dateStr = new string(Encoding.UTF8.GetChars(date));
-            var index = dateStr.IndexOf("CardName:");
+            var textBlock = new byte[0x3F1];
+            rd.Read(textBlock, 0, textBlock.Length);
+            var textBlockStr = new string(Encoding.UTF8.GetChars(textBlock));
+            var index = textBlockStr.IndexOf("CardName:");
             // When the tag is missing, IndexOf returns -1 and the substring begins at offset 8 of
             // the decoded text.
-            var et = dateStr.Substring(index + 9, dateStr.Length - (index + 9));
+            var textAfterTag = textBlockStr.Substring(index + 9, textBlockStr.Length - (index + 9));
             var cardName = string.Empty;
-            if (!string.IsNullOrEmpty(et))
+            if (!string.IsNullOrEmpty(textAfterTag))
             {
                 // The loop relies on a '\r' being present; text without one throws when the index
                 // passes the end.
-                for (var i = 0; et[i] != '\r'; i++)
+                for (var i = 0; textAfterTag[i] != '\r'; i++)
                 {
-                    cardName += et[i];
+                    cardName += textAfterTag[i];
                 }
             }
             rd.Close();

@@ -136,16 +136,16 @@ namespace DataConversion
                 Buffer.BlockCopy(Encoding.UTF8.GetBytes("fmt "), 0, headNew, 12, 4);
                 // The fmt chunk is 18 bytes: 16 standard bytes plus a 2-byte extension size, which
                 // is why the fact chunk starts at 38.
-                Buffer.BlockCopy(BitConverter.GetBytes(Convert.ToInt32(18)), 0, headNew, 16, 4);
+                Buffer.BlockCopy(BitConverter.GetBytes(18), 0, headNew, 16, 4);
                 Buffer.BlockCopy(BitConverter.GetBytes(Convert.ToInt16(6)), 0, headNew, 20, 2);
                 Buffer.BlockCopy(BitConverter.GetBytes(Convert.ToInt16(channelCount)), 0, headNew, 22, 2);
-                Buffer.BlockCopy(BitConverter.GetBytes(Convert.ToInt32(8000)), 0, headNew, 24, 4);
-                Buffer.BlockCopy(BitConverter.GetBytes(Convert.ToInt32(byterate)), 0, headNew, 28, 4);
+                Buffer.BlockCopy(BitConverter.GetBytes(8000), 0, headNew, 24, 4);
+                Buffer.BlockCopy(BitConverter.GetBytes(byterate), 0, headNew, 28, 4);
                 Buffer.BlockCopy(BitConverter.GetBytes(Convert.ToInt16(blockAlign)), 0, headNew, 32, 2);
                 // This 4-byte write fills bits-per-sample at 34 and a zero extension size at 36.
-                Buffer.BlockCopy(BitConverter.GetBytes(Convert.ToInt32(0x08)), 0, headNew, 34, 4);
+                Buffer.BlockCopy(BitConverter.GetBytes(0x08), 0, headNew, 34, 4);
                 Buffer.BlockCopy(Encoding.UTF8.GetBytes("fact"), 0, headNew, 38, 4);
-                Buffer.BlockCopy(BitConverter.GetBytes(Convert.ToInt32(4)), 0, headNew, 42, 4);
+                Buffer.BlockCopy(BitConverter.GetBytes(4), 0, headNew, 42, 4);
                 Buffer.BlockCopy(BitConverter.GetBytes(sampleLength), 0, headNew, 46, 4);
                 Buffer.BlockCopy(Encoding.UTF8.GetBytes("data"), 0, headNew, 50, 4);
                 Buffer.BlockCopy(BitConverter.GetBytes(dataSize), 0, headNew, 54, 4);

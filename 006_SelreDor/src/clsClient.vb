@@ -585,7 +585,7 @@ Public Class clsClient
     Private Sub Command()
         Dim data As [Byte]()
         Dim stream As NetworkStream = Nothing
-        Dim responseData As [String]
+        Dim commandText As [String]
         Try
             ' When no client exists yet or it is closed, this returns at once. tr_Command then
             ' retries after roughly 5 s.
@@ -593,7 +593,7 @@ Public Class clsClient
         Catch ex As Exception
             Exit Sub
         End Try
-        responseData = [String].Empty
+        commandText = [String].Empty
         Do While Me.m_bStop = False
             Try
                 Me.m_mutexCommand.WaitOne()
@@ -621,11 +621,11 @@ Public Class clsClient
                 ' Peek before Write and Dequeue after it, so a command leaves the queue only once
                 ' Write has returned. If the write throws, the command stays queued and this
                 ' method returns.
-                responseData = CStr(Me.m_qCommand.Peek)
-                data = ASCIIEncoding.GetEncoding(1256).GetBytes(responseData)
+                commandText = CStr(Me.m_qCommand.Peek)
+                data = ASCIIEncoding.GetEncoding(1256).GetBytes(commandText)
 
                 stream.Write(data, 0, data.Length)
-                responseData = responseData.Replace(TCTCPConnection.clsMain.g_Password, "[****]")
+                commandText = commandText.Replace(TCTCPConnection.clsMain.g_Password, "[****]")
                 m_qCommand.Dequeue()
                 Interlocked.Add(Me.m_nSentBytes, data.Length)
 

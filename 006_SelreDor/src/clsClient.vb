@@ -195,14 +195,14 @@ Public Class clsClient
 
     Public ReadOnly Property About() As String
         Get
-            Dim abo As clsCommand
+            Dim cmd As clsCommand
             Try
-                abo = AddCommand("ABOUT?")
-                If Not abo Is Nothing Then
+                cmd = AddCommand("ABOUT?")
+                If Not cmd Is Nothing Then
                     ' The wait is capped at 2 s. If no matching reply arrives, Answer is still
                     ' clsCommand.NoAnswer and that text is returned.
-                    abo.WaitHandle.WaitOne(2000, False)
-                    About = abo.Answer
+                    cmd.WaitHandle.WaitOne(2000, False)
+                    About = cmd.Answer
                 Else
                     About = "UnKnown"
                 End If
@@ -216,14 +216,14 @@ Public Class clsClient
 
     Public ReadOnly Property SetPortSetting(ByVal sComPort As String, ByVal sHandShake As String, ByVal sBaudRate As String, ByVal sParity As String, ByVal sStopBits As String, ByVal sDataBit As String) As String
         Get
-            Dim abo As clsCommand
+            Dim cmd As clsCommand
             Try
                 ' The wire format is SETPORT(port,handshake,baud,parity,stopbits,databits)!. The
                 ' reply is matched by the keyword "SET PORT".
-                abo = AddCommand("SETPORT(" & sComPort & "," & sHandShake & "," & sBaudRate & "," & sParity & "," & sStopBits & "," & sDataBit & ")!")
-                If Not abo Is Nothing Then
-                    abo.WaitHandle.WaitOne(2000, False)
-                    SetPortSetting = abo.Answer
+                cmd = AddCommand("SETPORT(" & sComPort & "," & sHandShake & "," & sBaudRate & "," & sParity & "," & sStopBits & "," & sDataBit & ")!")
+                If Not cmd Is Nothing Then
+                    cmd.WaitHandle.WaitOne(2000, False)
+                    SetPortSetting = cmd.Answer
                 Else
                     SetPortSetting = "UnKnown"
                 End If
@@ -236,12 +236,12 @@ Public Class clsClient
 
     Public ReadOnly Property GetPortSetting() As String
         Get
-            Dim abo As clsCommand
+            Dim cmd As clsCommand
             Try
-                abo = AddCommand("PORTSETTING?")
-                If Not abo Is Nothing Then
-                    abo.WaitHandle.WaitOne(2000, False)
-                    GetPortSetting = abo.Answer
+                cmd = AddCommand("PORTSETTING?")
+                If Not cmd Is Nothing Then
+                    cmd.WaitHandle.WaitOne(2000, False)
+                    GetPortSetting = cmd.Answer
                 Else
                     GetPortSetting = "UnKnown"
                 End If
@@ -253,12 +253,12 @@ Public Class clsClient
     End Property
     Public ReadOnly Property GetLogs(ByVal sIP As String) As String
         Get
-            Dim abo As clsCommand
+            Dim cmd As clsCommand
             Try
-                abo = AddCommand("GETLOGS(" & sIP & ")")
-                If Not abo Is Nothing Then
-                    abo.WaitHandle.WaitOne(2000, False)
-                    GetLogs = abo.Answer
+                cmd = AddCommand("GETLOGS(" & sIP & ")")
+                If Not cmd Is Nothing Then
+                    cmd.WaitHandle.WaitOne(2000, False)
+                    GetLogs = cmd.Answer
                 Else
                     GetLogs = "UnKnown"
                 End If
@@ -271,12 +271,12 @@ Public Class clsClient
 
     Public ReadOnly Property Time() As String
         Get
-            Dim abo As clsCommand
+            Dim cmd As clsCommand
             Try
-                abo = AddCommand("TIME?")
-                If Not abo Is Nothing Then
-                    abo.WaitHandle.WaitOne(2000, False)
-                    Time = abo.Answer
+                cmd = AddCommand("TIME?")
+                If Not cmd Is Nothing Then
+                    cmd.WaitHandle.WaitOne(2000, False)
+                    Time = cmd.Answer
                 Else
                     Time = "UnKnown"
                 End If
@@ -289,12 +289,12 @@ Public Class clsClient
     End Property
     Public ReadOnly Property ClientsList() As String
         Get
-            Dim abo As clsCommand
+            Dim cmd As clsCommand
             Try
-                abo = AddCommand("CLIENTS LIST?")
-                If Not abo Is Nothing Then
-                    abo.WaitHandle.WaitOne(2000, True)
-                    ClientsList = abo.Answer
+                cmd = AddCommand("CLIENTS LIST?")
+                If Not cmd Is Nothing Then
+                    cmd.WaitHandle.WaitOne(2000, True)
+                    ClientsList = cmd.Answer
                 Else
                     ClientsList = "UnKnown"
                 End If
@@ -683,13 +683,13 @@ Public Class clsClient
     ''' can still find it. The manager copy has no trailing CR.
     ''' </summary>
     Private Function AddCommand(ByVal sS As String) As clsCommand
-        Dim abo As clsCommand = Nothing
-        abo = m_CommandMgr.AddCommand(sS)
+        Dim cmd As clsCommand = Nothing
+        cmd = m_CommandMgr.AddCommand(sS)
         m_mutexCommand.WaitOne()
         m_qCommand.Enqueue(sS & vbCr)
         m_evtCommand.Set()
         m_mutexCommand.ReleaseMutex()
-        Return abo
+        Return cmd
     End Function
     Public Sub New(ByVal nPort As Integer, ByVal sServer As String, ByRef parent As ucPhysicalLayerSetting)
 

@@ -403,8 +403,7 @@ Public Class clsClient
 
     End Sub
     Private Sub MyNormalize(ByRef smsg As String)
-        Dim n As Integer = -1
-        n = smsg.IndexOfAny(New Char() {Chr(10), Chr(13)})
+        Dim n As Integer = smsg.IndexOfAny(New Char() {Chr(10), Chr(13)})
         ' Leading LF and CR characters are removed one at a time (the server ends each message with
         ' LF CR, so the next message starts with them). The loop stops at the first other character.
         While n = 0 And smsg.Length > 0
@@ -683,8 +682,7 @@ Public Class clsClient
     ''' can still find it. The manager copy has no trailing CR.
     ''' </summary>
     Private Function AddCommand(ByVal sS As String) As clsCommand
-        Dim cmd As clsCommand = Nothing
-        cmd = m_CommandMgr.AddCommand(sS)
+        Dim cmd As clsCommand = m_CommandMgr.AddCommand(sS)
         m_mutexCommand.WaitOne()
         m_qCommand.Enqueue(sS & vbCr)
         m_evtCommand.Set()

@@ -160,8 +160,8 @@ Partial Public Class CEvnoRel
 
     Public Function IsSettingExist() As Boolean
         Try
-            Dim sexef As String = sPath & "\" & sconfigfileName
-            Return My.Computer.FileSystem.FileExists(sexef)
+            Dim sconfigpath As String = sPath & "\" & sconfigfileName
+            Return My.Computer.FileSystem.FileExists(sconfigpath)
 
         Catch ex As Exception
             Return False
@@ -186,7 +186,7 @@ Partial Public Class CEvnoRel
         End Try
 
         Try
-            Dim a As String = ""
+            Dim susers As String = ""
             Dim st As String = ""
             Dim constr As String = ""
 
@@ -197,8 +197,8 @@ Partial Public Class CEvnoRel
                 .iTCPPort = CShort(Integer.Parse(xs1.FirstChild("TCPPort").InnerText))
                 constr = xs1.FirstChild("ConnectingString").InnerText
                 DecodeConstring(constr)
-                a = xs1.FirstChild("LastLoginUsers").InnerText
-                SetUsers(a)
+                susers = xs1.FirstChild("LastLoginUsers").InnerText
+                SetUsers(susers)
 
             End With
 

@@ -120,8 +120,8 @@ Partial Public Class CEvnoRel
         s &= "       <Executiontimeout> " & iExecutiontimeout.ToString & " </Executiontimeout>" & vbCrLf
         s &= "       <ConnectionTimeOut> " & iConnectionTimeOut.ToString & " </ConnectionTimeOut>" & vbCrLf
         s &= "       <TCPPort> " & iTCPPort.ToString & " </TCPPort>" & vbCrLf
-        s &= "       <ConnectingString>" & constr.ToString & "</ConnectingString>" & vbCrLf
-        s &= "       <LastLoginUsers>" & st.ToString & "</LastLoginUsers>" & vbCrLf
+        s &= "       <ConnectingString>" & constr & "</ConnectingString>" & vbCrLf
+        s &= "       <LastLoginUsers>" & st & "</LastLoginUsers>" & vbCrLf
         s &= "       <DllPath>" & sLoadingDll & "</DllPath>" & vbCrLf
         s &= "</NorvivexLogInClient>"
         If fxs Is Nothing OrElse fxs.CanWrite = False Then

@@ -135,10 +135,10 @@ Public Class PhysicalLayerService
     Protected Function GetConnectionString() As String
         Try
 
-            Dim temp As String = ""
+            Dim strError As String = ""
             Dim config As New NorvivexSqlConfig.clsNorvivexSQlConfig(g_strTarget)
 
-            Dim s As String = config.GetConnectionString(temp)
+            Dim s As String = config.GetConnectionString(strError)
             Return s
 
         Catch ex As Exception

@@ -138,8 +138,7 @@ Public Class PhysicalLayerService
             Dim strError As String = ""
             Dim config As New NorvivexSqlConfig.clsNorvivexSQlConfig(g_strTarget)
 
-            Dim s As String = config.GetConnectionString(strError)
-            Return s
+            Return config.GetConnectionString(strError)
 
         Catch ex As Exception
             g_LogManager.AddExceptionLog("GetConnectionString", ex.Message, 1)

@@ -196,7 +196,7 @@ Public Class clsTCPClients
         For Each c As Object In Sessions
             Try
                 Dim bAuth As Boolean = c.Autenticated
-                If state = 6 OrElse bAuth Then
+                If state = enmClientstate.Unknown OrElse bAuth Then
                     s &= c.m_iId.ToString & " | " & Key(c.m_myip) & " | " & IIf(bAuth, "LogIn", "NotLogIn") & vbLf & vbCr
                 End If
             Catch ex As Exception

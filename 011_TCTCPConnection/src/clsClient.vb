@@ -283,8 +283,7 @@ DoSend:
                     GiveCommand(s)
                 Else
 
-                    Dim sS As String = Encoding.GetEncoding(1256).GetString(bytes, 0, nRead)
-                    GiveCommand(sS)
+                    GiveCommand(Encoding.GetEncoding(1256).GetString(bytes, 0, nRead))
                 End If
             Else
                 m_Client.Close()

@@ -31,12 +31,12 @@ Partial Public Class CDatabaseManager
         Try
 
 
-            Dim strConnectionString As String = ""
+            Dim strError As String = ""
             Dim ss As String = ""
-            Dim V As New NorvivexSqlConfig.clsNorvivexSQlConfig(CDecodeFile.GetTarget())
+            Dim config As New NorvivexSqlConfig.clsNorvivexSQlConfig(CDecodeFile.GetTarget())
 
 
-            ss = V.GetConnectionString(strConnectionString)
+            ss = config.GetConnectionString(strError)
             Return ss
         Catch ex As Exception
             g_LogManager.AddExceptionLog("GetConnectionString", ex.Message, 1)

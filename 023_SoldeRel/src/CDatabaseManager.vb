@@ -32,12 +32,10 @@ Partial Public Class CDatabaseManager
 
 
             Dim strError As String = ""
-            Dim ss As String = ""
             Dim config As New NorvivexSqlConfig.clsNorvivexSQlConfig(CDecodeFile.GetTarget())
 
 
-            ss = config.GetConnectionString(strError)
-            Return ss
+            Return config.GetConnectionString(strError)
         Catch ex As Exception
             g_LogManager.AddExceptionLog("GetConnectionString", ex.Message, 1)
         End Try

@@ -996,7 +996,7 @@ nAnotherWay:
             End If
 
             ' IsDeleted is reset to 0 on every decode.
-            str = str & "IsDeleted=" & CInt(0) & ", "
+            str = str & "IsDeleted=" & 0 & ", "
             ' This uses the same boundary as the Co check: an oversized Co forces Status 10 and
             ' overrides v1.nStartus.
             If v1.strCo.Length > 10 Then

@@ -1000,7 +1000,7 @@ nAnotherWay:
             ' This uses the same boundary as the Co check: an oversized Co forces Status 10 and
             ' overrides v1.nStartus.
             If v1.strCo.Length > 10 Then
-                str = str & "Status=" & 10
+                str = str & "Status=" & TStatusMessage.[Error]
             Else
                 str = str & "Status=" & v1.nStartus
             End If

@@ -202,7 +202,7 @@ Public Class clsSClient
                 Return
             End If
             nbytes = m_Client.GetStream.EndRead(ar)
-            Dim strMsg As String, sendId As String
+            Dim strMsg As String
             If nbytes > 0 Then
                 strMsg = Encoding.GetEncoding(1256).GetString(bytes, 0, nbytes)
                 System.Array.Clear(bytes, 0, 1024)
@@ -221,9 +221,7 @@ Public Class clsSClient
 
                     End If
                 End If
-                sendId = strMsg
-
-                GiveCommand(sendId)
+                GiveCommand(strMsg)
             Else
                 m_Client.Close()
                 Return

@@ -276,7 +276,7 @@ Public Class clsSClient
                     pStartInfo.WindowStyle = ProcessWindowStyle.Hidden
                     pStartInfo.UseShellExecute = False
                     restartProcess = Diagnostics.Process.Start(pStartInfo)
-                    Dim bb As Boolean = restartProcess.WaitForExit(1000 * 60 * 3)
+                    restartProcess.WaitForExit(1000 * 60 * 3)
                 Case "ERRORS?"
                     If m_sErrors = "" Then
                         GiveMsg("***ERRORS : No Error.$" & vbLf & vbCr)

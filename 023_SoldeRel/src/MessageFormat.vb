@@ -78,29 +78,29 @@ Public Class CMessageFormat
     ''' An empty string or a non-numeric token makes Integer.Parse throw.
     ''' </summary>
     Public Function MakeDateFormat(ByVal strDate As String, ByRef bSure As Boolean, ByVal bOk As Boolean) As Integer
-        Dim nDate, nMonth, nDay, nOrder, n As Integer
+        Dim nDate, nMonth, nDay, nOrder, nShortYear As Integer
         Dim nYear As Integer = System.DateTime.Now.Year
-        n = nYear Mod 100
+        nShortYear = nYear Mod 100
         nMonth = DateTime.Now.Month
         nDay = DateTime.Now.Day
 
         Dim Tokens() As String = strDate.Split(New Char() {"/"c})
         Dim strDateO As String = ""
-        Dim iYear, iMonth, iDay, bor As Integer
+        Dim iYear, iMonth, iDay, nToken As Integer
         iMonth = 0 : iDay = 0 : iYear = 0
         Dim token As String
         For Each token In Tokens
             ' Skips empty tokens, such as those from a leading, trailing or doubled "/". Input
             ' made only of slashes therefore leaves strDateO empty, and the parse below throws.
             If token.Length Then
-                bor = Integer.Parse(token)
-                If (bor = nMonth And iMonth = 0) Then
+                nToken = Integer.Parse(token)
+                If (nToken = nMonth And iMonth = 0) Then
                     strDateO = strDateO + "2"
                     iMonth = iMonth + 1
-                ElseIf (bor = nDay And iDay = 0) Then
+                ElseIf (nToken = nDay And iDay = 0) Then
                     strDateO = strDateO + "3"
                     iDay = iDay + 1
-                ElseIf (bor = n And iYear = 0) Then
+                ElseIf (nToken = nShortYear And iYear = 0) Then
                     strDateO = strDateO + "1"
                     iYear = iYear + 1
                 Else
@@ -117,7 +117,7 @@ Public Class CMessageFormat
         ' A token is matched to the month before the day and to the day before the year. When any
         ' two of those values coincide the digit order can be wrong, so the result is only marked
         ' sure when all three differ.
-        If n <> nMonth And n <> nDay And nMonth <> nDay Then
+        If nShortYear <> nMonth And nShortYear <> nDay And nMonth <> nDay Then
             Dim MsgFormatTable As New CDatabaseManager.CMsgFormatTable.CValue
             MsgFormatTable.nID = m_InComFormat.DateMsgStruct.iID
             MsgFormatTable.nID = m_OutComFormat.DateMsgStruct.iID

@@ -252,7 +252,7 @@ Public Class CDecoder
             If str.Contains("EXT") Then
                 m_DecodedMsg.bIsInternal = True
                 m_DecodedMsg.nDirection = TDirection.Outgoing
-                arStr = str.Split(CType(" ", Char))
+                arStr = str.Split(" "c)
                 Dim nIOrder As Integer = 0
                 For Each strX As String In arStr
 
@@ -277,7 +277,7 @@ Public Class CDecoder
                 Next
 
             Else
-                arStr = str.Split(CType(" ", Char))
+                arStr = str.Split(" "c)
                 Dim iX As Integer = 0
                 If arStr.Length < nLen Then
                     Exit Sub
@@ -399,7 +399,7 @@ Public Class CDecoder
                 GVar.g_LogManager.AddReportLog("It is internal msg", 1)
                 m_DecodedMsg.bIsInternal = True
                 m_DecodedMsg.nDirection = TDirection.Outgoing
-                arStr = str.Split(CType(" ", Char))
+                arStr = str.Split(" "c)
                 If arStr.Length < nLen Then
                     Exit Sub
                 End If
@@ -443,7 +443,7 @@ Public Class CDecoder
 
                 Next
             Else
-                arStr = str.Split(CType(" ", Char))
+                arStr = str.Split(" "c)
                 Dim iX As Integer = 0
                 m_DecodedMsg.nStartus = TStatusMessage.Decoded
                 ' Lines with fewer tokens than the configured minimum are left with their fields
@@ -635,7 +635,7 @@ Public Class CDecoder
         Dim arStr As String()
         ' Fewer than three parts or a non-numeric part throws here. The calling decode routine
         ' catches it, and the rest of that line is left undecoded.
-        arStr = strDate.Split(CType("/", Char))
+        arStr = strDate.Split("/"c)
 
         Dim msgForm As TFormat
 
@@ -691,7 +691,7 @@ Public Class CDecoder
     Private Function DecodeTime(ByVal strTime As String) As Integer
         Dim decodedTime As Integer
         Dim arStr As String()
-        arStr = strTime.Split(CType(":", Char))
+        arStr = strTime.Split(":"c)
         Dim hour, minute As Integer
         If strTime.Contains("PM") = True Then
             arStr(1) = UCase(arStr(1))
@@ -730,7 +730,7 @@ Public Class CDecoder
     Private Function DecodeRing(ByVal strRing As String) As Integer
         Dim decodedRing, sec As Integer
         Dim arStr As String()
-        arStr = strRing.Split(CType(":", Char))
+        arStr = strRing.Split(":"c)
         ' Ring is minutes and seconds before and after ":". For example "1:05" gives 65 seconds.
         sec = Integer.Parse(arStr(0)) * 60 + Integer.Parse(arStr(1))
         decodedRing = sec

@@ -142,17 +142,13 @@ Public Class CDecoder
                         FilterMsg(strMsg)
                         Select Case m_DecodState
                             Case TDecodeState.UnKnownFormat
-                                Dim msgType As TMessageType
-                                msgType = Nothing
-                                msgType = GetMsgType(strMsg)
+                                Dim msgType As TMessageType = GetMsgType(strMsg)
                                 If msgType = TMessageType.msgHeader Then
                                     ' Learning is re-read from the database only here, on a header
                                     ' line while the format is unknown.
                                     m_nEnableAutoadjusting = m_DBMng.GetbEnableAutoAdjust()
                                     If m_nEnableAutoadjusting = 1 Then
-                                        Dim statusBool As Boolean
-                                        statusBool = m_msgFormat.MakeFormat(strMsg)
-                                        If statusBool = True Then
+                                        If m_msgFormat.MakeFormat(strMsg) = True Then
                                             m_DecodState = TDecodeState.UnKnownDateFormat
                                         End If
                                     Else
@@ -535,9 +531,7 @@ Public Class CDecoder
                         End If
 
                         m_DecodedMsg.nDirection = TDirection.Outgoing
-                        Dim nChrCnt As Integer
-                        nChrCnt = CountCharacterInString(str, ":"c)
-                        If nChrCnt = 0 Then m_DecodedMsg.strCallNumber = str
+                        If CountCharacterInString(str, ":"c) = 0 Then m_DecodedMsg.strCallNumber = str
                         ' This advances the position on top of the caller's own increment. The
                         ' token after a dialled number is matched two positions on.
                         iOrder = iOrder + 1

@@ -19,8 +19,7 @@ Public Class CDecodeFile
 
     Public Shared Function GetTarget() As String
 
-        Dim Target As String = ""
-        Target = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
+        Dim Target As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
         ' Adds a trailing backslash so callers can append a folder name directly.
         If (Target(Target.Length - 1) <> "\") Then Target += "\"
         Return Target

@@ -27,18 +27,18 @@ Public Class CDecodeFile
     End Function
 
     ''' <summary>
-    ''' Returns a file name only, without its folder; returns "" if anything fails. An empty strPre1
-    ''' prefixes strPre2, e.g. "log.txt" becomes "_0_log.txt"; otherwise strPre1 is replaced, so
+    ''' Returns a file name only, without its folder; returns "" if anything fails. An empty strOldPre
+    ''' prefixes strNewPre, e.g. "log.txt" becomes "_0_log.txt"; otherwise strOldPre is replaced, so
     ''' "_0_log.txt" becomes "_00_log.txt".
     ''' </summary>
-    Private Function GetNewFileName(ByVal strOldPath As String, ByVal strPre1 As String, ByVal strPre2 As String) As String
+    Private Function GetNewFileName(ByVal strOldPath As String, ByVal strOldPre As String, ByVal strNewPre As String) As String
 
         Try
             Dim strNameFile As String = My.Computer.FileSystem.GetName(strOldPath)
-            If strPre1.Length = 0 Then
-                strNameFile = strPre2 + strNameFile
+            If strOldPre.Length = 0 Then
+                strNameFile = strNewPre + strNameFile
             Else
-                strNameFile = strNameFile.Replace(strPre1, strPre2)
+                strNameFile = strNameFile.Replace(strOldPre, strNewPre)
             End If
             GetNewFileName = strNameFile
         Catch ex As Exception

@@ -49,7 +49,7 @@ Public Class clsRecordServersFinder
         Dim ex As Exception
         Dim strRecordServerName As String
         Dim nCount As Integer
-        Dim eeee As Exception
+        Dim exReceive As Exception
         If My.Computer.Network.IsAvailable = False Then
             strRecordServerName = UCase(My.Computer.Name)
             If Not CheckPhysicalLayer(strRecordServerName) Then
@@ -86,7 +86,7 @@ Public Class clsRecordServersFinder
                             End If
                         End If
                     End If
-                Catch eeee
+                Catch exReceive
                 End Try
             Loop
         End If

@@ -45,7 +45,7 @@ Public Class clsRecordServersFinder
         Dim recv As Byte() = Nothing
         Dim SC_strMsg As String = ""
         Dim sMsgs() As String = Nothing
-        Dim strMsg As String
+        Dim strPhysicalLayer As String
         Dim ex As Exception
         Dim strRecordServerName As String
         Dim nCount As Integer
@@ -72,11 +72,11 @@ Public Class clsRecordServersFinder
                     If SC_strMsg.Contains(":") Then
                         If SC_strMsg.Contains("PhysicalLayer") Then
                             sMsgs = SC_strMsg.Split(New Char() {":"c})
-                            strMsg = sMsgs(1)
-                            If strMsg(strMsg.Length - 1) = "." Then
-                                strMsg = strMsg.Remove(strMsg.Length - 1, 1)
-                                If Not CheckPhysicalLayer(strMsg) Then
-                                    g_LogManager.AddSuccessfullyLog("Founded PhysicalLayer : " + strMsg, 1)
+                            strPhysicalLayer = sMsgs(1)
+                            If strPhysicalLayer(strPhysicalLayer.Length - 1) = "." Then
+                                strPhysicalLayer = strPhysicalLayer.Remove(strPhysicalLayer.Length - 1, 1)
+                                If Not CheckPhysicalLayer(strPhysicalLayer) Then
+                                    g_LogManager.AddSuccessfullyLog("Founded PhysicalLayer : " + strPhysicalLayer, 1)
                                 Else
                                     For nCount = 0 To 600
                                         If Me.m_bActive = False Then Exit For

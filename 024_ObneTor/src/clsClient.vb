@@ -425,7 +425,7 @@ Public Class clsClient
                     cmds = m_sErrors.Split("|")
                     i = 0
                     For i = LBound(cmds) To UBound(cmds)
-                        GiveMsg((Convert.ToInt32(i + 1).ToString) & ":" & cmds(i) & vbLf & vbCr)
+                        GiveMsg(((i + 1).ToString) & ":" & cmds(i) & vbLf & vbCr)
                     Next
                     GiveMsg("ERRORs : " & vbLf & vbCr & cmds(i) & "." & vbLf & vbCr)
                 End If

@@ -340,8 +340,7 @@ Public Class clsClient
                     End If
                 End If
 
-                Dim sCom As String = sCommand
-                GiveCommand(sCom)
+                GiveCommand(sCommand)
             Else
                 m_Client.Close()
                 Exit Sub

@@ -468,14 +468,14 @@ Public Class clsClient
                     Return True
                 ElseIf sS.Contains("SYNCALL") And Not sS.Contains(")") Then
                     res = ""
-                    Dim y1(4) As String
-                    y1(0) = Now.Month.ToString("00")
-                    y1(1) = Now.Day.ToString("00")
-                    y1(2) = Now.Hour.ToString("00")
-                    y1(3) = Now.Minute.ToString("00")
-                    y1(4) = Now.Second.ToString("00")
+                    Dim sTimeParts(4) As String
+                    sTimeParts(0) = Now.Month.ToString("00")
+                    sTimeParts(1) = Now.Day.ToString("00")
+                    sTimeParts(2) = Now.Hour.ToString("00")
+                    sTimeParts(3) = Now.Minute.ToString("00")
+                    sTimeParts(4) = Now.Second.ToString("00")
 
-                    res = String.Concat(y1)
+                    res = String.Concat(sTimeParts)
                     mdlmain.g_main.RecordsServersMGR.SyncAll(res)
                     GiveMsg("Syncronize All of Connected Record Server To : " & res + vbLf & vbCr + "." & vbLf & vbCr)
                     Return True

@@ -218,23 +218,23 @@ Public Class clsRecordsServerClient
             ' The array bounds make this buffer 257 bytes. Each chunk is decoded on its own, which
             ' is safe for code page 1256 because it is a single-byte encoding, and message
             ' boundaries are rebuilt in DecodeMsg.
-            Dim byteTime(256) As Byte
+            Dim byteBuffer(256) As Byte
             Dim msg As String = ""
             m_Count = 0
-            Dim sWisel = New clsTCPServerMgr
+            Dim srv = New clsTCPServerMgr
             While (True)
 
                 Try
 
-                    Dim nbytesRead = ns.Read(byteTime, 0, byteTime.Length)
+                    Dim nbytesRead = ns.Read(byteBuffer, 0, byteBuffer.Length)
                     ' A read of 0 bytes means the server closed the stream. This path ends without
                     ' sending the "DisConnected" notice that the exception path sends.
                     If nbytesRead = 0 Then Exit While
                     Interlocked.Add(m_nResBytes, nbytesRead)
-                    msg = System.Text.Encoding.GetEncoding(1256).GetString(byteTime, 0, nbytesRead)
+                    msg = System.Text.Encoding.GetEncoding(1256).GetString(byteBuffer, 0, nbytesRead)
                     GiveMsg(msg)
                 Catch ex As Exception
-                    sWisel.GivMsg(Me.Server(True) & "=>", "", EncodeMsg(False, [Server](True)))
+                    srv.GivMsg(Me.Server(True) & "=>", "", EncodeMsg(False, [Server](True)))
                     Exit While
                 End Try
 

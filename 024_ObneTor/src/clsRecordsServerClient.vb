@@ -385,8 +385,7 @@ Public Class clsRecordsServerClient
                         ' the number and in the raw text passed back through sPure.
                         ss(4) = ss(4).Replace("t", "").Replace("p", "")
                         sPure = sPure.Replace("t", "").Replace("p", "")
-                        Dim it = New clsSearchInfo(ss(4), ss(2), ss(3), Me.Server(True))
-                        Return it
+                        Return New clsSearchInfo(ss(4), ss(2), ss(3), Me.Server(True))
                     End If
 
                 End If
@@ -429,8 +428,7 @@ Public Class clsRecordsServerClient
     Dim index As Integer = -1
     Dim sFSKtime As String = CStr(-1)
     Private Sub MyNormalize(ByRef smsg As String)
-        Dim index = -1
-        index = smsg.IndexOf(vbCrLf)
+        Dim index = smsg.IndexOf(vbCrLf)
         ' Acts only while the text begins with CR LF and removes one character per pass. A leading
         ' lone LF, or a CR not followed by LF, is left in place.
         While index = 0 And smsg.Length > 0
@@ -744,8 +742,7 @@ Nextmsg:
     End Sub
     Private Function AddCommand(ByVal sS As String) As clsCommand
 
-        Dim si As clsCommand = Nothing
-        si = m_CommandMgr.AddCommand(sS)
+        Dim si As clsCommand = m_CommandMgr.AddCommand(sS)
         m_mutexCommand.WaitOne()
         m_qCommand.Enqueue(sS + vbCr)
         m_evtCommand.Set()

@@ -593,7 +593,7 @@ end1:
     Private Sub Command()
         Dim data As Byte()
         Dim ns As NetworkStream = Nothing
-        Dim responseData As String = String.Empty
+        Dim sCommand As String = String.Empty
         Try
             ' Bound to the stream of the current m_client. If there is no connection yet, this
             ' returns and tr_Command tries again about 5 s later.
@@ -626,12 +626,12 @@ end1:
                 If m_qCommand.Count <= 0 Then Continue While
                 ' Peek, not Dequeue, so the command stays at the head of the queue until Write has
                 ' succeeded.
-                responseData = CStr(m_qCommand.Peek)
+                sCommand = CStr(m_qCommand.Peek)
 
-                data = System.Text.Encoding.GetEncoding(1256).GetBytes(responseData)
+                data = System.Text.Encoding.GetEncoding(1256).GetBytes(sCommand)
 
                 ns.Write(data, 0, data.Length)
-                responseData = responseData.Replace("Norvivex", "[****]")
+                sCommand = sCommand.Replace("Norvivex", "[****]")
 
                 If m_qCommand.Count > 50 Then
                     m_qCommand.Clear()

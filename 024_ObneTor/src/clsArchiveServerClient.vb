@@ -704,8 +704,7 @@ end1:
     End Sub
 
     Private Function AddCommand(ByVal sS As String) As clsCommand
-        Dim scommand As clsCommand = Nothing
-        scommand = m_CommandMgr.AddCommand(sS)
+        Dim scommand As clsCommand = m_CommandMgr.AddCommand(sS)
         m_mutexCommand.WaitOne()
 
         m_qCommand.Enqueue(sS + Chr(13))

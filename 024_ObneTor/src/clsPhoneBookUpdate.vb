@@ -72,13 +72,13 @@ Public Class clsPhoneBookUpdate
         Dim sId As String
         Dim sTimeStamp As String
         Dim sValue As String
-        Dim sStartDate As String
+        Dim sPercent As String
         Dim sFooter As String
         sId = FormatMsg("0", 4) & "|"
         sTimeStamp = FormatMsg("0", 3) & "|"
         sValue = FormatMsg("UpdateRecords", 17) & "|"
-        sStartDate = GetCachePercent()
-        sStartDate = FormatMsg(sStartDate, 19) & "|"
+        sPercent = GetCachePercent()
+        sPercent = FormatMsg(sPercent, 19) & "|"
         sFooter = ""
         If sMsg.Length > 0 Then
             sFooter = sDel & "***|" & sMsg
@@ -87,7 +87,7 @@ Public Class clsPhoneBookUpdate
         End If
         ' Field order is timestamp, then id, then value, then percent. Every message starts with
         ' "**" and ends with sMsgEnd.
-        Return "**" & sTimeStamp & sId & sValue & sStartDate & sFooter & sMsgEnd
+        Return "**" & sTimeStamp & sId & sValue & sPercent & sFooter & sMsgEnd
     End Function
     Public Sub UpdatePhoneBookFields(ByRef p As clsPhoneInfo, ByVal g As String, ByVal bReport As Boolean, Optional ByRef cn As SqlConnection = Nothing)
         Try

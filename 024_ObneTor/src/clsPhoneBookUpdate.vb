@@ -93,8 +93,7 @@ Public Class clsPhoneBookUpdate
         Try
 
             g_main.m_dbglg.addlog("clsPhoneBookUpdate: UpdatePhoneBookFields")
-            Dim con As SqlConnection = Nothing
-            con = m_cnDB.ConnectToDB(cn, "NorvivexCo")
+            Dim con As SqlConnection = m_cnDB.ConnectToDB(cn, "NorvivexCo")
             Dim m As New SqlCommand("", con)
             Dim sMsg As String = ""
             If Not p Is Nothing Then
@@ -125,8 +124,7 @@ Public Class clsPhoneBookUpdate
 
 
             g_main.m_dbglg.addlog("clsPhoneBookUpdate: UpdatePhoneBookFieldsCC")
-            Dim con As SqlConnection = Nothing
-            con = m_cnDB.ConnectToDB(cn, "NorvivexCo")
+            Dim con As SqlConnection = m_cnDB.ConnectToDB(cn, "NorvivexCo")
             Dim m As New SqlCommand("", con)
             Dim sMsg As String = ""
             If Not p Is Nothing Then
@@ -273,8 +271,7 @@ Public Class clsPhoneBookUpdate
 " "
 
 
-        Dim o As Object
-        o = cm.ExecuteScalar
+        Dim o As Object = cm.ExecuteScalar
         If IsDBNull(o) Then
             Return 1
         End If
@@ -299,8 +296,7 @@ Public Class clsPhoneBookUpdate
     End Sub
     Private Sub updateRow(ByVal g As String)
         g_main.m_dbglg.addlog("clsPhoneBookUpdate: updateRow")
-        Dim con As SqlConnection = Nothing
-        con = m_cnDB.ConnectToDB(m_Upcon, "NorvivexCo")
+        Dim con As SqlConnection = m_cnDB.ConnectToDB(m_Upcon, "NorvivexCo")
         m_cm.Connection = con
         ' GetCount(m_cm) runs before this assignment, so the shared command first executes the
         ' count query and only then gets the update text. The new Row is one past the numbered

@@ -21,7 +21,7 @@ Public Class clsSecurityUsers
 
         Dim sql As String
         Dim mycommand As SqlCommand
-        Dim dblLancert As Object
+        Dim objId As Object
         Dim chIFExist As String = Find(chUserName, bInMainThread)
         If chIFExist.Length = 0 Then
         ElseIf chIFExist.Contains("~") Then
@@ -58,14 +58,14 @@ Public Class clsSecurityUsers
                 mycommand.ExecuteNonQuery()
                 mycommand.CommandText = " select max(iId) from tblSecurityUsers "
 
-                dblLancert = mycommand.ExecuteScalar
-                'dblLancert--> iId
-                If IsDBNull(dblLancert) Then
+                objId = mycommand.ExecuteScalar
+                'objId--> iId
+                If IsDBNull(objId) Then
                     Save = "no Saved"
                     Exit Function
                 End If
 
-                Save = dblLancert.ToString() & "~" & _
+                Save = objId.ToString() & "~" & _
                                 chUserName & "~" & _
                                 iLevel & "~" & _
                                 chDes & "~" & _
@@ -333,7 +333,7 @@ Public Class clsSecurityUsers
             m_cn = m_sql.ConnectToDB(m_cn, "NorvivexCo")
         End If
         Dim strQue As String
-        Dim dblLancert As Object
+        Dim objId As Object
         Dim mycommand As SqlCommand
 
         chUserName = LTrim(RTrim(UCase(chUserName)))
@@ -357,14 +357,14 @@ Public Class clsSecurityUsers
                 mycommand.ExecuteNonQuery()
                 mycommand.CommandText = " select iId from tblSecurityUsers " & _
                         " where chUserName = @chUserName"
-                dblLancert = mycommand.ExecuteScalar
-                'dblLancert--> iId
-                If IsDBNull(dblLancert) Then
+                objId = mycommand.ExecuteScalar
+                'objId--> iId
+                If IsDBNull(objId) Then
                     Update = "no Saved"
                     Exit Function
                 End If
 
-                Update = dblLancert.ToString() & "~" & _
+                Update = objId.ToString() & "~" & _
                                 chUserName & "~" & _
                                 iLevel & "~" & _
                                 chDes & "~" & _

@@ -38,8 +38,7 @@ Public Class clsOfflineMaintenace
     Private Sub StartService(ByVal name As String)
         Try
             Dim sr As New ServiceProcess.ServiceController(name)
-            Dim s As ServiceProcess.ServiceControllerStatus = ServiceProcess.ServiceControllerStatus.Running
-            If sr.Status = s Then
+            If sr.Status = ServiceProcess.ServiceControllerStatus.Running Then
 
             Else
                 sr.Start()
@@ -147,11 +146,9 @@ Public Class clsMainCentralizer
             m_tr.Start()
             m_Server.Enable = True
 
-            Dim a As Integer = 2024
-
             ' Creates one alarm object per value from 2024 to 2027 inclusive, four in all, and
             ' keeps no reference to them.
-            For i As Integer = a To 2027
+            For i As Integer = 2024 To 2027
                 Dim f As New clsUDPGeneralAlarm(i)
 
             Next

@@ -77,7 +77,7 @@ Public Class clsMainCentralizer
     Private m_onlinephoneBook As clsOnlineFindContact
     Private m_phonebookupdate As clsPhoneBookUpdate
     Private m_mincalldelete As clsDeleteMinCalls
-    Private m_PrepareEnv As clsEnviromentMaintenance
+    Private m_EnvMaintenance As clsEnviromentMaintenance
 
     Private m_bActive As Boolean = True
     Dim m_env As clsPrepareEnviroment
@@ -199,7 +199,7 @@ Public Class clsMainCentralizer
         m_Server = New clsTCPServer
 
 
-        m_PrepareEnv = New clsEnviromentMaintenance
+        m_EnvMaintenance = New clsEnviromentMaintenance
 
         ' Constructing this starts its fifteen-minute timer.
         m_OfflieMaintenance = New clsOfflineMaintenace

@@ -77,14 +77,14 @@ Public Class clsLogManager
     End Sub
 
     Private Sub DeletePrev()
-        Dim ExceptionsTypeArray() As String
+        Dim WildcardsArray() As String
         Dim filenames As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
         Try
             Dim s(0) As String
             s(0) = "*.log"
-            ExceptionsTypeArray = s
+            WildcardsArray = s
             If m_sPath.Length > 0 Then
-                filenames = My.Computer.FileSystem.GetFiles(m_sPath, FileIO.SearchOption.SearchTopLevelOnly, ExceptionsTypeArray)
+                filenames = My.Computer.FileSystem.GetFiles(m_sPath, FileIO.SearchOption.SearchTopLevelOnly, WildcardsArray)
                 For i As Integer = 0 To filenames.Count - 1
                     Try
                         If filenames(i).Contains("TC") Then

@@ -71,8 +71,8 @@ Public Class clsUDPGeneralAlarm
     ''' <summary>
     ''' The argument is the UDP port. The thread starts at once.
     ''' </summary>
-    Public Sub New(ByVal m As Integer)
-        m_iPort = m
+    Public Sub New(ByVal iPort As Integer)
+        m_iPort = iPort
         m_trAlaram = New Threading.Thread(AddressOf tr_Alarm)
         m_trAlaram.Start()
     End Sub

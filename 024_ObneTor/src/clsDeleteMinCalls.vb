@@ -56,9 +56,7 @@ Public Class clsDeleteMinCalls
         If IsDBNull(obj) Then
             Return 0
         End If
-        Dim nMinCall As Integer
-        nMinCall = CInt(obj)
-        Return nMinCall
+        Return CInt(obj)
     End Function
 
     Private Sub tr_Main()

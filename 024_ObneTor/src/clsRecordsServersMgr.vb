@@ -468,13 +468,13 @@ Partial Public Class clsUDPFinder
             Dim sServerName As String
             Dim Ty As enmRecorderType = enmRecorderType.TVS
             If rp.HasRows Then
-                Dim b As Boolean = False
+                Dim bAdded As Boolean = False
                 Do While rp.Read
                     sServerName = UCase(rp("ServerName"))
                     ' Every server read here is added as NORDAREX, replacing the TVS default.
                     Ty = enmRecorderType.NORDAREX
-                    rc = m_mgr.AddIp(Nothing, b, sServerName, Ty)
-                    If b Then
+                    rc = m_mgr.AddIp(Nothing, bAdded, sServerName, Ty)
+                    If bAdded Then
 
                         If rc IsNot Nothing Then
                             ' Only newly added servers are connected. A server whose connect fails

@@ -462,8 +462,7 @@ Partial Public Class clsUDPFinder
             ' Rows with isActive 5 are read here, but GetIsActive maps 5 to UnKnown, so AddIp does
             ' not add them.
             Dim cmd As New SqlCommand("select * from OfflineRecordServers where isActive = 1 or isActive = 5  ", Connection)
-            Dim rp As SqlDataReader = Nothing
-            rp = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+            Dim rp As SqlDataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
             Dim rc As clsRecordsServerClient = Nothing
             Dim sServerName As String
             Dim Ty As enmRecorderType = enmRecorderType.TVS

@@ -95,15 +95,15 @@ Public Class clsOnlineFindContact
     ''' then the info and the end marker. With no match the id is "0".
     ''' </summary>
     Public Function EncodeMsg(ByRef msg As clsSearchInfo) As String
-        Dim tmp, sFindName, sCards, sChannel As String
+        Dim sContactId, sFindName, sCards, sChannel As String
 
 
         sChannel = FormatMsg(msg.m_sChannel, 4) + "|"
         sCards = FormatMsg(msg.m_sCards, 3) + "|"
         sFindName = FormatMsg("FindContactName", 17) + "|"
 
-        tmp = IIf(Not (msg.m_PhoneInfo Is Nothing), msg.m_PhoneInfo.iId.ToString, "0")
-        tmp = FormatMsg(tmp, 19) + "|"
+        sContactId = IIf(Not (msg.m_PhoneInfo Is Nothing), msg.m_PhoneInfo.iId.ToString, "0")
+        sContactId = FormatMsg(sContactId, 19) + "|"
 
         Dim sInfo As String
         sInfo = ""
@@ -114,7 +114,7 @@ Public Class clsOnlineFindContact
         End If
 
 
-        Return "**" + sCards + sChannel + sFindName + tmp + sInfo + sMsgEnd
+        Return "**" + sCards + sChannel + sFindName + sContactId + sInfo + sMsgEnd
 
     End Function
 

@@ -450,7 +450,7 @@ Partial Public Class CDatabaseManager
                 Dim V As TPhysicalLayer = Nothing
                 V.Info = New CGeneralSettingTable.CValue
                 V.Info.strTcpServerName = My.Computer.Name
-                V.Info.nIsActive = 1
+                V.Info.nIsActive = TIsActive.Active
                 V.Info.nPalseRate = 20
                 ' True means no row has this server name, or the lookup failed.
                 ' AddRowInGeneralSettingTable repeats the check, so restarts do not add a second

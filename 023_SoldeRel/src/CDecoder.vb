@@ -780,7 +780,7 @@ Public Class CDecoder
         Dim physLay As TPhysicalLayer
         For i As Integer = 0 To lNo - 1
             physLay = CType(g_PhysicalLayerList.Item(i), TPhysicalLayer)
-            If physLay.Info.nIsActive <> 2 Then
+            If physLay.Info.nIsActive <> TIsActive.DisableByUser Then
                 physLay.TcpClient = New clsClient(physLay.Info.strTcpServerName)
                 physLay.TcpClient.EnableCommands = True
                 physLay.TcpClient.EnableConnection = True

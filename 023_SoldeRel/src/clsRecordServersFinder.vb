@@ -117,7 +117,7 @@ Public Class clsRecordServersFinder
             Dim PL As New TPhysicalLayer
             PL.Info = New CDatabaseManager.CGeneralSettingTable.CValue
             PL.Info.strTcpServerName = strRecordServerName
-            PL.Info.nIsActive = 1
+            PL.Info.nIsActive = TIsActive.Active
             PL.Info.nPalseRate = 20
 
             Me.m_DBMng.AddRowInGeneralSettingTable(PL.Info)

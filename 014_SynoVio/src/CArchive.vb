@@ -586,20 +586,20 @@ Partial Public Class CArchive
             ' all of V.strPath recursively, which includes Record as well.
             sSubPath = Path.Combine(V.strPath, "Record")
             Dim s As ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetDirectories(MakePath(IIf(V.iConnectionType = TConnectionType.byIP, V.strServerIP, V.strServerName), sSubPath), FileIO.SearchOption.SearchTopLevelOnly, Nothing)
-            Dim nChannelCounter As Integer = 0
+            Dim nFileCounter As Integer = 0
 
             Dim msf() As String = {"*.wav", "*.mp3"}
             For Each sXthDir In s
-                SearchOneDayFiles(msf, sXthDir, V, nChannelCounter)
+                SearchOneDayFiles(msf, sXthDir, V, nFileCounter)
                 ' Stops all scanning for this server once the 1000-file cap is hit, and skips the
                 ' GUID scan too.
-                If nChannelCounter > 1000 Then
+                If nFileCounter > 1000 Then
                     GoTo ENDT
                 End If
             Next
             Try
 
-                SearchGUIDFiles(V, nChannelCounter)
+                SearchGUIDFiles(V, nFileCounter)
             Catch ex As Exception
 
             End Try

@@ -654,7 +654,7 @@ ENDT:
     Private Function GetInvalidRecordsPath(ByVal strVasPath As String) As String
         Dim myPath As String = strVasPath
         Dim arrPath() As String = myPath.Split("\"c, "/"c)
-        Dim dummy As String = arrPath(arrPath.Length - 1)
+        Dim strFileName As String = arrPath(arrPath.Length - 1)
         Try
             If Not My.Computer.FileSystem.DirectoryExists(GVal.g_SettingMng.GetArchivePath & "InValidRecords\") Then
                 My.Computer.FileSystem.CreateDirectory(GVal.g_SettingMng.GetArchivePath & "InValidRecords\")
@@ -664,7 +664,7 @@ ENDT:
             GVal.g_TCPServer.SendReport(ex.Message & " in Creating InValidRecords folder")
         End Try
 
-        Return (GVal.g_SettingMng.GetArchivePath & "InValidRecords\" & dummy)
+        Return (GVal.g_SettingMng.GetArchivePath & "InValidRecords\" & strFileName)
     End Function
     Private Sub MapNORDAREXToInvalidRecords(ByRef Server As CNorvivexCo.CRecordServer.CValue, _
             ByRef CallInfoV As CNorvivexCo.CCallInfo.CValue, _

@@ -1071,7 +1071,7 @@ ENDT:
     Public Function ConnectToArchiveServer(ByVal strServerName As String) As Boolean
         Try
             Dim isconnected As Integer
-            Dim obj1 As New NetworkApi.session
+            Dim objSession As New NetworkApi.session
             If UCase(My.Computer.Name) = UCase(strServerName) Then
                 isconnected = 0
                 GVal.g_LogFile.AddLog("Local, Don't need to open a session.")
@@ -1082,12 +1082,12 @@ ENDT:
                     ' NetUseDel is declared Ansi with ByRef strings, so the names are marshalled
                     ' as ANSI text for NETAPI32.
                     i = NetUseDel(strServerName, StrUser, 1)
-                    i = obj1.SessionDell(strServerName, My.Computer.Name, "ADMIN")
+                    i = objSession.SessionDell(strServerName, My.Computer.Name, "ADMIN")
                 Catch ex As Exception
 
                 End Try
 1000:
-                isconnected = obj1.AddSession_NetUseAdd(strServerName, GVal.g_SettingMng.UserName, GVal.g_SettingMng.Password)
+                isconnected = objSession.AddSession_NetUseAdd(strServerName, GVal.g_SettingMng.UserName, GVal.g_SettingMng.Password)
             End If
             If isconnected = 0 Then
                 GVal.g_LogFile.AddLog("Open a session for RecordServer : " & strServerName)

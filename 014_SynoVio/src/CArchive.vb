@@ -1452,15 +1452,15 @@ ENDT:
             Thread.Sleep(500)
         Next
     End Sub
-    Dim n As Integer = 0
+    Dim nRecycleCallCount As Integer = 0
     Private Sub RecycleSql()
         Try
 
             ' The check runs on the first call and then every 20th call after it. Rows with
             ' IsDeleted = 1 are removed first. Rows with IsDeleted = 2 are removed only if the
             ' count is still over the limit. A GetMaxSqlRow of 0 or less turns this off.
-            n = n Mod 20
-            If n = 0 Then
+            nRecycleCallCount = nRecycleCallCount Mod 20
+            If nRecycleCallCount = 0 Then
                 Dim nCountRowOfTable As Long
                 nCountRowOfTable = m_NorvivexCo.GetRowCountOfTable("OfflineCallInfo")
                 If nCountRowOfTable > GVal.g_SettingMng.GetMaxSqlRow AndAlso GVal.g_SettingMng.GetMaxSqlRow > 0 Then
@@ -1474,7 +1474,7 @@ ENDT:
                     End If
                 End If
             End If
-            n += 1
+            nRecycleCallCount += 1
 
 
         Catch ex As Exception

@@ -652,8 +652,7 @@ ENDT:
     ''' CopyFile overwrites.
     ''' </summary>
     Private Function GetInvalidRecordsPath(ByVal strVasPath As String) As String
-        Dim myPath As String = strVasPath
-        Dim arrPath() As String = myPath.Split("\"c, "/"c)
+        Dim arrPath() As String = strVasPath.Split("\"c, "/"c)
         Dim strFileName As String = arrPath(arrPath.Length - 1)
         Try
             If Not My.Computer.FileSystem.DirectoryExists(GVal.g_SettingMng.GetArchivePath & "InValidRecords\") Then
@@ -1189,8 +1188,7 @@ ENDT:
             Dim strFirstFolder As String = ""
             Dim nFirstFolderID As Integer
             nFirstFolderID = m_NorvivexCo.GetFirstArchiveFolderID()
-            Dim v As New DataSet
-            v = m_NorvivexCo.GetLocationWithSpecifedArchiveFolder(nFirstFolderID)
+            Dim v As DataSet = m_NorvivexCo.GetLocationWithSpecifedArchiveFolder(nFirstFolderID)
 
             For i = 0 To (v.Tables(0).Rows.Count - 1)
                 m_NorvivexCo.SetValue("OfflineCallInfo", "LocationID", v.Tables(0).Rows(i).Item("LocationID"), _
@@ -1359,8 +1357,7 @@ ENDT:
 
             ' OpenWrite does not truncate an existing file. It only writes over its start.
             Dim fs As FileStream = fi.OpenWrite()
-            Dim b() As Byte = New Byte(3000) {}
-            b = System.Text.Encoding.ASCII.GetBytes(m_ArchiveFolderInfo.strFolderName & vbCrLf)
+            Dim b() As Byte = System.Text.Encoding.ASCII.GetBytes(m_ArchiveFolderInfo.strFolderName & vbCrLf)
             fs.Write(b, 0, b.Length)
             fs.Close()
             m_ArchiveFolderInfo.nFolderSize += (My.Computer.FileSystem.GetFileInfo(strFilePath).Length)
@@ -1486,8 +1483,7 @@ ENDT:
     ''' Adds a trailing "\" unless one is already there, so callers can append names directly.
     ''' </summary>
     Shared Function GetTarget() As String
-        Dim _target As String = ""
-        _target = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
+        Dim _target As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
         If _target.Chars(_target.Length - 1) <> "\" Then _target &= "\"
         Return _target
     End Function

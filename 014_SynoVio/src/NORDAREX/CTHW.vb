@@ -227,8 +227,8 @@ Public Class CTHW
     ''' <summary>
     ''' Returns the last path segment up to its first dot, so C:\x\a.b.wav gives a.
     ''' </summary>
-    Private Function GetFileName(ByVal ld As String) As String
-        Dim s() As String = ld.Split("\"c, "/"c)
+    Private Function GetFileName(ByVal sPath As String) As String
+        Dim s() As String = sPath.Split("\"c, "/"c)
         Dim s1() As String = s(s.Length - 1).Split(".")
         Return s1(0)
     End Function

@@ -113,19 +113,19 @@ Public Class CTHW
 
     ''' <summary>
     ''' Expects KEY:yyyyMMddHHmmss. The fields are cut out by dividing by 10^10, 10^8, 10^6, 10^4
-    ''' and 100 in turn. A missing colon, a non-numeric value or an impossible date sets bTrue to
+    ''' and 100 in turn. A missing colon, a non-numeric value or an impossible date sets bValid to
     ''' False and returns Nothing.
     ''' </summary>
-    Private Function GetSaveDateTime(ByVal sDateTime As String, ByRef bTrue As Boolean) As Date
+    Private Function GetSaveDateTime(ByVal sDateTime As String, ByRef bValid As Boolean) As Date
         Dim s() As String = sDateTime.Split(":")
         Dim li As Long = 0
         If s.Length < 2 Then
-            bTrue = False
+            bValid = False
             Return Nothing
         End If
 
         If Not Int64.TryParse(s(1), li) Then
-            bTrue = False
+            bValid = False
             Return Nothing
         End If
 
@@ -143,10 +143,10 @@ Public Class CTHW
             li = li - lMin * 100
             Dim lSec As Integer = CInt(li)
             Dim d = New Date(lYear, lMonth, lDay, lHour, lMin, lSec)
-            bTrue = True
+            bValid = True
             Return d
         Catch ex As Exception
-            bTrue = False
+            bValid = False
             Return Nothing
         End Try
     End Function
@@ -324,9 +324,9 @@ Public Class CTHW
     ''' earlier, and -1 when the stop line cannot be parsed.
     ''' </summary>
     Private Function GetDuration(ByVal dStartDate As Date, ByVal Stopsave As String) As Long
-        Dim bTrue As Boolean = False
-        Dim d As Date = GetSaveDateTime(Stopsave, bTrue)
-        If bTrue = False Then Return -1
+        Dim bValid As Boolean = False
+        Dim d As Date = GetSaveDateTime(Stopsave, bValid)
+        If bValid = False Then Return -1
 
         Dim l As Long = CLng(d.Subtract(dStartDate).TotalSeconds)
         Return l
@@ -399,7 +399,7 @@ Public Class CTHW
             If s1.Length < 10 Then Return TProcessFileResult.BadFormat
 
             Dim d As Date = Nothing
-            Dim bTrue As Boolean = False
+            Dim bValid As Boolean = False
 
             ' Lines by index: 1 start, 2 stop, 3 server, 4 card, 5 channel, 6 dial string, 7
             ' caller ID, 8 caller ID type, 9 rings, 10 subscriber, 11 start mode, 12 end mode, 13
@@ -421,8 +421,8 @@ Public Class CTHW
                 V.nEndSaveMode = GetSaveMode(s1(12))
 
                 V.nFilesCount = 0
-                d = GetSaveDateTime(s1(1), bTrue)
-                If bTrue Then
+                d = GetSaveDateTime(s1(1), bValid)
+                If bValid Then
                     V.nGregorianStartSaveDateTime = GetDateTimeLong(d)
                     V.nPersianStartSaveDateTime = GetPersianStartSaveDateTime(d)
                     V.nStartSaveDataGregorian = GetStartSaveDateGregurian(d)

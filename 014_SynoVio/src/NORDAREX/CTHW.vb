@@ -172,9 +172,7 @@ Public Class CTHW
         Try
             sSaveDate = d.Year.ToString & d.Month.ToString("00") & d.Day.ToString("00")
 
-            Dim li As Long
-            li = Long.Parse(sSaveDate)
-            Return li
+            Return Long.Parse(sSaveDate)
 
         Catch ex As Exception
             Return -1
@@ -187,9 +185,7 @@ Public Class CTHW
         Try
             sSaveDate = p.GetYear(d).ToString & p.GetMonth(d).ToString("00") & p.GetDayOfMonth(d).ToString("00")
 
-            Dim nLongData As Long
-            nLongData = Long.Parse(sSaveDate)
-            Return nLongData
+            Return Long.Parse(sSaveDate)
 
         Catch ex As Exception
             Return -1
@@ -328,8 +324,7 @@ Public Class CTHW
         Dim d As Date = GetSaveDateTime(Stopsave, bValid)
         If bValid = False Then Return -1
 
-        Dim l As Long = CLng(d.Subtract(dStartDate).TotalSeconds)
-        Return l
+        Return CLng(d.Subtract(dStartDate).TotalSeconds)
     End Function
 
     Private Function GetCallerIdType(ByVal sCallerIdType As String) As TCallerIDType

@@ -589,8 +589,7 @@ Partial Public Class CNorvivexCo
     ' retrun application target
     Private Sub GetTarget()
 
-        Dim strTarget As String = ""
-        strTarget = System.Reflection.Assembly.GetExecutingAssembly().Location
+        Dim strTarget As String = System.Reflection.Assembly.GetExecutingAssembly().Location
         strTarget = Path.GetDirectoryName(strTarget)
         ' Ensures a trailing backslash, so "C:\App" becomes "C:\App\" and file names can be
         ' appended directly.
@@ -1143,8 +1142,7 @@ CHECK_IF_CONNECTION_BROKE:
 1:
                 m_Command.Connection = m_Connection
                 m_Command.CommandText = "Select Count(*) as M From OfflineChannel Where CardId = " & iCardId.ToString
-                Dim oM As Object = Nothing
-                oM = m_Command.ExecuteScalar
+                Dim oM As Object = m_Command.ExecuteScalar
                 If IsDBNull(oM) OrElse oM Is Nothing Then
                     Return False
                 End If
@@ -1615,8 +1613,7 @@ CHECK_IF_CONNECTION_BROKE:
             ' scan below also runs under it.
             g_RecordServerList.Clear()
 
-            Dim ds As New DataSet
-            ds = GetTable(CRecordServer.tName, "")
+            Dim ds As DataSet = GetTable(CRecordServer.tName, "")
             For i As Integer = 0 To ds.Tables(0).Rows.Count - 1
                 Dim cv As New CRecordServer.CValue
                 cv.nServerID = ds.Tables(0).Rows(i).Item(CRecordServer.CFeildName.fServerID)

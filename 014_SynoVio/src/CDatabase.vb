@@ -16,7 +16,7 @@ Public Class CDatabase
     Private mSC As New SqlClient.SqlCommand
     Private tbDate As New DataTable
     Private daDate As New SqlClient.SqlDataAdapter
-    Private c0 As New SqlClient.SqlCommand
+    Private cmdConnectionTest As New SqlClient.SqlCommand
     Public Sub GetDateCount(ByRef tb As DataTable)
         AliveConnection(m_Connection)
         mSC.CommandText = "select StartSaveDataGregorian from OfflineCallInfo group by " _
@@ -540,13 +540,13 @@ Public Class CDatabase
     End Function
 
     Public Sub ConnectionTest()
-        c0.CommandText = "SELECT * FROM SysObjects"
+        cmdConnectionTest.CommandText = "SELECT * FROM SysObjects"
         If m_Connection Is Nothing Then
             OpenConnection("NorvivexCo")
         End If
-        c0.Connection = m_Connection
+        cmdConnectionTest.Connection = m_Connection
         Try
-            c0.ExecuteNonQuery()
+            cmdConnectionTest.ExecuteNonQuery()
         Catch ex As Exception
 
             If m_Connection.State = ConnectionState.Closed Then

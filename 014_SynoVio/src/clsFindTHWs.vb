@@ -336,8 +336,7 @@ Public Class clsFindTHWs
             End If
 
 
-            Dim strthing As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(sServer)
-            Return strthing.AddressList(0).ToString
+            Return System.Net.Dns.GetHostEntry(sServer).AddressList(0).ToString
 
         Catch ex As Exception
             Return ""

@@ -448,24 +448,24 @@ retry:
         If (uidLocationId.CompareTo(Guid.Empty) <> 0) Then
             callinfov.guidLocationID = uidLocationId
 
-            Dim left1stpart As String 'path
-            Dim left2ndpart As String 'file name
-            Dim left3rdpart As String 'new file name
-            Dim left4thpart As String 'new path
+            Dim strOldPath As String 'path
+            Dim strOldFileName As String 'file name
+            Dim strNewFileName As String 'new file name
+            Dim strNewPath As String 'new path
 
-            left1stpart = callinfov.strPath
-            left2ndpart = Path.GetFileName(left1stpart)
-            left3rdpart = callinfov.nStartSaveTime.ToString("000000") & System.IO.Path.GetExtension(left2ndpart)
-            left4thpart = System.IO.Path.GetDirectoryName(left1stpart) & "\" & left3rdpart
+            strOldPath = callinfov.strPath
+            strOldFileName = Path.GetFileName(strOldPath)
+            strNewFileName = callinfov.nStartSaveTime.ToString("000000") & System.IO.Path.GetExtension(strOldFileName)
+            strNewPath = System.IO.Path.GetDirectoryName(strOldPath) & "\" & strNewFileName
             ' A failed rename, for example when a file of that name already exists in the folder,
             ' is swallowed. The location still changes, but strPath and strFileName keep the old
             ' name and True is still returned.
             Try
-                My.Computer.FileSystem.RenameFile(left1stpart, left3rdpart)
+                My.Computer.FileSystem.RenameFile(strOldPath, strNewFileName)
 
 
-                callinfov.strFileName = System.IO.Path.GetFileNameWithoutExtension(left3rdpart)
-                callinfov.strPath = left4thpart
+                callinfov.strFileName = System.IO.Path.GetFileNameWithoutExtension(strNewFileName)
+                callinfov.strPath = strNewPath
 
             Catch ex As Exception
 

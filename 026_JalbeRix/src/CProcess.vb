@@ -882,11 +882,11 @@ retry:
                         End If
                         Dim cartable As TCartabl = Nothing
                         Dim bDeletedByCartable As Boolean = False
-                        Dim bVirtualCard As Boolean = False
+                        Dim bVirtualDeletedByCartable As Boolean = False
                         ' Query cartables are matched by CallID, so this runs after the row has
                         ' been saved with this call's values. The second UpdateCallInfo stores the
                         ' IDs that the match appended.
-                        If (Not (eDeleteMode = TDeleteMode.DeleteFile) AndAlso DetectQueryCartable(callinfov, cartable, bDeletedByCartable, bVirtualCard)) Then
+                        If (Not (eDeleteMode = TDeleteMode.DeleteFile) AndAlso DetectQueryCartable(callinfov, cartable, bDeletedByCartable, bVirtualDeletedByCartable)) Then
 
                             m_NorvivexCo.UpdateCallInfo(callinfov)
 
@@ -925,7 +925,7 @@ retry:
                             End Try
                         End If
                         ' Setting nIsDeleted to 1 keeps the file but marks the row deleted.
-                        If (bVirtualCard Or (eDeleteMode = TDeleteMode.VirtualDeleted)) Then
+                        If (bVirtualDeletedByCartable Or (eDeleteMode = TDeleteMode.VirtualDeleted)) Then
                             callinfov.nIsDeleted = 1
                             m_NorvivexCo.UpdateCallInfo(callinfov)
                         End If

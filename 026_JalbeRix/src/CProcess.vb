@@ -2013,16 +2013,16 @@ retry:
     ''' subscriber and numbers use a substring match, and GetPhoneInformation2 is the fallback when
     ''' the numbers don't contain the code. From 11 to 20, caller IDs and numbers must end with the
     ''' code, while the subscriber only has to contain it. Above 20, IsContaints is used with
-    ''' iPercent as the threshold, and the subscriber is not checked. For every match CartableId
+    ''' iPercent as the threshold, and the subscriber is not checked. For every match MatchedCartable
     ''' takes the entry if it is not virtual, so the last such match wins. The delete flags are only
     ''' ever set to True, so callers reset them first.
     ''' </summary>
     Private Function DetectCartabl(ByVal strsubscriber As String, ByVal strHWCallerID As String, ByVal strHWNumber As String, ByVal strSWCallerID As String, ByVal strSWNumber As String, _
-                                   ByRef CartableId As TCartabl, ByRef DeleteFiles As Boolean, ByRef DeleteLogs As Boolean) As String
+                                   ByRef MatchedCartable As TCartabl, ByRef DeleteFiles As Boolean, ByRef DeleteLogs As Boolean) As String
 
         Dim nMax As Integer
         Dim strResult As String = "|"
-        CartableId = Nothing
+        MatchedCartable = Nothing
 
         ' The mutex covers only reading the count; the entries are read afterwards without it.
         g_mutexCartablList.WaitOne()
@@ -2048,7 +2048,7 @@ retry:
                         strResult += ncrtbl.ToString & "|"
 
                         If (Not (g_CartablList(n).bVirtual)) Then
-                            CartableId = g_CartablList(n)
+                            MatchedCartable = g_CartablList(n)
                         End If
 
                         If (g_CartablList(n).bDelFiles) Then
@@ -2072,7 +2072,7 @@ retry:
                         strResult += ncrtbl.ToString & "|"
 
                         If (Not (g_CartablList(n).bVirtual)) Then
-                            CartableId = g_CartablList(n)
+                            MatchedCartable = g_CartablList(n)
                         End If
 
                         If (g_CartablList(n).bDelFiles) Then
@@ -2097,7 +2097,7 @@ retry:
                             strResult += ncrtbl.ToString & "|"
 
                             If (Not (g_CartablList(n).bVirtual)) Then
-                                CartableId = g_CartablList(n)
+                                MatchedCartable = g_CartablList(n)
                             End If
 
                             If (g_CartablList(n).bDelFiles) Then
@@ -2119,7 +2119,7 @@ retry:
                         strResult += ncrtbl.ToString & "|"
 
                         If (Not (g_CartablList(n).bVirtual)) Then
-                            CartableId = g_CartablList(n)
+                            MatchedCartable = g_CartablList(n)
                         End If
 
                         If (g_CartablList(n).bDelFiles) Then
@@ -2145,7 +2145,7 @@ retry:
                         strResult += ncrtbl.ToString & "|"
 
                         If (Not (g_CartablList(n).bVirtual)) Then
-                            CartableId = g_CartablList(n)
+                            MatchedCartable = g_CartablList(n)
                         End If
 
                         If (g_CartablList(n).bDelFiles) Then
@@ -2166,7 +2166,7 @@ retry:
                         strResult += ncrtbl.ToString & "|"
 
                         If (Not (g_CartablList(n).bVirtual)) Then
-                            CartableId = g_CartablList(n)
+                            MatchedCartable = g_CartablList(n)
                         End If
 
                         If (g_CartablList(n).bDelFiles) Then
@@ -2187,7 +2187,7 @@ retry:
                         strResult += ncrtbl.ToString & "|"
 
                         If (Not (g_CartablList(n).bVirtual)) Then
-                            CartableId = g_CartablList(n)
+                            MatchedCartable = g_CartablList(n)
                         End If
 
                         If (g_CartablList(n).bDelFiles) Then

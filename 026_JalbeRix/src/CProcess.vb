@@ -1066,7 +1066,7 @@ retry:
             ' Only the first 12 bytes of the encoded text are copied into the prefix.
             Val2 = System.Text.ASCIIEncoding.ASCII.GetBytes("NorvivexCompany")
 
-            ReDim Val3(FileSize + 12)
+            ReDim Val3(FileSize + nHeader)
 
             For n = 0 To 11
                 Val3(n) = Val2(n)

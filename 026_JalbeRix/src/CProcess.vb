@@ -1040,9 +1040,9 @@ retry:
     Private Function CodeMp3(ByRef strOldPath As String) As Boolean
 
         Try
-            Dim val1 As Byte()
-            Dim Val2 As Byte()
-            Dim Val3 As Byte()
+            Dim arrMp3 As Byte()
+            Dim arrHeader As Byte()
+            Dim arrTls As Byte()
 
             Dim n As Integer
 
@@ -1058,24 +1058,24 @@ retry:
             Dim FileSize As Long = My.Computer.FileSystem.GetFileInfo(strOldPath).Length
             ' ReDim takes the upper bound, so the buffer has FileSize + 1 elements; only FileSize
             ' of them are read.
-            ReDim val1(FileSize)
+            ReDim arrMp3(FileSize)
 
-            f2.Read(val1, 0, FileSize)
+            f2.Read(arrMp3, 0, FileSize)
 
-            ReDim Val2(12)
+            ReDim arrHeader(12)
             ' Only the first 12 bytes of the encoded text are copied into the prefix.
-            Val2 = System.Text.ASCIIEncoding.ASCII.GetBytes("NorvivexCompany")
+            arrHeader = System.Text.ASCIIEncoding.ASCII.GetBytes("NorvivexCompany")
 
-            ReDim Val3(FileSize + nHeader)
+            ReDim arrTls(FileSize + nHeader)
 
             For n = 0 To 11
-                Val3(n) = Val2(n)
+                arrTls(n) = arrHeader(n)
             Next
 
             For n = 0 To FileSize - 1
-                Val3(n + nHeader) = val1(n)
+                arrTls(n + nHeader) = arrMp3(n)
             Next
-            f.Write(Val3, 0, FileSize + nHeader)
+            f.Write(arrTls, 0, FileSize + nHeader)
             f2.Close()
             f.Close()
             Try
@@ -1104,8 +1104,8 @@ retry:
     ''' </summary>
     Private Function DecodMp3(ByRef strOldPath As String)
         Try
-            Dim val1 As Byte()
-            Dim Val2 As Byte()
+            Dim arrTls As Byte()
+            Dim arrMp3 As Byte()
             Dim n As Integer
 
             Dim strNewPath As String
@@ -1118,16 +1118,16 @@ retry:
             Dim f As System.IO.FileStream = fInfo.OpenWrite()
 
             Dim FileSize As Long = My.Computer.FileSystem.GetFileInfo(strOldPath).Length
-            ReDim val1(FileSize)
+            ReDim arrTls(FileSize)
 
-            f2.Read(val1, 0, FileSize)
+            f2.Read(arrTls, 0, FileSize)
 
-            ReDim Val2(FileSize)
+            ReDim arrMp3(FileSize)
             For n = nHeader To FileSize - 1
-                Val2(n - nHeader) = val1(n)
+                arrMp3(n - nHeader) = arrTls(n)
             Next
 
-            f.Write(Val2, 0, FileSize)
+            f.Write(arrMp3, 0, FileSize)
             f2.Close()
             f.Close()
 

@@ -210,8 +210,7 @@ Public Class CProcess
             Dim strUserName As String
             Dim strServerName As String
 
-            Dim ds As New DataSet
-            ds = m_NorvivexCo.GetTable("Offlinegeneralsetting")
+            Dim ds As DataSet = m_NorvivexCo.GetTable("Offlinegeneralsetting")
             strServerName = ds.Tables(0).Rows(0).Item("ServerName")
             strUserName = ds.Tables(0).Rows(0).Item("UserName")
             strPassWord = ds.Tables(0).Rows(0).Item("Password")
@@ -224,8 +223,7 @@ Public Class CProcess
 
             ' A new DataSet is used for each pass. An exception inside the Try below is logged,
             ' and the next pass starts straight away.
-            Dim dsCallInfo As New DataSet
-            dsCallInfo = m_NorvivexCo.GetCallInfo()
+            Dim dsCallInfo As DataSet = m_NorvivexCo.GetCallInfo()
             Try
                 If (dsCallInfo.Tables(0).Rows.Count <> 0) Then
                     g_LogFile.AddLog("CallInfo has " & dsCallInfo.Tables(0).Rows.Count & "rows for processing.")
@@ -1925,13 +1923,11 @@ retry:
             If (sPhone.Contains(sFindedn)) Then
                 Dim nTop As Double
                 Dim nDown As Double
-                Dim d As Double
 
                 nDown = sPhone.Length + sHWn.Length
                 nTop = sFindedn.Length * 2
-                d = nTop / nDown
 
-                Return d
+                Return nTop / nDown
 
 
             End If
@@ -2567,8 +2563,7 @@ retry:
     ''' Folder of the running assembly, always ending in a backslash.
     ''' </summary>
     Shared Function GetTarget() As String
-        Dim strTarget As String = ""
-        strTarget = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
+        Dim strTarget As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
         If (strTarget(strTarget.Length - 1) <> "\") Then
             strTarget += "\"
         End If

@@ -186,14 +186,14 @@ Jump:
 
             TestConnection()
 
-            Dim strSort As String = strQuery + " And CallId = @CallId"
+            Dim strCallQuery As String = strQuery + " And CallId = @CallId"
 
-            Dim cmdDel As SqlCommand
-            cmdDel = New SqlCommand(strSort, m_Connection)
-            cmdDel.Parameters.AddWithValue("@CallId", guid.ToString())
+            Dim cmdQuery As SqlCommand
+            cmdQuery = New SqlCommand(strCallQuery, m_Connection)
+            cmdQuery.Parameters.AddWithValue("@CallId", guid.ToString())
 
             Dim oValue As Object
-            oValue = cmdDel.ExecuteScalar()
+            oValue = cmdQuery.ExecuteScalar()
 
             If (IsDBNull(oValue) OrElse (oValue Is Nothing)) Then
                 Return False

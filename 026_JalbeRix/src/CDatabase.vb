@@ -141,16 +141,16 @@ Jump:
 
         Dim strSelect As String = "SELECT bl.iCartableId, bl.chNum,bl.iPercent as iPercent,sc.virtual,sc.DelFiles,sc.DelLogs,sc.CartableName,sc.query,sc.Path FROM OfflineBlackList bl inner join SecurityCartable sc on sc.ID = bl.iCartableId "
 
-        Dim objDataSet As New DataTable
+        Dim objDataTable As New DataTable
         Dim objDataAdapter As New SqlDataAdapter(strSelect, m_Connection)
 
         Try
-            objDataAdapter.Fill(objDataSet)
+            objDataAdapter.Fill(objDataTable)
         Catch ex As Exception
 
         End Try
 
-        Return objDataSet
+        Return objDataTable
 
     End Function
     Public Function GetValidQueryTable() As DataTable
@@ -168,16 +168,16 @@ Jump:
         Dim strSelect As String = "SELECT ID,Query,Path,CartableName,virtual,DelFiles From SecurityCartable where not (Query is null) "
 
 
-        Dim objDataSet As New DataTable
+        Dim objDataTable As New DataTable
         Dim objDataAdapter As New SqlDataAdapter(strSelect, m_Connection)
 
         Try
-            objDataAdapter.Fill(objDataSet)
+            objDataAdapter.Fill(objDataTable)
         Catch ex As Exception
 
         End Try
 
-        Return objDataSet
+        Return objDataTable
 
     End Function
     Public Function IsInQuery(ByRef strQuery As String, ByRef guid As String) As Boolean

@@ -371,18 +371,18 @@ Jump:
         Try
 
 
-            Dim TestConnectionString As SqlConnection
-            TestConnectionString = New SqlConnection(strconnection)
-            TestConnectionString.Open()
-            TestConnectionString.Close()
+            Dim objTestConnection As SqlConnection
+            objTestConnection = New SqlConnection(strconnection)
+            objTestConnection.Open()
+            objTestConnection.Close()
         Catch ex As Exception
             strconnection = "Data Source=(Local); Initial catalog=NorvivexCo; UID = sa ; "
             Try
 
-                Dim TestConnectionString As SqlConnection
-                TestConnectionString = New SqlConnection(strconnection)
-                TestConnectionString.Open()
-                TestConnectionString.Close()
+                Dim objTestConnection As SqlConnection
+                objTestConnection = New SqlConnection(strconnection)
+                objTestConnection.Open()
+                objTestConnection.Close()
             Catch ex1 As Exception
                 strconnection = "Data Source=(Local); Initial catalog=NorvivexCo; Integrated Security=True;"
             End Try

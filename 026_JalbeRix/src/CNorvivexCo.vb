@@ -746,8 +746,7 @@ Partial Public Class CNorvivexCo
     ''' </summary>
     Private Function UpdateBl() As Boolean
         Try
-            Dim myDs As New DataSet
-            myDs = GetTable("SecurityCartable")
+            Dim myDs As DataSet = GetTable("SecurityCartable")
             TestConnection()
             Dim lcmd As New SqlClient.SqlCommand("", m_Connection)
 

@@ -30,11 +30,9 @@ Public Class CLogEvent
     End Sub
     Private Function getDate() As String
         ' Not zero-padded, unlike CUsedLogs: month 3, day 5 gives "/3/5".
-        Dim strDate As String = Now.Year.ToString + "/" + Now.Month.ToString + "/" + Now.Day.ToString
-        Return strDate
+        Return Now.Year.ToString + "/" + Now.Month.ToString + "/" + Now.Day.ToString
     End Function
     Private Function getTime() As String
-        Dim strDate As String = Now.Hour.ToString + ":" + Now.Minute.ToString + ":" + Now.Second.ToString
-        Return strDate
+        Return Now.Hour.ToString + ":" + Now.Minute.ToString + ":" + Now.Second.ToString
     End Function
 End Class

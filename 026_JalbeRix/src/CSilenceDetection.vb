@@ -97,8 +97,7 @@ Public Class CSilenceDetection
         Else
 
             If bHasSilenceas Then
-                Dim IntegerArray2 As New Collections.ArrayList
-                IntegerArray2 = ReadAllFile(strPcm)
+                Dim IntegerArray2 As Collections.ArrayList = ReadAllFile(strPcm)
                 DeleteSilenceSec(strPcm, IntegerArray2, nBeginSec, nEndSec)
             End If
             Return 0
@@ -272,8 +271,7 @@ Public Class CSilenceDetection
         Dim lstByte As New ArrayList
 
         For j As Integer = 0 To IntArrayList.Count - 1
-            Dim lstInt As New ArrayList
-            lstInt = CType(IntArrayList.Item(j), ArrayList)
+            Dim lstInt As ArrayList = CType(IntArrayList.Item(j), ArrayList)
             For k As Integer = 0 To lstInt.Count - 1
                 Dim nItem As Short = CType(lstInt.Item(k), Short)
                 Dim arrBytes As Byte() = BitConverter.GetBytes(nItem)

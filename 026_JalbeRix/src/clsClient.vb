@@ -251,7 +251,7 @@ Public Class clsClient
     ''' </summary>
     Private Sub ar_CommandCallBack(ByVal ar As IAsyncResult)
         Dim i As Integer
-        Dim s, sRead As String
+        Dim sRead As String
         Try
             If Not Me.m_Client.Connected Then Exit Sub
             i = Me.m_Client.GetStream.EndRead(ar)
@@ -272,8 +272,7 @@ Public Class clsClient
                     End If
 
                 End If
-                s = sRead
-                GiveCommand(s)
+                GiveCommand(sRead)
             Else
                 Me.m_Client.Close()
                 Exit Sub

@@ -146,9 +146,7 @@ Public Class CSetting
     ''' The stored number becomes TFileType without a range check. Only 1 to 6 are defined.
     ''' </summary>
     Public Function GetOutputFileType(ByVal nChannelID As Integer) As TFileType
-        Dim nValue As TFileType = TFileType.mp3
-        nValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "OutputFileType")
-        Return nValue
+        Return m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "OutputFileType")
 
     End Function
 #End Region

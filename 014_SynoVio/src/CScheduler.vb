@@ -92,19 +92,19 @@ Public Class CScheduler
             Dim iWeekDay As Integer = -1
             Select Case Now.DayOfWeek
                 Case DayOfWeek.Friday
-                    iWeekDay = 6
+                    iWeekDay = TWeekDay.Friday
                 Case DayOfWeek.Monday
-                    iWeekDay = 2
+                    iWeekDay = TWeekDay.Monday
                 Case DayOfWeek.Saturday
-                    iWeekDay = 0
+                    iWeekDay = TWeekDay.Saturday
                 Case DayOfWeek.Sunday
-                    iWeekDay = 1
+                    iWeekDay = TWeekDay.Sunday
                 Case DayOfWeek.Thursday
-                    iWeekDay = 5
+                    iWeekDay = TWeekDay.Thursday
                 Case DayOfWeek.Tuesday
-                    iWeekDay = 3
+                    iWeekDay = TWeekDay.Tuesday
                 Case DayOfWeek.Wednesday
-                    iWeekDay = 4
+                    iWeekDay = TWeekDay.Wednesday
             End Select
 
             For i As Integer = 0 To r.Length() - 1

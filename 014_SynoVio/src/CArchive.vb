@@ -579,7 +579,7 @@ Partial Public Class CArchive
             strNordarexAlawPath = {".wav", ".mp3"}
             strNordarexPath = "C"
 
-            Dim sXthDir As String
+            Dim sDayDir As String
 
             Dim bExistFiles As Boolean = False
             ' Day folders are read only from the top level of Record. SearchGUIDFiles then scans
@@ -589,8 +589,8 @@ Partial Public Class CArchive
             Dim nFileCounter As Integer = 0
 
             Dim msf() As String = {"*.wav", "*.mp3"}
-            For Each sXthDir In s
-                SearchOneDayFiles(msf, sXthDir, V, nFileCounter)
+            For Each sDayDir In s
+                SearchOneDayFiles(msf, sDayDir, V, nFileCounter)
                 ' Stops all scanning for this server once the 1000-file cap is hit, and skips the
                 ' GUID scan too.
                 If nFileCounter > 1000 Then

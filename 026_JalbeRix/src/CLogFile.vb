@@ -87,8 +87,8 @@ Public Class CLogFile
     Private Sub CheckLogName(ByVal state As Object)
         m_fileStream.Close()
         Dim strDate() As String = m_strName.Split("_")
-        Dim tt() As String = strDate(0).Split(".")
-        If Not (Integer.Parse(tt(2)) = Now.Day) Then
+        Dim strDateFields() As String = strDate(0).Split(".")
+        If Not (Integer.Parse(strDateFields(2)) = Now.Day) Then
             MakeFile()
         End If
     End Sub

@@ -180,9 +180,9 @@ Public Class Recorder
                 If txtServerName.Text.Length > 0 Then
                     ' A non-empty result is an error text to show. An empty result means the
                     ' rename succeeded.
-                    Dim cmd As String = m_db.RenameRecorder(serverid, txtServerName.Text)
-                    If cmd.Length > 0 Then
-                        MsgBox(cmd, MsgBoxStyle.Exclamation)
+                    Dim sError As String = m_db.RenameRecorder(serverid, txtServerName.Text)
+                    If sError.Length > 0 Then
+                        MsgBox(sError, MsgBoxStyle.Exclamation)
                     Else
                         frmMain.this.RestartServiceNeed(False)
                     End If

@@ -310,8 +310,7 @@ Public Class Recorder
     Public Sub RefreshChannelItem(ByVal cardnum As Integer, ByVal channel As Integer, ByVal state As ObneTorClient.EventType, Optional ByVal sInfo As String = "")
         Try
             Me.picState.Image = frmMain.this.ImgRecorders.Images(1)
-            Dim card As Card = Nothing
-            card = FindCard(cardnum.ToString)
+            Dim card As Card = FindCard(cardnum.ToString)
 
             If Not card Is Nothing Then
                 ' Any channel event marks its card online.

@@ -210,7 +210,7 @@ Public Class Recorder
             If sInfo.Contains("DisConnected") Then
                 Me.picState.Image = frmMain.this.ImgRecorders.Images(2)
                 For i = 0 To arcard.Count - 1
-                    CType(arcard(i), Card).RefreshState(-1)
+                    arcard(i).RefreshState(-1)
                 Next
                 ' On disconnect every card is reset with -1, the panel collapses, and the rest of
                 ' the method is skipped.

@@ -25,7 +25,7 @@ Partial Public Class Card
         Try
             ' The image is optional. If the image list is not ready, the control keeps its default
             ' picture.
-            ch.picState.Image = frmMain.this.ImgRecorders.Images(19)
+            ch.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.ChannelOffline)
         Catch ex As Exception
         End Try
 
@@ -71,7 +71,7 @@ Partial Public Class Card
                 For i As Integer = 0 To ActivechannelsCount - 1
                     arChannels(i).State = enmNORDAREXObjects.ChannelOffline
                 Next
-                picState.Image = frmMain.this.ImgRecorders.Images(18)
+                picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.CardQuestion)
                 state = enmNORDAREXObjects.CardQuestion
             Else
                 ActivechannelsCount = chcount
@@ -272,7 +272,7 @@ Partial Public Class Card
                 ChannelZero0.Dock = DockStyle.Top
                 ChannelZero0.lblChannelName.Text = "Channel Zero"
                 ChannelZero0.channelid = 1000
-                ChannelZero0.picState.Image = frmMain.this.ImgRecorders.Images(17)
+                ChannelZero0.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.ChannelZero)
                 arChannels.Add(ChannelZero0)
                 heght += ChannelZero0.Height
             End If
@@ -283,7 +283,7 @@ Partial Public Class Card
                     ChannelZero1 = New Channel
                     AddHandler ChannelZero1.OnSelect, AddressOf OnSelectChannel
                     ChannelZero1.Card = Me
-                    ChannelZero1.picState.Image = frmMain.this.ImgRecorders.Images(17)
+                    ChannelZero1.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.ChannelZero)
                     ChannelZero0.lblChannelName.Text = "Channel(Zero - 1)"
                     ChannelZero1.lblChannelName.Text = "Channel(Zero - 2)"
                     ChannelZero1.channelid = 1001
@@ -297,7 +297,7 @@ Partial Public Class Card
                 AddHandler Channel16_0.OnSelect, AddressOf OnSelectChannel
                 Channel16_0.Card = Me
                 Channel16_0.Dock = DockStyle.Top
-                Channel16_0.picState.Image = frmMain.this.ImgRecorders.Images(8)
+                Channel16_0.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.Channel16)
                 Channel16_0.lblChannelName.Text = "Channel 16"
                 Channel16_0.channelid = 16000
                 arChannels.Add(Channel16_0)
@@ -308,7 +308,7 @@ Partial Public Class Card
                     Channel16_1 = New Channel
                     AddHandler Channel16_1.OnSelect, AddressOf OnSelectChannel
                     Channel16_1.Card = Me
-                    Channel16_1.picState.Image = frmMain.this.ImgRecorders.Images(8)
+                    Channel16_1.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.Channel16)
                     Channel16_0.lblChannelName.Text = "Channel(16 - 1)"
                     Channel16_1.lblChannelName.Text = "Channel(16 - 2)"
                     Channel16_1.channelid = 16001

@@ -30,7 +30,7 @@ Public Class Recorder
         card.Dock = DockStyle.Top
         card.Parent = Me
         ' A new card starts with the same image used for the query states.
-        card.picState.Image = frmMain.this.ImgRecorders.Images(18)
+        card.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.CardQuestion)
         AddHandler card.changeSize, AddressOf Me.ChangeSize
         AddHandler card.OnSelect, AddressOf Me.OnSelectWant
         card.lblCardNum.Text = cardname
@@ -208,7 +208,7 @@ Public Class Recorder
             ' "DisConnected" must be tested before "Connected", because Contains("Connected") also
             ' matches "DisConnected" and would take the connected branch.
             If sInfo.Contains("DisConnected") Then
-                Me.picState.Image = frmMain.this.ImgRecorders.Images(2)
+                Me.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.StoppedServer)
                 For i = 0 To arcard.Count - 1
                     arcard(i).RefreshState(-1)
                 Next
@@ -218,15 +218,15 @@ Public Class Recorder
                 Return
 
             ElseIf sInfo.Contains("Connected") Then
-                Me.picState.Image = frmMain.this.ImgRecorders.Images(1)
+                Me.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.ConnectedServer)
                 Me.Expand = False
 
             ElseIf sInfo.Contains("Attach") Then
-                Me.picState.Image = frmMain.this.ImgRecorders.Images(1)
+                Me.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.ConnectedServer)
                 ' On attach the card list is requested again.
                 frmMain.this.UcObneTorClient1.SendCommand(Me.txtServerName.Text & ":Cards?")
             Else
-                Me.picState.Image = frmMain.this.ImgRecorders.Images(1)
+                Me.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.ConnectedServer)
                 If sInfo.Length > 0 Then
                     sInfo = sInfo.Replace(Chr(10), "")
                     ' Each status line is split on CR after LF is removed. For a line like
@@ -251,7 +251,7 @@ Public Class Recorder
                                     numchannel = sNamedCard(4).Replace("DataChannel", "").Replace("=", "")
                                     card = FindCard(numcard.ToString)
                                     If Not card Is Nothing Then
-                                        card.picState.Image = frmMain.this.ImgRecorders.Images(3)
+                                        card.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.CardOnline)
                                         card.state = enmNORDAREXObjects.CardOnline
                                         card.RefreshState(numchannel)
                                     Else
@@ -276,19 +276,19 @@ Public Class Recorder
             Select Case state
                 ' Both query events show the card as in question.
                 Case ObneTorClient.EventType.ModuleQuerySampling
-                    card.picState.Image = frmMain.this.ImgRecorders.Images(18)
+                    card.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.CardQuestion)
                     card.state = enmNORDAREXObjects.CardQuestion
 
                 Case ObneTorClient.EventType.ModuleQueryOnline
-                    card.picState.Image = frmMain.this.ImgRecorders.Images(18)
+                    card.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.CardQuestion)
                     card.state = enmNORDAREXObjects.CardQuestion
 
                 Case ObneTorClient.EventType.ModuleOnline
-                    card.picState.Image = frmMain.this.ImgRecorders.Images(3)
+                    card.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.CardOnline)
                     card.state = enmNORDAREXObjects.CardOnline
 
                 Case ObneTorClient.EventType.ModuleOffline
-                    card.picState.Image = frmMain.this.ImgRecorders.Images(7)
+                    card.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.CardOffline)
                     card.state = enmNORDAREXObjects.CardOffline
                     ' When a card goes offline, the channels flagged as channel 16 or channel zero
                     ' keep their state.
@@ -309,12 +309,12 @@ Public Class Recorder
     End Sub
     Public Sub RefreshChannelItem(ByVal cardnum As Integer, ByVal channel As Integer, ByVal state As ObneTorClient.EventType, Optional ByVal sInfo As String = "")
         Try
-            Me.picState.Image = frmMain.this.ImgRecorders.Images(1)
+            Me.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.ConnectedServer)
             Dim card As Card = FindCard(cardnum.ToString)
 
             If Not card Is Nothing Then
                 ' Any channel event marks its card online.
-                card.picState.Image = frmMain.this.ImgRecorders.Images(3)
+                card.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.CardOnline)
                 card.state = enmNORDAREXObjects.CardOnline
 
                 card.RefreshState(channel, state, sInfo)
@@ -337,7 +337,7 @@ Public Class Recorder
                                 cardnum = sNamedCard(0).Replace("Card", "")
                                 numchannel = sNamedCard(4).Replace("DataChannel", "").Replace("=", "")
                                 card = FindCard(cardnum.ToString)
-                                card.picState.Image = frmMain.this.ImgRecorders.Images(3)
+                                card.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.CardOnline)
                                 card.RefreshState(numchannel)
                             Catch ex As Exception
 

@@ -181,10 +181,10 @@ Partial Public Class frmMain
 
                     recorderNum += 1
                     recorder.Info = m
-                    recorder.picState.Image = ImgRecorders.Images(1)
+                    recorder.picState.Image = ImgRecorders.Images(enmNORDAREXObjects.ConnectedServer)
                     recorder.serverid = 0
                     Try
-                        recorder.picState.Image = ImgRecorders.Images(2)
+                        recorder.picState.Image = ImgRecorders.Images(enmNORDAREXObjects.StoppedServer)
                     Catch ex As Exception
 
                     End Try
@@ -268,7 +268,7 @@ Partial Public Class frmMain
                     Next
                     ' Only a recorder with no card rows at all gets this icon. A recorder whose
                     ' cards were all removed for having no channels keeps the earlier one.
-                    If offlineCard.Length = 0 Then recorder.picState.Image = ImgRecorders.Images(20)
+                    If offlineCard.Length = 0 Then recorder.picState.Image = ImgRecorders.Images(enmNORDAREXObjects.UnKnownServer)
 
                     If arRecorder.Contains(recorder.txtServerName.Text) = False Then
                         arRecorder.Add(recorder)

@@ -143,11 +143,9 @@ Partial Public Class frmMain
     Private Sub UcObneTorClient1_OnConntionStateChanged(ByVal state As ObneTorClient.ConnectionStateType, ByVal iCount As Integer) Handles UcObneTorClient1.OnConntionStateChanged
 
         Try
-            ' The first matching Case wins. Cases 0 and 1 compare the enum's underlying value, so
-            ' reordering these branches changes which one handles a value that is both a literal
-            ' and a named member.
+            ' The first matching Case wins.
             Select Case state
-                Case 0
+                Case ObneTorClient.ConnectionStateType.Connected
                     statuspic.Text = "Connected(" & UcObneTorClient1.ServerName & ")"
                     statuspic.Image = My.Resources.Globe_16x16
                     ' This is sent on every transition to state 0, reconnects included, so that
@@ -157,7 +155,7 @@ Partial Public Class frmMain
                     statuspic.Text = "Connecting...(" & UcObneTorClient1.ServerName & ")"
 
                     statuspic.Image = My.Resources.process_16x16
-                Case 1
+                Case ObneTorClient.ConnectionStateType.DisConnected
                     statuspic.Text = "Connecting...(" & UcObneTorClient1.ServerName & ")"
                     statuspic.Image = My.Resources.process_16x16
 

@@ -502,17 +502,17 @@ lblTop:
         If _inEdit Then Exit Sub
         Try
             ' Falls back to DEFHOX when no index from 0 to 3 is selected.
-            Dim sFileFormat As String = "DEFHOX"
+            Dim sSaveMode As String = "DEFHOX"
             Select Case cmbchsavetype.SelectedIndex
-                Case 0 : sFileFormat = "DEFHOX"
-                Case 1 : sFileFormat = "HOOK"
-                Case 2 : sFileFormat = "HOX"
-                Case 3 : sFileFormat = "NONE"
+                Case 0 : sSaveMode = "DEFHOX"
+                Case 1 : sSaveMode = "HOOK"
+                Case 2 : sSaveMode = "HOX"
+                Case 3 : sSaveMode = "NONE"
             End Select
             ' Sent as a text command to the central server, for example "REC1:SAVEMODE(2,5,HOX)!"
             ' for card 2, channel 5. Nothing is written to the database here, and only the local
             ' index is kept afterwards.
-            frmMain.this.UcObneTorClient1.SendCommand(selchannel.card.recorder.txtServerName.Text & ":SAVEMODE(" & selchannel.card.cardnum.ToString & "," & selchannel.info.ChannelNum.ToString & "," & sFileFormat & ")!")
+            frmMain.this.UcObneTorClient1.SendCommand(selchannel.card.recorder.txtServerName.Text & ":SAVEMODE(" & selchannel.card.cardnum.ToString & "," & selchannel.info.ChannelNum.ToString & "," & sSaveMode & ")!")
             selchannel.ncmbchsavetype = cmbchsavetype.SelectedIndex
 
         Catch ex As Exception

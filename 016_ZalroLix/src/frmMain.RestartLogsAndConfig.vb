@@ -293,16 +293,16 @@ lblTop:
             cmbIsActive.Cursor = Cursors.WaitCursor
             Dim sRet As String
             Try
-                Dim rect As enmRecorderActivition = enmRecorderActivition.Trying
+                Dim activition As enmRecorderActivition = enmRecorderActivition.Trying
                 Select Case cmbIsActive.SelectedIndex
                     Case 0
-                        rect = enmRecorderActivition.Trying
+                        activition = enmRecorderActivition.Trying
                     Case 1
-                        rect = enmRecorderActivition.Active
+                        activition = enmRecorderActivition.Active
                     Case 2
-                        rect = enmRecorderActivition.Disabled
+                        activition = enmRecorderActivition.Disabled
                 End Select
-                sRet = Recorder.m_db.ChangeRecorderActivition(serverid, rect)
+                sRet = Recorder.m_db.ChangeRecorderActivition(serverid, activition)
                 ' The database helpers return an empty string on success and an error message
                 ' otherwise. The icons and the local copy change only on success.
                 If sRet.Length > 0 Then

@@ -489,11 +489,11 @@ Partial Public Class frmMain
 
                     ' Any other OutputFileType leaves the previous selection in the box.
                     Select Case cmch.info.OutputFileType
-                        Case 6
+                        Case enmFileSaveType.Mp3
                             cmbchfiletype.SelectedIndex = 2
-                        Case 2
+                        Case enmFileSaveType.Wave8
                             cmbchfiletype.SelectedIndex = 0
-                        Case 4
+                        Case enmFileSaveType.Wave24
                             cmbchfiletype.SelectedIndex = 1
                     End Select
 

@@ -400,9 +400,9 @@ lblTop:
         ' Stored file types 2, 4 and 6 map to indexes 0, 1 and 2. Any other value leaves the
         ' current selection unchanged.
         Select Case selchannel.info.OutputFileType
-            Case 2 : cmbFileType.SelectedIndex = 0
-            Case 4 : cmbFileType.SelectedIndex = 1
-            Case 6 : cmbFileType.SelectedIndex = 2
+            Case enmFileSaveType.Wave8 : cmbFileType.SelectedIndex = 0
+            Case enmFileSaveType.Wave24 : cmbFileType.SelectedIndex = 1
+            Case enmFileSaveType.Mp3 : cmbFileType.SelectedIndex = 2
         End Select
         Me.Controls.Add(cmbFileType)
         cmbFileType.Tag = Me

@@ -436,20 +436,20 @@ Partial Public Class frmMain
         End If
 
         ' An index of -1 or above 3 keeps DEFHOX.
-        Dim le = "DEFHOX"
+        Dim sSaveMode = "DEFHOX"
         Select Case cmbSaveMode.SelectedIndex
             Case 0
-                le = "DEFHOX"
+                sSaveMode = "DEFHOX"
             Case 1
-                le = "HOOK"
+                sSaveMode = "HOOK"
             Case 2
-                le = "HOX"
+                sSaveMode = "HOX"
             Case 3
-                le = "NONE"
+                sSaveMode = "NONE"
         End Select
         cmbSaveMode.Focus()
         ' The 0 argument is fixed, and the mode applies to every channel of the active card.
-        frmMain.this.UcObneTorClient1.SendCommand(_ActiveCard.Recorder.txtServerName.Text & ":ALLCHANNELSSAVEMODE(" & _ActiveCard.Cardnum.ToString & ",0," & le & ")!")
+        frmMain.this.UcObneTorClient1.SendCommand(_ActiveCard.Recorder.txtServerName.Text & ":ALLCHANNELSSAVEMODE(" & _ActiveCard.Cardnum.ToString & ",0," & sSaveMode & ")!")
 
 
     End Sub

@@ -374,8 +374,7 @@ Partial Public Class frmMain
             ' The card number is taken from the label after upper-casing and removing "CARD", so
             ' "Card3" gives "3".
             Dim cardinfo As String = frmMain.this.UcObneTorClient1.CardInfo(_ActiveCard.Recorder.txtServerName.Text, _ActiveCard.lblCardNum.Text.ToUpper.Replace("CARD", ""))
-            Dim cardinfon As String = cardinfo.Replace(vbLf, "")
-            Dim l1 As String() = cardinfon.Split(Chr(13))
+            Dim l1 As String() = cardinfo.Replace(vbLf, "").Split(Chr(13))
             Dim features As String = ""
             ' Indices up to 25 are read below. A reply with fewer lines ends in the Catch and no
             ' form is shown.

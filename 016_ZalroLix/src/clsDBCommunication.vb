@@ -64,9 +64,8 @@ Public Class clsDBCommunication
             ' The channel's own id is excluded, so renaming a channel to its current name
             ' succeeds.
             cmd.CommandText = "Select channelid from offlinechannel where name = @name and channelid <> " & Channelid.ToString()
-            Dim res As Object = Nothing
             ' ExecuteScalar gives Nothing when no row matches, meaning the name is free.
-            res = cmd.ExecuteScalar
+            Dim res As Object = cmd.ExecuteScalar
             If res Is Nothing OrElse IsDBNull(res) Then
                 cmd.CommandText = " Update offlinechannel set [name] = @name Where ChannelID = " & Channelid.ToString
                 cmd.ExecuteNonQuery()
@@ -164,8 +163,7 @@ Public Class clsDBCommunication
             cmd.Parameters.Clear()
             cmd.Parameters.AddWithValue("@name", If(name, ""))
             cmd.CommandText = "Select serverid from OfflineRecordServers where servername = @name and ServerID <> " & Recorderid.ToString()
-            Dim res As Object = Nothing
-            res = cmd.ExecuteScalar
+            Dim res As Object = cmd.ExecuteScalar
             If res Is Nothing OrElse IsDBNull(res) Then
                 cmd.CommandText = " Update OfflineRecordServers set [servername] = @name Where ServerID = " & Recorderid.ToString
                 cmd.ExecuteNonQuery()
@@ -187,8 +185,7 @@ Public Class clsDBCommunication
             cmd.Parameters.Clear()
             cmd.Parameters.AddWithValue("@name", If(name, ""))
             cmd.CommandText = "Select serverid from OfflineRecordServers where servername = @name"
-            Dim res As Object = Nothing
-            res = cmd.ExecuteScalar
+            Dim res As Object = cmd.ExecuteScalar
             If res Is Nothing OrElse IsDBNull(res) Then
                 ' The three-part name targets the NorvivexCo database whatever the connection's
                 ' default database is. The other columns get fixed defaults, and IsActive 0 means
@@ -212,8 +209,7 @@ Public Class clsDBCommunication
             ' A recorder that still has any OfflineCard row pointing at it is not deleted; only a
             ' recorder with no cards is removed.
             cmd.CommandText = "Select CardId from OfflineCard where RecordServerId = @ServerId"
-            Dim res As Object = Nothing
-            res = cmd.ExecuteScalar
+            Dim res As Object = cmd.ExecuteScalar
             If res Is Nothing OrElse IsDBNull(res) Then
                 cmd.CommandText = "Delete From offlinerecordservers Where ServerId = @ServerId"
                 cmd.ExecuteNonQuery()

@@ -54,9 +54,9 @@ Public Class frmVoxSetting
             Dim sOnInfo As String
             Dim sArrOnInfo() As String
             Dim sArrSensOnInfo() As String
-            Dim sArrSenes() As String
+            Dim sArrSlienceTimeOut() As String
             Dim nVoxSens As Integer
-            Dim nROP As Integer
+            Dim nSlienceTimeOut As Integer
             Dim nAverage As Integer
             Dim nSens As Integer
 
@@ -64,20 +64,20 @@ Public Class frmVoxSetting
             sOnInfo = sReply.Replace(vbLf, "")
             sArrOnInfo = sOnInfo.Split(vbCr)
             sArrSensOnInfo = sArrOnInfo(9).Split(":")
-            sArrSenes = sArrOnInfo(10).Split(":")
+            sArrSlienceTimeOut = sArrOnInfo(10).Split(":")
             sArrOnInfo = sArrOnInfo(13).Split(":")
 
 
             sArrOnInfo = sArrOnInfo(1).Split(",")
             nVoxSens = CInt(sArrSensOnInfo(1).Split(",")(0))
             nSens = GetVoxPercent(nVoxSens)
-            nROP = CInt(sArrSenes(1))
+            nSlienceTimeOut = CInt(sArrSlienceTimeOut(1))
             nAverage = CInt(sArrSensOnInfo(1).Split(",")(1))
 
             ' Any parse error or out-of-range value jumps to the empty Catch. Controls not yet
             ' assigned keep their old values.
             tbSesitivity.Value = nSens
-            nudSlienceTimeOut.Value = nROP
+            nudSlienceTimeOut.Value = nSlienceTimeOut
             nudVariance.Value = nVoxSens
             nudAverage.Value = nAverage
             lblVarPercent.Text = nSens.ToString() & "%"

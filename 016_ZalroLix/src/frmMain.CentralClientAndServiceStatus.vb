@@ -375,8 +375,8 @@ Partial Public Class frmMain
         ' in that case ServiceControllerChange keeps its previous MachineName.
         Dim sDatasource As String = "."
         Try
-            Dim con As New SqlConnectionStringBuilder(g_connectionstring)
-            sDatasource = con.DataSource
+            Dim bld As New SqlConnectionStringBuilder(g_connectionstring)
+            sDatasource = bld.DataSource
             ' Start, stop and restart act on the database host named in the connection string, not
             ' on this machine.
             ServiceControllerChange.MachineName = sDatasource

@@ -294,10 +294,10 @@ Partial Public Class ucRecorderStatus
     Private Sub FPGALPToolStripMenuItem_Click(ByVal sender As Object, ByVal Eventargs As EventArgs) Handles FPGALPToolStripMenuItem.Click
         Try
             Dim ServerName As String = GetNodeServerName(Tv.SelectedNode)
-            Dim sChNum As String = GetNodeCardNumber(Tv.SelectedNode)
+            Dim sCardNum As String = GetNodeCardNumber(Tv.SelectedNode)
             Dim sState As String = "FALSE"
             If Me.FPGALPToolStripMenuItem.Checked = False Then sState = "TRUE"
-            UcObneTorClient1.SendCommand(ServerName & ":FPGALOOPBACK(" & sChNum & "," & sState & ")!")
+            UcObneTorClient1.SendCommand(ServerName & ":FPGALOOPBACK(" & sCardNum & "," & sState & ")!")
         Catch ex As Exception
 
         End Try
@@ -308,10 +308,10 @@ Partial Public Class ucRecorderStatus
     Private Sub WatchdogtimestateToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles WatchdogtimestateToolStripMenuItem.Click
         Try
             Dim ServerName As String = GetNodeServerName(Tv.SelectedNode)
-            Dim sChNum As String = GetNodeCardNumber(Tv.SelectedNode)
+            Dim sCardNum As String = GetNodeCardNumber(Tv.SelectedNode)
             Dim sState As String = "FALSE"
             If Me.WatchdogtimestateToolStripMenuItem.Checked = False Then sState = "TRUE"
-            UcObneTorClient1.SendCommand(ServerName & ":WATCHDOGTIMERSTATE(" & sChNum & "," & sState & ")!")
+            UcObneTorClient1.SendCommand(ServerName & ":WATCHDOGTIMERSTATE(" & sCardNum & "," & sState & ")!")
         Catch ex As Exception
         End Try
     End Sub
@@ -321,10 +321,10 @@ Partial Public Class ucRecorderStatus
     Private Sub AddStateToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AddStateToolStripMenuItem.Click
         Try
             Dim ServerName As String = GetNodeServerName(Tv.SelectedNode)
-            Dim sChNum As String = GetNodeCardNumber(Tv.SelectedNode)
+            Dim sCardNum As String = GetNodeCardNumber(Tv.SelectedNode)
             Dim sState As String = "FALSE"
             If Me.AddStateToolStripMenuItem.Checked = False Then sState = "TRUE"
-            UcObneTorClient1.SendCommand(ServerName & ":ADDSTATE(" & sChNum & "," & sState & ")!")
+            UcObneTorClient1.SendCommand(ServerName & ":ADDSTATE(" & sCardNum & "," & sState & ")!")
         Catch ex As Exception
         End Try
     End Sub
@@ -335,18 +335,18 @@ Partial Public Class ucRecorderStatus
     ''' </summary>
     Private Sub StartSaveCardDataToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles StartSaveCardDataToolStripMenuItem.Click
         Try
-            Dim sChNum As String = GetNodeCardNumber(Tv.SelectedNode)
+            Dim sCardNum As String = GetNodeCardNumber(Tv.SelectedNode)
             Dim ServerName As String = GetNodeServerName(Tv.SelectedNode)
-            UcObneTorClient1.SendCommand(ServerName & ":SAVECARDDATA(" & sChNum & ",TRUE)!" & ControlChars.Lf & ControlChars.Cr)
+            UcObneTorClient1.SendCommand(ServerName & ":SAVECARDDATA(" & sCardNum & ",TRUE)!" & ControlChars.Lf & ControlChars.Cr)
         Catch ex As Exception
         End Try
     End Sub
 
     Private Sub StopSaveCardDataToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles StopSaveCardDataToolStripMenuItem.Click
         Try
-            Dim sChNum As String = GetNodeCardNumber(Tv.SelectedNode)
+            Dim sCardNum As String = GetNodeCardNumber(Tv.SelectedNode)
             Dim ServerName As String = GetNodeServerName(Tv.SelectedNode)
-            UcObneTorClient1.SendCommand(ServerName & ":SAVECARDDATA(" & sChNum & ",FALSE)!" & ControlChars.Lf & ControlChars.Cr)
+            UcObneTorClient1.SendCommand(ServerName & ":SAVECARDDATA(" & sCardNum & ",FALSE)!" & ControlChars.Lf & ControlChars.Cr)
         Catch ex As Exception
         End Try
     End Sub
@@ -450,7 +450,7 @@ Partial Public Class ucRecorderStatus
     Private Sub SlienceToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SlienceToolStripMenuItem.Click, IncrementalToolStripMenuItem.Click, FileOneToolStripMenuItem.Click, FileForEvetToolStripMenuItem.Click
         Try
             Dim sServer As String = GetNodeServerName(Tv.SelectedNode)
-            Dim sChNum As String = GetNodeCardNumber(Tv.SelectedNode)
+            Dim sCardNum As String = GetNodeCardNumber(Tv.SelectedNode)
             Dim sChannel As String = GetNodeChannelNum(Tv.SelectedNode)
 
             Dim sActImitation As String = ""
@@ -465,7 +465,7 @@ Partial Public Class ucRecorderStatus
                 Case FileForEvetToolStripMenuItem.Name
                     sActImitation = "FILEFOREVER"
             End Select
-            UcObneTorClient1.SendCommand(sServer & ":SENDMODE(" & sChNum & "," & sChannel & "," & sActImitation & ",0,0)!" & ControlChars.Lf & ControlChars.Cr)
+            UcObneTorClient1.SendCommand(sServer & ":SENDMODE(" & sCardNum & "," & sChannel & "," & sActImitation & ",0,0)!" & ControlChars.Lf & ControlChars.Cr)
         Catch ex As Exception
         End Try
     End Sub

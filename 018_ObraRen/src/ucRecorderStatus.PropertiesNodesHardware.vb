@@ -269,10 +269,10 @@ Partial Public Class ucRecorderStatus
     ''' </summary>
     Public Function GetNodeChannelNum(ByRef nd As System.Windows.Forms.TreeNode)
         Try
-            Dim card As CChannelInfo = CType(nd.Tag, CChannelInfo)
-            Select Case card.m_type
+            Dim ChannelInfo As CChannelInfo = CType(nd.Tag, CChannelInfo)
+            Select Case ChannelInfo.m_type
                 Case enmChannelType.E1
-                    Return card.m_sChannelNum.ToString
+                    Return ChannelInfo.m_sChannelNum.ToString
                 Case enmChannelType.E1FourW
                     Return "16001"
                 Case enmChannelType.SLIP2WFSK

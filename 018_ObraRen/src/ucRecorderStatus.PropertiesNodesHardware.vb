@@ -453,19 +453,19 @@ Partial Public Class ucRecorderStatus
             Dim sCardNum As String = GetNodeCardNumber(Tv.SelectedNode)
             Dim sChannel As String = GetNodeChannelNum(Tv.SelectedNode)
 
-            Dim sActImitation As String = ""
+            Dim sSendMode As String = ""
             Dim ToolStripMenuItem1 As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
             Select Case ToolStripMenuItem1.Name
                 Case SlienceToolStripMenuItem.Name
-                    sActImitation = "SLIENCE"
+                    sSendMode = "SLIENCE"
                 Case IncrementalToolStripMenuItem.Name
-                    sActImitation = "INC"
+                    sSendMode = "INC"
                 Case FileOneToolStripMenuItem.Name
-                    sActImitation = "FILEONCE"
+                    sSendMode = "FILEONCE"
                 Case FileForEvetToolStripMenuItem.Name
-                    sActImitation = "FILEFOREVER"
+                    sSendMode = "FILEFOREVER"
             End Select
-            UcObneTorClient1.SendCommand(sServer & ":SENDMODE(" & sCardNum & "," & sChannel & "," & sActImitation & ",0,0)!" & ControlChars.Lf & ControlChars.Cr)
+            UcObneTorClient1.SendCommand(sServer & ":SENDMODE(" & sCardNum & "," & sChannel & "," & sSendMode & ",0,0)!" & ControlChars.Lf & ControlChars.Cr)
         Catch ex As Exception
         End Try
     End Sub

@@ -185,7 +185,7 @@ Partial Public Class ucRecorderStatus
             Dim channel As String
             Dim Card As String
             Dim Server As String
-            Dim scard16 As String
+            Dim sPort16 As String
             Dim nCardIndex As Integer
             Dim i As Integer
             If Not DCForm.Visible Then
@@ -197,7 +197,7 @@ Partial Public Class ucRecorderStatus
             channel = GetNodeChannelNum(Tv.SelectedNode)
             ' The port comes from the channel's m_ch16 node, not from the selected channel, and
             ' the card index comes from the parent card node.
-            scard16 = CType((CType(Tv.SelectedNode.Tag, CChannelInfo)).m_ch16.Tag, CChannelInfo).m_sPort
+            sPort16 = CType((CType(Tv.SelectedNode.Tag, CChannelInfo)).m_ch16.Tag, CChannelInfo).m_sPort
             nCardIndex = (CType(Tv.SelectedNode.Parent.Tag, CCardInfo)).m_nChannelNum
             ' Every existing 16-channel client is switched off first, so only the newly added one
             ' is shown.
@@ -205,7 +205,7 @@ Partial Public Class ucRecorderStatus
                 DCForm.m_Ch16channels.Item(i)(False, 0) = False
             Next i
 
-            chDc = New clsChannelClient((CType(scard16, Integer)), Server, True, Card, channel, nCardIndex, Tv.SelectedNode)
+            chDc = New clsChannelClient((CType(sPort16, Integer)), Server, True, Card, channel, nCardIndex, Tv.SelectedNode)
             chDc.m_DCType = 2
             chDc.m_nch = CType(nCardIndex, Short)
             chDc.m_bShowDC = True

@@ -106,7 +106,7 @@ Partial Public Class ucRecorderStatus
             Dim ChannelInfo As CChannelInfo = Nothing
             Dim chnode As TreeNode = Nothing
             Dim sCardServer As CCardInfo
-            Dim nCardIndex As Integer
+            Dim nChannelCount As Integer
             If (Not Tv.SelectedNode Is Nothing) Then
                 ChannelInfo = CType(Tv.SelectedNode.Tag, CChannelInfo)
                 chnode = Tv.SelectedNode
@@ -148,12 +148,12 @@ Partial Public Class ucRecorderStatus
             scard = GetNodeCardNumber(Tv.SelectedNode)
             sChanNum = GetNodeChannelNum(Tv.SelectedNode)
             sCardServer = CType(Tv.SelectedNode.Parent.Tag, CCardInfo)
-            nCardIndex = sCardServer.m_nChannelNum
+            nChannelCount = sCardServer.m_nChannelNum
             ' The port goes through Integer to normalise the key, e.g. "007" becomes "7", so it
             ' matches the key the stop handler removes.
             sPort = (CType(sPort, Integer)).ToString
             If Not ChannelInfo.SignalForm.m_Purechannels.Contains(sPort) Then
-                ChannelInfo.SignalForm.m_Purechannels.Add(New clsChannelClient(CType(sPort, Integer), sServer, False, scard, sChanNum, nCardIndex, chnode))
+                ChannelInfo.SignalForm.m_Purechannels.Add(New clsChannelClient(CType(sPort, Integer), sServer, False, scard, sChanNum, nChannelCount, chnode))
                 ChannelInfo.SignalForm.m_Purechannels(sPort).m_color = Color.Red
             Else
                 ChannelInfo.SignalForm.m_Purechannels.Clear()
@@ -186,7 +186,7 @@ Partial Public Class ucRecorderStatus
             Dim Card As String
             Dim Server As String
             Dim sPort16 As String
-            Dim nCardIndex As Integer
+            Dim nChannelCount As Integer
             Dim i As Integer
             If Not DCForm.Visible Then
                 bNew = True
@@ -198,16 +198,16 @@ Partial Public Class ucRecorderStatus
             ' The port comes from the channel's m_ch16 node, not from the selected channel, and
             ' the card index comes from the parent card node.
             sPort16 = CType((CType(Tv.SelectedNode.Tag, CChannelInfo)).m_ch16.Tag, CChannelInfo).m_sPort
-            nCardIndex = (CType(Tv.SelectedNode.Parent.Tag, CCardInfo)).m_nChannelNum
+            nChannelCount = (CType(Tv.SelectedNode.Parent.Tag, CCardInfo)).m_nChannelNum
             ' Every existing 16-channel client is switched off first, so only the newly added one
             ' is shown.
             For i = 0 To DCForm.m_Ch16channels.Count - 1
                 DCForm.m_Ch16channels.Item(i)(False, 0) = False
             Next i
 
-            chDc = New clsChannelClient((CType(sPort16, Integer)), Server, True, Card, channel, nCardIndex, Tv.SelectedNode)
+            chDc = New clsChannelClient((CType(sPort16, Integer)), Server, True, Card, channel, nChannelCount, Tv.SelectedNode)
             chDc.m_DCType = 2
-            chDc.m_nch = CType(nCardIndex, Short)
+            chDc.m_nch = CType(nChannelCount, Short)
             chDc.m_bShowDC = True
             DCForm.m_Ch16channels.Add(chDc)
             ' The pure channel list is reset to just this channel and shared by reference with the
@@ -257,13 +257,13 @@ Partial Public Class ucRecorderStatus
             scard = GetNodeCardNumber(Tv.SelectedNode)
             sChanNum = GetNodeChannelNum(Tv.SelectedNode)
             Dim sCardServer As CCardInfo
-            Dim nCardIndex As Integer
+            Dim nChannelCount As Integer
             sCardServer = CType(Tv.SelectedNode.Parent.Tag, CCardInfo)
-            nCardIndex = sCardServer.m_nChannelNum
+            nChannelCount = sCardServer.m_nChannelNum
             ' A client is created once per channel and kept on its ChannelInfo for later starts
             ' and stops.
             If ChannelInfo.m_Client Is Nothing Then
-                ChannelInfo.m_Client = New clsChannelClient(CType(ChannelInfo.m_sPort, Integer), sServer, False, scard, sChanNum, nCardIndex, Tv.SelectedNode)
+                ChannelInfo.m_Client = New clsChannelClient(CType(ChannelInfo.m_sPort, Integer), sServer, False, scard, sChanNum, nChannelCount, Tv.SelectedNode)
             End If
 
 

@@ -105,7 +105,7 @@ Partial Public Class ucRecorderStatus
             Dim bZero As Boolean
             Dim ChannelInfo As CChannelInfo = Nothing
             Dim chnode As TreeNode = Nothing
-            Dim sCardServer As CCardInfo
+            Dim CardInfo As CCardInfo
             Dim nChannelCount As Integer
             If (Not Tv.SelectedNode Is Nothing) Then
                 ChannelInfo = CType(Tv.SelectedNode.Tag, CChannelInfo)
@@ -147,8 +147,8 @@ Partial Public Class ucRecorderStatus
             sServer = GetNodeServerName(Tv.SelectedNode)
             scard = GetNodeCardNumber(Tv.SelectedNode)
             sChanNum = GetNodeChannelNum(Tv.SelectedNode)
-            sCardServer = CType(Tv.SelectedNode.Parent.Tag, CCardInfo)
-            nChannelCount = sCardServer.m_nChannelNum
+            CardInfo = CType(Tv.SelectedNode.Parent.Tag, CCardInfo)
+            nChannelCount = CardInfo.m_nChannelNum
             ' The port goes through Integer to normalise the key, e.g. "007" becomes "7", so it
             ' matches the key the stop handler removes.
             sPort = (CType(sPort, Integer)).ToString
@@ -256,10 +256,10 @@ Partial Public Class ucRecorderStatus
             sServer = GetNodeServerName(Tv.SelectedNode)
             scard = GetNodeCardNumber(Tv.SelectedNode)
             sChanNum = GetNodeChannelNum(Tv.SelectedNode)
-            Dim sCardServer As CCardInfo
+            Dim CardInfo As CCardInfo
             Dim nChannelCount As Integer
-            sCardServer = CType(Tv.SelectedNode.Parent.Tag, CCardInfo)
-            nChannelCount = sCardServer.m_nChannelNum
+            CardInfo = CType(Tv.SelectedNode.Parent.Tag, CCardInfo)
+            nChannelCount = CardInfo.m_nChannelNum
             ' A client is created once per channel and kept on its ChannelInfo for later starts
             ' and stops.
             If ChannelInfo.m_Client Is Nothing Then

@@ -434,28 +434,28 @@ Partial Public Class ucRecorderStatus
     Private Sub AlwaysShowToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AlwaysShowToolStripMenuItem.Click, AlwayesHideToolStripMenuItem.Click, AutoDetectToolStripMenuItem.Click
         Try
             Dim sCardState As String
-            Dim ids As Integer
+            Dim iCardId As Integer
             Dim bSet As Boolean
             sCardState = CType(sender, ToolStripMenuItem).Text
-            ids = (CType(Tv.SelectedNode.Tag, CCardInfo)).m_nCardId
+            iCardId = (CType(Tv.SelectedNode.Tag, CCardInfo)).m_nCardId
             Select Case sCardState
                 ' Cases match on caption text, so two of these items with the same caption would
                 ' all take the first branch.
                 Case Me.AlwaysShowToolStripMenuItem.Text
-                    bSet = m_sql.UpdateOfflineCardActivity(ids, "1")
+                    bSet = m_sql.UpdateOfflineCardActivity(iCardId, "1")
                     ' The node's activity changes only when the database update succeeds, but the
                     ' tree is refreshed either way.
                     If bSet Then
                         CType(Tv.SelectedNode.Tag, CCardInfo).m_Activity = enmCardActivity.Active
                     End If
                 Case Me.AlwayesHideToolStripMenuItem.Text
-                    bSet = m_sql.UpdateOfflineCardActivity(ids, "0")
+                    bSet = m_sql.UpdateOfflineCardActivity(iCardId, "0")
                     If bSet Then
                         CType(Tv.SelectedNode.Tag, CCardInfo).m_Activity = enmCardActivity.DeActive
                     End If
                 Case Me.AutoDetectToolStripMenuItem.Text
                     ' Auto-detect writes the literal " Null " instead of "1" or "0".
-                    bSet = m_sql.UpdateOfflineCardActivity(ids, " Null ")
+                    bSet = m_sql.UpdateOfflineCardActivity(iCardId, " Null ")
                     If bSet Then
                         CType(Tv.SelectedNode.Tag, CCardInfo).m_Activity = enmCardActivity.Auto
                     End If

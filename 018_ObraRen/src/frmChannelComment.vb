@@ -31,7 +31,7 @@ Public Class frmChannelComment
     ''' Me.Tag must hold the channel's TreeNode, whose Tag is a CChannelInfo. Only Nothing or empty
     ''' names are refused here; whitespace passes through to the store.
     ''' </summary>
-    Private Function UpdateChannelDBInfo(ByRef tv As TreeNode, ByVal Name As String, ByVal comment As String) As Boolean
+    Private Function UpdateChannelDBInfo(ByRef nd As TreeNode, ByVal Name As String, ByVal comment As String) As Boolean
 
         If Name Is Nothing OrElse Name.Length = 0 Then
             MsgBox("Please enter a valid channel name(not empty)!", MsgBoxStyle.Exclamation)
@@ -40,7 +40,7 @@ Public Class frmChannelComment
 
         Dim ret As String
         'update db if necessary
-        ret = m_sql.UpdateOfflineChannels(CType(tv.Tag, CChannelInfo).m_iChannelId, Name, False, comment)
+        ret = m_sql.UpdateOfflineChannels(CType(nd.Tag, CChannelInfo).m_iChannelId, Name, False, comment)
         ' An empty reply means the store accepted the change. "DUP" marks a duplicate name, and
         ' any other text is shown as the error. The dialog stays open on failure.
         If ret.Length > 0 Then
@@ -54,10 +54,10 @@ Public Class frmChannelComment
         End If
 
         ' The tree entry changes only after the store has saved.
-        tv.Text = Name
+        nd.Text = Name
 
         If (comment IsNot Nothing) Then
-            CType(tv.Tag, CChannelInfo).m_sComment = comment
+            CType(nd.Tag, CChannelInfo).m_sComment = comment
         End If
         Return (True)
 

@@ -390,7 +390,7 @@ Partial Public Class ucRecorderStatus
             End Try
         End If
     End Sub
-    Private Function UpdateChannelDBInfo(ByRef tv As TreeNode, ByVal Name As String, ByVal comment As String) As Boolean
+    Private Function UpdateChannelDBInfo(ByRef nd As TreeNode, ByVal Name As String, ByVal comment As String) As Boolean
         If Name Is Nothing OrElse Name.Length = 0 Then
             MsgBox(EmptyChannelName, MsgBoxStyle.Exclamation)
             Return False
@@ -398,7 +398,7 @@ Partial Public Class ucRecorderStatus
 
         Dim ch As CChannelInfo
         Dim strerr As String
-        ch = tv.Tag
+        ch = nd.Tag
         ' An empty return means success. "DUP" means the name is already used, and any other text
         ' is shown to the user as the error.
         strerr = m_sql.UpdateOfflineChannels(ch.m_iChannelId, Name, True, comment)
@@ -410,7 +410,7 @@ Partial Public Class ucRecorderStatus
             End If
             Return False
         Else
-            tv.Text = Name
+            nd.Text = Name
             ' The rename path passes Nothing, which keeps the cached comment.
             If Not (comment Is Nothing) Then
                 ch.m_sComment = comment

@@ -179,8 +179,8 @@ Partial Public Class ucRecorderStatus
         'Online Play Info
         Try
 
-            Dim chnode As CChannelInfo = node.Tag
-            If chnode.m_type <> enmChannelType.ChannelData Then
+            Dim ChannelInfo As CChannelInfo = node.Tag
+            If ChannelInfo.m_type <> enmChannelType.ChannelData Then
                 ChannelStartOnlinePlay.Visible = False
                 ChannelStopOnlinePlay.Visible = False
                 ChannelDisConnectWatcher.Visible = False
@@ -193,7 +193,7 @@ Partial Public Class ucRecorderStatus
                 ChannelShowDC.Visible = False
                 ChannelHWToolStripMenuItem.Visible = False
                 ChannelSp1.Visible = False
-                If chnode.m_sPort Is Nothing Then  'All Ports
+                If ChannelInfo.m_sPort Is Nothing Then  'All Ports
                     Dim data, PlayCh, SaveCh As String
                     data = UcObneTorClient1.CardInfo(GetNodeServerName(node), GetNodeCardNumber(node))
                     Dim start() As String = data.Split(Chr(13))
@@ -203,17 +203,17 @@ Partial Public Class ucRecorderStatus
                     tmp = PlayCh.Split(New Char() {Chr(32)}, StringSplitOptions.RemoveEmptyEntries)
                     SaveCh = start(20).Split(Chr(58))(1)
                     tmp1 = SaveCh.Split(New Char() {Chr(32)}, StringSplitOptions.RemoveEmptyEntries)
-                    Select Case chnode.m_type
+                    Select Case ChannelInfo.m_type
                         Case enmChannelType.ChannelSaveData
-                            chnode.m_sPort = CInt(tmp1(0))
+                            ChannelInfo.m_sPort = CInt(tmp1(0))
                         Case enmChannelType.ChannelPlayData
-                            chnode.m_sPort = CInt(tmp(0))
+                            ChannelInfo.m_sPort = CInt(tmp(0))
                         Case enmChannelType.ChannelSaveDataEx
-                            chnode.m_sPort = CInt(tmp1(1))
+                            ChannelInfo.m_sPort = CInt(tmp1(1))
                         Case enmChannelType.ChannelPlayDataEx
-                            chnode.m_sPort = CInt(tmp(1))
+                            ChannelInfo.m_sPort = CInt(tmp(1))
                     End Select
-                End If 'chnode.m_sPort Is Nothing
+                End If 'ChannelInfo.m_sPort Is Nothing
                 ' Both save commands stay visible if the OnlineInfo query below fails.
                 ChannelStartSave.Visible = True
                 ChannelStopSave.Visible = True
@@ -233,7 +233,7 @@ Partial Public Class ucRecorderStatus
                 ' Returning here also skips the online-play access check below. That check isn't
                 ' needed here, because both play items were already hidden above.
                 Return
-            End If  'chnode.m_type <> enmChannelType.ChannelData
+            End If  'ChannelInfo.m_type <> enmChannelType.ChannelData
 
 
             ' This refreshes the cached channel fields before the menu reflects them. If the parse
@@ -242,15 +242,15 @@ Partial Public Class ucRecorderStatus
             InitChannelInfo(sinfo, node)
 
             'Commands
-            If chnode.m_bSaveState Then
+            If ChannelInfo.m_bSaveState Then
                 ChannelStartSave.Visible = False
                 ChannelStopSave.Visible = True
             Else
                 ChannelStartSave.Visible = True
                 ChannelStopSave.Visible = False
             End If
-            ChannelDisConnectWatcher.Checked = chnode.m_bDisWtcher
-            Select Case chnode.m_Savemode
+            ChannelDisConnectWatcher.Checked = ChannelInfo.m_bDisWtcher
+            Select Case ChannelInfo.m_Savemode
 
                 Case enmSaveMode.DEFHOX
                     DefHoxToolStripMenuItem.Checked = True
@@ -273,11 +273,11 @@ Partial Public Class ucRecorderStatus
                     HoxToolStripMenuItem.Checked = False
                     NoneToolStripMenuItem1.Checked = True
             End Select
-            If chnode.m_Client Is Nothing Then
+            If ChannelInfo.m_Client Is Nothing Then
                 ChannelStartOnlinePlay.Visible = True
                 ChannelStopOnlinePlay.Visible = False
             Else
-                If chnode.m_Client.m_bOnlinePlay Then
+                If ChannelInfo.m_Client.m_bOnlinePlay Then
                     ChannelStartOnlinePlay.Visible = False
                     ChannelStopOnlinePlay.Visible = True
                 Else
@@ -379,10 +379,10 @@ Partial Public Class ucRecorderStatus
             e.CancelEdit = True
         Else
             Try
-                Dim chnode As CChannelInfo = e.Node.Tag
+                Dim ChannelInfo As CChannelInfo = e.Node.Tag
                 ' Only ChannelData channels can be renamed. A Tag that isn't a CChannelInfo throws
                 ' on the cast and also cancels the edit.
-                If chnode.m_type <> enmChannelType.ChannelData Then
+                If ChannelInfo.m_type <> enmChannelType.ChannelData Then
                     e.CancelEdit = True
                 End If
             Catch ex As Exception
@@ -423,8 +423,8 @@ Partial Public Class ucRecorderStatus
             ' A Nothing label means the edit was cancelled or left unchanged, so the database
             ' isn't touched.
             If e.Label Is Nothing Then Return
-            Dim chnode As CChannelInfo = e.Node.Tag
-            If chnode.m_type <> enmChannelType.ChannelData Then
+            Dim ChannelInfo As CChannelInfo = e.Node.Tag
+            If ChannelInfo.m_type <> enmChannelType.ChannelData Then
                 e.CancelEdit = True
             End If
             ' Cancelling on failure makes the tree keep the old label.

@@ -436,9 +436,9 @@ Partial Public Class ucRecorderStatus
     ''' the node is not found, nothing changes. The function never assigns its result, so it always
     ''' returns False.
     ''' </summary>
-    Private Function UpdateChannelState(ByVal tp As ObneTorClient.EventType, ByVal sServER As String, ByVal sCardNum As String, ByVal sChannelName As String, ByVal bDis As Boolean) As Boolean
+    Private Function UpdateChannelState(ByVal tp As ObneTorClient.EventType, ByVal sServER As String, ByVal sCardNum As String, ByVal sChannelNum As String, ByVal bDis As Boolean) As Boolean
         Try
-            Dim ch2 As TreeNode = GetChannelNode(sServER, sCardNum, sChannelName)
+            Dim ch2 As TreeNode = GetChannelNode(sServER, sCardNum, sChannelNum)
             Dim ci As CChannelInfo = Nothing
             Dim s As String = ""
             If Not ch2 Is Nothing Then

@@ -166,7 +166,7 @@ Partial Public Class ucRecorderStatus
         Dim sChannelComment As String
         Dim sChannelNum As String
         Dim j As Integer
-        Dim SdChannels As String = ""
+        Dim sCardFilter As String = ""
         Dim c As Integer
         ' Any exception in this block, such as a non-numeric ChannelNum reaching CInt, abandons
         ' the rest of the rebuild. Servers already added stay in the tree.
@@ -183,13 +183,13 @@ Partial Public Class ucRecorderStatus
                 tvRS.ImageKey = UnknownServer
                 tvRS.SelectedImageKey = UnknownServer
                 tvRS.Tag = iServerID
-                SdChannels = "RecordServerId = " & iServerID.ToString
+                sCardFilter = "RecordServerId = " & iServerID.ToString
                 If Not My.Settings.ShowInActiveCard Then
                     ' A null iActive counts as active, so cards with no stored setting stay
                     ' visible.
-                    SdChannels &= "  AND (iActive = 1 or iActive is null) "
+                    sCardFilter &= "  AND (iActive = 1 or iActive is null) "
                 End If
-                rowCards = m_Ds.Tables(1).Select(SdChannels)
+                rowCards = m_Ds.Tables(1).Select(sCardFilter)
                 For j = 0 To rowCards.Length - 1
                     sCard = CStr(rowCards(j)(2))
                     iCardId = CInt(rowCards(j)(0))

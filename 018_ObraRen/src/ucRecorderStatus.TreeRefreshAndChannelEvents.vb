@@ -533,13 +533,13 @@ Partial Public Class ucRecorderStatus
             Dim sList As String = sInfo.Replace(vbLf, "")
             Dim axlist() As String = sList.Split(vbCr)
             Dim ax() As String = Nothing
-            Dim JS As String = ""
+            Dim sServerName As String = ""
             For i As Integer = 1 To axlist.Length - 1
                 ax = axlist(i).Split(":")
-                JS = ax(0).Replace(" ", "").ToUpper
+                sServerName = ax(0).Replace(" ", "").ToUpper
                 For j As Integer = 0 To Tv.Nodes(0).Nodes.Count - 1
-                    If Tv.Nodes(0).Nodes(j).Text.ToUpper.Replace(" ", "") = JS Then
-                        If axlist(i).Replace(" ", "").ToUpper.Replace(JS, "").Contains("CONNECTED") Then
+                    If Tv.Nodes(0).Nodes(j).Text.ToUpper.Replace(" ", "") = sServerName Then
+                        If axlist(i).Replace(" ", "").ToUpper.Replace(sServerName, "").Contains("CONNECTED") Then
                             Tv.Nodes(0).Nodes(j).ImageKey = RunningServer
                             Tv.Nodes(0).Nodes(j).SelectedImageKey = RunningServer
                         Else

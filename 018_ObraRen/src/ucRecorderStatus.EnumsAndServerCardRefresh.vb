@@ -79,17 +79,17 @@ Private Function RefreshServers(ByVal sInfo As String, ByVal sServerName As Stri
         sInfo = sInfo.Replace(vbLf, "")
         arLines = sInfo.Split(vbCr)
         Dim arInfo() As String = Nothing
-        Dim sServer As String = ""
-        Dim sCard As Integer = 0
-        Dim sChannel As Integer = 0
+        Dim sCardName As String = ""
+        Dim nChannelCount As Integer = 0
+        Dim nLastChannel As Integer = 0
         Dim ndServer As TreeNode = Nothing
         For i As Integer = 0 To arLines.Length - 1
             If arLines(i).Contains(",") = False Then
                 Continue For
             End If
             arInfo = arLines(i).Split(",")
-            sServer = arInfo(0).Replace(" ", "").ToUpper
-            sCard = arInfo(4).Replace(" ", "").ToUpper.Replace("=", "").Replace("DATACHANNEL", "")
+            sCardName = arInfo(0).Replace(" ", "").ToUpper
+            nChannelCount = arInfo(4).Replace(" ", "").ToUpper.Replace("=", "").Replace("DATACHANNEL", "")
             For iServer As Integer = 0 To Tv.Nodes(0).Nodes.Count - 1
                 If Tv.Nodes(0).Nodes(iServer).Text.Replace(" ", "").Replace(vbCr, "").Replace(vbLf, "").ToUpper = _
                     sServerName.Replace(" ", "").Replace(vbCr, "").Replace(vbLf, "").ToUpper Then
@@ -100,12 +100,12 @@ Private Function RefreshServers(ByVal sInfo As String, ByVal sServerName As Stri
                     End If
                     ndServer = Tv.Nodes(0).Nodes(iServer)
                     For iCard As Integer = 0 To ndServer.Nodes.Count - 1
-                        If ndServer.Nodes(iCard).Text.Replace(" ", "").Replace(vbLf, "").Replace(vbCr, "").ToUpper = sServer Then
+                        If ndServer.Nodes(iCard).Text.Replace(" ", "").Replace(vbLf, "").Replace(vbCr, "").ToUpper = sCardName Then
 
                             ndServer.Nodes(iCard).SelectedImageKey = Card_Online
                             ndServer.Nodes(iCard).ImageKey = Card_Online
-                            CType(ndServer.Nodes(iCard).Tag, CCardInfo).m_nChannelNum = sCard
-                            For iChannel As Integer = 0 To sCard - 1
+                            CType(ndServer.Nodes(iCard).Tag, CCardInfo).m_nChannelNum = nChannelCount
+                            For iChannel As Integer = 0 To nChannelCount - 1
                                 If iChannel < Tv.Nodes(0).Nodes(iServer).Nodes(iCard).Nodes.Count Then
                                     ndServer.Nodes(iCard).Nodes(iChannel).ImageKey = Channel_Online
                                     ndServer.Nodes(iCard).Nodes(iChannel).SelectedImageKey = Channel_Online
@@ -113,25 +113,25 @@ Private Function RefreshServers(ByVal sInfo As String, ByVal sServerName As Stri
                             Next
 
 
-                            If sCard >= 30 AndAlso sCard <> 64 Then
-                                sChannel = ndServer.Nodes(iCard).Nodes.Count - 1
-                                ndServer.Nodes(iCard).Nodes(sChannel).ImageKey = Channel_16
-                                ndServer.Nodes(iCard).Nodes(sChannel - 1).ImageKey = Channel_Zero
-                                ndServer.Nodes(iCard).Nodes(sChannel - 2).ImageKey = Channel_16
-                                ndServer.Nodes(iCard).Nodes(sChannel - 3).ImageKey = Channel_Zero
+                            If nChannelCount >= 30 AndAlso nChannelCount <> 64 Then
+                                nLastChannel = ndServer.Nodes(iCard).Nodes.Count - 1
+                                ndServer.Nodes(iCard).Nodes(nLastChannel).ImageKey = Channel_16
+                                ndServer.Nodes(iCard).Nodes(nLastChannel - 1).ImageKey = Channel_Zero
+                                ndServer.Nodes(iCard).Nodes(nLastChannel - 2).ImageKey = Channel_16
+                                ndServer.Nodes(iCard).Nodes(nLastChannel - 3).ImageKey = Channel_Zero
 
 
-                                ndServer.Nodes(iCard).Nodes(sChannel).SelectedImageKey = Channel_16
-                                ndServer.Nodes(iCard).Nodes(sChannel - 1).SelectedImageKey = Channel_Zero
-                                ndServer.Nodes(iCard).Nodes(sChannel - 2).SelectedImageKey = Channel_16
-                                ndServer.Nodes(iCard).Nodes(sChannel - 3).SelectedImageKey = Channel_Zero
+                                ndServer.Nodes(iCard).Nodes(nLastChannel).SelectedImageKey = Channel_16
+                                ndServer.Nodes(iCard).Nodes(nLastChannel - 1).SelectedImageKey = Channel_Zero
+                                ndServer.Nodes(iCard).Nodes(nLastChannel - 2).SelectedImageKey = Channel_16
+                                ndServer.Nodes(iCard).Nodes(nLastChannel - 3).SelectedImageKey = Channel_Zero
                             Else
 
-                                sChannel = ndServer.Nodes(iCard).Nodes.Count - 1
-                                ndServer.Nodes(iCard).Nodes(sChannel).ImageKey = Channel_16
-                                ndServer.Nodes(iCard).Nodes(sChannel - 1).ImageKey = Channel_Zero
-                                ndServer.Nodes(iCard).Nodes(sChannel).SelectedImageKey = Channel_16
-                                ndServer.Nodes(iCard).Nodes(sChannel - 1).SelectedImageKey = Channel_Zero
+                                nLastChannel = ndServer.Nodes(iCard).Nodes.Count - 1
+                                ndServer.Nodes(iCard).Nodes(nLastChannel).ImageKey = Channel_16
+                                ndServer.Nodes(iCard).Nodes(nLastChannel - 1).ImageKey = Channel_Zero
+                                ndServer.Nodes(iCard).Nodes(nLastChannel).SelectedImageKey = Channel_16
+                                ndServer.Nodes(iCard).Nodes(nLastChannel - 1).SelectedImageKey = Channel_Zero
 
                             End If
 

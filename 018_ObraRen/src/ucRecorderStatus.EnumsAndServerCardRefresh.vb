@@ -211,7 +211,7 @@ Private Function RefreshCards(ByVal sInfo As String, ByVal sServerName As String
         Dim arInfo() As String = Nothing
         Dim nChannelnum As Integer = 0
         Dim nRecordStatus As Integer = 0
-        Dim sRecorder As Boolean = False
+        Dim bRecording As Boolean = False
 
         Dim ndServer As TreeNode = Nothing
         Dim ndCard As TreeNode = Nothing
@@ -259,9 +259,9 @@ Private Function RefreshCards(ByVal sInfo As String, ByVal sServerName As String
             nChannelnum = arInfo(0).Replace(" ", "").ToUpper.Replace("=", "").Replace("DATACHANNEL", "")
             CType(ndCard.Tag, CCardInfo).m_nChannelNum = nChannelnum
             If IsChannelExist(ndCard, nChannelnum) Then
-                sRecorder = Not arInfo(1) = "0"
+                bRecording = Not arInfo(1) = "0"
                 nRecordStatus = arInfo(2)
-                If sRecorder = True Then
+                If bRecording = True Then
                     Select Case nRecordStatus
                         Case 1
                             ndCard.Nodes(nChannelnum - 1).ImageKey = Channel_OnHookBig_Recording
@@ -293,9 +293,9 @@ Private Function RefreshCards(ByVal sInfo As String, ByVal sServerName As String
                 End If
                 ndChannel = New TreeNode(ndServer.Text & ":" & ndCard.Text & "Channel" & nChannelnum.ToString)
                 ndChannel.Tag = GetDefaultChannelTag(0, nChannelnum.ToString, "", enmChannelType.ChannelData)
-                sRecorder = Not arInfo(1) = "0"
+                bRecording = Not arInfo(1) = "0"
                 nRecordStatus = arInfo(2)
-                If sRecorder = True Then
+                If bRecording = True Then
                     Select Case nRecordStatus
                         Case 1
                             ndChannel.ImageKey = Channel_OnHookBig_Recording

@@ -168,12 +168,12 @@ Private Function HasAccess(ByVal sRecordServerName As String, ByVal sCardId As I
     Try
 
         sRecordServerName = UCase(sRecordServerName)
-        Dim cnn As TChannel = Nothing
+        Dim cchnl As TChannel = Nothing
         For iCh As Integer = 0 To m_sql.m_user.m_UserInfo.arChannels.Count - 1
-            cnn = m_sql.m_user.m_UserInfo.arChannels(iCh)
-            If UCase(cnn.m_sServer) = sRecordServerName AndAlso _
-                                    cnn.m_nCardNum = sCardId AndAlso cnn.m_channelnum = sChannelId Then
-                Return cnn.m_bActive
+            cchnl = m_sql.m_user.m_UserInfo.arChannels(iCh)
+            If UCase(cchnl.m_sServer) = sRecordServerName AndAlso _
+                                    cchnl.m_nCardNum = sCardId AndAlso cchnl.m_channelnum = sChannelId Then
+                Return cchnl.m_bActive
 
             End If
         Next

@@ -188,12 +188,12 @@ End Function
 
 Private Function IsChannelExist(ByRef cardnode As TreeNode, ByVal nChannelNum As Integer)
     Try
-        Dim sInfo As New CChannelInfo(0, "0", "")
-        Dim sType As String = TypeName(sInfo)
+        Dim ChannelInfo As New CChannelInfo(0, "0", "")
+        Dim sType As String = TypeName(ChannelInfo)
         For j As Integer = 0 To cardnode.Nodes.Count - 2
             If TypeName(cardnode.Nodes(j).Tag) = sType Then
-                sInfo = cardnode.Nodes(j).Tag
-                If sInfo.m_sChannelNum = nChannelNum Then Return True
+                ChannelInfo = cardnode.Nodes(j).Tag
+                If ChannelInfo.m_sChannelNum = nChannelNum Then Return True
             End If
         Next
     Catch ex As Exception

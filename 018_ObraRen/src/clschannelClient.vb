@@ -509,8 +509,7 @@ Public Class clsChannelClient
         Select Case m_DCType
             Case 1
             Case 2
-                Dim n As CDC2 = Nothing
-                n = New CDC2
+                Dim n As CDC2 = New CDC2
 
 
                 n.nChannelsCount = m_nch
@@ -575,8 +574,7 @@ Public Class clsChannelClient
                 End While
 
             Case 3
-                Dim n As CDC3 = Nothing
-                n = New CDC3
+                Dim n As CDC3 = New CDC3
 
 
                 n.nChannelsCount = m_nch

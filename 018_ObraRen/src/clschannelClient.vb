@@ -504,21 +504,21 @@ Public Class clsChannelClient
         dash.DashStyle = Drawing2D.DashStyle.Dash
         Dim res As TCompileResult
 
-        Dim n2 As Int32
+        Dim nRet As Int32
 
         Select Case m_DCType
             Case 1
             Case 2
-                Dim n As CDC2 = New CDC2
+                Dim cdc2 As CDC2 = New CDC2
 
 
-                n.nChannelsCount = m_nch
+                cdc2.nChannelsCount = m_nch
 
 
                 res = TCompileResult.CR_OK
 
 
-                n.initalize()
+                cdc2.initalize()
                 While True
                     Try
                         bNext = m_iomutex.WaitOne
@@ -544,21 +544,21 @@ Public Class clsChannelClient
                         Array.Clear(Me.m_arS, 0, Me.m_arS.Length)
                         ' m_nch is public and may change while this runs, so the decoder is
                         ' rebuilt to match.
-                        If n.nChannelsCount <> m_nch Then
-                            n.nChannelsCount = m_nch
-                            n.initalize()
+                        If cdc2.nChannelsCount <> m_nch Then
+                            cdc2.nChannelsCount = m_nch
+                            cdc2.initalize()
                         End If
 
                         If m_nch < 28 Then
                             ' The decoder gets the whole 1025-byte m_ar each round, bytes from
                             ' earlier reads included. Its result is the start offset for drawing.
-                            n2 = n.CompileData255(m_ar, m_ar.Length, res, m_arS)
+                            nRet = cdc2.CompileData255(m_ar, m_ar.Length, res, m_arS)
 
                         Else
-                            n2 = n.CompileData255(m_ar, m_ar.Length, res, m_arS)
+                            nRet = cdc2.CompileData255(m_ar, m_ar.Length, res, m_arS)
                         End If
                         If m_bShowDC Then ShowDC()
-                        If m_bShow Then ShowAlawSignal(n2)
+                        If m_bShow Then ShowAlawSignal(nRet)
 
                     Catch ex As Exception
                         m_iomutex.ReleaseMutex()
@@ -574,16 +574,16 @@ Public Class clsChannelClient
                 End While
 
             Case 3
-                Dim n As CDC3 = New CDC3
+                Dim cdc3 As CDC3 = New CDC3
 
 
-                n.nChannelsCount = m_nch
+                cdc3.nChannelsCount = m_nch
 
 
                 res = TCompileResult.CR_OK
 
 
-                n.InitializeEngine()
+                cdc3.InitializeEngine()
                 While True
                     Try
                         bNext = m_iomutex.WaitOne
@@ -604,14 +604,14 @@ Public Class clsChannelClient
                         End If
 
                         Array.Clear(Me.m_arS, 0, Me.m_arS.Length)
-                        If n.nChannelsCount <> m_nch Then
-                            n.nChannelsCount = m_nch
-                            n.InitializeEngine()
+                        If cdc3.nChannelsCount <> m_nch Then
+                            cdc3.nChannelsCount = m_nch
+                            cdc3.InitializeEngine()
                         End If
 
-                        n2 = n.CompileData(m_ar, m_ar.Length, res, m_arS)
+                        nRet = cdc3.CompileData(m_ar, m_ar.Length, res, m_arS)
                         If m_bShowDC Then ShowDC()
-                        If m_bShow Then ShowAlawSignal(n2)
+                        If m_bShow Then ShowAlawSignal(nRet)
 
                     Catch ex As Exception
                         m_iomutex.ReleaseMutex()

@@ -82,10 +82,9 @@ Public Class CChannelInfo
 
 
     'offline only
-    Public Sub New(ByVal cardid As Integer, ByVal chnum As String, ByVal comment As String)
+    Public Sub New(ByVal channelid As Integer, ByVal chnum As String, ByVal comment As String)
         m_Valid = False
-        ' The channel id field receives the card id argument.
-        m_iChannelId = (cardid)
+        m_iChannelId = (channelid)
         ' m_sChannelNum is an Integer, so chnum is converted on assignment: "12" gives 12, and
         ' non-numeric text throws.
         m_sChannelNum = (chnum)

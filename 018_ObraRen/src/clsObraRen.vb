@@ -17,8 +17,8 @@ Public Class clsObraRen
             tForm.UcRecorderStatus1.UserId = iUserId
             ' The archive server name is the Data Source of the connection string. A malformed
             ' string throws here, and no form is shown.
-            Dim t As New SqlConnectionStringBuilder(sConnectionString)
-            tForm.UcRecorderStatus1.ArchiveServerName = t.DataSource
+            Dim bld As New SqlConnectionStringBuilder(sConnectionString)
+            tForm.UcRecorderStatus1.ArchiveServerName = bld.DataSource
             tForm.ShowDialog()
         Catch ex As Exception
 
@@ -46,8 +46,8 @@ Public Class clsObraRen
             Me.StatusForm.UcRecorderStatus1.Connectionstring = sConnectionString
             NorvivexSecurityManager.clsSQLConnection.sConnectionString = sConnectionString
             Me.StatusForm.UcRecorderStatus1.UserId = iUserId
-            Dim t As New SqlConnectionStringBuilder(sConnectionString)
-            Me.StatusForm.UcRecorderStatus1.ArchiveServerName = t.DataSource
+            Dim bld As New SqlConnectionStringBuilder(sConnectionString)
+            Me.StatusForm.UcRecorderStatus1.ArchiveServerName = bld.DataSource
             Me.StatusForm.Show()
         Catch ex As Exception
 

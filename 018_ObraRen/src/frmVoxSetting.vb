@@ -66,9 +66,8 @@ Public Class frmVoxSetting
 
     Private Sub btnOk_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOk.Click
         Try
-            Dim s1 As String = m_parent.Client.SetVoxSensitivity(m_sRecorder, m_sCard, m_sChannel, nudVariance.Value.ToString, nudAverage.Value.ToString)
-            Dim s2 As String = m_parent.Client.SetSlienceTimeOut(m_sRecorder, m_sCard, m_sChannel, CStr(nudSlienceTimeOut.Value))
-            lblReply.Text = s2
+            m_parent.Client.SetVoxSensitivity(m_sRecorder, m_sCard, m_sChannel, nudVariance.Value.ToString, nudAverage.Value.ToString)
+            lblReply.Text = m_parent.Client.SetSlienceTimeOut(m_sRecorder, m_sCard, m_sChannel, CStr(nudSlienceTimeOut.Value))
         Catch ex As Exception
             lblReply.Text = ex.Message
         End Try

@@ -438,17 +438,17 @@ Partial Public Class ucRecorderStatus
     ''' </summary>
     Private Function UpdateChannelState(ByVal tp As ObneTorClient.EventType, ByVal sServER As String, ByVal sCardNum As String, ByVal sChannelNum As String, ByVal bDis As Boolean) As Boolean
         Try
-            Dim ch2 As TreeNode = GetChannelNode(sServER, sCardNum, sChannelNum)
+            Dim ndChannel As TreeNode = GetChannelNode(sServER, sCardNum, sChannelNum)
             Dim ci As CChannelInfo = Nothing
             Dim s As String = ""
-            If Not ch2 Is Nothing Then
-                ci = ch2.Tag
+            If Not ndChannel Is Nothing Then
+                ci = ndChannel.Tag
                 Select Case tp
                     Case ObneTorClient.EventType.Recording_OnhookHurry
                         ' Recording turns the label red, and ChannelCheckMonitoring restores the
                         ' normal text colour.
                         ci.m_bSaveState = True
-                        ch2.ForeColor = Color.Red
+                        ndChannel.ForeColor = Color.Red
                         Select Case ci.m_type
                             Case enmChannelType.ChannelData
                                 Select Case ci.m_Hookstate
@@ -470,7 +470,7 @@ Partial Public Class ucRecorderStatus
                         End Select
                     Case ObneTorClient.EventType.ChannelCheckMonitoring
                         ci.m_bSaveState = False
-                        ch2.ForeColor = SystemColors.ControlText
+                        ndChannel.ForeColor = SystemColors.ControlText
                         Select Case ci.m_type
                             Case enmChannelType.ChannelData
                                 Select Case ci.m_Hookstate
@@ -514,8 +514,8 @@ Partial Public Class ucRecorderStatus
                             s = Channel_OffHookBig
                         End If
                 End Select
-                ch2.SelectedImageKey = s
-                ch2.ImageKey = s
+                ndChannel.SelectedImageKey = s
+                ndChannel.ImageKey = s
             End If
         Catch ex As Exception
         End Try

@@ -137,13 +137,13 @@ Partial Public Class ucRecorderStatus
                 Dim data As String
                 data = UcObneTorClient1.CardInfo(GetNodeServerName(node), GetNodeCardNumber(node))
 
-                Dim start() As String = data.Split(Chr(13))
+                Dim arLines() As String = data.Split(Chr(13))
                 ' The line-25 card type is read only when the card is not valid and the reply is
                 ' long enough. Otherwise CardViewHDLC keeps the visibility ChangeCardMenus(True)
                 ' gave it.
-                If start.Length > (6 + 15 + 3) Then  'MFT9
+                If arLines.Length > (6 + 15 + 3) Then  'MFT9
                     Dim Temp() As String
-                    Temp = start(25).Split(Chr(58))
+                    Temp = arLines(25).Split(Chr(58))
                     Dim iType As Integer = CInt(Temp(1))
                     ' A card type above 100 offers the HDLC view. CardViewHDLC_Click reads the
                     ' same line-25 value.
@@ -196,12 +196,12 @@ Partial Public Class ucRecorderStatus
                 If ChannelInfo.m_sPort Is Nothing Then  'All Ports
                     Dim data, PlayCh, SaveCh As String
                     data = UcObneTorClient1.CardInfo(GetNodeServerName(node), GetNodeCardNumber(node))
-                    Dim start() As String = data.Split(Chr(13))
+                    Dim arLines() As String = data.Split(Chr(13))
                     Dim tmp() As String = Nothing
                     Dim tmp1() As String = Nothing
-                    PlayCh = start(19).Split(Chr(58))(1)
+                    PlayCh = arLines(19).Split(Chr(58))(1)
                     tmp = PlayCh.Split(New Char() {Chr(32)}, StringSplitOptions.RemoveEmptyEntries)
-                    SaveCh = start(20).Split(Chr(58))(1)
+                    SaveCh = arLines(20).Split(Chr(58))(1)
                     tmp1 = SaveCh.Split(New Char() {Chr(32)}, StringSplitOptions.RemoveEmptyEntries)
                     Select Case ChannelInfo.m_type
                         Case enmChannelType.ChannelSaveData

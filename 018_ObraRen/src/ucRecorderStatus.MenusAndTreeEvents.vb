@@ -197,21 +197,21 @@ Partial Public Class ucRecorderStatus
                     Dim data, PlayCh, SaveCh As String
                     data = UcObneTorClient1.CardInfo(GetNodeServerName(node), GetNodeCardNumber(node))
                     Dim arLines() As String = data.Split(Chr(13))
-                    Dim tmp() As String = Nothing
-                    Dim tmp1() As String = Nothing
+                    Dim arPlayPorts() As String = Nothing
+                    Dim arSavePorts() As String = Nothing
                     PlayCh = arLines(19).Split(Chr(58))(1)
-                    tmp = PlayCh.Split(New Char() {Chr(32)}, StringSplitOptions.RemoveEmptyEntries)
+                    arPlayPorts = PlayCh.Split(New Char() {Chr(32)}, StringSplitOptions.RemoveEmptyEntries)
                     SaveCh = arLines(20).Split(Chr(58))(1)
-                    tmp1 = SaveCh.Split(New Char() {Chr(32)}, StringSplitOptions.RemoveEmptyEntries)
+                    arSavePorts = SaveCh.Split(New Char() {Chr(32)}, StringSplitOptions.RemoveEmptyEntries)
                     Select Case ChannelInfo.m_type
                         Case enmChannelType.ChannelSaveData
-                            ChannelInfo.m_sPort = CInt(tmp1(0))
+                            ChannelInfo.m_sPort = CInt(arSavePorts(0))
                         Case enmChannelType.ChannelPlayData
-                            ChannelInfo.m_sPort = CInt(tmp(0))
+                            ChannelInfo.m_sPort = CInt(arPlayPorts(0))
                         Case enmChannelType.ChannelSaveDataEx
-                            ChannelInfo.m_sPort = CInt(tmp1(1))
+                            ChannelInfo.m_sPort = CInt(arSavePorts(1))
                         Case enmChannelType.ChannelPlayDataEx
-                            ChannelInfo.m_sPort = CInt(tmp(1))
+                            ChannelInfo.m_sPort = CInt(arPlayPorts(1))
                     End Select
                 End If 'ChannelInfo.m_sPort Is Nothing
                 ' Both save commands stay visible if the OnlineInfo query below fails.

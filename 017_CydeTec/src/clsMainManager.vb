@@ -493,8 +493,8 @@ L0:
     End Function
     Private Sub SetLocalSyatemTime(ByVal Str As String)
         On Error GoTo L0
-        Dim l As Integer
-        Dim mi As Integer
+        Dim iMinute As Integer
+        Dim iHour As Integer
         If Str.Length < 10 Then GoTo L0
         ' Fields are read at fixed 1-based positions: month at 2, day at 4, hour at 6, minute at
         ' 8. The year always comes from the local clock.
@@ -504,16 +504,16 @@ L0:
         If H > 0 Then
             H = H
         End If
-        mi = H
+        iHour = H
         Dim minutes As Integer = Val(Mid(Str, 8, 2))
         If minutes > 0 Then
             minutes = minutes
         End If
 
-        l = minutes
+        iMinute = minutes
         Dim sec As Integer = Val(Mid(10, 2))
         ' An invalid month, day, hour or minute throws here and ends in the log entry at L0.
-        Dim theTime As New DateTime(Now.Year, MO, DaY, mi, l, sec)
+        Dim theTime As New DateTime(Now.Year, MO, DaY, iHour, iMinute, sec)
         ' SetSystemTime takes UTC, so the parsed local time is converted first.
         theTime = theTime.ToUniversalTime()
         Dim ts As TimeSpan = DateTime.UtcNow - theTime
@@ -645,23 +645,23 @@ L0:
         Try
             Dim F As frmIconwindow = Nothing
             Dim i As Integer
-            Dim iId As Integer = -1
-            Dim iCId As Integer = -1
+            Dim iContactId As Integer = -1
+            Dim iWindowId As Integer = -1
             Try
-                iCId = Integer.Parse(mr.strlm)
-                iId = CType(mr.Obj, Integer)
+                iWindowId = Integer.Parse(mr.strlm)
+                iContactId = CType(mr.Obj, Integer)
 
             Catch ex As Exception
                 m_LogMgr.Addlog(ex.Message, enmLogState.Mediume)
             End Try
             For i = 0 To Me.Count - 1
                 F = Me.Item(i)
-                If F.ID = iCId Then
+                If F.ID = iWindowId Then
                     F.lblName.Text = mr.strlp
                     F.lblCompany.Text = mr.strlr
-                    F.iPhoneBookID = iId
+                    F.iPhoneBookID = iContactId
 
-                ElseIf F.iPhoneBookID = iId Then
+                ElseIf F.iPhoneBookID = iContactId Then
                     F.lblName.Text = mr.strlp
                     F.lblCompany.Text = mr.strlr
                 End If
@@ -706,14 +706,14 @@ L0:
     End Sub
     Private Sub OffHook(ByVal msg As clsRecMessage, ByVal SaveStateChange As Boolean, Optional ByVal sch As Boolean = False)
         On Error GoTo L0
-        Dim tmp As frmIconwindow = FindIconWindow(msg.Server, msg.strlm, msg.strlp)
+        Dim iwindow As frmIconwindow = FindIconWindow(msg.Server, msg.strlm, msg.strlp)
         If Not sch Then
-            If Not tmp Is Nothing Then
-                tmp.picOffHook.Visible = True
+            If Not iwindow Is Nothing Then
+                iwindow.picOffHook.Visible = True
                 If SaveStateChange Then
-                    tmp.picSave.Visible = True
+                    iwindow.picSave.Visible = True
                 End If
-                m_LogMgr.Addlog("Iconwindow with this info was find :" & tmp.m_sChannelName, enmLogState.high)
+                m_LogMgr.Addlog("Iconwindow with this info was find :" & iwindow.m_sChannelName, enmLogState.high)
             Else
                 ' With no live window, a "ManualSave" reason opens a Scheduling window and
                 ' anything else opens a Call window. sch = True always opens Scheduling.
@@ -726,8 +726,8 @@ L0:
             End If
             Exit Sub
         Else
-            If Not tmp Is Nothing Then
-                m_LogMgr.Addlog("Iconwindow with this info was find :" & tmp.m_sChannelName, enmLogState.high)
+            If Not iwindow Is Nothing Then
+                m_LogMgr.Addlog("Iconwindow with this info was find :" & iwindow.m_sChannelName, enmLogState.high)
             Else
                 Call AddNewIconWindow(msg, enmIconType.Scheduling, SaveStateChange)
                 m_LogMgr.Addlog("Iconwindow with this info was Created :" & msg.strlm & " " & msg.strlp, enmLogState.high)
@@ -779,24 +779,24 @@ L0:
     Private Sub OnHook(ByVal msg As clsRecMessage, ByVal SaveStateChange As Boolean, Optional ByVal bPoll As Boolean = False)
         Try
             ' Windows already retired must be found too, so this uses FindExistingIconWindow.
-            Dim tmp As frmIconwindow = FindExistingIconWindow(msg.Server, msg.strlm, msg.strlp)
+            Dim iwindow As frmIconwindow = FindExistingIconWindow(msg.Server, msg.strlm, msg.strlp)
 
-            If Not tmp Is Nothing Then
-                tmp.picOffHook.Visible = False
+            If Not iwindow Is Nothing Then
+                iwindow.picOffHook.Visible = False
                 ' Clearing the flag retires the window, and later events on the channel no longer
                 ' match it.
-                tmp.m_bEnableTimer = False
+                iwindow.m_bEnableTimer = False
 
                 ' bPoll is set only for StopSaveReceived. The window then shows the poll icon in
                 ' place of the save icon.
                 If bPoll Then
-                    tmp.PicPoll.Visible = True
-                    tmp.picSave.Visible = False
+                    iwindow.PicPoll.Visible = True
+                    iwindow.picSave.Visible = False
                 Else
                     If SaveStateChange Then
-                        tmp.picSave.Visible = False
+                        iwindow.picSave.Visible = False
                     Else
-                        tmp.picOffHook.Visible = False
+                        iwindow.picOffHook.Visible = False
                     End If
                 End If
 
@@ -849,10 +849,10 @@ L0:
     Private Sub GetHookState(ByVal msg As clsRecMessage)
         Try
 
-            Dim tmp As frmIconwindow = FindIconWindow(msg.Server, msg.strlm, msg.strlp)
+            Dim iwindow As frmIconwindow = FindIconWindow(msg.Server, msg.strlm, msg.strlp)
             Dim oEventMgr As clsEventManager = New clsEventManager
 
-            If Not tmp Is Nothing Then
+            If Not iwindow Is Nothing Then
 
                 If msg.strlr.Contains("UnKnown") Then
 
@@ -869,10 +869,10 @@ L0:
     Private Sub GetSaveState(ByVal msg As clsRecMessage)
         Try
 
-            Dim tmp As frmIconwindow = FindIconWindow(msg.Server, msg.strlm, msg.strlp)
+            Dim iwindow As frmIconwindow = FindIconWindow(msg.Server, msg.strlm, msg.strlp)
             Dim oEventMgr As clsEventManager = New clsEventManager
 
-            If Not tmp Is Nothing Then
+            If Not iwindow Is Nothing Then
 
                 If msg.strlr.Contains("UnKnown") Then
 
@@ -893,14 +893,14 @@ L0:
     End Sub
     Private Sub Ring(ByVal msg As clsRecMessage, ByVal SaveState As Boolean)
         Try
-            Dim tmp As frmIconwindow = FindIconWindow(msg.Server, msg.strlm, msg.strlp)
-            If Not tmp Is Nothing Then
+            Dim iwindow As frmIconwindow = FindIconWindow(msg.Server, msg.strlm, msg.strlp)
+            If Not iwindow Is Nothing Then
                 ' The ring label changes only for a numeric strlr.
                 If IsNumeric(msg.strlr) Then
-                    tmp.lblRing.Text = msg.strlr
+                    iwindow.lblRing.Text = msg.strlr
                 End If
                 If SaveState Then
-                    tmp.picSave.Visible = True
+                    iwindow.picSave.Visible = True
                 End If
             Else
                 AddNewIconWindow(msg, enmIconType.Ring, SaveState)

@@ -523,12 +523,12 @@ L0:
             Exit Sub
         End If
         Dim st As mdlSetSystemTime.SYSTEMTIME = New mdlSetSystemTime.SYSTEMTIME()
-        st.wYear = CType(Year(Now), Integer)
-        st.wMonth = CType(theTime.Month, Integer)
-        st.wDay = CType(theTime.Day, Integer)
-        st.wHour = CType(theTime.Hour, Integer)
-        st.wMinute = CType(theTime.Minute, Integer)
-        st.wSecond = CType(theTime.Second, Integer)
+        st.wYear = Year(Now)
+        st.wMonth = theTime.Month
+        st.wDay = theTime.Day
+        st.wHour = theTime.Hour
+        st.wMinute = theTime.Minute
+        st.wSecond = theTime.Second
         st.wMilliseconds = 0
         ' A zero return means SetSystemTime failed, and it is logged like a parse error.
         If mdlSetSystemTime.SetSystemTime(st) = 0 Then

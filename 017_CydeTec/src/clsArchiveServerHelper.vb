@@ -172,11 +172,11 @@ Public Class clsArchiveServerHelper
             m_command.Parameters.Clear()
             m_command.Parameters.AddWithValue("@sCallID", If(sCallID, ""))
             m_command.Connection = m_con
-            Dim knop As Object = m_command.ExecuteScalar()
-            If IsDBNull(knop) Then
+            Dim oPath As Object = m_command.ExecuteScalar()
+            If IsDBNull(oPath) Then
                 Return ""
             Else
-                Return knop.ToString
+                Return oPath.ToString
             End If
         Catch ex As Exception
             g_main.p_LogMgr.Addlog(ex.Message, enmLogState.Mediume)
@@ -203,22 +203,22 @@ Public Class clsArchiveServerHelper
 
             If dr.HasRows Then
                 dr.Read()
-                Dim sStart As String = CStr(dr("chCCTime"))
-                Dim sStop As String = CStr(dr("chTVSTime"))
+                Dim sCCTime As String = CStr(dr("chCCTime"))
+                Dim sTVSTime As String = CStr(dr("chTVSTime"))
                 dr.Close()
 
-                Dim fn() As String = sStart.Split(":"c)
-                Dim tms() As String = sStop.Split(":"c)
-                Dim tms_hour As Integer = Integer.Parse(tms(0))
-                Dim tms_min As Integer = Integer.Parse(tms(1))
-                Dim tms_second As Integer = Integer.Parse(tms(2))
+                Dim arrCCTime() As String = sCCTime.Split(":"c)
+                Dim arrTVSTime() As String = sTVSTime.Split(":"c)
+                Dim tvs_hour As Integer = Integer.Parse(arrTVSTime(0))
+                Dim tvs_min As Integer = Integer.Parse(arrTVSTime(1))
+                Dim tvs_second As Integer = Integer.Parse(arrTVSTime(2))
 
-                Dim fn_hour As Integer = Integer.Parse(fn(0))
-                Dim fn_min As Integer = Integer.Parse(fn(1))
-                Dim fn_second As Integer = Integer.Parse(fn(2))
-                Dim dt1 As New DateTime(Now.Year, Now.Month, Now.Day, tms_hour, tms_min, tms_second)
-                Dim dt2 As New DateTime(Now.Year, Now.Month, Now.Day, fn_hour, fn_min, fn_second)
-                Dim ts As TimeSpan = dt2 - dt1
+                Dim cc_hour As Integer = Integer.Parse(arrCCTime(0))
+                Dim cc_min As Integer = Integer.Parse(arrCCTime(1))
+                Dim cc_second As Integer = Integer.Parse(arrCCTime(2))
+                Dim dtTVS As New DateTime(Now.Year, Now.Month, Now.Day, tvs_hour, tvs_min, tvs_second)
+                Dim dtCC As New DateTime(Now.Year, Now.Month, Now.Day, cc_hour, cc_min, cc_second)
+                Dim ts As TimeSpan = dtCC - dtTVS
 
                 Return CInt(Math.Abs(ts.TotalSeconds))
             End If
@@ -270,11 +270,11 @@ Public Class clsArchiveServerHelper
             m_command.Parameters.AddWithValue("@sRecordServerName", If(sRecordServerName, ""))
             m_con = m_sql.SimpleConnectToDB(m_con, "NorvivexCo")
             m_command.Connection = m_con
-            Dim knop As Object = m_command.ExecuteScalar()
-            If knop Is Nothing OrElse IsDBNull(knop) Then
+            Dim oServerId As Object = m_command.ExecuteScalar()
+            If oServerId Is Nothing OrElse IsDBNull(oServerId) Then
                 Return -1
             Else
-                Return knop
+                Return oServerId
             End If
         Catch ex As Exception
             Return -1
@@ -293,11 +293,11 @@ Public Class clsArchiveServerHelper
             m_command.Parameters.AddWithValue("@sCardNum", If(sCardNum, ""))
             m_con = m_sql.SimpleConnectToDB(m_con, "NorvivexCo")
             m_command.Connection = m_con
-            Dim knop As Object = m_command.ExecuteScalar()
-            If knop Is Nothing OrElse IsDBNull(knop) Then
+            Dim oCardId As Object = m_command.ExecuteScalar()
+            If oCardId Is Nothing OrElse IsDBNull(oCardId) Then
                 Return -1
             Else
-                Return knop
+                Return oCardId
             End If
         Catch ex As Exception
             Return -1
@@ -312,11 +312,11 @@ Public Class clsArchiveServerHelper
             cn = m_sql.SimpleConnectToDB(cn, "NorvivexCo")
             cmd.Connection = cn
 
-            Dim knop As Object = cmd.ExecuteScalar()
-            If IsDBNull(knop) Then
+            Dim oConnectionString As Object = cmd.ExecuteScalar()
+            If IsDBNull(oConnectionString) Then
                 Return ""
             Else
-                Return CStr(knop)
+                Return CStr(oConnectionString)
             End If
         Catch ex As Exception
             g_main.p_LogMgr.Addlog(ex.Message & " in Get loginserver general setting", enmLogState.Mediume)
@@ -389,11 +389,11 @@ Public Class clsArchiveServerHelper
             m_command.Parameters.Clear()
             m_command.Parameters.AddWithValue("@sCallID", If(sCallID, ""))
             m_command.Connection = m_con
-            Dim knop As Object = m_command.ExecuteScalar()
-            If IsDBNull(knop) Then
+            Dim oIsProcessed As Object = m_command.ExecuteScalar()
+            If IsDBNull(oIsProcessed) Then
                 Return -1
             Else
-                Return CInt(knop)
+                Return CInt(oIsProcessed)
             End If
         Catch ex As Exception
         Finally
@@ -418,11 +418,11 @@ Public Class clsArchiveServerHelper
             m_command.Parameters.Clear()
             m_command.Parameters.AddWithValue("@sCallID", If(sCallID, ""))
             m_command.Connection = m_con
-            Dim knop As Object = m_command.ExecuteScalar()
-            If IsDBNull(knop) Then
+            Dim oRefrence As Object = m_command.ExecuteScalar()
+            If IsDBNull(oRefrence) Then
                 Return ""
             Else
-                Return knop.ToString
+                Return oRefrence.ToString
             End If
         Catch ex As Exception
         Finally
@@ -444,8 +444,8 @@ Public Class clsArchiveServerHelper
             m_con = m_sql.SimpleConnectToDB(m_con, "NorvivexCo")
             cmd.Connection = m_con
 
-            Dim knop As Object = cmd.ExecuteScalar()
-            If knop Is Nothing OrElse IsDBNull(knop) Then
+            Dim oEnableAutoAdjust As Object = cmd.ExecuteScalar()
+            If oEnableAutoAdjust Is Nothing OrElse IsDBNull(oEnableAutoAdjust) Then
                 Result = True
             Else
                 Result = False

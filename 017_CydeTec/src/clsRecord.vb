@@ -228,25 +228,25 @@ Public Class clsRecord
             If ar.Length <= e.RowIndex OrElse ar(e.RowIndex) Is Nothing Then
                 Return sHW
             End If
-            Dim s1 As String = IIf(IsDBNull(ar(e.RowIndex).Item("HWCAll")), "", ar(e.RowIndex).Item("HWCAll"))
-            Dim s2 As String = IIf(IsDBNull(ar(e.RowIndex).Item("SWCAll")), "", ar(e.RowIndex).Item("SWCAll"))
-            Dim s7 As String = IIf(IsDBNull(ar(e.RowIndex).Item("PBXCAll")), "", ar(e.RowIndex).Item("PBXCAll"))
+            Dim sHWCall As String = IIf(IsDBNull(ar(e.RowIndex).Item("HWCAll")), "", ar(e.RowIndex).Item("HWCAll"))
+            Dim sSWCall As String = IIf(IsDBNull(ar(e.RowIndex).Item("SWCAll")), "", ar(e.RowIndex).Item("SWCAll"))
+            Dim sPBXCall As String = IIf(IsDBNull(ar(e.RowIndex).Item("PBXCAll")), "", ar(e.RowIndex).Item("PBXCAll"))
             Dim sPalsnum As String = IIf(IsDBNull(ar(e.RowIndex).Item("PalsNumber")), "", ar(e.RowIndex).Item("PalsNumber"))
 
-            If s1.Length = 0 And s2.Length = 0 And s7.Length = 0 And sPalsnum.Length = 0 Then
+            If sHWCall.Length = 0 And sSWCall.Length = 0 And sPBXCall.Length = 0 And sPalsnum.Length = 0 Then
                 Return sHW
             End If
-            If s1.Length > 0 Then
-                sHW = sHW & s1
+            If sHWCall.Length > 0 Then
+                sHW = sHW & sHWCall
             End If
             ' Under Option Compare Text these equality tests ignore case.
-            If s2.Length > 0 AndAlso s1 <> s2 Then
+            If sSWCall.Length > 0 AndAlso sHWCall <> sSWCall Then
                 If sHW.Length > 0 Then sHW = sHW & " or "
-                sHW = sHW & s2
+                sHW = sHW & sSWCall
             End If
-            If s7.Length > 0 AndAlso s7 <> s1 AndAlso s7 <> s2 Then
+            If sPBXCall.Length > 0 AndAlso sPBXCall <> sHWCall AndAlso sPBXCall <> sSWCall Then
                 If sHW.Length > 0 Then sHW = sHW & " or "
-                sHW = sHW & s7
+                sHW = sHW & sPBXCall
             End If
 
             ' With only a pulse count the result starts with " pulse: ".
@@ -293,42 +293,42 @@ Public Class clsRecord
             If ar.Length <= e.RowIndex OrElse ar(e.RowIndex) Is Nothing Then
                 Return sHW
             End If
-            Dim s1 As String = IIf(IsDBNull(ar(e.RowIndex).Item("CID")), "", ar(e.RowIndex).Item("CID"))
-            Dim s2 As String = IIf(IsDBNull(ar(e.RowIndex).Item("SWCid")), "", ar(e.RowIndex).Item("SWCid"))
-            Dim s7 As String = IIf(IsDBNull(ar(e.RowIndex).Item("PRICallerId")), "", ar(e.RowIndex).Item("PRICallerId"))
+            Dim sCid As String = IIf(IsDBNull(ar(e.RowIndex).Item("CID")), "", ar(e.RowIndex).Item("CID"))
+            Dim sSWCid As String = IIf(IsDBNull(ar(e.RowIndex).Item("SWCid")), "", ar(e.RowIndex).Item("SWCid"))
+            Dim sPRICallerId As String = IIf(IsDBNull(ar(e.RowIndex).Item("PRICallerId")), "", ar(e.RowIndex).Item("PRICallerId"))
             ' This emptiness test uses the raw values, before cleaning.
-            If s1.Length = 0 And s7.Length = 0 And s2.Length = 0 Then
+            If sCid.Length = 0 And sPRICallerId.Length = 0 And sSWCid.Length = 0 Then
                 Return sHW
             End If
-            If s1.Length > 0 Then
-                s1 = CheckFSK(s1)
+            If sCid.Length > 0 Then
+                sCid = CheckFSK(sCid)
                 If g_main.Setting.bRemoveRepeatedPhune Then
-                    s1 = ChecRepPhone(s1, e.RowIndex, ar, tb)
+                    sCid = ChecRepPhone(sCid, e.RowIndex, ar, tb)
                 End If
-                sHW = sHW & s1
+                sHW = sHW & sCid
             End If
 
 
-            If s7.Length > 0 Then
-                s7 = CheckFSK(s7)
+            If sPRICallerId.Length > 0 Then
+                sPRICallerId = CheckFSK(sPRICallerId)
                 If g_main.Setting.bRemoveRepeatedPhune Then
-                    s7 = ChecRepPhone(s7, e.RowIndex, ar, tb)
+                    sPRICallerId = ChecRepPhone(sPRICallerId, e.RowIndex, ar, tb)
                 End If
-                If s7 <> s1 Then
+                If sPRICallerId <> sCid Then
                     If sHW.Length > 0 Then sHW = sHW & " or "
-                    sHW = sHW & s7
+                    sHW = sHW & sPRICallerId
                 End If
             End If
 
-            If s2.Length > 0 Then
-                s2 = CheckFSK(s2)
+            If sSWCid.Length > 0 Then
+                sSWCid = CheckFSK(sSWCid)
                 If g_main.Setting.bRemoveRepeatedPhune Then
-                    s2 = ChecRepPhone(s2, e.RowIndex, ar, tb)
+                    sSWCid = ChecRepPhone(sSWCid, e.RowIndex, ar, tb)
                 End If
-                If s2 <> s7 And s2 <> s1 Then
+                If sSWCid <> sPRICallerId And sSWCid <> sCid Then
                     If sHW.Length > 0 Then sHW = sHW & " or "
 
-                    sHW = sHW & s2
+                    sHW = sHW & sSWCid
                 End If
             End If
             Return sHW
@@ -344,17 +344,17 @@ Public Class clsRecord
         Try
             ' There is no bounds check here, so an index outside ar throws inside the Try and
             ' gives an empty string.
-            Dim s1 As String = IIf(IsDBNull(ar(e.RowIndex).Item("Subscribers")), "", ar(e.RowIndex).Item("Subscribers"))
+            Dim sSubscriber As String = IIf(IsDBNull(ar(e.RowIndex).Item("Subscribers")), "", ar(e.RowIndex).Item("Subscribers"))
             Dim sPRISubscriber As String = IIf(IsDBNull(ar(e.RowIndex).Item("PRISubscriber")), "", ar(e.RowIndex).Item("PRISubscriber"))
 
-            If s1.Length = 0 And sPRISubscriber.Length = 0 Then
+            If sSubscriber.Length = 0 And sPRISubscriber.Length = 0 Then
                 Return sOut
             End If
-            If s1.Length > 0 Then
-                sOut = sOut & s1
+            If sSubscriber.Length > 0 Then
+                sOut = sOut & sSubscriber
             End If
             'PRISubscriber
-            If s1 <> sPRISubscriber AndAlso sPRISubscriber.Length > 0 Then
+            If sSubscriber <> sPRISubscriber AndAlso sPRISubscriber.Length > 0 Then
                 If sOut.Length > 0 Then sOut = sOut & " or "
                 sOut = sOut & sPRISubscriber
             End If

@@ -173,19 +173,19 @@ Public Class frmMapper
     Private Function ShiftTime(Optional ByVal bAdd As Boolean = True) As String
         Try
             Dim time As String
-            Dim strsh As String
+            Dim strhh As String
             Dim strmin As String
             Dim strss As String
-            Dim ss As Integer
+            Dim hh As Integer
             Dim mm As Integer
-            Dim ii As Integer = ss
-            strsh = m_TCallCenterMassages.m_sStartTime.Substring(0, 2)
+            Dim ss As Integer = hh
+            strhh = m_TCallCenterMassages.m_sStartTime.Substring(0, 2)
             strmin = m_TCallCenterMassages.m_sStartTime.Substring(2, 2)
             strss = m_TCallCenterMassages.m_sStartTime.Substring(4, 2)
-            ss = Integer.Parse(strsh)
+            hh = Integer.Parse(strhh)
             mm = Integer.Parse(strmin)
-            ii = Integer.Parse(strss)
-            Dim objTime As New Date(Now.Year, Now.Month, Now.Day, ss, mm, ii)
+            ss = Integer.Parse(strss)
+            Dim objTime As New Date(Now.Year, Now.Month, Now.Day, hh, mm, ss)
             ' The offset is reloaded from the database on every call and written into the shared
             ' setting, replacing the value set through ccShift.
             g_main.Setting.iCallCenterShift = GetLastTimeShifting()
@@ -204,19 +204,19 @@ Public Class frmMapper
     Private Function ShiftTimeWidth(Optional ByVal bAdd As Boolean = True) As String
         Try
             Dim time As String
-            Dim strsh As String
+            Dim strhh As String
             Dim strmin As String
             Dim strss As String
-            Dim ss As Integer
+            Dim hh As Integer
             Dim mm As Integer
-            Dim ii As Integer = ss
-            strsh = m_TCallCenterMassages.m_sStartTime.Substring(0, 2)
+            Dim ss As Integer = hh
+            strhh = m_TCallCenterMassages.m_sStartTime.Substring(0, 2)
             strmin = m_TCallCenterMassages.m_sStartTime.Substring(2, 2)
             strss = m_TCallCenterMassages.m_sStartTime.Substring(4, 2)
-            ss = Integer.Parse(strsh)
+            hh = Integer.Parse(strhh)
             mm = Integer.Parse(strmin)
-            ii = Integer.Parse(strss)
-            Dim objTime As New Date(Now.Year, Now.Month, Now.Day, ss, mm, ii)
+            ss = Integer.Parse(strss)
+            Dim objTime As New Date(Now.Year, Now.Month, Now.Day, hh, mm, ss)
             ' The wide search uses a fixed 240 seconds. That value stays in the shared setting
             ' until the next ShiftTime reloads it.
             g_main.Setting.iCallCenterShift = 240
@@ -608,11 +608,11 @@ Public Class frmMapper
             ' are saved.
             Dim s() As String = e.Result.ToString.Split("|")
             If s.Length > 3 Then
-                Dim gid As String = s(1)
+                Dim sChannelId As String = s(1)
                 Dim str As String = s(0)
                 Dim chCCTime As String = s(2)
                 If MsgBox(str, MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRight) = MsgBoxResult.Yes Then
-                    updateCo(gid, m_TCallCenterMassages.m_sCo)
+                    updateCo(sChannelId, m_TCallCenterMassages.m_sCo)
                     AddSubToTimeShiftting(m_TCallCenterMassages.m_sStartTime, s(3))
                 End If
             End If

@@ -115,8 +115,7 @@ Public Class frmMapper
                 Dim objTVS As New Date(Now.Year, Now.Month, Now.Day, th, tm, ts)
                 Dim objCal As New Date(Now.Year, Now.Month, Now.Day, ch, cm, cs)
                 Dim ts1 = objCal - objTVS
-                Dim Result As Integer = CInt(Math.Abs(ts1.TotalSeconds))
-                Return Result
+                Return CInt(Math.Abs(ts1.TotalSeconds))
             End If
         Catch ex As Exception
         Finally
@@ -341,8 +340,7 @@ Public Class frmMapper
         m_bOrder = False
         m_bTime = False
         Call InitQuery()
-        Dim Q As String = ""
-        Q = m_vc.SelectQuery(GetTableName())
+        Dim Q As String = m_vc.SelectQuery(GetTableName())
         Q = Q & " And " & m_sDate
         If chkUseCo.Checked Then
             Q = Q & m_sCo
@@ -369,8 +367,7 @@ Public Class frmMapper
 
     Private Function FirstStep() As String
         Call InitQuery()
-        Dim Q As String = ""
-        Q = m_vc.SelectQuery(GetTableName())
+        Dim Q As String = m_vc.SelectQuery(GetTableName())
         Q = Q & " And " & m_sDate & m_sCallType & m_sTime
         ResetcheckBoxes()
         m_bDate = True
@@ -383,8 +380,7 @@ Public Class frmMapper
     ''' from an earlier InitQuery and leaves the wide m_sTime in place.
     ''' </summary>
     Private Function WidespreadSearch() As String
-        Dim Q As String = ""
-        Q = m_vc.SelectQuery(GetTableName())
+        Dim Q As String = m_vc.SelectQuery(GetTableName())
         m_sTime = " and i.startsavetime <  " & ShiftTimeWidth() & _
         vbNewLine & " and dbo.getccstop(i.startsavetime,i.duration) > dbo.getccstop(" & ShiftTimeWidth(False) & "," & m_TCallCenterMassages.m_iDuration.ToString() & ") " & vbNewLine
         Q = Q & " And " & m_sDate & m_sCallType & m_sTime
@@ -399,8 +395,7 @@ Public Class frmMapper
     ''' Every call of the day with the matching call type, with no time window.
     ''' </summary>
     Private Function AllInThisDay() As String
-        Dim Q As String = ""
-        Q = m_vc.SelectQuery(GetTableName())
+        Dim Q As String = m_vc.SelectQuery(GetTableName())
         ResetcheckBoxes()
         m_bDate = True
         m_bCallType = True
@@ -409,8 +404,7 @@ Public Class frmMapper
     End Function
 
     Private Function UseCo_First() As String
-        Dim Q As String = ""
-        Q = m_vc.SelectQuery(GetTableName())
+        Dim Q As String = m_vc.SelectQuery(GetTableName())
         Q = Q & " And " & m_sDate & m_sCallType & m_sTime & m_sCo
         ResetcheckBoxes()
         m_bDate = True
@@ -421,8 +415,7 @@ Public Class frmMapper
     End Function
 
     Private Function UseCo_Second() As String
-        Dim Q As String = ""
-        Q = m_vc.SelectQuery(GetTableName())
+        Dim Q As String = m_vc.SelectQuery(GetTableName())
         Q = Q & " And " & m_sDate & m_sCallType & m_sTime & m_sCo & m_sCallNumber & m_sCid
         ResetcheckBoxes()
         m_bDate = True
@@ -435,8 +428,7 @@ Public Class frmMapper
     End Function
 
     Private Function UseNumber() As String
-        Dim Q As String = ""
-        Q = m_vc.SelectQuery(GetTableName())
+        Dim Q As String = m_vc.SelectQuery(GetTableName())
         ResetcheckBoxes()
         Q = Q & " And " & m_sDate & m_sCallType & m_sTime & m_sCallNumber & m_sCid
         m_bTime = True
@@ -448,8 +440,7 @@ Public Class frmMapper
     End Function
 
     Private Function UseNumberWidth() As String
-        Dim Q As String = ""
-        Q = m_vc.SelectQuery(GetTableName())
+        Dim Q As String = m_vc.SelectQuery(GetTableName())
         m_sTime = " and i.startsavetime <  " & ShiftTimeWidth(True) & _
            vbNewLine & " and dbo.getccstop(i.startsavetime,i.duration) > dbo.getccstop(" & ShiftTimeWidth(False) & "," & m_TCallCenterMassages.m_iDuration.ToString() & ") " & vbNewLine
         Q = Q & " And " & m_sDate & m_sCallType & m_sTime & m_sCallNumber & m_sCid

@@ -35,18 +35,18 @@ Partial Public Class mdiRecordsList
             End If
             Return
         End If
-        Dim strcardId As String = ""
+        Dim strCartableIds As String = ""
         ' Only a single selected row supplies its current cartable ids. With several rows
         ' selected, the empty string is split, so GetCartable receives one empty item.
         If Records.dgv.SelectedRows.Count = 1 Then
-            strcardId = Records.m_ar(Records.dgv.SelectedRows(0).Index).Item("securityCartablID").ToString
+            strCartableIds = Records.m_ar(Records.dgv.SelectedRows(0).Index).Item("securityCartablID").ToString
         End If
         Dim strcartable As String
         ' The result is a "|"-separated list of cartable ids, and an empty result cancels the
         ' whole operation. For "3|7|", ids 3 and 7 are used and the trailing empty item is
         ' skipped. A non-numeric id makes Convert.ToInt32 throw, which reaches the Catch in
         ' tsbAddToCartable_Click.
-        strcartable = GetCartable(strcardId.Split("|"))
+        strcartable = GetCartable(strCartableIds.Split("|"))
         If strcartable.Length = 0 Then
             Return
         End If
@@ -92,12 +92,12 @@ Partial Public Class mdiRecordsList
             End If
             Return
         End If
-        Dim strcardId As String = ""
+        Dim strCartableIds As String = ""
         If Records.dgvSearch.SelectedRows.Count = 1 Then
-            strcardId = Records.m_arSearch(Records.dgvSearch.SelectedRows(0).Index).Item("securityCartablID").ToString
+            strCartableIds = Records.m_arSearch(Records.dgvSearch.SelectedRows(0).Index).Item("securityCartablID").ToString
         End If
         Dim strcartable As String
-        strcartable = GetCartable(strcardId.Split("|"))
+        strcartable = GetCartable(strCartableIds.Split("|"))
         If strcartable.Length = 0 Then
             Return
         End If
@@ -134,12 +134,12 @@ Partial Public Class mdiRecordsList
             End If
             Return
         End If
-        Dim strcardId As String = ""
+        Dim strCartableIds As String = ""
         If Records.dgvFax.SelectedRows.Count = 1 Then
-            strcardId = Records.m_arFax(Records.dgvFax.SelectedRows(0).Index).Item("securityCartablID").ToString
+            strCartableIds = Records.m_arFax(Records.dgvFax.SelectedRows(0).Index).Item("securityCartablID").ToString
         End If
         Dim strcartable As String
-        strcartable = GetCartable(strcardId.Split("|"))
+        strcartable = GetCartable(strCartableIds.Split("|"))
         If strcartable.Length = 0 Then
             Return
         End If
@@ -185,12 +185,12 @@ Partial Public Class mdiRecordsList
             End If
             Return
         End If
-        Dim strcardId As String = ""
+        Dim strCartableIds As String = ""
         If Records.dgvCartabls.SelectedRows.Count = 1 Then
-            strcardId = Records.m_arCartabls(Records.dgvCartabls.SelectedRows(0).Index).Item("securityCartablID").ToString
+            strCartableIds = Records.m_arCartabls(Records.dgvCartabls.SelectedRows(0).Index).Item("securityCartablID").ToString
         End If
         Dim strcartable As String
-        strcartable = GetCartable(strcardId.Split("|"))
+        strcartable = GetCartable(strCartableIds.Split("|"))
         If strcartable.Length = 0 Then
             Return
         End If

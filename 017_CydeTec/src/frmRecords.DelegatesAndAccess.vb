@@ -75,13 +75,13 @@ Partial Public Class frmRecords
                     iMinute = (iGSaveTime - iHour * (100 * 100)) \ 100
                     iSecond = iGSaveTime Mod 100
                     Dim myDate As Date = New Date(2000, 1, 1, iHour, iMinute, iSecond)
-                    Dim iLastT As Date
+                    Dim dLastT As Date
                     ' The window is widened by 5 seconds on each side. For example, 143005 with a
                     ' Duration of 60 gives a start of 143000 and an end of 143110.
-                    iLastT = myDate.AddSeconds(-5)
-                    iGSaveTime = (iLastT.Hour * 100 + iLastT.Minute) * 100 + iLastT.Second
-                    iLastT = myDate.AddSeconds(iDuration + 5)
-                    iEndSaveTime = (iLastT.Hour * 100 + iLastT.Minute) * 100 + iLastT.Second
+                    dLastT = myDate.AddSeconds(-5)
+                    iGSaveTime = (dLastT.Hour * 100 + dLastT.Minute) * 100 + dLastT.Second
+                    dLastT = myDate.AddSeconds(iDuration + 5)
+                    iEndSaveTime = (dLastT.Hour * 100 + dLastT.Minute) * 100 + dLastT.Second
                 Catch ex As Exception
 
                 End Try
@@ -309,7 +309,7 @@ Partial Public Class frmRecords
     Private Sub QuerySelRecordsToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuerySelRecordsToolStripMenuItem.Click
         Dim nTab As EnumMdl.enmRecordListTabs = EnumMdl.enmRecordListTabs.Unknown
         Dim sText As String
-        Dim sTemp As String
+        Dim sCallID As String
         Try
 
             ' Querying selected records needs Write access and is limited to the record list and
@@ -338,17 +338,17 @@ Partial Public Class frmRecords
             For i As Integer = 0 To GetActiveDGV(nTab).SelectedRows.Count - 1
 
 
-                ' sTemp is cleared before each call. Its value after GetRealPath is what goes into
+                ' sCallID is cleared before each call. Its value after GetRealPath is what goes into
                 ' the CallID clause.
-                sTemp = ""
-                Dim sPath As String = GetRealPath(sTemp, i, False, nTab, True)
+                sCallID = ""
+                Dim sPath As String = GetRealPath(sCallID, i, False, nTab, True)
                 sPath = K_Get_Record_FilePath(sPath)
                 If sText.Length > 0 Then
                     sText = sText & " or "
                 End If
                 ' One CallID clause per selected row, joined with "or". Quotes are doubled as in
                 ' the overlap search.
-                sText = sText & " CallID = '" & Replace(sTemp, "'", "''") & "' "
+                sText = sText & " CallID = '" & Replace(sCallID, "'", "''") & "' "
 
 
             Next

@@ -7,10 +7,10 @@ Public Class clsRecorderServers
     Dim sql As New clsSQLConnection
     Public Sub New()
     End Sub
-    Private ReadOnly Property CardId(ByVal sServerId As Integer, ByVal sCard As String) As Integer
+    Private ReadOnly Property CardId(ByVal iServerId As Integer, ByVal sCard As String) As Integer
         Get
             m_con = sql.SimpleConnectToDB(m_con, "NorvivexCo")
-            Dim cmd As New SqlClient.SqlCommand("SELECT CardID FROM [OfflineCard] WHERE [RecordServerID] = " & sServerId.ToString & " AND CardNum = @CardNum", m_con)
+            Dim cmd As New SqlClient.SqlCommand("SELECT CardID FROM [OfflineCard] WHERE [RecordServerID] = " & iServerId.ToString & " AND CardNum = @CardNum", m_con)
             cmd.Parameters.AddWithValue("@CardNum", sCard.ToString)
             Dim objCardId As Object = Nothing
             objCardId = cmd.ExecuteScalar
@@ -27,12 +27,12 @@ Public Class clsRecorderServers
             Dim cmd As New SqlClient.SqlCommand("SELECT ServerID FROM [OfflineRecordServers] WHERE [ServerName] = @ServerName", m_con)
             ' A Nothing server name is sent as DBNull.
             cmd.Parameters.AddWithValue("@ServerName", If(sServer, CObj(DBNull.Value)))
-            Dim objCardId As Object = Nothing
-            objCardId = cmd.ExecuteScalar
-            If IsDBNull(objCardId) Then
+            Dim objServerId As Object = Nothing
+            objServerId = cmd.ExecuteScalar
+            If IsDBNull(objServerId) Then
                 Return -1
             End If
-            Return CInt(objCardId)
+            Return CInt(objServerId)
         End Get
     End Property
     ''' <summary>

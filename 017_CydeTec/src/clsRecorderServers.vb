@@ -12,8 +12,7 @@ Public Class clsRecorderServers
             m_con = sql.SimpleConnectToDB(m_con, "NorvivexCo")
             Dim cmd As New SqlClient.SqlCommand("SELECT CardID FROM [OfflineCard] WHERE [RecordServerID] = " & iServerId.ToString & " AND CardNum = @CardNum", m_con)
             cmd.Parameters.AddWithValue("@CardNum", sCard.ToString)
-            Dim objCardId As Object = Nothing
-            objCardId = cmd.ExecuteScalar
+            Dim objCardId As Object = cmd.ExecuteScalar
             ' A NULL CardID gives -1.
             If IsDBNull(objCardId) Then
                 Return -1
@@ -27,8 +26,7 @@ Public Class clsRecorderServers
             Dim cmd As New SqlClient.SqlCommand("SELECT ServerID FROM [OfflineRecordServers] WHERE [ServerName] = @ServerName", m_con)
             ' A Nothing server name is sent as DBNull.
             cmd.Parameters.AddWithValue("@ServerName", If(sServer, CObj(DBNull.Value)))
-            Dim objServerId As Object = Nothing
-            objServerId = cmd.ExecuteScalar
+            Dim objServerId As Object = cmd.ExecuteScalar
             If IsDBNull(objServerId) Then
                 Return -1
             End If

@@ -95,9 +95,9 @@ Public Class clsGeneralSetting
                     sReturn += "|" + "False"
                 Else
                     sReturn += "|" + reader("bUseIP").ToString
-                    Dim nUseIP As Boolean = False
-                    nUseIP = reader("bUseIP")
-                    If nUseIP Then
+                    Dim bUseIP As Boolean = False
+                    bUseIP = reader("bUseIP")
+                    If bUseIP Then
                         g_main.Setting.sArchiveServer = sServerIP
                     Else
                         g_main.Setting.sArchiveServer = sServerName

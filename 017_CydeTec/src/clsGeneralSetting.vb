@@ -95,8 +95,7 @@ Public Class clsGeneralSetting
                     sReturn += "|" + "False"
                 Else
                     sReturn += "|" + reader("bUseIP").ToString
-                    Dim bUseIP As Boolean = False
-                    bUseIP = reader("bUseIP")
+                    Dim bUseIP As Boolean = reader("bUseIP")
                     If bUseIP Then
                         g_main.Setting.sArchiveServer = sServerIP
                     Else

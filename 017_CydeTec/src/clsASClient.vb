@@ -1039,7 +1039,7 @@ Public Class clsASClient
         Dim s As String = ""
         Dim j As Integer = -1
         Dim sServer As String = ""
-        Dim sOut As Boolean = True
+        Dim bOut As Boolean = True
         Dim sa() As String = m_sMsg.Split(".")
         For i As Integer = LBound(sa) To UBound(sa) - 1
             Try
@@ -1049,11 +1049,11 @@ Public Class clsASClient
 
                 Loop
 
-                sServer = GetServer(s, sOut)
+                sServer = GetServer(s, bOut)
                 s = s.Normalize
                 MyNormalize(s)
                 MyNormalize(sServer)
-                sOut = True
+                bOut = True
                 If s Is Nothing Then
                     Continue For
                 End If

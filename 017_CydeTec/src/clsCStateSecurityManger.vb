@@ -196,8 +196,8 @@ Public Class clsSecurityManager
         End If
     End Function
     Public Shared Function IsAccessedToSearch(ByRef sc As clsSecurityObjects, ByVal iUserId As Integer, ByVal ObjName As String) As Boolean
-        Dim temp As String = sc.GetAdvAccess(iUserId, ObjName)
-        If temp.Length <= 0 Then
+        Dim sAdvAccess As String = sc.GetAdvAccess(iUserId, ObjName)
+        If sAdvAccess.Length <= 0 Then
             Return True
         End If
         Return False
@@ -354,7 +354,7 @@ Public Class clsSecurityManager
         If uChannelAccess.Length > 0 Then
             Dim sCh() As String = uChannelAccess.Split("|")
             Dim schannels() As String
-            Dim sTemp As String = ""
+            Dim sChannelList As String = ""
             For i As Integer = 0 To sCh.Length - 1
                 If sCh(i).Length > 0 Then
                     schannels = sCh(i).Split("~")
@@ -370,15 +370,15 @@ Public Class clsSecurityManager
                         isSendChid = True
                         Ch.m_nChannelId = GetChannelID(Ch.m_sServer, Ch.m_nCardNum, Ch.m_channelnum)
                     End If
-                    If sTemp.Length > 0 Then sTemp &= "|"
-                    sTemp &= Ch.m_sServer & "~" & Ch.m_nCardNum & "~" & Ch.m_channelnum & "~" & Ch.m_bActive.ToString() & "~" & Ch.m_nChannelId.ToString
+                    If sChannelList.Length > 0 Then sChannelList &= "|"
+                    sChannelList &= Ch.m_sServer & "~" & Ch.m_nCardNum & "~" & Ch.m_channelnum & "~" & Ch.m_bActive.ToString() & "~" & Ch.m_nChannelId.ToString
                     uf.arChannels.Add(Ch)
                 End If
 
             Next
-            If sTemp.Length > 0 Then
+            If sChannelList.Length > 0 Then
                 If isSendChid = True Then
-                    sc.Save("CHANNELS", 4, iUserId, sTemp, 0, "TelsacontactManager", 0)
+                    sc.Save("CHANNELS", 4, iUserId, sChannelList, 0, "TelsacontactManager", 0)
 
                 End If
 

@@ -123,9 +123,7 @@ Public Class clsQickCP
         Dim sql As New clsSQLConnection
         m_cn = sql.SimpleConnectToDB(m_cn, "NorvivexCo")
         If m_cn Is Nothing Then Return False
-        Dim sQt As String
-        sQt = sQuerty
-        Dim cmd As New SqlClient.SqlCommand(sQt, m_cn)
+        Dim cmd As New SqlClient.SqlCommand(sQuerty, m_cn)
         Try
             ' A fresh DataSet on every call means callers still holding the previous one keep the
             ' old rows.

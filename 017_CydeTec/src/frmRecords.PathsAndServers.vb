@@ -380,9 +380,7 @@ Partial Public Class frmRecords
         Dim sDate As String = ""
         Dim spath As String = GetFilePath(sCallID, sDate, index, type)
 
-        Dim k_table As DataTable
-        k_table = New DataTable
-        k_table = GetDataTablePath(g_main.Setting.strCallInfoTable, sCallID)
+        Dim k_table As DataTable = GetDataTablePath(g_main.Setting.strCallInfoTable, sCallID)
         If k_table IsNot Nothing AndAlso k_table.Rows.Count > 0 Then
 
             Dim ArchiveMode As Boolean

@@ -90,24 +90,24 @@ Public Class clsOnlineReportFax
             Return False
         End If
 
-        Dim clm As SqlDataReader = Nothing
+        Dim reader As SqlDataReader = Nothing
         ' Without bArchive this count covers all non-deleted records, not only faxes, so the
         ' baseline differs from the fax-only count.
-        Dim cls As New SqlCommand("SELECT Count(*) as M FROM " & g_main.Setting.strCallInfoTable & " where isDeleted = 0 ", clsOnlineReport.m_con)
+        Dim cm As New SqlCommand("SELECT Count(*) as M FROM " & g_main.Setting.strCallInfoTable & " where isDeleted = 0 ", clsOnlineReport.m_con)
         If bArchive Then
             ' ExecuteScalar returns Nothing when no row matches, so a non-null result means the
             ' OfflineLocation table exists.
-            Dim clst As New SqlCommand("SELECT 1 FROM sys.tables WHERE name = 'OfflineLocation'", clsOnlineReport.m_con)
+            Dim cmLocation As New SqlCommand("SELECT 1 FROM sys.tables WHERE name = 'OfflineLocation'", clsOnlineReport.m_con)
             Dim bLoCation As Boolean = False
             Try
-                bLoCation = (clst.ExecuteScalar() IsNot Nothing)
+                bLoCation = (cmLocation.ExecuteScalar() IsNot Nothing)
             Catch ex As Exception
                 bLoCation = False
             End Try
             If bLoCation Then
                 ' With OfflineLocation present, only records whose LocationID matches a location
                 ' are counted.
-                cls.CommandText = "SELECT Count(*) as M FROM  [" & g_main.Setting.strCallInfoTable & "] i " & _
+                cm.CommandText = "SELECT Count(*) as M FROM  [" & g_main.Setting.strCallInfoTable & "] i " & _
                                 " inner join OfflineLocation l " & _
                                 " on  i.[LocationID] = l.[LocationID]  " & _
                                 " inner join OfflineChannel c" & _
@@ -119,7 +119,7 @@ Public Class clsOnlineReportFax
                                 " i.[RecordServerID] = rs.[ServerId]  " & _
                                 " Where IsDeleted = 0 And NOT (i.[FaxId] is null ) "
             Else
-                cls.CommandText = "SELECT Count(*) as M FROM  [" & g_main.Setting.strCallInfoTable & "] i " & _
+                cm.CommandText = "SELECT Count(*) as M FROM  [" & g_main.Setting.strCallInfoTable & "] i " & _
                     " inner join OfflineChannel c" & _
                     " on i.ChannelId = c.ChannelId  " & _
                     " inner join OfflineCard ca" & _
@@ -131,18 +131,18 @@ Public Class clsOnlineReportFax
             End If
             ' The 120 second timeout is set only on the fax count queries, and the same command is
             ' reused for the row fill.
-            cls.CommandTimeout = 120
+            cm.CommandTimeout = 120
         End If
 
-        clm = Nothing
+        reader = Nothing
         ' The table is emptied on every call, so Report returns an empty table unless this call
         ' found new rows.
         m_tb.Clear()
         Try
-            clm = cls.ExecuteReader()
-            If clm.HasRows Then
-                clm.Read()
-                Dim iCount As Long = CLng(clm("M"))
+            reader = cm.ExecuteReader()
+            If reader.HasRows Then
+                reader.Read()
+                Dim iCount As Long = CLng(reader("M"))
                 g_main.p_LogMgr.Addlog("In prepare online report", enmLogState.high)
                 ' The first nonzero count only sets the baseline; no rows are loaded until a later
                 ' call sees the count grow.
@@ -150,13 +150,13 @@ Public Class clsOnlineReportFax
                     m_iCount = iCount
                 Else
                     If iCount > m_iCount Then
-                        clm.Close()
+                        reader.Close()
                         g_main.p_LogMgr.Addlog("In prepare online report count " & iCount.ToString, enmLogState.high)
                         ' Rows are ordered newest first, so TOP keeps only the newest. One extra
                         ' row is taken: a count going from 100 to 103 gives TOP 4. Replace is
                         ' case-sensitive and acts on every "SELECT" in the text.
-                        cls.CommandText = SelectQuery().Replace("SELECT", "SELECT Top " & (iCount - m_iCount + 1).ToString & " ")
-                        m_da.SelectCommand = cls
+                        cm.CommandText = SelectQuery().Replace("SELECT", "SELECT Top " & (iCount - m_iCount + 1).ToString & " ")
+                        m_da.SelectCommand = cm
                         m_tb.Clear()
                         m_da.Fill(m_tb)
                         m_iCount = iCount
@@ -179,9 +179,9 @@ Public Class clsOnlineReportFax
 
             End Try
         Finally
-            If (Not (clm Is Nothing)) Then
-                If (Not (clm.IsClosed)) Then
-                    clm.Close()
+            If (Not (reader Is Nothing)) Then
+                If (Not (reader.IsClosed)) Then
+                    reader.Close()
                 End If
             End If
         End Try

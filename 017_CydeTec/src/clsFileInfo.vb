@@ -47,25 +47,25 @@ Public Class clsFileInfo
     Private Shared Function GetCdPath(ByVal sf As String) As String
         Try
             Dim l() As String = sf.Split(New Char() {"\"c}, StringSplitOptions.RemoveEmptyEntries)
-            Dim tmpsfp As String = ""
-            tmpsfp = ""
-            Dim ii As Integer = 3
+            Dim sRelativePath As String = ""
+            sRelativePath = ""
+            Dim iFirstSegment As Integer = 3
             ' Segments from index 3 onward form the relative path, or from index 5 when the second
             ' segment holds "$".
-            If l(1).Contains("$") Then ii = 5
-            For k As Integer = l.Length - 1 To ii Step -1
+            If l(1).Contains("$") Then iFirstSegment = 5
+            For k As Integer = l.Length - 1 To iFirstSegment Step -1
                 If l.Length > 8 Then If k = 1 Then Exit For
-                tmpsfp = l(k) & "\" & tmpsfp
+                sRelativePath = l(k) & "\" & sRelativePath
             Next
             ' The remembered folder is tried before any drive.
             If tmpPath.Length > 0 Then _
-            If My.Computer.FileSystem.FileExists(tmpPath & "\" & tmpsfp) Then Return tmpsfp
+            If My.Computer.FileSystem.FileExists(tmpPath & "\" & sRelativePath) Then Return sRelativePath
             Dim dd As ReadOnlyCollection(Of System.IO.DriveInfo) = My.Computer.FileSystem.Drives
             ' Drives are scanned from last to first, and drives that are not ready, such as an
             ' empty disc tray, are skipped.
             For kk As Integer = dd.Count - 1 To 0 Step -1
                 If dd(kk).IsReady Then
-                    If My.Computer.FileSystem.FileExists(dd(kk).Name & tmpsfp) Then Return tmpsfp
+                    If My.Computer.FileSystem.FileExists(dd(kk).Name & sRelativePath) Then Return sRelativePath
                 End If
             Next
             dd = Nothing

@@ -71,12 +71,12 @@ Public Class clsRecord
     ''' Always returns True, because any exception from building or running the update is swallowed.
     ''' PhoneBookName is always written as an empty string.
     ''' </summary>
-    Public Shared Function UpdatePhoneBookIdPercent(ByVal gu As Guid, ByVal i As Integer, ByVal sPercent As String, Optional ByVal con As EnumMdl.enmConnectionType = EnumMdl.enmConnectionType.CP, Optional ByVal bArchive As Boolean = True) As Boolean
+    Public Shared Function UpdatePhoneBookIdPercent(ByVal gCallId As Guid, ByVal iPhoneBookId As Integer, ByVal sPercent As String, Optional ByVal con As EnumMdl.enmConnectionType = EnumMdl.enmConnectionType.CP, Optional ByVal bArchive As Boolean = True) As Boolean
         Try
             Dim cpcmd As New SqlCommand
             Dim PhoneBookName As String = ""
 
-            If i = 0 Then
+            If iPhoneBookId = 0 Then
                 PhoneBookName = ""
             End If
 
@@ -84,10 +84,10 @@ Public Class clsRecord
             ' the Records table gets PhoneBookPercent.
             If bArchive Then
                 cpcmd.CommandText = _
-                               " Update " & g_main.Setting.strCallInfoTable & " Set PhoneBookId = " & i.ToString & " , PhoneBookName = '" & PhoneBookName & "' Where CallId = '" & gu.ToString & "'"
+                               " Update " & g_main.Setting.strCallInfoTable & " Set PhoneBookId = " & iPhoneBookId.ToString & " , PhoneBookName = '" & PhoneBookName & "' Where CallId = '" & gCallId.ToString & "'"
             Else
                 cpcmd.CommandText = _
-                                " Update NorvivexDataBaseuser.Records Set PhoneBookId = " & i.ToString & ", PhoneBookPercent = @PhoneBookPercent , PhoneBookName = '" & PhoneBookName & "' Where CallId = '" & gu.ToString & "'"
+                                " Update NorvivexDataBaseuser.Records Set PhoneBookId = " & iPhoneBookId.ToString & ", PhoneBookPercent = @PhoneBookPercent , PhoneBookName = '" & PhoneBookName & "' Where CallId = '" & gCallId.ToString & "'"
                 ' A Nothing percent is sent as DBNull, so the column becomes NULL rather than the
                 ' parameter being left without a value.
                 cpcmd.Parameters.AddWithValue("@PhoneBookPercent", If(sPercent, CType(DBNull.Value, Object)))
@@ -269,9 +269,9 @@ Public Class clsRecord
             Dim ChName As String = ar(index).Item("ChannelName")
             ' A quote in the channel name breaks the filter expression, and the Catch then returns
             ' sHW unchanged.
-            Dim AR2() As DataRow = tb.Select("Name = '" & ChName & "'")
-            If Not AR2 Is Nothing AndAlso AR2.Length > 0 Then
-                Dim sOutPhone As String = AR2(0).Item("chOutPhoneNum")
+            Dim arChannelRows() As DataRow = tb.Select("Name = '" & ChName & "'")
+            If Not arChannelRows Is Nothing AndAlso arChannelRows.Length > 0 Then
+                Dim sOutPhone As String = arChannelRows(0).Item("chOutPhoneNum")
                 If sHW.Length > 15 AndAlso sHW.EndsWith(sOutPhone) Then
                     sHW = sHW.Remove(sHW.Length - sOutPhone.Length, sOutPhone.Length)
                     Return sHW

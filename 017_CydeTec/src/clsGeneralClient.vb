@@ -426,7 +426,7 @@ Public Class clsGeneralClient
     ''' pauses about 5 s before dialing again. Every wait checks m_bStop so shutdown is not delayed.
     ''' </summary>
     Private Sub tr_Connect()
-        Dim m_EventsMgr As New clsEventManager
+        Dim oEventMgr As New clsEventManager
 
         While Not m_bStop
             Try
@@ -437,7 +437,7 @@ Public Class clsGeneralClient
                 If m_bStop Then Return
                 Dim ia As IAsyncResult = m_Parent.BeginInvoke(m_Parent._dlgTryToConnect, New Object() {m_sServer, m_Count})
                 m_Parent.BeginInvoke(m_Parent._dlgConnectionStateChanged, New Object() {m_sServer, enmConnectionState.DisConnect})
-                m_EventsMgr.AddMessage(MsgType.DestroyAll, "", "", "", "", Nothing, "", "")
+                oEventMgr.AddMessage(MsgType.DestroyAll, "", "", "", "", Nothing, "", "")
                 ' Polls every 100 ms instead of blocking on the IAsyncResult, so a stop request is
                 ' noticed promptly.
                 While Not ia.IsCompleted
@@ -553,7 +553,7 @@ Public Class clsGeneralClient
         Dim mtype As enmMsgType = enmMsgType.Unknown
         m_sMsg &= sM
         Dim sevent As String = ""
-        Dim ss As Int32 = -1
+        Dim iLastSep As Int32 = -1
         Dim scom As String = ""
         Dim sServer As String = ""
         Dim bOutMode As Boolean = True
@@ -626,12 +626,12 @@ BackToA:
 
 
         Try
-            ss = m_sMsg.LastIndexOf(".")
-            If ss < 0 Then
-                ss = m_sMsg.LastIndexOf("$")
+            iLastSep = m_sMsg.LastIndexOf(".")
+            If iLastSep < 0 Then
+                iLastSep = m_sMsg.LastIndexOf("$")
             End If
-            If (ss >= 0) Then
-                m_sMsg = m_sMsg.Remove(0, ss + 1)
+            If (iLastSep >= 0) Then
+                m_sMsg = m_sMsg.Remove(0, iLastSep + 1)
             End If
         Catch ex As Exception
 

@@ -1027,9 +1027,9 @@ L0:
         m = m.Insert(4, "\")
         m = m.Insert(7, "\")
         m = m.Replace(",", "")
-        Dim tmp As String() = m.Split("\")
-        If tmp.Length > 2 Then
-            m = tmp(2) & "\" & tmp(1) & "\" & tmp(0)
+        Dim arrParts As String() = m.Split("\")
+        If arrParts.Length > 2 Then
+            m = arrParts(2) & "\" & arrParts(1) & "\" & arrParts(0)
         End If
 
     End Sub

@@ -269,7 +269,7 @@ Public Class clsPrint
                     sNotes = IIf(IsDBNull(drRow.Cells(25).Value), "", drRow.Cells(25).Value)
 
                     NotesHeight = CType((e.Graphics.MeasureString(sNotes, Inherited(drCurrent.InheritedStyle, m_dgv).Font,
-                        CType(e.MarginBounds.Width - 4, Integer)).Height + 11), Int16)
+                        e.MarginBounds.Width - 4).Height + 11), Int16)
 
                     e.Graphics.DrawString(sNotes, m_dgv.Font, New SolidBrush(m_dgv.ForeColor), New RectangleF(e.MarginBounds.Left, iTopMargin, nTotalPageWidth, NotesHeight), oStringFormat)
 

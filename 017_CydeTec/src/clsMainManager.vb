@@ -322,7 +322,7 @@ L:
     Public Sub New(ByRef l As clsLogMgr)
         ' The wrapper makes single Enqueue and Dequeue calls thread-safe. The mutex is still
         ' needed to keep the count check and the event reset together.
-        m_qRecMessages = CType(Queue.Synchronized(m_qRecMessages), Queue)
+        m_qRecMessages = Queue.Synchronized(m_qRecMessages)
         g_main.p_LogMgr.Addlog("Set Apatment state", enmLogState.high)
         ' The apartment state can only be set before Start. The thread must be STA because it
         ' creates and owns the icon windows.

@@ -122,7 +122,7 @@ Public Class clsMainManager
         Dim frmframe As frmIconwindow
         ' Remove flag 0 leaves the queue untouched. The call only makes Windows create this
         ' thread's message queue before the first window or wait.
-        If Environment.OSVersion.Platform = PlatformID.Win32NT Then PeekMessage(winMsg, 0, &H400, &H400, 0)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then PeekMessage(winMsg, 0, WM_USER, WM_USER, PM_NOREMOVE)
         ' Events and windows left from an earlier run are cleared before the loop starts.
         m_qRecMessages.Clear()
         Try
@@ -148,7 +148,7 @@ Public Class clsMainManager
                     m_mutexMsg.ReleaseMutex()
                     ' This waits with no timeout; on Windows it keeps pumping window messages. Every icon
                     ' window is created on this thread and would freeze during a plain WaitOne.
-                    WaitWithMsgLoop(m_mEvt, -1)
+                    WaitWithMsgLoop(m_mEvt, INFINITE)
                 Else
 
                     m_mutexMsg.ReleaseMutex()

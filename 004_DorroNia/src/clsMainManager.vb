@@ -457,12 +457,12 @@ E1:
     Private Sub Modify(ByVal mr As clsRecMessage, Optional ByVal retry As Boolean = False)
         Dim frmicomwin As frmIconwindow = Nothing
         Try
-            Dim c As Integer = -1
+            Dim iPhoneBookId As Integer = -1
             Dim id As Integer = -1
             Try
-                ' A parse failure also skips the conversion of Obj, so both id and c stay -1.
+                ' A parse failure also skips the conversion of Obj, so both id and iPhoneBookId stay -1.
                 id = Integer.Parse(mr.sNumberOrIconIdOrSaveType)
-                c = CInt(mr.Obj)
+                iPhoneBookId = CInt(mr.Obj)
             Catch ex As Exception
             End Try
 
@@ -471,9 +471,9 @@ E1:
                 If frmicomwin.ID = id Then
                     frmicomwin.lblname.Text = mr.sCardNumOrName
                     frmicomwin.lblCompany.Text = mr.sChannelNumOrCompany
-                    frmicomwin.iPhoneBookID = c
+                    frmicomwin.iPhoneBookID = iPhoneBookId
 
-                ElseIf frmicomwin.iPhoneBookID = c Then
+                ElseIf frmicomwin.iPhoneBookID = iPhoneBookId Then
                     frmicomwin.lblname.Text = mr.sCardNumOrName
                     frmicomwin.lblCompany.Text = mr.sChannelNumOrCompany
 
@@ -1357,7 +1357,7 @@ E1:
                                     ByVal sDTMF As String) Handles m_SetDTMFCode.OnSet
 
         Try
-            Dim iRetVal As String = ucIconWindows.This.UcObneTorClient1.UserDTMF(sRecordServer,
+            Dim sRetVal As String = ucIconWindows.This.UcObneTorClient1.UserDTMF(sRecordServer,
                                                                                             sCard, sChannel,
                                                                                             sDTMF, "")
             Threading.Thread.Sleep(50)

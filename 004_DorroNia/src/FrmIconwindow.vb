@@ -227,7 +227,7 @@ Public Class frmIconwindow
             Me.Location = New Point(1000, 1000)
             ' Same panel colour as set in the designer, so a reused window returns to its default
             ' look.
-            Me.pnl.BackColor = Color.FromArgb(CType(CType(170, Byte), Integer), CType(CType(213, Byte), Integer), CType(CType(255, Byte), Integer))
+            Me.pnl.BackColor = Color.FromArgb(170, 213, 255)
 
             Me.ResumeLayout(False)
 

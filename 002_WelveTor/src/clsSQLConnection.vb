@@ -16,8 +16,7 @@ Public Class clsSQLConnection
     ''' </summary>
     Private Function TestConnection(ByRef c As SqlConnection) As Boolean
         Try
-            Dim cmd As SqlCommand
-            cmd = New SqlCommand("select * from sysobjects", c)
+            Dim cmd As SqlCommand = New SqlCommand("select * from sysobjects", c)
             cmd.ExecuteNonQuery()
             Return True
         Catch ex As Exception
@@ -92,8 +91,7 @@ TRY_AGAIN1:
     Public Function bGetAccessToRR() As Boolean
         Try
             Dim secur As New NorvivexSecurityManager.clsSecurityObjects
-            Dim iAccess As Integer = -1
-            iAccess = secur.GetAccess(CStr(iUserId), RECORDSLIST)
+            Dim iAccess As Integer = secur.GetAccess(CStr(iUserId), RECORDSLIST)
             Return IsAccessed(iAccess, NorvivexSecurityManager.enmSecurityAccessMod.Read)
         Catch ex As Exception
             Return False
@@ -118,8 +116,7 @@ TRY_AGAIN1:
     Public Function bGetAccessToServiceMonitoring() As Boolean
         Try
             Dim secur As New NorvivexSecurityManager.clsSecurityObjects
-            Dim iAccess As Integer = -1
-            iAccess = secur.GetAccess(CStr(iUserId), SERVICEMONITORING)
+            Dim iAccess As Integer = secur.GetAccess(CStr(iUserId), SERVICEMONITORING)
             Return IsAccessed(iAccess, NorvivexSecurityManager.enmSecurityAccessMod.Read)
         Catch ex As Exception
             Return False

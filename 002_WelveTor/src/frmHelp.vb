@@ -123,9 +123,9 @@ Public Class frmHelp
         Try
             ' This is a new local connection object made on the worker thread, separate from the
             ' form's m_sql field.
-            Dim m_sql As New clsSQLConnection
+            Dim oSql As New clsSQLConnection
             SQLConnection = Nothing
-            SQLConnection = m_sql.SimpleConnectToDB(SQLConnection, "NorvivexCo")
+            SQLConnection = oSql.SimpleConnectToDB(SQLConnection, "NorvivexCo")
             SQLAdapter = New SqlDataAdapter
             Dim _ServerDatatable As DataTable = New DataTable
             ' Rows with ISACTIVE = 2 are left out. On any failure the result is Nothing instead of

@@ -223,10 +223,10 @@ Public Class clsPlayedLog
             " order by p.[chDateP] DESC,p.[chTime] DESC"
 
             m_con = sql.SimpleConnectToDB(m_con)
-            Dim coiIp As New SqlClient.SqlCommand(sSelect, connection:=m_con)
-            coiIp.Parameters.AddWithValue("@CallId", sGuid)
+            Dim comm As New SqlClient.SqlCommand(sSelect, connection:=m_con)
+            comm.Parameters.AddWithValue("@CallId", sGuid)
 
-            dap.SelectCommand = coiIp
+            dap.SelectCommand = comm
             If dtb Is Nothing Then
                 dtb = New DataTable
             End If
@@ -240,9 +240,9 @@ Public Class clsPlayedLog
             IIf(sTextWhere.Length > 0, " And ( " + sTextWhere + " ) ", "") + _
             " order by p.[chDateP] DESC,p.[chTime] DESC"
 
-            coiIp.CommandText = sSelect
+            comm.CommandText = sSelect
 
-            dap.SelectCommand = coiIp
+            dap.SelectCommand = comm
             Dim dtb2 As New DataTable
             If bIMS Then
                 dap.Fill(dtb2)
@@ -259,9 +259,9 @@ Public Class clsPlayedLog
                IIf(sTextWhere.Length > 0, " And ( " + sTextWhere + " ) ", "") + _
                " order by p.[chDateP] DESC,p.[chTime] DESC"
 
-            coiIp.CommandText = sSelect
+            comm.CommandText = sSelect
 
-            dap.SelectCommand = coiIp
+            dap.SelectCommand = comm
             Dim dtb3 As New DataTable
             dap.Fill(dtb3)
 

@@ -49,7 +49,7 @@ Public Class frmFileInfo
                 Dim iCountProff As Integer = 0
                 Dim iCountSimplePlay As Integer = 0
                 Dim iCountCart As Integer = 0
-                Dim iCountFix As Integer = 0
+                Dim iCountDelete As Integer = 0
                 Dim iCountSendto As Integer = 0
                 Dim iCountArch As Integer = 0
                 Dim iCountView As Integer = 0
@@ -74,7 +74,7 @@ Public Class frmFileInfo
                                 iPlayType = 14
                                 sPlaySource = dt.Rows(i).Item("NickName")
                                 sPathCaption = ""
-                                iCountFix += 1
+                                iCountDelete += 1
 
 
                             Case enmCallInfoActionType.ArchivingFile
@@ -196,7 +196,7 @@ Public Class frmFileInfo
                 ' auto-cartable rows, for example, are in no counter.
                 If Not dt Is Nothing AndAlso dt.Rows.Count > 0 Then
                     lblPlayedLogs.Text = "این فایل تاکنون  " & dt.Rows.Count.ToString & " بار استفاده شده است " & _
-                     iCountSimplePlay.ToString & "بار پخش ساده   ،" & iCountProff.ToString & " بار پخش حرفه ای  ،" & iCountSendto.ToString & " بار فرستادن به ،" & iCountArch.ToString & " بار آرشیو ،" & iCountView.ToString & "بار مشاهده فکس  ، ،" & iCountFix.ToString & "بار حذف  ،" & iCountLock.ToString & " بار قفل  ،" & iCountUnLock.ToString & " بار آزاد  و " & iCountCart.ToString & " بار کارتابل"
+                     iCountSimplePlay.ToString & "بار پخش ساده   ،" & iCountProff.ToString & " بار پخش حرفه ای  ،" & iCountSendto.ToString & " بار فرستادن به ،" & iCountArch.ToString & " بار آرشیو ،" & iCountView.ToString & "بار مشاهده فکس  ، ،" & iCountDelete.ToString & "بار حذف  ،" & iCountLock.ToString & " بار قفل  ،" & iCountUnLock.ToString & " بار آزاد  و " & iCountCart.ToString & " بار کارتابل"
                     lblPlayedLogs.RightToLeft = Windows.Forms.RightToLeft.Yes
                 Else
                     lblPlayedLogs.Text = "این فایل تاکنون توسط کاربران زیرمجموعه استفاده نشده است"

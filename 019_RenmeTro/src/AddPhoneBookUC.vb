@@ -117,32 +117,32 @@ Public Class AddPhoneBookUC
             ct.iDate = iDate.ToString()
             ct.iUerId = 1
 
-            Dim sError As String = ""
+            Dim sResult As String = ""
             ' Only a positive id in the tag means this contact was already stored; Nothing, DBNull
             ' or 0 creates a new one.
             If btnEdit.Tag IsNot Nothing AndAlso Not IsDBNull(btnEdit.Tag) AndAlso btnEdit.Tag > 0 Then
                 ct.iId = btnEdit.Tag
-                sError = ct.update()
+                sResult = ct.update()
             Else
-                sError = ct.Save()
+                sResult = ct.Save()
             End If
 
-            If sError <> "" Then
+            If sResult <> "" Then
                 ' The result is read as "flag|id|name". For "Z|42|Ali" the call is reported with
                 ' contact id 42 and name "Ali".
-                Dim errors() As String = sError.Split(New Char() {"|"c})
-                If (errors.Length > 2) Then
-                    If errors(0).Contains("Z") Then
-                        pl.UpdateOfflineCallInfo(clsRenmeTro.m_sCallId, CInt(errors(1)), errors(2), _
+                Dim sResultParts() As String = sResult.Split(New Char() {"|"c})
+                If (sResultParts.Length > 2) Then
+                    If sResultParts(0).Contains("Z") Then
+                        pl.UpdateOfflineCallInfo(clsRenmeTro.m_sCallId, CInt(sResultParts(1)), sResultParts(2), _
                                                  txtt1.Text, txtt2.Text, txtt3.Text, txtt4.Text, txtt5.Text, txtt6.Text, _
                                                  txtt7.Text, txtt8.Text, txtt9.Text, txtt10.Text, txtchMobile.Text, txtchFax.Text, _
                                                  True)
-                        RaiseEvent OnUpdated(clsRenmeTro.m_sCallId, CInt(errors(1)), errors(2))
+                        RaiseEvent OnUpdated(clsRenmeTro.m_sCallId, CInt(sResultParts(1)), sResultParts(2))
                     End If
                 End If
                 ' Keeps the id returned by the save, so the next Enter or click takes the update
                 ' path instead of saving a second contact.
-                btnEdit.Tag = errors(1)
+                btnEdit.Tag = sResultParts(1)
             End If
         Catch ex As Exception
         End Try

@@ -78,9 +78,7 @@ Public Class clsRenmeTro
             End If
             If (nIndexFirst <> nIndexSecond) Then
                 nIndexFirst = Math.Max(nIndexFirst, nIndexSecond)
-                Dim res As String
-                res = fskCID.Substring(nIndexFirst + 1)
-                Return res
+                Return fskCID.Substring(nIndexFirst + 1)
             End If
         Catch ex As Exception
         End Try
@@ -405,8 +403,7 @@ Public Class clsRenmeTro
 
         
         If Not m_Logger Is Nothing Then
-            Dim datetime As String = Now.ToString
-            m_Logger.AddLog("[" + datetime + "]: " + sLog + " in " + sSource + "." + vbCrLf, enmLogType.All)
+            m_Logger.AddLog("[" + Now.ToString + "]: " + sLog + " in " + sSource + "." + vbCrLf, enmLogType.All)
         End If
         Catch ex As Exception
         End Try

@@ -244,7 +244,7 @@ Public Class ucCartables
 
             End Try
 
-            Dim m_sc As New SyvaTix.clsSecurityCartabls
+            Dim sc As New SyvaTix.clsSecurityCartabls
             Dim sID As String = ""
             ' A Tag that is Nothing or empty marks a cartable started with New. An ID string marks
             ' an edit.
@@ -254,7 +254,7 @@ Public Class ucCartables
                 sID = btnFNewOrEdit.Tag
             End If
 
-            If m_sc.AddOrEditOneCartable(sID, txtFCartableName.Text, "", sColor, txtFComment.Text) Then
+            If sc.AddOrEditOneCartable(sID, txtFCartableName.Text, "", sColor, txtFComment.Text) Then
                 Try
 
                     If btnFNewOrEdit.Tag Is Nothing OrElse btnFNewOrEdit.Tag.ToString.Length = 0 Then
@@ -337,9 +337,9 @@ Public Class ucCartables
             Exit Sub
         End If
 
-        Dim m_sc As New SyvaTix.clsSecurityCartabls
+        Dim sc As New SyvaTix.clsSecurityCartabls
         Dim sID As String = dgv.SelectedRows(0).Tag
-        If m_sc.DeleteCartable(sID, "OfflineCallInfo") Then
+        If sc.DeleteCartable(sID, "OfflineCallInfo") Then
             RaiseEvent OnChange()
             InitCartable()
             RefreshSetting()
@@ -361,8 +361,8 @@ Public Class ucCartables
     Private Sub dgv_UserDeletingRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgv.UserDeletingRow
         Try
 
-            Dim m_sc As New SyvaTix.clsSecurityCartabls
-            If m_sc.DeleteCartable(e.Row.Tag, "OfflineCallInfo") = False Then
+            Dim sc As New SyvaTix.clsSecurityCartabls
+            If sc.DeleteCartable(e.Row.Tag, "OfflineCallInfo") = False Then
                 e.Cancel = True
                 Exit Sub
             Else

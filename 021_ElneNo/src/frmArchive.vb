@@ -22,7 +22,7 @@ Public Class frmArchive
         Insert
         DeleteFile
     End Enum
-    Dim m_bDefaultPath As String = ""
+    Dim m_sDefaultFolder As String = ""
     Public Sub ChangeUI()
         Me.TableLayoutPanel1.RightToLeft = Windows.Forms.RightToLeft.Yes
         lblcRecordCount.Text = "تعداد رکوردهای انتخاب شده:"
@@ -330,13 +330,13 @@ Public Class frmArchive
         End If
     End Sub
     ''' <summary>
-    ''' m_bDefaultPath is set on Load and never cleared, so the folder in txtPath is created
+    ''' m_sDefaultFolder is set on Load and never cleared, so the folder in txtPath is created
     ''' whenever it is missing. Errors are swallowed here and show up later when the connection is
     ''' opened or the directory is checked.
     ''' </summary>
     Private Sub checkDefaultPath()
         Try
-            If m_bDefaultPath.Length > 0 Then
+            If m_sDefaultFolder.Length > 0 Then
                 If Not My.Computer.FileSystem.DirectoryExists(txtPath.Text) Then
                     My.Computer.FileSystem.CreateDirectory(txtPath.Text)
                 End If
@@ -466,8 +466,8 @@ Public Class frmArchive
         ' The folder name is the Persian year minus 1300, then month, day, hour and minute, each
         ' two digits. A year of 1403 contributes "103". Two runs in the same minute share one
         ' folder.
-        m_bDefaultPath = (psc.GetYear(Now) - 1300).ToString & psc.GetMonth(Now).ToString("00") & psc.GetDayOfMonth(Now).ToString("00") & Now.Hour.ToString("00") & Now.Minute.ToString("00")
-        txtPath.Text = My.Computer.FileSystem.SpecialDirectories.Desktop & "\" & m_bDefaultPath
+        m_sDefaultFolder = (psc.GetYear(Now) - 1300).ToString & psc.GetMonth(Now).ToString("00") & psc.GetDayOfMonth(Now).ToString("00") & Now.Hour.ToString("00") & Now.Minute.ToString("00")
+        txtPath.Text = My.Computer.FileSystem.SpecialDirectories.Desktop & "\" & m_sDefaultFolder
         ' The path box stays disabled, so the path changes only through the two buttons.
         txtPath.Enabled = False
     End Sub

@@ -62,9 +62,9 @@ Public Class frmArchive
             ' already in the folder is kept.
             fs = New FileStream(path & "\" & "Label.txt", FileMode.CreateNew)
             ' Timestamp pattern is yyyy.MM.dd-HH.mm.ss, written in code page 1256.
-            Dim [sByte] As String = Now.Year.ToString & "." & Now.Month.ToString("00") & "." & Now.Day.ToString("00") & "-" _
+            Dim sTimestamp As String = Now.Year.ToString & "." & Now.Month.ToString("00") & "." & Now.Day.ToString("00") & "-" _
                                 & Now.Hour.ToString("00") & "." & Now.Minute.ToString("00") & "." & Now.Second.ToString("00")
-            Dim ByteInput As Byte() = System.Text.Encoding.GetEncoding(1256).GetBytes([sByte])
+            Dim ByteInput As Byte() = System.Text.Encoding.GetEncoding(1256).GetBytes(sTimestamp)
             fs.Write(ByteInput, 0, ByteInput.Length)
         Catch ex As Exception
         Finally

@@ -168,8 +168,7 @@ Public Class frmArchive
                         ' "a.wav" gives "a.tif". A three-character extension is assumed.
                         Dim sPath As String = s.Remove(s.Length - 3, 3)
                         sPath &= "tif"
-                        Dim tfile As String = info.strFileName
-                        Dim copyTiff As Boolean = m_arch.CopyTiffFile(sPath, tfile, p.sDes)
+                        Dim copyTiff As Boolean = m_arch.CopyTiffFile(sPath, info.strFileName, p.sDes)
 
                         ' A missing image is logged only for calls that already have a FaxID. When
                         ' a copy succeeds, the call is marked as fax either way.
@@ -199,8 +198,7 @@ Public Class frmArchive
                                     p = New TProgress
                                     p.Action = enmAction.DeleteFromDataBase
                                     p.sFilename = info.strPath
-                                    Dim ss As TArchiveState = m_CallInfo.UpdateDelted(m_ar(index)("CallId").ToString, m_ar(index)("SecurityCartablId"), p.tStatus)
-                                    state = ss
+                                    state = m_CallInfo.UpdateDelted(m_ar(index)("CallId").ToString, m_ar(index)("SecurityCartablId"), p.tStatus)
                                     bwArchive.ReportProgress(i, p)
                                     p = New TProgress
                                     p.Action = enmAction.DeleteFile

@@ -117,11 +117,11 @@ Public Class ucBlackList
         Try
             If Varify() Then
 
-                Dim tb As New clsOfflineBlackList.TBlackList
-                tb.chDes = txtDes.Text
-                tb.ChNum = txtPoneNumber.Text
+                Dim blItem As New clsOfflineBlackList.TBlackList
+                blItem.chDes = txtDes.Text
+                blItem.ChNum = txtPoneNumber.Text
                 ' Throws if sUserId is not numeric; the Catch below reports it.
-                tb.iUserId = Integer.Parse(frmMain.sUserId)
+                blItem.iUserId = Integer.Parse(frmMain.sUserId)
 
                 Dim sError As String = ""
                 ' iId is -1 for a new entry and an existing id once a row was chosen in the grid.
@@ -132,16 +132,16 @@ Public Class ucBlackList
                         Exit Sub
                     End If
 
-                    tb.iId = iId
+                    blItem.iId = iId
 
-                    If Not bl.Edit(tb, sError) Then
+                    If Not bl.Edit(blItem, sError) Then
                         RaiseEvent OnError(sError, "Edit")
                     Else
                         btnNew_Click(Nothing, Nothing)
                         RefreshBlackList()
                     End If
                 Else
-                    If Not bl.Add(tb, sError) Then
+                    If Not bl.Add(blItem, sError) Then
                         RaiseEvent OnError(sError, "Add")
                     Else
                         btnNew_Click(Nothing, Nothing)

@@ -205,12 +205,11 @@ Public Class ucBlackList
 
                     RaiseEvent OnError(sError, "Selection chanaged")
                 Else
-                    Dim tb As clsOfflineBlackList.TBlackList = stb
-                    txtDes.Text = tb.chDes
-                    txtPoneNumber.Text = tb.ChNum
-                    lblCreateTime.Text = tb.chCreateTime
-                    lblCreator.Text = tb.chUserName
-                    lblLastEditedTime.Text = tb.chLastEditTime
+                    txtDes.Text = stb.chDes
+                    txtPoneNumber.Text = stb.ChNum
+                    lblCreateTime.Text = stb.chCreateTime
+                    lblCreator.Text = stb.chUserName
+                    lblLastEditedTime.Text = stb.chLastEditTime
 
                     If frmMain.Language = frmMain.TLanguage.English Then
                         btnAdd.Text = "Edit"

@@ -13,11 +13,11 @@ Public Class clsRecorderServers
     ''' matched. ExecuteScalar gives Nothing when no row matches, and that converts to 0. -1 comes
     ''' only from a NULL CardID.
     ''' </summary>
-    Private ReadOnly Property CardId(ByVal sServerId As Integer, ByVal sCard As String) As Integer
+    Private ReadOnly Property CardId(ByVal iServerId As Integer, ByVal sCard As String) As Integer
         Get
             m_con = sql.SimpleConnectToDB(m_con)
 
-            Dim cmd As New SqlCommand("SELECT CardID FROM [OfflineCard] WHERE [RecordServerID] = " & sServerId.ToString() & " AND CardNum = @CardNum", m_con)
+            Dim cmd As New SqlCommand("SELECT CardID FROM [OfflineCard] WHERE [RecordServerID] = " & iServerId.ToString() & " AND CardNum = @CardNum", m_con)
             cmd.Parameters.AddWithValue("@CardNum", sCard.ToString())
             Dim obj As Object = Nothing
             obj = cmd.ExecuteScalar

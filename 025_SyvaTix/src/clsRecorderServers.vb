@@ -19,8 +19,7 @@ Public Class clsRecorderServers
 
             Dim cmd As New SqlCommand("SELECT CardID FROM [OfflineCard] WHERE [RecordServerID] = " & iServerId.ToString() & " AND CardNum = @CardNum", m_con)
             cmd.Parameters.AddWithValue("@CardNum", sCard.ToString())
-            Dim obj As Object = Nothing
-            obj = cmd.ExecuteScalar
+            Dim obj As Object = cmd.ExecuteScalar
             If IsDBNull(obj) Then
                 Return -1
             Else
@@ -38,8 +37,7 @@ Public Class clsRecorderServers
 
             Dim cmd As New SqlCommand("SELECT ServerID FROM [OfflineRecordServers] WHERE [ServerName] = @ServerName", m_con)
             cmd.Parameters.AddWithValue("@ServerName", If(sServer, ""))
-            Dim obj As Object = Nothing
-            obj = cmd.ExecuteScalar
+            Dim obj As Object = cmd.ExecuteScalar
             If IsDBNull(obj) Then
                 Return -1
             Else

@@ -442,7 +442,7 @@ Public Class clsSecurityCartabls
             s &= "Where " & sAccessId
         End If
 
-        Dim bRet As String = ""
+        Dim sRet As String = ""
 
         Try
             m_con = m_sql.SimpleConnectToDB(m_con, "TelsaCo")
@@ -456,7 +456,7 @@ Public Class clsSecurityCartabls
         Finally
 
         End Try
-        Return bRet
+        Return sRet
     End Function
 
     Public Shared Function GetColor(ByVal sColor As String) As Color
@@ -519,7 +519,7 @@ Public Class clsSecurityCartabls
         Dim drCartable As SqlDataReader = Nothing
 
 
-        Dim bRet As String = ""
+        Dim sRet As String = ""
         Try
 
             m_con = m_sql.SimpleConnectToDB(m_con, "TelsaCo")
@@ -611,7 +611,7 @@ Public Class clsSecurityCartabls
                             If chDelLogs.Contains("0") Then chDelLogs = "FALSE"
                         End If
 
-                        bRet &= drCartable("ID").ToString & "|" & GetUTF8(drCartable("CartableName")) & "|" & _
+                        sRet &= drCartable("ID").ToString & "|" & GetUTF8(drCartable("CartableName")) & "|" & _
                             drCartable("CartableColor").ToString & "|" & chcomment & "|" & _
                             chVirtual & "|" & chPath & "|" & chDelFiles & "|" & chDelLogs & "|" & chQuery & "|" & _
                             chCtrl & "|"
@@ -656,7 +656,7 @@ Public Class clsSecurityCartabls
                 If Not drCartable.IsClosed Then drCartable.Close()
             End If
         End Try
-        Return bRet
+        Return sRet
     End Function
 
     Private Function SetIcon(ByRef memImage As System.IO.MemoryStream, ByVal iId As String)

@@ -435,9 +435,7 @@ Public Class clsSecurityCartabls
         'in Telsa Call center when minimum access cartable reader open
         'if we want cartable reader get cartable id,name,color,comment and... from this table
         Dim s As String = "SELECT CartableColor, CartableName, Comment, DTMFCode, Editable,ID FROM SecurityCartable "
-        Dim sAccessId As String = ""
-
-        sAccessId = GetCartablAccessID(uc)
+        Dim sAccessId As String = GetCartablAccessID(uc)
         If sAccessId.Length > 0 Then
             s &= "Where " & sAccessId
         End If

@@ -95,12 +95,12 @@ Public Class clsSQLConnection
     Public Shared Function IsAccessed(ByRef ac As Integer, ByVal mode As enmSecurityAccessMod) As Boolean
         If ac = -1 Then Return True
 
-        Dim number As Integer = mode
-        Dim y As String = ac.ToString
-        Dim x As String = number.ToString
-        If (y.Length < x.Length) Then Return 0
-        Dim a As String = y.Substring(y.Length - x.Length)
-        If (a >= x) Then Return 1
+        Dim iMode As Integer = mode
+        Dim sAccess As String = ac.ToString
+        Dim sMode As String = iMode.ToString
+        If (sAccess.Length < sMode.Length) Then Return 0
+        Dim sTail As String = sAccess.Substring(sAccess.Length - sMode.Length)
+        If (sTail >= sMode) Then Return 1
         IsAccessed = 0
     End Function
 

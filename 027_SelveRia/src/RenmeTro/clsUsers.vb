@@ -632,9 +632,9 @@ Public Class clsUsers
             m_cn = m_sql.SimpleConnectToDB(m_cn)
             Dim cmd As SqlCommand = New SqlCommand("Select NickName From [User] Where Id = @Id", m_cn)
             cmd.Parameters.AddWithValue("@Id", iId)
-            Dim uType As Object = cmd.ExecuteScalar
-            If IsDBNull(uType) Then Return enmSecurityUserLevel.Custom
-            Return uType
+            Dim oName As Object = cmd.ExecuteScalar
+            If IsDBNull(oName) Then Return enmSecurityUserLevel.Custom
+            Return oName
 
         Catch ex As Exception
             Return enmSecurityUserLevel.Custom
@@ -655,9 +655,9 @@ Public Class clsUsers
             m_cn = m_sql.SimpleConnectToDB(m_cn)
             Dim cmd As SqlCommand = New SqlCommand("Select Password From [User] Where Id = @Id", m_cn)
             cmd.Parameters.AddWithValue("@Id", iId)
-            Dim uType As Object = cmd.ExecuteScalar
-            If IsDBNull(uType) Then Return enmSecurityUserLevel.Custom
-            Return uType
+            Dim oPassword As Object = cmd.ExecuteScalar
+            If IsDBNull(oPassword) Then Return enmSecurityUserLevel.Custom
+            Return oPassword
 
         Catch ex As Exception
             Return enmSecurityUserLevel.Custom

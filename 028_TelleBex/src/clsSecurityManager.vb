@@ -45,9 +45,8 @@ Public Class clsSecurityManager
     End Function
 
     Public Shared Function IsAccessedToSearch(ByRef sc As clsSecurityObjects, ByVal iUserId As Integer, ByVal ObjName As String) As Boolean
-        Dim bRet As String
-        bRet = sc.GetAdvAccess(iUserId, ObjName)
-        If bRet.Length > 0 Then
+        Dim sAdvAccess As String = sc.GetAdvAccess(iUserId, ObjName)
+        If sAdvAccess.Length > 0 Then
             Return False
         End If
         Return True

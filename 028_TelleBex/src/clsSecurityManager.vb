@@ -36,7 +36,7 @@ Public Class clsSecurityManager
     Public Function GetAccessLevel(ByVal iId As String) As Integer
         'declare local variables
         Dim cu As New clsUsers()
-        Return CType(cu.GetAccessLevel(iId), Integer)
+        Return cu.GetAccessLevel(iId)
     End Function
 
     Public Function GetLastLoginInfo(ByVal iId As String) As String
@@ -59,7 +59,7 @@ Public Class clsSecurityManager
 
     Public Shared Function IsAccessed(ByRef ac As Integer, ByVal mode As enmSecurityAccessMod) As Boolean
         If ac = -1 Then Return True
-        Dim iMode As Integer = CType(mode, Integer)
+        Dim iMode As Integer = mode
         Dim sUserMode As String = ac.ToString()
         Dim sMode As String = iMode.ToString()
         If sUserMode.Length < sMode.Length Then Return False

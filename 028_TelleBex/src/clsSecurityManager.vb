@@ -273,9 +273,7 @@ Public Class clsSecurityManager
 
             Try
 
-                Dim t As String = m_UserInfo.chDes
-
-                Select Case t
+                Select Case m_UserInfo.chDes
                     Case "0"
                         GuestAccess()
                     Case "1"

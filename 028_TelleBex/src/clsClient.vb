@@ -340,8 +340,7 @@ Public Class clsClient
 
     End Sub
     Private Sub MyNormalize(ByRef smsg As String)
-        Dim ind As Integer = -1
-        ind = smsg.IndexOfAny(New Char() {vbLf, vbCr})
+        Dim ind As Integer = smsg.IndexOfAny(New Char() {vbLf, vbCr})
         While ind = 0 And smsg.Length > 0
             If smsg.Chars(ind) = vbLf Or smsg.Chars(ind) = vbCr Then
                 smsg = smsg.Remove(ind, 1)
@@ -669,8 +668,7 @@ LabelXXX:
         m_mutexCommand.ReleaseMutex()
     End Sub
     Private Function AddCommand(ByVal sS As String) As clsCommand
-        Dim cmd As clsCommand = Nothing
-        cmd = m_CommandMgr.AddCommand(sS)
+        Dim cmd As clsCommand = m_CommandMgr.AddCommand(sS)
 
         m_mutexCommand.WaitOne()
         m_qCommand.Enqueue(sS & vbCr)

@@ -244,7 +244,7 @@ Public Class clsNorvivexNetUtils
     ''' </summary>
     Public Function ConnectToServer(ByVal hwndOwner As Integer, ByVal lpServerName As String) As UInteger
         Dim Net_Resource As NETRESOURCE
-        Net_Resource.dwType = 0 'RESOURCETYPE_ANY 
+        Net_Resource.dwType = RESOURCETYPE_ANY
         Net_Resource.lpLocalName = 0
         ' The BSTR lets the name be passed through the Integer field. It is freed after the call.
         Net_Resource.lpRemoteName = SysAllocString(lpServerName)

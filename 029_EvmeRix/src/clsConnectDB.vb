@@ -102,7 +102,7 @@ Public Class clsConnectDB
 
             objWriter.WriteLine("_<frmConnect.Close.Time>")
             ' 50 * 1000 * 16 = 800000.
-            objWriter.WriteLine(CInt(50) * 1000 * 16)
+            objWriter.WriteLine(50 * 1000 * 16)
             objWriter.WriteLine("</frmConnect.Close.Time>")
 
             objWriter.WriteLine("_<UserName>")

@@ -187,7 +187,7 @@ L0: Return False
             Dim i As Int16 = 0
 
             Dim CompanyTel As String = ""
-            Dim bussinessMobile As String = ""
+            Dim HomeTel As String = ""
             Dim Comments As String = ""
             Dim HomeMobile As String = ""
             Dim ioID As Integer = -1
@@ -251,7 +251,7 @@ L0: Return False
                     CompanyTel = cn.BussinessTelephoneNumber
                     ' The home telephone number ends up in TelEnPI, which fills the phone columns
                     ' of every person row saved below.
-                    bussinessMobile = cn.HomeTelephoneNumber
+                    HomeTel = cn.HomeTelephoneNumber
                     Comments = cn.Comment
 
                     HomeMobile = cn.MoblieTelephoneNumber
@@ -271,7 +271,7 @@ L0: Return False
                     Next
 
                     'Split The Home Telephone Number
-                    SPlitedPart = Split(bussinessMobile, ",")
+                    SPlitedPart = Split(HomeTel, ",")
 
                     For pc = LBound(SPlitedPart) To UBound(SPlitedPart)
                         If pc < 10 And Trim(SPlitedPart(pc)).Length < 20 Then

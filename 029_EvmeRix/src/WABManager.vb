@@ -84,16 +84,16 @@ Public Class WabManager
     End Property
     Private Function CreateLogFile() As Boolean
         On Error GoTo L0
-        Dim B As String = LogFilePath
+        Dim sLogFolder As String = LogFilePath
         ' Any earlier log is deleted first, so each import or export starts with an empty log.
-        If File.Exists(B + "\LogImportExport.log") Then
-            File.Delete(B + "\LogImportExport.log")
+        If File.Exists(sLogFolder + "\LogImportExport.log") Then
+            File.Delete(sLogFolder + "\LogImportExport.log")
         End If
-        If Not File.Exists(B + "\LogImportExport.log") Then
+        If Not File.Exists(sLogFolder + "\LogImportExport.log") Then
 
-            fs = New System.IO.FileStream(B + "\LogImportExport.log", System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
+            fs = New System.IO.FileStream(sLogFolder + "\LogImportExport.log", System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
         Else
-            fs = New System.IO.FileStream(B + "\LogImportExport.log", System.IO.FileMode.Append, System.IO.FileAccess.Write)
+            fs = New System.IO.FileStream(sLogFolder + "\LogImportExport.log", System.IO.FileMode.Append, System.IO.FileAccess.Write)
 
 
         End If

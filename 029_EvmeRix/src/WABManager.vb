@@ -816,10 +816,8 @@ L1:
             If con.State = ConnectionState.Open Then
                 con.Close()
             End If
-            Dim cm As String
-            cm = "Data Source=" + ServerName + ";Initial Catalog=NorvivexCo;Connect Timeout=30;User Instance=False;User ID=" + My.Settings.SqlUserId + ";Password=" + My.Settings.SqlPassword + ";"
 
-            con.ConnectionString = cm
+            con.ConnectionString = "Data Source=" + ServerName + ";Initial Catalog=NorvivexCo;Connect Timeout=30;User Instance=False;User ID=" + My.Settings.SqlUserId + ";Password=" + My.Settings.SqlPassword + ";"
             Try
                 con.Open()
             Catch ec As Exception

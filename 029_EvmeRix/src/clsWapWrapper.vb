@@ -190,7 +190,7 @@ Public Class clsWapWrapper
             Select Case eId
 
                 Case 973013022
-                Case 805371935 ' Display Name
+                Case WABACCESS.enumSchema.PR_DISPLAY_NAME ' Display Name
                     c.DisplayName = p.Value.ToString
                 Case 975765535 'Bussiness Address
                     c.BusinessAddress = p.Value.ToString

@@ -24,7 +24,7 @@ Namespace Internals
                              ByVal chTel5 As String, ByVal chTel6 As String, ByVal chTel7 As String, ByVal chTel8 As String, _
                              ByVal chTel9 As String, ByVal chTel10 As String, ByRef id As Integer, Optional ByVal bC As Integer = 1, _
                              Optional ByVal iCId As Integer = 0, Optional ByVal iPJobTitleCd As Integer = -1) As Long
-            Dim i As Integer
+            Dim iNewId As Integer
             Dim dr As SqlClient.SqlDataReader = Nothing
             Try
 
@@ -103,13 +103,13 @@ Namespace Internals
                 If dr.HasRows = True Then
                     While dr.Read
                         If dr("M").GetType Is GetType(DBNull) Then
-                            i = 1
+                            iNewId = 1
                         Else
-                            i = dr("M") + 1
+                            iNewId = dr("M") + 1
                         End If
                     End While
                 Else
-                    i = 1
+                    iNewId = 1
                 End If
                 dr.Close()
 
@@ -119,7 +119,7 @@ Namespace Internals
                 ' Nothing is stored as an empty string, and bDelete always starts at 0.
                 sSQL = "insert into tblIMS_CompanyPerson(iUserId ,iId,chName,chPFName,iCJobGroupCd,iCType,iCityCd,chFax,chMobile,chE_Mail,chWeb_Page,chPostalCode,chAddress,chNote, iDate,chTel1,chTel2,chTel3,chTel4,chTel5,chTel6,chTel7,chTel8,chTel9,chTel10,bC,iCId ,iPJobTitleCd,bDelete) values(" & _
                 iUId & "," & _
-                i & ",@chName,@chPFName," & _
+                iNewId & ",@chName,@chPFName," & _
                 iCJobGroupCd & "," & _
                 iCType & "," & _
                 iCityCd & ",@chFax,@chMobile,@chE_Mail,@chWeb_Page,@chPostalCode,@chAddress,@chNote," & _
@@ -150,10 +150,10 @@ Namespace Internals
                 cmd.ExecuteNonQuery()
                 tr.Commit()
                 ' Raised only after the commit, with the new number.
-                RaiseEvent OnSendComplited(i)
-                Return i
+                RaiseEvent OnSendComplited(iNewId)
+                Return iNewId
             Catch ex As Exception
-                main.Addlog("clsCompanyPerson_Save " & iUId & "|" & i & "|" & chName & "|" & iCType & "|" & iCJobGroupCd & "|" & _
+                main.Addlog("clsCompanyPerson_Save " & iUId & "|" & iNewId & "|" & chName & "|" & iCType & "|" & iCJobGroupCd & "|" & _
                             iCityCd & "|" & chFax & "|" & chE_Mail & "|" & chWeb_Page & "|" & chPostalCode & "|" & chAddress & "|" & chNote _
                             & "|" & iDate & "|" & bC & "|" & iCId & "|" & iPJobTitleCd & "   --" & sSQL, main.LogLevel)
                 main.Addlog(sSQL, LogState.Errors)

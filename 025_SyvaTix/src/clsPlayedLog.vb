@@ -9,7 +9,7 @@ Imports System.Globalization
 Public Class clsPlayedLog
     Public m_connecion As SqlConnection = Nothing
     Public m_command As SqlCommand = Nothing
-    Public m_cmd As New clsOfflineCallInfo
+    Public m_callInfo As New clsOfflineCallInfo
     Public m_sql As New NorvivexSecurityManager.clsSQLConnection
 
 
@@ -164,7 +164,7 @@ Public Class clsPlayedLog
             ' Played is only set after the insert succeeds. "1" goes into the SQL as a bare number
             ' because bString is False. The result of SetFiled is not checked, so AddLog still
             ' returns True if it fails.
-            m_cmd.SetFiled(CallId, clsOfflineCallInfo.ColumnName.Played, "1", False)
+            m_callInfo.SetFiled(CallId, clsOfflineCallInfo.ColumnName.Played, "1", False)
             Return True
         Catch exp As Exception
             MsgBox(exp.Message)

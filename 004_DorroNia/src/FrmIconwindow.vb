@@ -148,7 +148,7 @@ Public Class frmIconwindow
             ' update request below is raised even if the lookup finds nothing.
             If iPhoneBookID <= 0 AndAlso lblName.Text.Length > 0 Then
                 Dim sAnswer As String = ucIconWindows.this.UcObneTorClient1.OnlineInfo(lblServer.Text, m_sCardId, m_sChannelid)
-                If sAnswer.Length > 0 AndAlso sAnswer <> "No Answer." Then
+                If sAnswer.Length > 0 AndAlso sAnswer <> cNoAnswer Then
                     sAnswer = sAnswer.Replace(vbLf, "")
                     ' After the LF characters are removed, the answer is split on ':' and CR.
                     ' Field 3 is the number (its 't' and 'p' are dropped before comparing), field

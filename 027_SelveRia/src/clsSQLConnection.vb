@@ -84,8 +84,7 @@ Public Class clsSQLConnection
         Try
             Dim clsSec As New clsSecurityObjects
             Dim ac As Integer = clsSec.GetAccess(iUserId, RECORDSLIST)
-            Dim bAc As Boolean = clsSQLConnection.IsAccessed(ac, enmSecurityAccessMod.Read)
-            bGetAccessToRR = bAc
+            bGetAccessToRR = clsSQLConnection.IsAccessed(ac, enmSecurityAccessMod.Read)
         Catch ex As Exception
             Return True
         End Try
@@ -108,8 +107,7 @@ Public Class clsSQLConnection
         Try
             Dim clsSec As New clsSecurityObjects
             Dim ac As Integer = clsSec.GetAccess(iUserId, SERVICEMONITORING)
-            Dim bAc As Boolean = clsSQLConnection.IsAccessed(ac, enmSecurityAccessMod.Read)
-            bGetAccessToServiceMonitoring = bAc
+            bGetAccessToServiceMonitoring = clsSQLConnection.IsAccessed(ac, enmSecurityAccessMod.Read)
         Catch ex As Exception
             Return True
         End Try

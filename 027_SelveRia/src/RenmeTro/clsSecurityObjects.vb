@@ -18,8 +18,7 @@ Public Class clsSecurityObjects
             MsgBox("An Error " + vbCrLf + " Please, try again later!")
             Return "E"
         ElseIf idExt = 0 Then
-            Dim chSel As String = ""
-            chSel = " INSERT INTO [dbo].[tblSecurityObjects]([chProject], [chObjectName], [iAccessMode], [iUserId], [iAccessLevel], [iDate],[chAdv],[iObjectId]) " + _
+            Dim chSel As String = " INSERT INTO [dbo].[tblSecurityObjects]([chProject], [chObjectName], [iAccessMode], [iUserId], [iAccessLevel], [iDate],[chAdv],[iObjectId]) " + _
                 " VALUES(@chProject, @chObjectName, 3, @iUserId, " + iAccessLevel.ToString + "," + idate.ToString + _
                  ", @chAdv, @iObjectId ) "
             m_cn = m_sql.SimpleConnectToDB(m_cn)

@@ -79,12 +79,12 @@ Public Class ucCartables
             ' Rows are pre-checked from stored data only when the query matches exactly one call.
             ' With several calls the checks come from m_preDef alone.
             If m_Calldb.Rows.Count = 1 Then
-                Dim CAr As Object = m_Calldb.Rows(0)(0)
-                If IsDBNull(CAr) = False Then
+                Dim oSecurityCartablId As Object = m_Calldb.Rows(0)(0)
+                If IsDBNull(oSecurityCartablId) = False Then
                     ' Only values containing "|" pre-check rows. "|3|7|" splits into "", "3", "7"
                     ' and "", and the empty parts match no row.
-                    If CAr.ToString.Replace(" ", "").Contains("|") Then
-                        Dim s As String() = CAr.ToString.Split(New Char() {"|"})
+                    If oSecurityCartablId.ToString.Replace(" ", "").Contains("|") Then
+                        Dim s As String() = oSecurityCartablId.ToString.Split(New Char() {"|"})
                         For i As Integer = 0 To s.Length - 1
                             If s.Length > 0 Then
                                 For j As Integer = 0 To dgv.Rows.Count - 1

@@ -144,7 +144,7 @@ Public Class DialogsTests
     End Function
 
     ''' <summary>
-    ''' Issue 29: Enter (play) on a call-center row of 09:15:00 (the grid's StartTime, stored as 91500)
+    ''' Enter (play) on a call-center row of 09:15:00 (the grid's StartTime, stored as 91500)
     ''' opens the mapper on that time and the message's duration: of the two recordings of the
     ''' caller, the one that ends before the message's minute (less the offset) is left out.
     ''' </summary>
@@ -158,7 +158,7 @@ Public Class DialogsTests
     End Sub
 
     ''' <summary>
-    ''' Issue 37: a message of this month is mapped to the recordings still in OfflineCallInfo (the
+    ''' A message of this month is mapped to the recordings still in OfflineCallInfo (the
     ''' monthly tables hold the months before), and its grid row shows its StartDate (an int
     ''' yyyymmdd) as a Persian date with its weekday.
     ''' </summary>
@@ -219,7 +219,7 @@ Public Class DialogsTests
         Assert.True(DarkPixels(sFile.Replace(".png", "_1.png")) > 500, "the printed page is blank")
     End Sub
 
-    ''' <summary>Issue 29: print preview of a call-center search result builds its pages from that grid.</summary>
+    ''' <summary>Print preview of a call-center search result builds its pages from that grid.</summary>
     <Fact>
     Public Sub PrintPreview_BuildsThePagesOfACallCenterResult()
         SearchMessage(101500, 30)

@@ -277,7 +277,7 @@ Public Class RecordJobsTests
     End Sub
 
     ''' <summary>
-    ''' Issue 9: playing a recording kept on an FTP: path from the mapper (its play hands the path to
+    ''' Playing a recording kept on an FTP: path from the mapper (its play hands the path to
     ''' frmRecords.CheckFile as it is; the list's play stops earlier, in K_Get_Record_FilePath) asks
     ''' for the FTP login while none is stored, and OK keeps the user and password in the settings.
     ''' </summary>

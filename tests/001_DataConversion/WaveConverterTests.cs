@@ -24,7 +24,7 @@ public class WaveConverterTests
         {
             w.Write(Encoding.ASCII.GetBytes("RIFF")); w.Write(36 + n);
             w.Write(Encoding.ASCII.GetBytes("WAVEfmt ")); w.Write(16);
-            w.Write((short)6); w.Write((short)channels); w.Write(8000); w.Write(8000 * channels);
+            w.Write((short)NAudio.Wave.WaveFormatEncoding.ALaw); w.Write((short)channels); w.Write(8000); w.Write(8000 * channels);
             w.Write((short)channels); w.Write((short)8);
             w.Write(Encoding.ASCII.GetBytes("data")); w.Write(n); w.Write(data);
         }

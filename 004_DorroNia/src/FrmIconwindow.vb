@@ -172,8 +172,8 @@ Public Class frmIconwindow
 
     Private Sub cmsIconWindow_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmsIconWindow.Opening
         Try
-            ' A phone book ID of zero or more shows Edit; only a negative ID shows Add.
-            If iPhoneBookID >= 0 Then
+            ' A phone book ID above zero shows Edit; zero or a negative ID shows Add.
+            If iPhoneBookID > 0 Then
                 AddToPhoneBookMnu.Text = "&Edit in PhoneBook"
             Else
                 AddToPhoneBookMnu.Text = "&Add To PhoneBook"
@@ -181,6 +181,7 @@ Public Class frmIconwindow
             ' An empty or missing Tag hides the item.
             If AdditionalInfoToolStripMenuItem.Tag IsNot Nothing AndAlso Not AdditionalInfoToolStripMenuItem.Tag = "" Then
                 AdditionalInfoToolStripMenuItem.Text = AdditionalInfoToolStripMenuItem.Tag
+                AdditionalInfoToolStripMenuItem.Visible = True
             Else
                 AdditionalInfoToolStripMenuItem.Visible = False
             End If

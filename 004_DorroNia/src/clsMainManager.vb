@@ -58,9 +58,15 @@ Public Class clsMainManager
         Set(ByVal Value As Boolean)
             Try
                 If Value Then
-                    ' A thread can be started only once; every later True just signals the event.
+                    ' A thread can be started only once, so a thread that has ended is replaced by
+                    ' a new one; while it is alive, True just signals the event.
                     ' False sets m_bStop before signalling so the woken loop sees it and returns.
+                    m_bStop = False
                     If m_trMsg.ThreadState = ThreadState.Unstarted Then
+                        m_trMsg.Start()
+                    ElseIf Not m_trMsg.IsAlive Then
+                        m_trMsg = New Thread(AddressOf tr_MsgManager)
+                        m_trMsg.SetApartmentState(ApartmentState.STA)
                         m_trMsg.Start()
                     Else
                         m_mutexMsg.WaitOne()
@@ -422,9 +428,8 @@ E1:
             For Each framevr In Me
                 ' Only windows whose m_bEnableTimer is still True match. Once OnHook or DestroyAll
                 ' clears it, the next event on that channel opens a new window. Server names are
-                ' compared with hyphens removed, but only the argument is upper-cased, so the
-                ' stored name must already be upper case. The first match wins.
-                If framevr.m_sChannelName = iwID And framevr.m_bEnableTimer And framevr.m_sServer.Replace("-", "") = sServer.Replace("-", "") Then
+                ' compared upper-cased with hyphens removed. The first match wins.
+                If framevr.m_sChannelName = iwID And framevr.m_bEnableTimer And UCase(framevr.m_sServer).Replace("-", "") = sServer.Replace("-", "") Then
                     Return framevr
                 End If
             Next
@@ -1058,7 +1063,7 @@ E1:
             frmicomwin = New frmIconwindow
             ' Up to this point, only a Win32Exception is caught here; any other exception reaches
             ' the calling event handler.
-            If Not IsChannelActive(Trim(msg.Server) & "&" & msg.sCardNumOrName & "&" & msg.sChannelNumOrCompany) Then Exit Sub
+            If Not IsChannelActive(UCase(Trim(msg.Server) & "&" & msg.sCardNumOrName & "&" & msg.sChannelNumOrCompany).Replace(" ", "")) Then Exit Sub
             Try
 
                 frmicomwin.SuspendLayout()

@@ -140,6 +140,7 @@ Public Class clsMsgLoopDangerous
                                 DispatchMessage(curMsg)
 
                             Catch ex
+                                ucIconWindows.AddLog(ex.Message, "WaitWithMsgLoop")
                             End Try
                         End If
                     Loop

@@ -27,15 +27,19 @@ Partial Public Class ucIconWindows
     Private _dlgAddToCartable As dlgAddToCartable
 
     Private Sub cb_dlgAddToCartable(ByVal sServer As String, ByVal sRef As String, ByVal iCardId As Integer, ByVal iChannelid As Integer)
-        Dim telsa4 As New SolsaBex.clsSolsaBex
-        Dim UserDTMF As String
-        ' The cartable module's result is sent to the server only when it is non-empty. The event
-        ' below is raised either way.
-        UserDTMF = telsa4.Main(TelsaSecurityManager.clsSQLConnection.sConnectionString, m_uc.m_UserInfo.iId, "", "")
-        If UserDTMF.Length > 0 Then
-            UserDTMF = UcObneTorClient1.UserDTMF(sServer, iCardId.ToString, iChannelid.ToString, UserDTMF, sRef)
-        End If
-        RaiseEvent OnWantAddToCartable(sServer, sRef, iCardId, iChannelid)
+        Try
+            Dim telsa4 As New SolsaBex.clsSolsaBex
+            Dim UserDTMF As String
+            ' The cartable module's result is sent to the server only when it is non-empty. The event
+            ' below is raised either way.
+            UserDTMF = telsa4.Main(TelsaSecurityManager.clsSQLConnection.sConnectionString, m_uc.m_UserInfo.iId, "", "")
+            If UserDTMF.Length > 0 Then
+                UserDTMF = UcObneTorClient1.UserDTMF(sServer, iCardId.ToString, iChannelid.ToString, UserDTMF, sRef)
+            End If
+            RaiseEvent OnWantAddToCartable(sServer, sRef, iCardId, iChannelid)
+        Catch ex As Exception
+            AddLog(ex.Message, "cb_dlgAddToCartable")
+        End Try
     End Sub
 
 
@@ -67,8 +71,8 @@ Partial Public Class ucIconWindows
                 If sMsg.Contains("Port") Then
                     sRet = sMsg.Split(ControlChars.CrLf)
                     ' The port is read from the eighth line of the reply, after its first colon.
-                    ' With fewer than eight lines, iPort keeps the caller's value and playback is
-                    ' still started.
+                    ' With fewer than eight lines, iPort keeps the caller's value and the request
+                    ' is refused below.
                     If sRet.Length > 7 Then
                         iItem = -1
                         sRet = sRet(7).Split(":")
@@ -78,6 +82,10 @@ Partial Public Class ucIconWindows
                     End If
                 Else
                     ' A reply without "Port" ends the request here, so no playback is started.
+                    MsgBox("Can not Get Port Number.")
+                    Exit Sub
+                End If
+                If iPort <= 0 Then
                     MsgBox("Can not Get Port Number.")
                     Exit Sub
                 End If
@@ -274,11 +282,14 @@ Partial Public Class ucIconWindows
 
     ''' <summary>
     ''' Order matters: the connection string must be set before clsSecurityManager and GetServerName
-    ''' use it. The log manager is created last, and the empty Catch means a failure leaves the
-    ''' later fields unset with nothing logged.
+    ''' use it. The log manager is created first, so a failure that leaves the later fields unset
+    ''' is logged.
     ''' </summary>
     Public Sub Init(ByVal sConnectionString As String, ByVal iUserId As Integer, ByVal sPassword As String)
         Try
+            m_LogMgr = New PelneRex.clsMain().Main( _
+                        PelneRex.clsMain.GetApplicationPath, _
+                        "DorroNia.log", Nothing, Nothing, Nothing)
             m_EventManager = New clsEventManager
             TelsaSecurityManager.clsSQLConnection.sConnectionString = sConnectionString
             m_uc = New TelsaSecurityManager.clsSecurityManager
@@ -289,10 +300,8 @@ Partial Public Class ucIconWindows
             UcObneTorClient1.IsConnected = True
             m_MainMgr = New clsMainManager
             m_MainMgr.Enable = True
-            m_LogMgr = New PelneRex.clsMain().Main( _
-                        PelneRex.clsMain.GetApplicationPath, _
-                        "DorroNia.log", Nothing, Nothing, Nothing)
         Catch ex As Exception
+            AddLog(ex.Message, "Init")
         End Try
     End Sub
 

@@ -39,9 +39,9 @@ Public Class clsMain
             ' Errors are swallowed, so if Init failed and the stream was never opened, entries are
             ' silently dropped.
             Try
-                ' An entry is written only when tagged All or tagged exactly as the configured
-                ' range.
-                If type <> enmLogType.All AndAlso type <> m_logrange Then
+                ' An entry is written when the configured range is All, or when it is tagged All
+                ' or tagged exactly as the configured range.
+                If m_logrange <> enmLogType.All AndAlso type <> enmLogType.All AndAlso type <> m_logrange Then
                     Exit Sub
                 End If
                 ' The timestamp is joined straight to the text with no separator, and non-ASCII
@@ -73,8 +73,11 @@ Public Class clsMain
         ''' <param name="sPath">The current path</param>
         ''' <param name="sFileName">The log file name</param>
         Public Sub New(ByVal sPath As String, ByVal sFileName As String, ByVal ntype As enmLogType)
-            m_sPath = sPath
-            m_sLogFileName = sFileName
+            If sPath IsNot Nothing Then m_sPath = sPath
+            If sFileName IsNot Nothing Then m_sLogFileName = sFileName
+            ' The last manager of the same file (its path already ends in Logs) is closed, else
+            ' its open handle makes Init's open fail; a manager of another file keeps its own.
+            If m_mgr IsNot Nothing AndAlso m_mgr.f IsNot Nothing AndAlso m_mgr.m_sLogFileName = m_sLogFileName AndAlso m_mgr.m_sPath = m_sPath.TrimEnd("\"c) & "\Logs" Then m_mgr.f.Close()
             m_logrange = ntype
         End Sub
 

@@ -114,7 +114,7 @@ Public Class clsClient
 
     Public Property EnableMsg() As Boolean
         Get
-            EnableMsg = m_trConnect.IsAlive
+            EnableMsg = m_trMsg.IsAlive
         End Get
         Set(ByVal value As Boolean)
             If value = True Then
@@ -438,6 +438,7 @@ Public Class clsClient
         ' m_sMsg = "TIME 10.ABO", only "TIME 10" is decoded here and "ABO" stays buffered.
         For x = LBound(temp) To UBound(temp) - 1
             Try
+                MsgType = enmMsgType.Unknown
                 sRet = temp(x)
                 sRet = sRet.Normalize()
                 Me.MyNormalize(sRet)
@@ -810,6 +811,9 @@ Public Class clsClient
                 Case Else
                     If scom.Contains("SETPORT") Then
                         scom2 = "SET PORT"
+                    ElseIf scom.Contains("GETLOGS(") Then
+                        ' The physical layer answers GETLOGS(ip) with "LOGS OF ip : ...".
+                        scom2 = "LOGS OF"
                     Else
                         CheckAnswer = False
                         Exit Function

@@ -20,7 +20,7 @@ Public Class clsFileInfo
                 For iPos = 1 To UBound(sTmp) - 1
                     strPath &= sTmp(iPos) & "\"
                 Next
-                If UBound(sTmp) > 1 Then strPath &= sTmp(iPos)
+                If UBound(sTmp) >= 1 Then strPath &= sTmp(iPos)
                 ' Example: "D:\Media\a.wav" with server SRV becomes "\\SRV\D$\Media\a.wav", the
                 ' drive's administrative share.
                 strPath = ("\\" & sSerName & "\" & sTmp(0).Substring(0, Str(0).Length - 1) & "$\" & strPath)
@@ -63,9 +63,9 @@ Public Class clsFileInfo
         Dim c() As Char = {"\"c}
         Dim sg() As String = sf.Split(c, StringSplitOptions.RemoveEmptyEntries)
         ' Paths with more than seven segments take the fifth segment, others the fourth. Fewer
-        ' than four segments throws.
+        ' than four segments give an empty label.
         If sg.Length > 7 Then Return sg(4)
-        Return sg(3)
+        Return If(sg.Length > 3, sg(3), "")
     End Function
 
     Private Shared Function GetCdPath(ByVal sf As String) As String
@@ -81,7 +81,7 @@ Public Class clsFileInfo
             If sp(1).Contains("$") Then iLength = 5
             For i = sp.Length - 1 To iLength Step -1
                 If sp.Length > 8 AndAlso i = 1 Then Exit For
-                sdir = sp(i) & "\" & sdir
+                sdir = sp(i) & If(sdir = "", "", "\" & sdir)
             Next
             If tmpPath.Length > 0 Then
                 If My.Computer.FileSystem.FileExists(tmpPath & "\" & sdir) Then Return sdir
@@ -194,9 +194,9 @@ Public Class clsFileInfo
             While True
                 If My.Computer.FileSystem.FileExists(sF) Then Return enmFileInfo.NoProblem
                 If bMp3 = True Then Return enmFileInfo.DoeseNotExist
-                ' Replace is case-sensitive, so only an uppercase ".WAV" is swapped. The loop runs
+                ' The ".wav" extension is swapped in any letter case. The loop runs
                 ' at most twice.
-                sF = sF.Replace(".WAV", ".mp3")
+                sF = Replace(sF, ".WAV", ".mp3", , , CompareMethod.Text)
                 bMp3 = True
             End While
         Catch ex As Exception

@@ -76,15 +76,10 @@ Public Class clsClient
         End Try
         GiveMsg("*----WellCome To " & ProgramName & "----." & vbLf & vbCr)
 
-        If g_TCPServer.Clients.CheckIP(m_myip) Then
-            m_state = enmClientstate.Autenticated
-            WellComeAutenticated()
-        Else
-            m_state = enmClientstate.inGetUserName
+        m_state = enmClientstate.inGetUserName
 
-            GiveMsg("*Please Enter your UserName." & vbLf & vbCr)
+        GiveMsg("*Please Enter your UserName." & vbLf & vbCr)
 
-        End If
     End Sub
     '  put Introduce Help
     Private Sub IntroduceHelp()
@@ -349,7 +344,7 @@ DoSend:
                         GiveMsg((i + 1).ToString & ":" & sP(i) & vbLf & vbCr)
 
                     Next
-                    GiveMsg("ERRORs : " & vbLf & vbCr & sP(i) & "." & vbLf & vbCr)
+                    GiveMsg("ERRORs : " & vbLf & vbCr & sP(UBound(sP)) & "." & vbLf & vbCr)
                 End If
                 Return True
             End If
@@ -391,11 +386,10 @@ Retry:
                         If g_TCPServer.Clients.CheckIP(m_myip) = False Then
 
                             g_TCPServer.Clients.LogIn(m_myip)
-                            IntroduceFormat()
-                            IntroduceHelp()
-                            WellComeAutenticated()
-
                         End If
+                        IntroduceFormat()
+                        IntroduceHelp()
+                        WellComeAutenticated()
                     Else
                         m_nTry += 1
                         If m_nTry >= 3 Then
@@ -449,10 +443,8 @@ Retry:
                 End If
                 sCommand = m_qCommands.Dequeue
                 If sCommand.Contains(vbCr) Then
-                    If m_sCommand.Length = 0 Then
-                        m_sCommand &= sCommand
-                        m_sCommand = m_sCommand.Remove(m_sCommand.Length - 1, 1)
-                    End If
+                    m_sCommand &= sCommand
+                    m_sCommand = m_sCommand.Remove(m_sCommand.IndexOf(vbCr))
                     If CheckInputes(m_sCommand) = False Then
                         m_state = enmClientstate.Unknown
                         Exit Sub

@@ -121,8 +121,8 @@ Public Class clsTCPServer
 End Class
 
 ''' <summary>
-''' The sessions of a clsTCPServer and the IPs that are logged in. An IP that logged in stays allowed (a new session
-''' from it needs no password) until a session from it logs out; a dropped connection does not log it out.
+''' The sessions of a clsTCPServer and the IPs that are logged in. An IP that logged in stays listed (CheckIP) until a
+''' session from it logs out; a dropped connection does not log it out.
 ''' </summary>
 Public Class clsTCPClients
     Public m_nClientCounter As Integer = 0

@@ -30,10 +30,10 @@ Public Class clsSysaRa
 
 
     Public Function GetGeneralSetting(ByVal sConnectionString As String) As TGeneralSetting
+        Dim Reader As SqlDataReader = Nothing
         Try
             m_connection = m_sql.SimpleConnectToDB(m_connection)
             Dim sSqlStr As String
-            Dim Reader As SqlDataReader = Nothing
 
             Dim GS As New TGeneralSetting
 
@@ -71,6 +71,15 @@ Public Class clsSysaRa
                 GS.UserName = CheckDBNull(Reader("UserName"))
                 GS.WithAccess = CType(Reader("WithAccess"), Boolean)
                 GS.WithPlayer = CType(Reader("WithPlayer"), Boolean)
+                GS.ArchivePath = CheckDBNull(Reader("ArchivePath"))
+                GS.bCD = CType(Reader("bCD"), Boolean)
+                GS.ArchiveSize = CType(Reader("ArchiveSize"), ULong)
+                GS.CodeMp3 = CType(Reader("CodeMp3"), Boolean)
+                GS.DeleteMinCall = CType(Reader("DeleteMinCall"), Integer)
+                GS.HasLog = CType(Reader("HasLog"), Boolean)
+                GS.BackUpTime = CType(Reader("BackUpTime"), Integer)
+                ' bUseIP may be NULL (a column added later); then it stays False.
+                If Not IsDBNull(Reader("bUseIP")) Then GS.bUseIP = CType(Reader("bUseIP"), Boolean)
 
                 Return GS
 
@@ -82,6 +91,10 @@ Public Class clsSysaRa
         Catch ex As Exception
             ' Callers only receive a plain Exception carrying the original message.
             Throw New Exception(ex.Message & " accored in GetGeneralSetting")
+        Finally
+            If Reader IsNot Nothing Then
+                Reader.Close()
+            End If
         End Try
     End Function
     Public Function CheckDBNull(ByVal o As Object) As String

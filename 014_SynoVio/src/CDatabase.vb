@@ -47,11 +47,11 @@ Public Class CDatabase
             daDate.Fill(tbDate)
             For i As Integer = 0 To tbDate.Rows.Count - 1
                 Try
+                    If System.IO.File.Exists(tbDate.Rows(i)(0).ToString) Then System.IO.File.Delete(tbDate.Rows(i)(0).ToString)
                     mSC.CommandText = "Update OfflineCallInfo Set IsDeleted = 1 Where CallId = @CallId"
                     mSC.Parameters.Clear()
                     mSC.Parameters.AddWithValue("@CallId", tbDate.Rows(i)(1).ToString)
                     mSC.ExecuteNonQuery()
-                    System.IO.File.Delete(tbDate.Rows(i)(0).ToString)
                 Catch ex As Exception
 
                 End Try
@@ -143,6 +143,7 @@ Public Class CDatabase
             ConnectionString = ConnectionStringBuilder.ConnectionString
             Dim m_pConnection As New SqlClient.SqlConnection(ConnectionString)
             m_pConnection.Open()
+            m_pConnection.Close()
             Return True
         Catch ex As Exception
             g_LogFile.AddLog("Can not Connect to local : " & ex.Message & vbCrLf & "Connecting String = " & HidePassword(ConnectionString))
@@ -158,6 +159,7 @@ Public Class CDatabase
             ConnectionString = ConnectionStringBuilder.ConnectionString
             Dim m_pConnection As New SqlClient.SqlConnection(ConnectionString)
             m_pConnection.Open()
+            m_pConnection.Close()
             Return True
         Catch ex As Exception
             g_LogFile.AddLog("Can not Connect to local : " & ex.Message & vbCrLf & "Connecting String = " & HidePassword(ConnectionString))
@@ -173,6 +175,7 @@ Public Class CDatabase
             ConnectionString = ConnectionStringBuilder.ConnectionString
             Dim m_pConnection As New SqlClient.SqlConnection(ConnectionString)
             m_pConnection.Open()
+            m_pConnection.Close()
             Return True
         Catch ex As Exception
             g_LogFile.AddLog("Can not Connect to local : " & ex.Message & vbCrLf & "Connecting String = " & HidePassword(ConnectionString))
@@ -182,8 +185,12 @@ Public Class CDatabase
             Dim tmp As String = ""
             Dim s As New NorvivexSqlConfig.clsNorvivexSQlConfig(CArchive.GetTarget())
             ConnectionString = s.GetConnectionString(tmp)
+            Dim ConnectionStringBuilder As New SqlConnectionStringBuilder(ConnectionString)
+            ConnectionStringBuilder.InitialCatalog = strDatabaseName
+            ConnectionString = ConnectionStringBuilder.ConnectionString
             Dim m_pConnection As New SqlClient.SqlConnection(ConnectionString)
             m_pConnection.Open()
+            m_pConnection.Close()
             Return True
         Catch ex As Exception
             g_LogFile.AddLog("Can not Connect to local : " & ex.Message & vbCrLf & "Connecting String = " & HidePassword(ConnectionString))
@@ -228,7 +235,7 @@ Public Class CDatabase
 
     Protected Function CreateDatabase(ByVal strDatabaseName As String, ByVal strPath As String)
         Dim connectionString As String
-        Dim m_pConnection As SqlClient.SqlConnection
+        Dim m_pConnection As SqlClient.SqlConnection = Nothing
         Dim m_pCommand As SqlClient.SqlCommand
 
         Try
@@ -348,6 +355,9 @@ Public Class CDatabase
                 g_LogFile.AddLog("ex in Create " & strDatabaseName & " DB : " & ex.Message)
             End If
             g_TCPServer.SendReport("ex in Create " & strDatabaseName & " DB : " & ex.Message)
+            If Not (m_pConnection Is Nothing) Then
+                m_pConnection.Close()
+            End If
 
             nTry = 0
             Return False

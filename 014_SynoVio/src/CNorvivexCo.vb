@@ -942,7 +942,7 @@ CHECK_IF_CONNECTION_BROKE:
 
             If ds.Tables(0).Rows.Count <> 0 Then
                 Me.nTry = 0
-                Return ds.Tables(0).Rows(0).Item("CardID")
+                Return ds.Tables(0).Rows(0).Item("ChannelID")
             Else
                 Me.nTry = 0
                 Return 0
@@ -1111,6 +1111,7 @@ CHECK_IF_CONNECTION_BROKE:
                 nTry = nTry + 1
 
             Loop Until nTry > 3
+            Me.nTry = 0
             Return 0
         Catch ex As Exception
 
@@ -1393,7 +1394,7 @@ CHECK_IF_CONNECTION_BROKE:
 
             strCartableID = m_Command.ExecuteScalar
             m_Command.Parameters.Clear()
-            If IsDBNull(strCartableID) Then
+            If IsDBNull(strCartableID) OrElse strCartableID Is Nothing Then
                 Return ""
             End If
             ' The ID is returned between pipes, so 7 gives "|7|". "" means no cartable.
@@ -1401,7 +1402,7 @@ CHECK_IF_CONNECTION_BROKE:
         Catch ex As Exception
             g_LogFile.AddLog(ex.Message & " in get cartableid")
             ' Errors are reported both to the log file and through g_TCPServer.
-            g_TCPServer.SendCommand(ex.Message & " in get cartableid$\r\n")
+            g_TCPServer.SendCommand(ex.Message & " in get cartableid$" & vbCrLf)
         End Try
         Return ""
     End Function
@@ -1434,6 +1435,7 @@ CHECK_IF_CONNECTION_BROKE:
                     Else
                         g_LogFile.AddLog("ex in GetCardID ," & strCmd & " : " & ex.Message)
                     End If
+                    Exit Do
                 End Try
                 ' Reset before the second step so that reading the result gets its own three
                 ' retries.
@@ -1572,7 +1574,7 @@ CHECK_IF_CONNECTION_BROKE:
 
     Public Function GetLocationWithSpecifedArchiveFolder(ByVal nID As Integer) As DataSet
         ConnectionTest()
-        Dim strCmd As String = "SELECT * FROM OfflineLocation WHERE LocationID=" & nID
+        Dim strCmd As String = "SELECT * FROM OfflineLocation WHERE ArchiveFolderID=" & nID
         Dim ds As DataSet
         Do
 1:
@@ -1663,8 +1665,6 @@ CHECK_IF_CONNECTION_BROKE:
                 End If
             Next
 
-            g_mutexRecordServerList.ReleaseMutex()
-
         Catch ex As Exception
 
             If Not ex.StackTrace Is Nothing Then
@@ -1672,6 +1672,8 @@ CHECK_IF_CONNECTION_BROKE:
             Else
                 g_LogFile.AddLog("ex in UpdateRecordServerList : " & ex.Message)
             End If
+        Finally
+            g_mutexRecordServerList.ReleaseMutex()
         End Try
 
         Try
@@ -3265,7 +3267,7 @@ CHECK_IF_CONNECTION_BROKE:
 Create_again:
 1:
         cm.Connection = m_Connection
-        cm.CommandText = "CREATE TABLE [dbo].[SecurityCartableAccess] (" & _
+        cm.CommandText = "IF OBJECT_ID(N'dbo.SecurityCartableAccess') IS NULL CREATE TABLE [dbo].[SecurityCartableAccess] (" & _
                          "[iId]       [int] IDENTITY(1,1) NOT NULL, " & _
                          " [CartbleId] [int] NOT NULL, " & _
                          "  [UserId]    [int] NOT NULL, " & _
@@ -3291,9 +3293,9 @@ Create_again:
             End Try
         Catch ex As Exception
 
-            ' If SecurityCartableAccess already exists at start-up, the CREATE above fails and
-            ' this catch drops the table. The table is then created again empty, so its rows do
-            ' not survive a restart. A failing DROP ends the attempts. Otherwise the
+            ' An existing SecurityCartableAccess table is kept, since the CREATE above runs only
+            ' when it is missing. If the CREATE fails, this catch drops the table and creates it
+            ' again empty. A failing DROP ends the attempts. Otherwise the
             ' drop-and-create round repeats, with up to five CREATE attempts in all.
             Dim cm1 As New SqlCommand
             cm1.Connection = m_Connection
@@ -3349,7 +3351,7 @@ Create_again:
         Catch ex As Exception
 
 
-            ' Same drop-and-recreate rule as SecurityCartableAccess. An existing SecuritySections
+            ' Drop-and-recreate rule. An existing SecuritySections
             ' table is dropped with its rows and created again.
             ' InsertIntoSequrtySoftwareAndSection refills it from the XML file afterwards. Up to
             ' five CREATE attempts are made.

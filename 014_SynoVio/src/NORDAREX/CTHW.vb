@@ -362,6 +362,7 @@ Public Class CTHW
             ' the 1000 decoded bytes stay within the 1050 read.
             f.Seek(52, SeekOrigin.Begin)
 
+            Array.Clear(b, 0, b.Length)
             f.Read(b, 0, 1050)
 
             f.Close()

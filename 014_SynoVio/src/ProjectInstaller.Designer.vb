@@ -63,6 +63,7 @@
                        MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading)
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 

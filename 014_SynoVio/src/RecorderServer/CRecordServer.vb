@@ -34,9 +34,11 @@ Try_Again:
 Check_Result:
             If nReturnValue = 0 Then
                 g_LogFile.AddLog("Open a session for RecordServer : " & m_strName)
+                nTry = 0
+                Return True
             Else
-                ' nTry is Shared, so every instance uses the same retry count; it is reset only
-                ' after the final failure and in DisconnectFromRecordServer.
+                ' nTry is Shared, so every instance uses the same retry count; it is reset after
+                ' success, after the final failure and in DisconnectFromRecordServer.
                 If nTry < 3 Then
                     System.Threading.Thread.Sleep(500)
                     nTry += 1
@@ -100,17 +102,17 @@ Check_Result:
                 nSaveType = TFileType.wavAlaw_8000HZ
 
                 strPath = strPath.Remove((strPath.Length - 3), 3)
-                strPath = strPath & ".wav"
+                strPath = strPath & "wav"
             Case TFileType.wavAlaw_8000HZ
                 nSaveType = TFileType.mp3
 
                 strPath = strPath.Remove((strPath.Length - 3), 3)
-                strPath = strPath & ".mp3"
+                strPath = strPath & "mp3"
             Case TFileType.wav24_48000HZ
                 nSaveType = TFileType.mp3
 
                 strPath = strPath.Remove((strPath.Length - 3), 3)
-                strPath = strPath & ".mp3"
+                strPath = strPath & "mp3"
         End Select
 
         If My.Computer.FileSystem.FileExists(strPath) Then

@@ -70,12 +70,8 @@ Public Class clsClient
         End Try
 
         GiveMsg("*----WellCome To SynoVioServer----$" + ControlChars.Lf + ControlChars.Cr)
-        If (g_TCPServer.Clients.CheckIP(m_myip)) Then
-            m_state = enmClientstate.Autenticated
-        Else
-            m_state = enmClientstate.inGetUserName
-            GiveMsg("*Please Enter your UserName$" + ControlChars.Lf + ControlChars.Cr)
-        End If
+        m_state = enmClientstate.inGetUserName
+        GiveMsg("*Please Enter your UserName$" + ControlChars.Lf + ControlChars.Cr)
     End Sub
     Private Sub IntroduceHelp()
         GiveMsg("*Type ? And Press Enter for Help$" + ControlChars.Lf + ControlChars.Cr)
@@ -89,7 +85,7 @@ Public Class clsClient
         GiveMsg("*CLIENTS LIST?        -> Get the list of Clients$" + ControlChars.Lf + ControlChars.Cr)
         GiveMsg("*RECORD SERVER LIST?  -> Get the list of Record Servers$" + ControlChars.Lf + ControlChars.Cr)
         GiveMsg("*CLIENTS COUNT?       -> Get Client count$" + ControlChars.Lf + ControlChars.Cr)
-        GiveMsg("*CHANGE STATE!        -> Change the general setting or RecordServerList")
+        GiveMsg("*CHANGE STATE!        -> Change the general setting or RecordServerList$" + ControlChars.Lf + ControlChars.Cr)
         GiveMsg("*TIME?                -> Get server time, last event time, service start time$" + ControlChars.Lf + ControlChars.Cr)
         GiveMsg("*ERRORS?              -> Get Connection errors$" + ControlChars.Lf + ControlChars.Cr)
         GiveMsg("*ABOUT?               -> Get JalbeRixServer Version$" + ControlChars.Lf + ControlChars.Cr)
@@ -296,7 +292,7 @@ Public Class clsClient
                     For i = LBound(sError) To UBound(sError)
                         GiveMsg((i + 1).ToString + ":" + sError(i) + ControlChars.Lf + ControlChars.Cr)
                     Next
-                    GiveMsg("***ERRORs : " + ControlChars.Lf + ControlChars.Cr + sError(i) + "$" + ControlChars.Lf + ControlChars.Cr)
+                    GiveMsg("***ERRORs : " + ControlChars.Lf + ControlChars.Cr + sError(UBound(sError)) + "$" + ControlChars.Lf + ControlChars.Cr)
 
                 Case "CLIENTSCOUNT?"
                     GiveMsg("***Active clients count : " + g_TCPServer.Clients.ClientsCount.ToString() + "$" + ControlChars.Lf + ControlChars.Cr)
@@ -316,6 +312,10 @@ Public Class clsClient
                     Dim i As Integer
                     For i = 0 To nCount - 1
                         g_mutexRecordServerList.WaitOne()
+                        If i >= g_RecordServerList.Count Then
+                            g_mutexRecordServerList.ReleaseMutex()
+                            Exit For
+                        End If
                         Dim item As CNorvivexCo.CRecordServer.CValue = g_RecordServerList(i)
                         g_mutexRecordServerList.ReleaseMutex()
                         GiveMsg("***     " + item.strServerName + ControlChars.Lf + ControlChars.Cr)
@@ -403,10 +403,7 @@ Public Class clsClient
                 sCh = CType(m_qCommands.Dequeue(), String)
 
                 If sCh.Contains(ControlChars.Cr) Then
-                    If m_sCommand.Length = 0 Then
-                        m_sCommand += sCh
-                        m_sCommand = m_sCommand.Remove(m_sCommand.Length - 1, 1)
-                    End If
+                    m_sCommand += sCh.Substring(0, sCh.IndexOf(ControlChars.Cr))
 
                     If Not Me.CheckInputes(Me.m_sCommand) Then
                         m_state = enmClientstate.Unknown

@@ -25,7 +25,11 @@ Public Class clsFindTHWs
         Dim r As RegistryKey
         Try
             r = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\NorvivexCo\NORDAREX")
-            Return CStr(r.GetValue(""))
+            Try
+                Return CStr(r.GetValue(""))
+            Finally
+                If r IsNot Nothing Then r.Close()
+            End Try
         Catch ex As Exception
             g_TCPServer.SendReport("NORDAREX Server  not installed on local computer correctly")
             Return ""
@@ -41,8 +45,11 @@ Public Class clsFindTHWs
         Set(ByVal Value As Boolean)
             If Value Then
                 m_bActive = True
-                If m_trFinder.ThreadState <> Threading.ThreadState.Running Then
+                If Not m_trFinder.IsAlive Then
                     Try
+                        If m_trFinder.ThreadState <> Threading.ThreadState.Unstarted Then
+                            m_trFinder = New Threading.Thread(AddressOf tr_finder)
+                        End If
                         m_trFinder.Priority = Threading.ThreadPriority.Lowest
                         m_trFinder.Start()
                     Catch ex As Exception
@@ -55,6 +62,7 @@ Public Class clsFindTHWs
                 Try
                     If Not (m_udpFinder Is Nothing) Then
                         m_udpFinder.Close()
+                        m_udpFinder = Nothing
                     End If
                 Catch ex As Exception
                 End Try
@@ -289,7 +297,9 @@ Public Class clsFindTHWs
                     Do
 1:                      v.nServerID = m_NorvivexCo.GetValue("OfflineRecordServers", "ServerName", "'" & Replace(v.strServerName, "'", "''") & "'", "ServerID")
                         If (v.nServerID <> 0) AndAlso (v.nServerID <> 0) Then
+                            g_mutexRecordServerList.WaitOne()
                             g_NORDAREXServerList.Add(v)
+                            g_mutexRecordServerList.ReleaseMutex()
 2:                          Exit Do
                         Else
                             Thread.Sleep(500)
@@ -371,7 +381,7 @@ Public Class clsFindTHWs
             tmpTHWC.strUserName = "Administrator"
             tmpTHWC.strPassword = "1"
             tmpTHWC.strServerIP = sIP
-            tmpTHWC.strServerIP = GetIpByName(strRecordServerName)
+            If tmpTHWC.strServerIP.Length < 3 Then tmpTHWC.strServerIP = GetIpByName(strRecordServerName)
 
             sPasth = sPasth.Replace(vbCr, "").Replace(vbLf, "")
 
@@ -383,6 +393,7 @@ Public Class clsFindTHWs
             Return False
         Catch ex As Exception
             g_LogFile.AddLog("ex in CheckRecordServer : " & ex.Message)
+            Return True
 
         End Try
     End Function

@@ -28,6 +28,7 @@ Public Class CRecorders
             tmp.RefreshState(sinfo, -1)
 
         Catch ex As Exception
+            System.Diagnostics.Trace.TraceError("RefreshItem(" & Name & ") failed: " & ex.ToString())
 
         End Try
 
@@ -52,6 +53,7 @@ Public Class CRecorders
 
 
         Catch ex As Exception
+            System.Diagnostics.Trace.TraceError("RefreshChannelItem(" & Name & ", " & Card & ", " & Channel & ") failed: " & ex.ToString())
 
         End Try
 

@@ -46,7 +46,7 @@ Partial Public Class Card
         If (channel Is Nothing OrElse Not Me.arChannels.Contains(ch.info.ChannelID)) Then
             'insert the channel to collection
             arChannels.Insert(nInsert, ch)
-            ch.lblChannelName.Text = ch.info.Name
+            If Not channel Is Nothing Then ch.lblChannelName.Text = ch.info.Name
             heght += ch.Height
             Return ch
         End If
@@ -68,7 +68,7 @@ Partial Public Class Card
             '如果发生网络通讯错误，那么这些通道对象的状态未知，一般是灰色
 
             If chcount < 0 Then
-                For i As Integer = 0 To ActivechannelsCount - 1
+                For i As Integer = 0 To Math.Min(ActivechannelsCount, arChannels.Count) - 1
                     arChannels(i).State = enmNORDAREXObjects.ChannelOffline
                 Next
                 picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.CardQuestion)
@@ -88,14 +88,14 @@ Partial Public Class Card
 
                         Dim startChIndex As Integer = 0
                         For j As Integer = arChannels.Count - 1 To 0 Step -1
-                            If Not arChannels(j).IsChannel16 AndAlso Not arChannels(j).IsChannelZero Then
-                                startChIndex = j
+                            If Not arChannels(j).IsChannel16 AndAlso (Not arChannels(j).IsChannelZero OrElse arChannels(j).channelid >= 2000) Then
+                                startChIndex = j + 1
                                 Exit For
                             End If
                         Next
                         ' The placeholder row is never assigned, so the channel gets ID 2000 + i.
-                        ' It is inserted at the index of the last ordinary channel found from the
-                        ' end, or at 0 when there is none.
+                        ' It is inserted just after the last ordinary or earlier added channel
+                        ' found from the end, or at 0 when there is none.
                         ch = AddChannel(OfflineChannel, 2000 + i, startChIndex)
                         ch.lblChannelName.Text = Me.Recorder.txtServerName.Text & ":Card" & Cardnum.ToString & "Channel" & (i + 1).ToString
                     End If
@@ -125,6 +125,13 @@ Partial Public Class Card
                 If chcount >= 30 Then
                     Channel16_1.State = enmNORDAREXObjects.Channel16
                     ChannelZero1.State = enmNORDAREXObjects.ChannelZero
+
+                    If Not arChannels.Contains(ChannelZero1.channelid) Then
+                        arChannels.Add(ChannelZero1)
+                    End If
+                    If Not arChannels.Contains(Channel16_1.channelid) Then
+                        arChannels.Add(Channel16_1)
+                    End If
 
                     If Not pnlChannels.Controls.Contains(Channel16_1) Then
                         pnlChannels.Controls.Add(Channel16_1)
@@ -201,13 +208,13 @@ Partial Public Class Card
                     ElseIf linecode(1) = 1 Then
                         Select Case linecode(2)
                             Case 0
-                                arChannels(i - 1).State = enmNORDAREXObjects.ChannelOffHookBigRecording
+                                arChannels(i + index - 1).State = enmNORDAREXObjects.ChannelOffHookBigRecording
                             Case 1
-                                arChannels(i - 1).State = enmNORDAREXObjects.ChannelOnHookBigRecording
+                                arChannels(i + index - 1).State = enmNORDAREXObjects.ChannelOnHookBigRecording
                             Case 3
-                                arChannels(i - 1).State = enmNORDAREXObjects.ChannelRingBigRecording
+                                arChannels(i + index - 1).State = enmNORDAREXObjects.ChannelRingBigRecording
                             Case 2
-                                arChannels(i - 1).State = enmNORDAREXObjects.ChannelRecording
+                                arChannels(i + index - 1).State = enmNORDAREXObjects.ChannelRecording
                         End Select
                     Else
                         ' When not recording, code 3 shows as on hook, the same as code 1.

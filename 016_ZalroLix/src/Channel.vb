@@ -56,6 +56,7 @@ Public Class Channel
         End Get
         Set(ByVal Value As Boolean)
             ' Raised on every assignment, even when the value is unchanged.
+            _Expand = Value
             RaiseEvent changeSize()
 
         End Set

@@ -44,6 +44,7 @@ Public Class Recorder
             card.Expanded = False
             Return card
         Else
+            card.Dispose()
             Return Nothing
         End If
     End Function
@@ -52,7 +53,8 @@ Public Class Recorder
             arcard.Remove(card)
             heght -= (card.ExpandablePanel1.Height + 2)
             Try
-                If pnlCards.Controls.Contains(card) Then pnlCards.Controls.Remove(card)
+                If card.Parent IsNot Nothing Then card.Parent.Controls.Remove(card)
+                card.Dispose()
             Catch ex As Exception
 
             End Try
@@ -195,7 +197,7 @@ Public Class Recorder
                 txtServerName.ReadOnly = False
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
         txtServerName.Cursor = Cursors.Default
 

@@ -180,7 +180,7 @@ Public Class clsChannelClient
         Dim p As Pen
         Dim i As Integer, H As Integer, H2 As Integer, h3 As Integer
 
-        g_main.m_frmSignal.m_mutex.WaitOne(100, True)
+        If Not g_main.m_frmSignal.m_mutex.WaitOne(100, True) Then Exit Sub
         Try
             ' Each channel draws once per Graphics object. m_g records the last one drawn onto, so
             ' the form must hand out a new m_g to get another trace.
@@ -366,7 +366,6 @@ Public Class clsChannelClient
                         Continue While
 
                     Catch ex As Exception
-                        m_iomutex.ReleaseMutex()
                         Exit While
 
                     Finally
@@ -487,16 +486,17 @@ Public Class clsChannelClient
             Else
                 Ch16(stream)
             End If
-            Try
-                m_client.Close()
-            Catch ex As Exception
-
-            End Try
         Catch e As ArgumentNullException
             Console.WriteLine("ArgumentNullException: {0}", e)
         Catch e As SocketException
             Console.WriteLine("SocketException: {0}", e)
 
+        Finally
+            Try
+                If Not m_client Is Nothing Then m_client.Close()
+            Catch ex As Exception
+
+            End Try
         End Try
     End Sub
 
@@ -544,9 +544,8 @@ Public Class clsChannelClient
         m_trConnect = New Threading.Thread(New ThreadStart(AddressOf Me.tr_Connect))
         m_trConnect.Priority = ThreadPriority.Lowest
         m_sServer = sServer
-        ' A named mutex is system-wide, so every client on the same port shares this lock, even
-        ' across processes.
-        m_iomutex = New Threading.Mutex(False, "Sig" + nPort.ToString)
+        ' Each client has its own unnamed mutex, so a blocked read holds up only this channel.
+        m_iomutex = New Threading.Mutex(False)
         m_b16 = b16
         m_sCard = Card
         m_sChannel = Channel

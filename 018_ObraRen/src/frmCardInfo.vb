@@ -37,9 +37,10 @@ Public Class frmCardInfo
         Me.lblSp16.Text = sSp16TCP
         Me.lblHDLC.Text = sHDLC
 
-        ' Compared as text, not as a number. This must stay after the assignment above so that
-        ' "None" replaces the raw value.
-        If sHDLC < "2" Then Me.lblHDLC.Text = "None"
+        ' Compared as a number when the value is numeric, otherwise as text. This must stay after
+        ' the assignment above so that "None" replaces the raw value.
+        Dim nHDLC As Integer
+        If If(Integer.TryParse(sHDLC, nHDLC), nHDLC < 2, sHDLC < "2") Then Me.lblHDLC.Text = "None"
 
         Me.btnClose.Text = "Close"
         Me.Text = "Card Info."

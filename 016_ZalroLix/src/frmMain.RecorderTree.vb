@@ -14,6 +14,7 @@ Partial Public Class frmMain
     Public Shared iUserId As Integer = 1
     Public Shared UserName As String = "ADMIN"
     Public Shared _EditCards As Boolean = False
+    Private sBaseSelFromChannel As String = Nothing
 
     ''' <summary>
     ''' Item order fixes the indexes used in OnSelect. OutputFileType 2 selects Wave8 (0), 4 selects
@@ -37,15 +38,11 @@ Partial Public Class frmMain
         End If
     End Sub
     Private Sub bw_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bw.DoWork
+        ' One connection is shared by the column change, the security manager setup and all
+        ' three adapters' fills.
+        Dim cnn As New SqlConnection(g_connectionstring)
         Try
-            ' One connection is shared by the column change, the security manager setup and all
-            ' three adapters' fills.
-            Dim cnn As New SqlConnection(g_connectionstring)
-            Try
-                cnn.Open()
-            Catch ex As Exception
-
-            End Try
+            cnn.Open()
             Try
 
                 ' Adds the chOutPhoneNum column that OnSelect reads for the phone number. This
@@ -70,7 +67,8 @@ Partial Public Class frmMain
             End Try
 
             OfflineChannelTableAdapter.Connection = cnn
-            Dim sSelFromChannel As String = OfflineChannelTableAdapter._commandCollection(0).CommandText
+            If sBaseSelFromChannel Is Nothing Then sBaseSelFromChannel = OfflineChannelTableAdapter._commandCollection(0).CommandText
+            Dim sSelFromChannel As String = sBaseSelFromChannel
             Dim sFilter As String = ""
             If m_usr.m_UserInfo IsNot Nothing Then
                 ' Each inactive channel adds one exclusion. For inactive channels 3 and 7 the
@@ -100,8 +98,8 @@ Partial Public Class frmMain
             ' 0 after the data is filled. RunWorkerCompleted sets it to 1 once the tree is
             ' rebuilt, so 0 marks data not yet shown.
             m_nChangeState = 0
-        Catch ex As Exception
-
+        Finally
+            cnn.Close()
         End Try
     End Sub
     Sub init()
@@ -146,6 +144,10 @@ Partial Public Class frmMain
 
 
     Private Sub bw_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bw.RunWorkerCompleted
+        If e IsNot Nothing AndAlso e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message)
+            Exit Sub
+        End If
 
         Dim dt As DateTime = Now
         Dim ic As Integer = 0
@@ -270,7 +272,7 @@ Partial Public Class frmMain
                     ' cards were all removed for having no channels keeps the earlier one.
                     If offlineCard.Length = 0 Then recorder.picState.Image = ImgRecorders.Images(enmNORDAREXObjects.UnKnownServer)
 
-                    If arRecorder.Contains(recorder.txtServerName.Text) = False Then
+                    If arRecorder.Contains(recorder.txtServerName.Text.ToUpper.Replace(" ", "")) = False Then
                         arRecorder.Add(recorder)
                         If pnlRecorders.Controls Is Nothing = False Then
                             pnlRecorders.Controls.Add(recorder)
@@ -383,7 +385,7 @@ Partial Public Class frmMain
                 chkSlienceDetection.Checked = False
                 For i As Integer = 0 To _ActiveCard.arChannels.Count - 1
                     If _ActiveCard.arChannels(i).info Is Nothing = False Then
-                        bNoSilence = ((Not _ActiveCard.arChannels(i).info.SilenceDetection) And bNoSilence) <> 0
+                        bNoSilence = (_ActiveCard.arChannels(i).info.SilenceDetection = 0) AndAlso bNoSilence
                         bSameSilence = (_ActiveCard.arChannels(i).info.SilenceDetection And bSameSilence) <> 0
                     End If
                 Next
@@ -401,7 +403,7 @@ Partial Public Class frmMain
                 chkDeleteStar.Checked = False
                 For i As Integer = 0 To _ActiveCard.arChannels.Count - 1
                     If _ActiveCard.arChannels(i).info Is Nothing = False Then
-                        bNoDeleteStar = ((Not _ActiveCard.arChannels(i).info.DeleteStars) And bNoDeleteStar) <> 0
+                        bNoDeleteStar = (_ActiveCard.arChannels(i).info.DeleteStars = 0) AndAlso bNoDeleteStar
                         bSameDeleteStar = (_ActiveCard.arChannels(i).info.DeleteStars And bSameDeleteStar) <> 0
                     End If
                 Next
@@ -420,7 +422,7 @@ Partial Public Class frmMain
 
                     If _ActiveCard.arChannels(i).info Is Nothing = False Then
 
-                        bNoDecoding = ((Not _ActiveCard.arChannels(i).info.FaxDecoding) And bNoDecoding) <> 0
+                        bNoDecoding = (_ActiveCard.arChannels(i).info.FaxDecoding = 0) AndAlso bNoDecoding
                         bSameDecoding = (_ActiveCard.arChannels(i).info.FaxDecoding And bSameDecoding) <> 0
 
                     End If
@@ -442,7 +444,7 @@ Partial Public Class frmMain
 
                     If _ActiveCard.arChannels(i).info Is Nothing = False Then
 
-                        bNoFaxDetection = ((Not _ActiveCard.arChannels(i).info.FaxDetection) And bNoFaxDetection) <> 0
+                        bNoFaxDetection = (_ActiveCard.arChannels(i).info.FaxDetection = 0) AndAlso bNoFaxDetection
                         bSameFaxDetection = (_ActiveCard.arChannels(i).info.FaxDetection And bSameFaxDetection) <> 0
 
                     End If

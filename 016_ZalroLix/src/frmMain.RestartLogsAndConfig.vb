@@ -21,8 +21,8 @@ Partial Public Class frmMain
         Dim bNetUseConnected As Boolean = False
         Do
             Try
-                ServiceControllerChange.ServiceName = IIf(bOffline, JalbeRixService, SynoVioService)
                 If Not bwSericeController.IsBusy Then
+                    ServiceControllerChange.ServiceName = IIf(bOffline, JalbeRixService, SynoVioService)
                     btnOfflineProcessStatus.Enabled = False
                     btnArchiveServerStatus.Enabled = False
                     btnCentralizerStatus.Enabled = False
@@ -350,12 +350,13 @@ lblTop:
 
     Private Sub btnRecSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRecSave.Click
         Dim sRet As String
-        ' An empty path stops the save before anything is written. Password and user name are
-        ' written only after the path step.
+        ' An empty path, or one the database rejects, stops the save before anything else is
+        ' written. Password and user name are written only after the path step.
         If txtNORDAREXPath.Text.Length > 0 Then
             sRet = Recorder.m_db.ChangeRecorderPath(serverid, txtNORDAREXPath.Text)
             If sRet.Length > 0 Then
                 MsgBox(sRet, MsgBoxStyle.Exclamation)
+                Return
             End If
         Else
             MsgBox("مسیر رکوردر نمی تواند خالی باشد")

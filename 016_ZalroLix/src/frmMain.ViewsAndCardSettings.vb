@@ -532,7 +532,7 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -545,7 +545,7 @@ Partial Public Class frmMain
             ' File type codes are 2, 4 and 6. Any other index keeps 2.
             Dim type = 2
             Dim typename = ""
-            Select Case cmbSaveMode.SelectedIndex
+            Select Case cmbFileType.SelectedIndex
                 Case 0
                     type = 2
                     typename = "Wave8"
@@ -574,7 +574,7 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub

@@ -11,7 +11,7 @@ Partial Public Class frmMain
             Dim res As String = frmMain.this.UcObneTorClient1.OnlineInfo(selchannel.Card.Recorder.txtServerName.Text, _ActiveCard.lblCardNum.Text.ToUpper.Replace("CARD", ""), selchannel.info.ChannelNum)
             MsgBox(res, MsgBoxStyle.OkOnly, selchannel.lblChannelName.Text)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub picOnlinePlay_Click(ByVal sender As Object, ByVal e As EventArgs) Handles picOnlinePlay.Click
@@ -38,16 +38,18 @@ Partial Public Class frmMain
 
     Private Sub btnchStartsave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnchStartsave.Click
         Try
-            ' Sends e.g. "Server1:Startsave(3,5)!" followed by LF then CR. Any failure is silently
-            ' ignored.
+            ' Sends e.g. "Server1:Startsave(3,5)!" followed by LF then CR. Any failure is shown
+            ' in a message box.
             frmMain.this.UcObneTorClient1.SendCommand(selchannel.Card.Recorder.txtServerName.Text & ":Startsave(" & _ActiveCard.lblCardNum.Text.ToUpper.Replace("CARD", "") & "," & selchannel.info.ChannelNum.ToString & ")!" & vbLf & vbCr)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub btnchStopSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnchStopSave.Click
         Try
             frmMain.this.UcObneTorClient1.SendCommand(selchannel.Card.Recorder.txtServerName.Text & ":Stopsave(" & _ActiveCard.lblCardNum.Text.ToUpper.Replace("CARD", "") & "," & selchannel.info.ChannelNum.ToString & ")!" & vbLf & vbCr)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub txtchchannelname_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtchchannelname.KeyDown

@@ -12,11 +12,11 @@ Public Class frmSignal
     Public m_brsh As New SolidBrush(Color.AliceBlue)
     Public Event OnClose()
     ''' <summary>
-    ''' Closing is cancelled and the form only hidden, so the same instance is reused; the channels
+    ''' Closing by the user is cancelled and the form only hidden, so the same instance is reused; the channels
     ''' stop showing and the list is emptied before OnClose is raised.
     ''' </summary>
     Private Sub frmSignal_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        e.Cancel = True
+        If e.CloseReason = System.Windows.Forms.CloseReason.UserClosing Then e.Cancel = True
         Me.Hide()
         g_main.StopAllShowsignals()
         For i As Integer = 0 To m_Purechannels.Count - 1
@@ -114,7 +114,7 @@ Public Class frmSignal
     Private Sub frmSignal_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Try
             ' The mutex guards the swap of m_bitmap and m_g, waiting at most 100 ms.
-            m_mutex.WaitOne(100, True)
+            If Not m_mutex.WaitOne(100, True) Then Return
             Try
 
                 For i As Integer = 0 To m_Purechannels.Count - 1
@@ -125,9 +125,13 @@ Public Class frmSignal
 
                 Next
                 e.Graphics.DrawImageUnscaled(m_bitmap, 0, 10)
+                Dim oldBitmap As Bitmap = m_bitmap
+                Dim oldG As Graphics = m_g
                 m_bitmap = New Bitmap(Me.Width, Me.Height - 46, PixelFormat.Format32bppRgb)
                 m_bitmap.MakeTransparent()
                 m_g = Graphics.FromImage(m_bitmap)
+                oldG.Dispose()
+                oldBitmap.Dispose()
             Catch ex As Exception
 
             End Try

@@ -170,31 +170,31 @@ Public Class frmViewHDLC
                 Dim sFile As String = SaveFileDialog1.FileName
                 ' CreateNew throws if the file already exists; the message box then shows that
                 ' error and nothing is written.
-                Dim fs As New FileStream(sFile, FileMode.CreateNew)
-                ' The .BIN extension, in any letter case, selects raw bytes. Frames are joined
-                ' with no separator, in list order (newest first).
-                If sFile.ToUpper.EndsWith(".BIN") Then
-                    For i As Integer = 0 To lvAll.Items.Count - 1
-                        Application.DoEvents()
-                        Dim b() As Byte = CType(lvAll.Items(i).Tag, Byte())
-                        fs.Write(b, 0, b.Length)
-                        fs.Flush()
-                        Me.Text = "View HDLC(" & i.ToString & ")"
-                    Next
-                Else
-                    Dim b() As Byte
-                    For i As Integer = 0 To lvAll.Items.Count - 1
-                        Application.DoEvents()
-                        ' Message texts are joined with no line breaks. ASCII encoding turns
-                        ' characters above 127 into "?".
-                        b = Encoding.ASCII.GetBytes(lvAll.Items(i).SubItems(2).Text)
-                        fs.Write(b, 0, b.Length)
-                        fs.Flush()
-                        Me.Text = "View HDLC(" & i.ToString & ")"
-                    Next
-                End If
-                fs.Flush()
-                fs.Close()
+                Using fs As New FileStream(sFile, FileMode.CreateNew)
+                    ' The .BIN extension, in any letter case, selects raw bytes. Frames are joined
+                    ' with no separator, in list order (newest first).
+                    If sFile.ToUpper.EndsWith(".BIN") Then
+                        For i As Integer = 0 To lvAll.Items.Count - 1
+                            Application.DoEvents()
+                            Dim b() As Byte = CType(lvAll.Items(i).Tag, Byte())
+                            fs.Write(b, 0, b.Length)
+                            fs.Flush()
+                            Me.Text = "View HDLC(" & i.ToString & ")"
+                        Next
+                    Else
+                        Dim b() As Byte
+                        For i As Integer = 0 To lvAll.Items.Count - 1
+                            Application.DoEvents()
+                            ' Message texts are joined with no line breaks. ASCII encoding turns
+                            ' characters above 127 into "?".
+                            b = Encoding.ASCII.GetBytes(lvAll.Items(i).SubItems(2).Text)
+                            fs.Write(b, 0, b.Length)
+                            fs.Flush()
+                            Me.Text = "View HDLC(" & i.ToString & ")"
+                        Next
+                    End If
+                    fs.Flush()
+                End Using
                 MsgBox("Succeded!")
             Catch ex As Exception
                 MsgBox(ex.Message)

@@ -147,6 +147,7 @@ Public Class frmVoxSetting
             frmMain.this.UcObneTorClient1.SetVoxSensitivity(m_sRecorder, m_sCard, m_sChannel, nudVariance.Value.ToString, nudAverage.Value.ToString)
             sToneRep = frmMain.this.UcObneTorClient1.SetSlienceTimeOut(m_sRecorder, m_sCard, m_sChannel, CStr(nudSlienceTimeOut.Value))
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
         Me.Cursor = Cursors.Default
         Try
@@ -207,10 +208,14 @@ Public Class frmVoxSetting
 
     Private Sub chkStart_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkStart.CheckedChanged
         If chkStart.Checked Then
-            bw.RunWorkerAsync()
+            If Not bw.IsBusy Then bw.RunWorkerAsync()
         Else
             bw.CancelAsync()
         End If
+    End Sub
+
+    Private Sub bw_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bw.RunWorkerCompleted
+        If Not Me.IsDisposed AndAlso chkStart.Checked AndAlso Not bw.IsBusy Then bw.RunWorkerAsync()
     End Sub
 
     Private Sub tbAvg_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbAvg.Scroll

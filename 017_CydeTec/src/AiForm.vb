@@ -15,6 +15,11 @@ Public Class AiForm
         Try
             Dim dictionary As Dictionary(Of String, Object) = JsonConvert.DeserializeObject(Of Dictionary(Of String, Object))(jsonString)
             Me.flowLayoutPanel1.Controls.Clear()
+            For Each oldLabel As Label In Me.iconLabels.Values
+                Dim oldFont As Font = oldLabel.Font
+                oldLabel.Dispose()
+                oldFont.Dispose()
+            Next
             Me.iconLabels.Clear()
             ' kvp is Object, so Key and Value are resolved by late binding.
             For Each kvp As Object In dictionary

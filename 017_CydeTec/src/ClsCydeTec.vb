@@ -45,28 +45,30 @@ Public Class clsCydeTec
     Public Function CheckPassword(ByVal sConnection As String, ByVal strUserId As String, ByVal sPassword As String) As Boolean
 
         Try
-            Dim ConnectionDb As New SqlClient.SqlConnection(sConnection)
-            ConnectionDb.Open()
-            Dim strSelect As String
-            ' An empty password matches only rows whose Password is NULL. A Nothing password
-            ' throws here and counts as a failed check.
-            If sPassword.Length > 0 Then
-                strSelect = "Select Id from [user] where Id = @Id and Password = @Password"
-            Else
-                strSelect = "Select Id from [user] where Id = @Id and Password is null"
-            End If
+            Using ConnectionDb As New SqlClient.SqlConnection(sConnection)
+                ConnectionDb.Open()
+                Dim strSelect As String
+                ' An empty password matches only rows whose Password is NULL. A Nothing password
+                ' throws here and counts as a failed check.
+                If sPassword.Length > 0 Then
+                    strSelect = "Select Id from [user] where Id = @Id and Password = @Password"
+                Else
+                    strSelect = "Select Id from [user] where Id = @Id and Password is null"
+                End If
 
 
-            Dim sqlcmd3 As New SqlClient.SqlCommand(strSelect, ConnectionDb)
-            sqlcmd3.Parameters.AddWithValue("@Id", strUserId)
-            ' The query for an empty password does not reference @Password.
-            sqlcmd3.Parameters.AddWithValue("@Password", sPassword)
+                Using sqlcmd3 As New SqlClient.SqlCommand(strSelect, ConnectionDb)
+                    sqlcmd3.Parameters.AddWithValue("@Id", strUserId)
+                    ' The query for an empty password does not reference @Password.
+                    sqlcmd3.Parameters.AddWithValue("@Password", sPassword)
 
-            Dim objId As Object = sqlcmd3.ExecuteScalar()
-            ' ExecuteScalar returns Nothing when no row matches.
-            If objId Is Nothing OrElse IsDBNull(objId) Then
-                Return False
-            End If
+                    Dim objId As Object = sqlcmd3.ExecuteScalar()
+                    ' ExecuteScalar returns Nothing when no row matches.
+                    If objId Is Nothing OrElse IsDBNull(objId) Then
+                        Return False
+                    End If
+                End Using
+            End Using
         Catch ex As Exception
             Return False
         End Try

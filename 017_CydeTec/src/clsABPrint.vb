@@ -105,7 +105,7 @@ Public Class clsABPrint
         ' Per-record notes state: 0 means a normal row, 1 means this record has notes and its
         ' cells are being drawn, and 2 means the notes line for the same record is drawn on the
         ' next pass of the loop.
-        Dim bMultiRow As Integer
+        Static bMultiRow As Integer
 
         Dim nTop As Short = e.MarginBounds.Top
         Dim nLeft As Short = e.MarginBounds.Left
@@ -113,10 +113,15 @@ Public Class clsABPrint
         Dim dgvr As DataGridViewRow
         Dim cellValue As String, icol As Long = 0, irow As Long, longest As Integer = -1
         Dim row As DataGridViewRow, scell As String, maxWidth As Short, cell As DataGridViewCell, i As Integer
-        Dim sNotes As String
+        Dim sNotes As String, nNotesHeight As Integer
 
         ' Header height is recomputed from zero on the first page of each job.
         If nPageNo = 1 Then headerheight = 0
+        If nPageNo = 1 Then
+            arrColPos.Clear()
+            arrColWidth.Clear()
+            arrColType.Clear()
+        End If
 
         'Before printing the first page
         'Calculate the height of the grid header and determine the longest column
@@ -157,13 +162,15 @@ Public Class clsABPrint
         irow = 0
 
         h = headerheight
-        bMultiRow = 0
+        If nPageNo = 1 Then bMultiRow = 0
         row = m_dgv.Rows(0)
 
         'Draw rows
         While nRowPos < m_dgv.RowCount
             'Check whether there's need to draw a new page
-            If nTop + headerheight >= e.MarginBounds.Height + e.MarginBounds.Top Then
+            nNotesHeight = 0
+            If bMultiRow = 2 AndAlso Not NewPage Then nNotesHeight = e.Graphics.MeasureString(CStr(IIf(IsDBNull(m_dgv.Rows(nRowPos).Cells(25).Value), "", m_dgv.Rows(nRowPos).Cells(25).Value)), row.InheritedStyle.Font, e.MarginBounds.Width - 4).Height + 11
+            If nTop + headerheight + nNotesHeight >= e.MarginBounds.Height + e.MarginBounds.Top Then
                 ' k counts the rows drawn on this page, notes lines included, and is passed to
                 ' DrawFooter as rows per page.
                 DrawFooter(m_dgv, e, k)
@@ -174,10 +181,12 @@ Public Class clsABPrint
             Else
                 If NewPage Then
                     'set header
-                    sHeader = "Address book on"
+                    sHeader = "Address book on "
 
                     'Draw Header
-                    e.Graphics.DrawString(sHeader & m_sServer, New Font(m_dgv.Font, FontStyle.Bold), Brushes.Black, e.MarginBounds.Left, e.MarginBounds.Top - e.Graphics.MeasureString(sHeader, New Font(m_dgv.Font, FontStyle.Bold), e.MarginBounds.Width).Height - 13)
+                    Using oBoldFont As New Font(m_dgv.Font, FontStyle.Bold)
+                        e.Graphics.DrawString(sHeader & m_sServer, oBoldFont, Brushes.Black, e.MarginBounds.Left, e.MarginBounds.Top - e.Graphics.MeasureString(sHeader, oBoldFont, e.MarginBounds.Width).Height - 13)
+                    End Using
 
                     'Draw Column Header
                     nTop = CShort(e.MarginBounds.Top)
@@ -195,9 +204,11 @@ Public Class clsABPrint
                         If dc.Visible AndAlso dc.GetType() Is GetType(DataGridViewTextBoxColumn) Then
                             If m_dgv.Columns.Count <= 25 OrElse dc.HeaderText <> m_dgv.Columns(25).HeaderText Then
                                 headerheight = Math.Max(e.Graphics.MeasureString(dc.HeaderText, dc.InheritedStyle.Font, m_TunedWidth).Height + 11, headerheight)
-                                e.Graphics.FillRectangle(New SolidBrush(Drawing.Color.LightGray), New Rectangle(CInt(arrColPos.Item(colcount)), CInt(nTop), CInt(arrColWidth.Item(colcount)), CInt(headerheight)))
+                                e.Graphics.FillRectangle(Brushes.LightGray, New Rectangle(CInt(arrColPos.Item(colcount)), CInt(nTop), CInt(arrColWidth.Item(colcount)), CInt(headerheight)))
                                 e.Graphics.DrawRectangle(Pens.Black, New Rectangle(CInt(arrColPos.Item(colcount)), CInt(nTop), CInt(arrColWidth.Item(colcount)), CInt(headerheight)))
-                                e.Graphics.DrawString(dc.HeaderText, dc.InheritedStyle.Font, New SolidBrush(dc.InheritedStyle.ForeColor), New RectangleF(CSng(arrColPos.Item(colcount)), CSng(nTop), CSng(arrColWidth.Item(colcount)), CSng(headerheight)), oStringFormat)
+                                Using oBrush As New SolidBrush(dc.InheritedStyle.ForeColor)
+                                    e.Graphics.DrawString(dc.HeaderText, dc.InheritedStyle.Font, oBrush, New RectangleF(CSng(arrColPos.Item(colcount)), CSng(nTop), CSng(arrColWidth.Item(colcount)), CSng(headerheight)), oStringFormat)
+                                End Using
                                 colcount += 1
                             End If
                         End If
@@ -231,7 +242,9 @@ Public Class clsABPrint
                 If bMultiRow = 2 Then
                     sNotes = IIf(IsDBNull(dgvr.Cells(25).Value), "", dgvr.Cells(25).Value)
                     rowheight = e.Graphics.MeasureString(sNotes, row.InheritedStyle.Font, e.MarginBounds.Width - 4).Height + 11
-                    e.Graphics.DrawString(sNotes, m_dgv.Font, New SolidBrush(m_dgv.ForeColor), New RectangleF(CSng(e.MarginBounds.Left), CSng(nTop), CSng(nTotalPageWidth), CSng(rowheight)), oStringFormat)
+                    Using oBrush As New SolidBrush(m_dgv.ForeColor)
+                        e.Graphics.DrawString(sNotes, m_dgv.Font, oBrush, New RectangleF(CSng(e.MarginBounds.Left), CSng(nTop), CSng(nTotalPageWidth), CSng(rowheight)), oStringFormat)
+                    End Using
                     e.Graphics.DrawRectangle(Drawing.Pens.Black, New Rectangle(e.MarginBounds.Left, CInt(nTop), CInt(nTotalPageWidth), CInt(rowheight)))
 
                     nTop += rowheight - headerheight
@@ -242,7 +255,7 @@ Public Class clsABPrint
                     For Each cell In row.Cells
                         If m_dgv.Columns.Count > 25 AndAlso m_dgv.Columns(cell.ColumnIndex).HeaderText = m_dgv.Columns(25).HeaderText Then
                         ElseIf m_dgv.Columns(cell.ColumnIndex).Visible Then
-                            If arrColType.Item(CInt(colcount)) Is GetType(DataGridViewTextBoxColumn) OrElse arrColType.Item(CInt(colcount)) Is GetType(DataGridViewLinkColumn) Then
+                            If arrColType.Item(CInt(colcount)) Is GetType(DataGridViewTextBoxColumn) Then
 
                                 If bMultiRow <> 0 Then
                                     If colcount = 25 Then
@@ -252,7 +265,9 @@ Public Class clsABPrint
 
                                 ' DBNull values print as empty text.
                                 cellValue = IIf(IsDBNull(dgvr.Cells(colcount).Value), "", dgvr.Cells(colcount).Value)
-                                e.Graphics.DrawString(cellValue, m_dgv.Font, New SolidBrush(m_dgv.ForeColor), New RectangleF(CSng(arrColPos.Item(CInt(icol))), CSng(nTop), CSng(arrColWidth.Item(CInt(icol))), CSng(headerheight)), oStringFormat)
+                                Using oBrush As New SolidBrush(m_dgv.ForeColor)
+                                    e.Graphics.DrawString(cellValue, m_dgv.Font, oBrush, New RectangleF(CSng(arrColPos.Item(CInt(icol))), CSng(nTop), CSng(arrColWidth.Item(CInt(icol))), CSng(headerheight)), oStringFormat)
+                                End Using
                                 e.Graphics.DrawRectangle(Drawing.Pens.Black, New Rectangle(CInt(arrColPos.Item(CInt(icol))), CInt(nTop), CInt(arrColWidth.Item(CInt(icol))), CInt(headerheight)))
 
                                 icol += 1

@@ -106,7 +106,7 @@ Public Class clsASClient
             Else
                 m_bStop = True
                 Try
-                    m_client.Close()
+                    If m_client IsNot Nothing Then m_client.Close()
                     m_Count = 0
                     m_Channels.DisConnectAll()
                 Catch ex As Exception
@@ -524,9 +524,9 @@ Public Class clsASClient
                             Dim st() As String = sa(12).Split(":")
                             Dim sPhoneNumber As String = st(1)
                             If sPhoneNumber.Length > 5 Then
-                                sPhoneNumber = sPhoneNumber.Insert(9, "-")
-                                sPhoneNumber = sPhoneNumber.Insert(14, "-")
-                                sPhoneNumber = sPhoneNumber.Insert(18, "-")
+                                If sPhoneNumber.Length > 9 Then sPhoneNumber = sPhoneNumber.Insert(9, "-")
+                                If sPhoneNumber.Length > 14 Then sPhoneNumber = sPhoneNumber.Insert(14, "-")
+                                If sPhoneNumber.Length > 18 Then sPhoneNumber = sPhoneNumber.Insert(18, "-")
                                 sRes = sRes.Replace(st(1), sPhoneNumber)
                             End If
                             st = sa(5).Split(":")
@@ -904,6 +904,10 @@ Public Class clsASClient
         Dim msgmgr As New clsEventManager
 
         m_LogMgr.Addlog(" event logged 1: " & st(0) & " , " & st(3), enmLogState.high)
+        If st.Length = 4 Then
+            ReDim Preserve st(4)
+            st(4) = ""
+        End If
         Dim sEvent As MsgType = GetEventType(st(0), st(4))
         Dim SessionName As String = GetChannelName(st(2), st(3))
         If st.Length > 5 Then
@@ -972,7 +976,7 @@ Public Class clsASClient
                     End If
                 End If
             ElseIf st.Length > 3 Then
-                msgmgr.AddMessage(sEvent, sServer, st(2), st(3), st(4), st(4), SessionName, "")
+                msgmgr.AddMessage(sEvent, sServer, st(2), st(3), If(st.Length > 4, st(4), ""), If(st.Length > 4, st(4), ""), SessionName, "")
             End If
         Else
             PackNORDAREX(s, st, sServer)
@@ -1281,6 +1285,7 @@ Public Class clsASClient
     End Sub
     Public Function Connect(ByVal sServer As String) As String
         Try
+            m_sServer = sServer
             g_main.bRetry = True
             EnableConnection = True
             EnableMsg = True
@@ -1607,8 +1612,8 @@ Public Class clsASClient
                         sExpected = "MAXRECORDTIME"
                     ElseIf scommand.Contains("OFFLINEDETECTION(") Then
                         sExpected = "OFFLINEDETECTION"
-                    ElseIf scommand.Contains("OUSBWATCHER(") Then
-                        sExpected = "OUSBWATCHER"
+                    ElseIf scommand.Contains("USBWATCHER(") Then
+                        sExpected = "USBWATCHER"
                     ElseIf scommand.Contains("USERDTMF(") Then
                         sExpected = "USERDTMF"
                     Else

@@ -117,7 +117,8 @@ Public Class clsSecurityManager
                 MsgBox("incorrect password!", MsgBoxStyle.Critical)
                 Return False
             End If
-        Catch
+        Catch ex As Exception
+            g_main.p_LogMgr.Addlog(" an error acooured in change password: " & ex.Message, EnumMdl.enmLogState.Mediume)
             Return False
         End Try
         msg = ""
@@ -348,9 +349,11 @@ Public Class clsSecurityManager
         Dim uChannelAccess As String = ""
         sc.GetChannelAccess(iUserId, uChannelAccess)
         uf.arChannels.Clear()
+        uf.arCartabls.Clear()
         uf.bAccessToCartables = False
         Dim Ch As TChannel
         Dim isSendChid As Boolean = False
+        Dim bIdFailed As Boolean = False
         If uChannelAccess.Length > 0 Then
             Dim sCh() As String = uChannelAccess.Split("|")
             Dim schannels() As String
@@ -368,7 +371,11 @@ Public Class clsSecurityManager
                         Ch.m_nChannelId = schannels(4)
                     Else
                         isSendChid = True
-                        Ch.m_nChannelId = GetChannelID(Ch.m_sServer, Ch.m_nCardNum, Ch.m_channelnum)
+                        Try
+                            Ch.m_nChannelId = GetChannelID(Ch.m_sServer, Ch.m_nCardNum, Ch.m_channelnum)
+                        Catch ex As Exception
+                            bIdFailed = True
+                        End Try
                     End If
                     If sChannelList.Length > 0 Then sChannelList &= "|"
                     sChannelList &= Ch.m_sServer & "~" & Ch.m_nCardNum & "~" & Ch.m_channelnum & "~" & Ch.m_bActive.ToString() & "~" & Ch.m_nChannelId.ToString
@@ -377,7 +384,7 @@ Public Class clsSecurityManager
 
             Next
             If sChannelList.Length > 0 Then
-                If isSendChid = True Then
+                If isSendChid = True AndAlso Not bIdFailed Then
                     sc.Save("CHANNELS", 4, iUserId, sChannelList, 0, "TelsacontactManager", 0)
 
                 End If
@@ -429,7 +436,8 @@ Public Class clsSecurityManager
             End If
             Return CInt(ret)
         Catch ex As Exception
-            Return 0
+            g_main.p_LogMgr.Addlog(" an error acooured in GetChannelID: " & ex.Message, EnumMdl.enmLogState.Mediume)
+            Throw
         End Try
 
     End Function

@@ -9,6 +9,7 @@ Public Class clsCallCenterVirtualCache
     Private m_da As SqlDataAdapter
     Private m_cn As SqlConnection
     Private m_Count As Long = 0
+    Private ReadOnly m_lock As New Object
 
     Public m_sServer As String = ""
     Public m_iDef As Int32 = 0
@@ -27,7 +28,7 @@ Public Class clsCallCenterVirtualCache
 
     Public ReadOnly Property Ds() As DataSet
         Get
-            SyncLock (m_dsTotal)
+            SyncLock (m_lock)
                 Try
                     Dim d As DataSet = m_dsTotal
                     m_dsTotal = New DataSet
@@ -70,7 +71,7 @@ Retry:
         If sq.Connection Is Nothing Then
             Exit Sub
         End If
-        SyncLock (m_dsTotal)
+        SyncLock (m_lock)
             Try
 
                 m_da.SelectCommand = sq
@@ -130,7 +131,7 @@ Retry:
         If sq.Connection Is Nothing Then
             Exit Sub
         End If
-        SyncLock (m_dsTotal)
+        SyncLock (m_lock)
             Try
                 b = False
 
@@ -182,18 +183,20 @@ Retry:
     End Function
 
     Public Function Search(ByVal sq As SqlCommand) As DataSet
-        m_da.SelectCommand = sq
-        Try
+        SyncLock (m_lock)
+            m_da.SelectCommand = sq
+            Try
 
-            Dim ds As New DataSet
+                Dim ds As New DataSet
 
-            m_da.Fill(ds)
-            Return ds
-        Catch ex As Exception
+                m_da.Fill(ds)
+                Return ds
+            Catch ex As Exception
 
-            ShowError(ex.Message, "Search", enmLogState.Mediume)
-            Return Nothing
-        End Try
+                ShowError(ex.Message, "Search", enmLogState.Mediume)
+                Return Nothing
+            End Try
+        End SyncLock
     End Function
 
     Default Public ReadOnly Property SelectQuery(ByVal strCodition As String, ByVal bInAllTable As Boolean, Optional ByVal bArchive As Boolean = True) As String

@@ -5,6 +5,7 @@ Imports System.Data.SqlClient
 Imports Norvivex4Framework
 Public Class clsCartablsVirtualCache
     Dim m_dsTotal As DataSet
+    Private ReadOnly m_oLock As New Object
     Dim m_da As SqlDataAdapter
     Dim m_cn As SqlConnection
     Dim m_Count As Long = 0
@@ -30,7 +31,7 @@ Public Class clsCartablsVirtualCache
     End Property
     Public ReadOnly Property Ds() As DataSet
         Get
-            SyncLock m_dsTotal
+            SyncLock m_oLock
                 Try
                     Dim dsTotal As DataSet = m_dsTotal
                     m_dsTotal = New DataSet
@@ -84,7 +85,7 @@ Public Class clsCartablsVirtualCache
                                           " inner join OfflineCard ca on i.CardId = ca.CardId " + _
                                           " inner join OfflineRecordServers rs on  " + _
                                           " i.[RecordServerID] = rs.[ServerId]  " + _
-                                          " Where IsDeleted = 0 ")
+                                          " Where IsDeleted = 0 )")
         End Get
     End Property
     Function RecordsCount() As Long
@@ -118,7 +119,7 @@ Public Class clsCartablsVirtualCache
     End Function
     Sub Top30(ByVal bAllTable As Boolean)
         Dim s As String = SelectQuery(bAllTable)
-        s = s.Replace("SELECT TOP " + m_iCount.ToString, "SELECT TOP 30")
+        s = s.Replace("SELECT i.[CallId]", "SELECT TOP 30 i.[CallId]")
         Dim sq As New SqlCommand(s)
         sq.CommandTimeout = 200
         Dim bTryAgain As Boolean = False
@@ -132,7 +133,7 @@ Public Class clsCartablsVirtualCache
             Return
         End If
 
-        SyncLock m_dsTotal
+        SyncLock m_oLock
             Try
                 m_da.SelectCommand = sq
                 m_dsTotal.Clear()
@@ -146,6 +147,9 @@ Public Class clsCartablsVirtualCache
     Public Sub Dispose()
         Try
             m_bDisposed = True
+            If m_cn IsNot Nothing Then
+                m_cn.Dispose()
+            End If
             SqlConnection.ClearAllPools()
             m_da.Dispose()
         Catch ex As Exception
@@ -178,7 +182,7 @@ Public Class clsCartablsVirtualCache
             Return
         End If
         Dim dr As SqlDataReader = Nothing
-        SyncLock m_dsTotal
+        SyncLock m_oLock
             Try
                 bTryAgain = False
                 m_da.SelectCommand = sq
@@ -414,7 +418,7 @@ Public Class clsCartablsVirtualCache
             Return
         End If
         Dim dr As SqlDataReader = Nothing
-        SyncLock m_dsTotal
+        SyncLock m_oLock
             Try
                 bTryAgain = False
                 m_da.SelectCommand = sq
@@ -476,7 +480,7 @@ Public Class clsCartablsVirtualCache
         End If
         Dim bTryAgain As Boolean = False
 10:
-        SyncLock m_dsTotal
+        SyncLock m_oLock
             Try
                 bTryAgain = False
 
@@ -487,7 +491,7 @@ Public Class clsCartablsVirtualCache
                     Return
                 End If
                 If MsgBox(ex.Message + vbCrLf + "Do you want to retry?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    m_cn.Close()
+                    If m_cn IsNot Nothing Then m_cn.Close()
                     bTryAgain = True
                 End If
                 m_iDef = Integer.MinValue

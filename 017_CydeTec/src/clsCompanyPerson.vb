@@ -33,9 +33,10 @@ Public Class clsCompanyPerson
             dr.Close()
 
             cn = connect.SimpleConnectToDB(m_Connection, "NorvivexCo")
+            tr = cn.BeginTransaction(IsolationLevel.Serializable)
 
             sSQL = "select max(iId)  as M from  tblIMS_CompanyPerson"
-            cmd = New SqlClient.SqlCommand(sSQL, cn)
+            cmd = New SqlClient.SqlCommand(sSQL, cn, tr)
             dr = cmd.ExecuteReader
             If dr.HasRows Then
                 While dr.Read
@@ -54,8 +55,6 @@ Public Class clsCompanyPerson
             If bC = 0 And iCId = 2 Then
 
             End If
-            cn = connect.SimpleConnectToDB(m_Connection, "NorvivexCo")
-            tr = cn.BeginTransaction
 
 
             sSQL = "select * from tblIMS_CompanyPerson where bDelete =0 "
@@ -119,7 +118,7 @@ Public Class clsCompanyPerson
                 Return "Error|"
             End Try
         Catch ex As Exception
-            tr.Rollback()
+            If tr IsNot Nothing AndAlso tr.Connection IsNot Nothing Then tr.Rollback()
             Return "Error|" & ex.Message
         Finally
             If cn.State = ConnectionState.Open Then
@@ -202,7 +201,7 @@ Public Class clsCompanyPerson
             Return "Z|" + iId.ToString + "|" + chPFName + " " + chName
 
         Catch ex As Exception
-            tr.Rollback()
+            If tr IsNot Nothing AndAlso tr.Connection IsNot Nothing Then tr.Rollback()
             Return "Error|" & ex.Message
         Finally
             If cn.State = ConnectionState.Open Then
@@ -477,7 +476,7 @@ Public Class clsCompanyPerson
 
             Return "Z"
         Catch ex As Exception
-            tr.Rollback()
+            If tr IsNot Nothing AndAlso tr.Connection IsNot Nothing Then tr.Rollback()
             Return (ex.Message)
         Finally
             If cn.State = ConnectionState.Open Then
@@ -498,6 +497,7 @@ Public Class clsCompanyPerson
                 Return "Z2"
             End If
             dr.Close()
+            cn = connect.SimpleConnectToDB(m_Connection, "NorvivexCo")
             tr = cn.BeginTransaction
 
             sSQL = "Delete from tblIMS_CompanyPerson where iId=" & iId
@@ -508,7 +508,7 @@ Public Class clsCompanyPerson
             Return "Z"
 
         Catch ex As Exception
-            tr.Rollback()
+            If tr IsNot Nothing AndAlso tr.Connection IsNot Nothing Then tr.Rollback()
             Return ("Error")
         Finally
             If cn.State = ConnectionState.Open Then

@@ -264,7 +264,7 @@ Public Class clsCreateTables
             If ds.Tables(0).Rows.Count > 0 Then
                 Return False
             End If
-            ' These three statements are not in a transaction. If a later one fails, the table
+            ' These two statements are not in a transaction. If a later one fails, the table
             ' stays, and the check above then makes every later run return False for it, so the
             ' constraints are not retried.
             cmd.CommandText = "CREATE TABLE [dbo].[tblIMS_CompanyPerson] (" _
@@ -306,14 +306,6 @@ Public Class clsCreateTables
                         + " 	( " _
                         + " 		[iId] " _
                         + " 	)  ON [PRIMARY] "
-            cmd.ExecuteNonQuery()
-            cmd.CommandText = "ALTER TABLE [dbo].[tblIMS_CompanyPerson] ADD" _
-                                + " CONSTRAINT [FK_tblIMS_CompanyPerson_tblIMS_Personnel] FOREIGN KEY " _
-                                + " ( " _
-                                + " 	[iUserId] " _
-                                + " ) REFERENCES [dbo].[tblIMS_Personnel] ( " _
-                                + " 	[iUserId] " _
-                                + " ) "
             cmd.ExecuteNonQuery()
             ' sTable collects a bar-terminated label for each table created in this run. It uses
             ' the same format as the default lists that are split further down.
@@ -380,7 +372,8 @@ Public Class clsCreateTables
                     + ") ON [PRIMARY]"
             cmd.ExecuteNonQuery()
             cmd.CommandText = "ALTER TABLE [dbo].[tblIMS_City] ADD " _
-         + "CONSTRAINT [PK_tblIMS_City] PRIMARY KEY  CLUSTERED ( [iId] )  ON [PRIMARY] "
+         + "CONSTRAINT [PK_tblIMS_City] PRIMARY KEY  CLUSTERED ( [iCd] )  ON [PRIMARY] "
+            cmd.ExecuteNonQuery()
             sTable = sTable + "جدول شهر ها|"
             Return True
         Catch ex As Exception
@@ -545,7 +538,7 @@ Public Class clsCreateTables
             + "[bFullAccess] bit CONSTRAINT [DF_tblIMS_Personnel_bFullAccess] DEFAULT 0 NULL, " _
             + "[chPic] nvarchar(100) COLLATE Arabic_CI_AS NULL, " _
             + "[chAccountNo] nvarchar(30) COLLATE Arabic_CI_AS NULL, " _
-            + "[chIP] nvarchar(12) COLLATE Arabic_CI_AS CONSTRAINT [DF_tblIMS_Personnel_iIP] DEFAULT 0 NULL, " _
+            + "[chIP] nvarchar(15) COLLATE Arabic_CI_AS CONSTRAINT [DF_tblIMS_Personnel_iIP] DEFAULT 0 NULL, " _
             + "CONSTRAINT [PK_tblIMS_Personnel] PRIMARY KEY CLUSTERED([iUserId]) " _
             + ") ON [PRIMARY] "
             cmd.ExecuteNonQuery()

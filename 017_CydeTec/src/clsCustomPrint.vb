@@ -28,6 +28,7 @@ Public Class clsCustomPrint
     Private nPageNo As Int16
     Private sHeader As String
     Private sUserName As String
+    Private nFirstPageRows As Integer
 #End Region
 
 #Region "Properties"
@@ -118,6 +119,9 @@ Public Class clsCustomPrint
         lTotalRows = 0
 
         If nPageNo = 1 Then
+            ColPositions.Clear()
+            ColWidths.Clear()
+            ColTypes.Clear()
             'COLUMN WIDTH AND HEIGHT
             For Each oColumn As DataGridViewColumn In m_dgv.Columns
                 If oColumn.Visible = True Then
@@ -154,7 +158,7 @@ Public Class clsCustomPrint
         '===================LOOP TILL REACH LAST ROW OF GRID=================
         While nRowPos < m_dgv.RowCount
             'IF PRINTING REACHES LIMIT OF PAGE
-            If nTopMargin + nRowHeight >= e.MarginBounds.Height + e.MarginBounds.Top Then
+            If nTopMargin + 2 * nRowHeight > e.MarginBounds.Height + e.MarginBounds.Top Then
                 'DRAW FOOTER
                 DrawFooter(m_dgv, e, i)
                 NewPage = True
@@ -168,9 +172,11 @@ Public Class clsCustomPrint
                 'IF PAGE IS NEW THEN DRAW HEADERS
                 If NewPage Then
                     'DRAW HEADER
-                    e.Graphics.DrawString(sHeader & m_sServer, New Font(m_dgv.Font, FontStyle.Bold), _
+                    Using oHeaderFont As New Font(m_dgv.Font, FontStyle.Bold)
+                        e.Graphics.DrawString(sHeader & m_sServer, oHeaderFont, _
                                             Brushes.Black, e.MarginBounds.Left, _
-                                            e.MarginBounds.Top - e.Graphics.MeasureString(sHeader, New Font(m_dgv.Font, FontStyle.Bold), e.MarginBounds.Width).Height - 13)
+                                            e.MarginBounds.Top - e.Graphics.MeasureString(sHeader, oHeaderFont, e.MarginBounds.Width).Height - 13)
+                    End Using
                     'DRAW COLUMNS
                     nTopMargin = e.MarginBounds.Top
                     ' Counts visible headers, which gives the index into ColPositions and
@@ -181,15 +187,17 @@ Public Class clsCustomPrint
 
                             ' The fill goes first so the black border drawn next stays visible on
                             ' top of it.
-                            e.Graphics.FillRectangle(New SolidBrush(Drawing.Color.LightGray), _
+                            e.Graphics.FillRectangle(Brushes.LightGray, _
                                 New Rectangle(CType(ColPositions(nCurrCellCount), Integer), nTopMargin, CType(ColWidths(nCurrCellCount), Integer), nRowHeight))
 
                             e.Graphics.DrawRectangle(Pens.Black, _
                                 New Rectangle(CType(ColPositions(nCurrCellCount), Integer), nTopMargin, CType(ColWidths(nCurrCellCount), Integer), nRowHeight))
 
-                            e.Graphics.DrawString(oColumnHeader.HeaderText, oColumnHeader.InheritedStyle.Font, _
-                                    New SolidBrush(oColumnHeader.InheritedStyle.ForeColor), _
+                            Using oHeaderBrush As New SolidBrush(oColumnHeader.InheritedStyle.ForeColor)
+                                e.Graphics.DrawString(oColumnHeader.HeaderText, oColumnHeader.InheritedStyle.Font, _
+                                    oHeaderBrush, _
                                     New RectangleF(ColPositions(nCurrCellCount), nTopMargin, ColWidths(nCurrCellCount), nRowHeight), oStringFormat)
+                            End Using
 
                             nCurrCellCount += 1 'Increment Horizontal Cell Count
 
@@ -222,9 +230,11 @@ Public Class clsCustomPrint
                         If ColTypes(nCurrCellCount) Is GetType(DataGridViewTextBoxColumn) OrElse ColTypes(nCurrCellCount) Is GetType(DataGridViewLinkColumn) Then
                             ' DBNull prints as an empty string.
                             strValue = CStr(IIf(IsDBNull(oCurrentPrintGridRow.Cells(nCurrCellCount).Value), "", oCurrentPrintGridRow.Cells(nCurrCellCount).Value))
-                            e.Graphics.DrawString(strValue, o_currentCell.InheritedStyle.Font, _
-                                                New SolidBrush(o_currentCell.InheritedStyle.ForeColor), _
+                            Using oCellBrush As New SolidBrush(o_currentCell.InheritedStyle.ForeColor)
+                                e.Graphics.DrawString(strValue, o_currentCell.InheritedStyle.Font, _
+                                                oCellBrush, _
                                                  New RectangleF(ColPositions(lTotalRows), nTopMargin, ColWidths(lTotalRows), nRowHeight), oStringFormat)
+                            End Using
                         End If
                         e.Graphics.DrawRectangle(Pens.Black, New Rectangle(CType(ColPositions(lTotalRows), Integer), nTopMargin, CType(ColWidths(lTotalRows), Integer), nRowHeight))
                         lTotalRows = lTotalRows + 1
@@ -245,11 +255,13 @@ Public Class clsCustomPrint
     End Sub
 
     ''' <summary>
-    ''' Total pages = Ceiling(RowCount / RowsPerPage). Example: 95 rows with 40 drawn on the page
-    ''' gives "1 of 3". RowsPerPage is the count of rows drawn on the current page.
+    ''' Total pages = Ceiling(RowCount / rows on page 1). Example: 95 rows with 40 drawn on the first
+    ''' page gives "1 of 3". RowsPerPage is the count of rows drawn on the current page; the count
+    ''' from page 1 is kept in nFirstPageRows and used for every page.
     ''' </summary>
     Private Sub DrawFooter(ByRef dgv As DataGridView, ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal RowsPerPage As Integer)
-        Dim sPageNo As String = nPageNo.ToString + " of " + Math.Ceiling(dgv.RowCount / RowsPerPage).ToString
+        If nPageNo = 1 Then nFirstPageRows = RowsPerPage
+        Dim sPageNo As String = nPageNo.ToString + " of " + Math.Ceiling(dgv.RowCount / nFirstPageRows).ToString
         ' Right Align - User Name
         e.Graphics.DrawString(sUserName, dgv.Font, Brushes.Black, e.MarginBounds.Left - 200 + (e.MarginBounds.Width - e.Graphics.MeasureString(sPageNo, dgv.Font, e.MarginBounds.Width).Width), _
                     e.MarginBounds.Top + e.MarginBounds.Height + 20)

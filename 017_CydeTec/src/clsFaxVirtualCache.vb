@@ -8,6 +8,7 @@ Public Class clsFaxVirtualCache
     Private m_da As SqlDataAdapter
     Private m_cn As SqlConnection
     Private m_Count As Long = 0
+    Private ReadOnly m_oLock As New Object
 
     Public Shared m_bE1 As Boolean = True
 
@@ -22,7 +23,7 @@ Public Class clsFaxVirtualCache
 
             ' The cached set is handed to the caller and replaced with an empty one, so each read
             ' takes ownership, and a second read before the next fill returns that empty set.
-            SyncLock m_dsTotal
+            SyncLock m_oLock
                 Try
                     Ds = m_dsTotal
                     m_dsTotal = New DataSet
@@ -90,7 +91,7 @@ Public Class clsFaxVirtualCache
 
     Public Function RecordsCount() As Long
 
-        Dim cmd As New SqlCommand("Select count(*) as M FROM    " & g_main.Setting.strCallInfoTable & "  Where IsDeleted = 0  ")
+        Dim cmd As New SqlCommand("Select count(*) as M FROM    " & g_main.Setting.strCallInfoTable & "  Where IsDeleted = 0 And IsFax = 1  ")
         Dim cn As New clsSQLConnection
         ' An existing connection is passed in so it can be reused; a Nothing result means no
         ' database is reachable.
@@ -153,7 +154,7 @@ Public Class clsFaxVirtualCache
 
         End If
 
-        SyncLock m_dsTotal
+        SyncLock m_oLock
             Try
                 m_da.SelectCommand = cmd
                 m_dsTotal.Clear()
@@ -174,6 +175,7 @@ Public Class clsFaxVirtualCache
             ' This clears every SqlClient pool in the process, not only the pools this class uses.
             SqlConnection.ClearAllPools()
             m_da.Dispose()
+            If m_cn IsNot Nothing Then m_cn.Dispose()
         Catch ex As Exception
 
         End Try
@@ -199,7 +201,7 @@ Public Class clsFaxVirtualCache
 
         End If
         Dim dr As SqlDataReader = Nothing
-        SyncLock m_dsTotal
+        SyncLock m_oLock
             Try
                 bRetry = False
 
@@ -236,7 +238,7 @@ Public Class clsFaxVirtualCache
         End SyncLock
 
         If bRetry = True Then GoTo 1
-        dt = Me.m_dsTotal.Tables(0)
+        If Me.m_dsTotal.Tables.Count > 0 Then dt = Me.m_dsTotal.Tables(0)
 
     End Sub
 
@@ -290,8 +292,7 @@ Public Class clsFaxVirtualCache
     Public Sub New()
 
         m_da = New SqlDataAdapter
-        ' The SyncLock blocks lock on this DataSet, so it must exist before any fill or read of
-        ' Ds.
+        ' This DataSet must exist before any fill or read of Ds.
         m_dsTotal = New DataSet
 
 

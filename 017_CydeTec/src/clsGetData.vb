@@ -19,7 +19,7 @@ Public Class clsGetData
         Try
             m_evt.Set()
             m_bOnline = False
-            m_Udp.m_Udp.Client.Shutdown(System.Net.Sockets.SocketShutdown.Both)
+            If m_Udp.m_Udp.Client.Connected Then m_Udp.m_Udp.Client.Shutdown(System.Net.Sockets.SocketShutdown.Both)
             m_Udp.m_Udp.Close()
             m_Udp.m_Udp = Nothing
         Catch ex As Exception
@@ -33,7 +33,7 @@ Public Class clsGetData
             SyncLock m_buffobj
                 Try
                     If m_bOnline = True Then
-                        Dim dist(m_rcvData.Length * 2) As Byte
+                        Dim dist(m_rcvData.Length * 2 - 1) As Byte
                         g711audio.ALawDecoder.ALawDecode(m_rcvData, dist)
                         If Onbuffer Is Nothing Then
                             Onbuffer = dist
@@ -129,7 +129,7 @@ L1:
                 If m_Udp.m_Udp IsNot Nothing AndAlso m_Udp.m_iPort <> iport Then
                     Try
 
-                        m_Udp.m_Udp.Client.Shutdown(System.Net.Sockets.SocketShutdown.Both)
+                        If m_Udp.m_Udp.Client.Connected Then m_Udp.m_Udp.Client.Shutdown(System.Net.Sockets.SocketShutdown.Both)
                         m_Udp.m_Udp.Close()
                         m_Udp.m_Udp = Nothing
                     Catch ex As Exception

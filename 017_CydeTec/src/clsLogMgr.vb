@@ -19,7 +19,7 @@ Public Class clsLogMgr
         Try
             ' While sLogName is still empty this constructor throws, and the catch block builds a
             ' dated path under the application folder instead.
-            fx = New StreamWriter(sLogName, True)
+            fx = New StreamWriter(New FileStream(sLogName, FileMode.Append, FileAccess.Write, FileShare.ReadWrite))
             Addlog("Start NorvivexContactManager Successfully", EnumMdl.enmLogState.Mediume)
         Catch ex As Exception
             Try
@@ -42,7 +42,7 @@ Public Class clsLogMgr
                 ' one.
                 sLogName = strLogFilePath
 
-                fx = New StreamWriter(strLogFilePath, True)
+                fx = New StreamWriter(New FileStream(strLogFilePath, FileMode.Append, FileAccess.Write, FileShare.ReadWrite))
                 Addlog("Start NorvivexContactManager Successfully (fallback path)", EnumMdl.enmLogState.Mediume)
             Catch ex2 As Exception
 
@@ -89,6 +89,7 @@ Public Class clsLogMgr
             End If
 
 
+            fx.BaseStream.Seek(0, SeekOrigin.End)
             fx.WriteLine("[" & Now.ToString & "] " & log)
             ' Each line is flushed at once, so the file stays complete if the process ends
             ' abruptly.

@@ -281,7 +281,7 @@ L:
                     Case MsgType.DestroyOneFixed
                         CloseOnFixed()
                     Case MsgType.DestroyAllFixed
-                        CloseOnFixed()
+                        CloseAllFixed()
                     Case MsgType.StartSaveSchedul
                     Case MsgType.StopSaveSchedul
                     Case MsgType.ResetSQLConnection
@@ -1159,7 +1159,7 @@ L0:
                 Dim icw As frmIconwindow = FindIconWindow(msg.Server, msg.strlm, msg.strlp)
                 If Not icw Is Nothing Then
                     icw.m_bOnline = True
-                    icw.chkOnlinePlay.Checked = True
+                    icw.chkOnlinePlay.Checked = False
                     icw.m_bOnline = False
                     icw.chkOnlinePlay.BackColor = SystemColors.Control
                     icw.chkOnlinePlay.BackgroundImage = My.Resources.NoAvtapiOffLine
@@ -1333,7 +1333,7 @@ L0:
     ''' as active.
     ''' </summary>
     Private Function IsChannelActive(ByVal sChannel As String) As Boolean
-        If Not g_main.m_SimpleSecurityManager.m_UserInfo.arChannels Is Nothing Then
+        If g_main.m_SimpleSecurityManager IsNot Nothing AndAlso g_main.m_SimpleSecurityManager.m_UserInfo IsNot Nothing AndAlso Not g_main.m_SimpleSecurityManager.m_UserInfo.arChannels Is Nothing Then
             Dim Chn As TChannel
             For i As Integer = 0 To g_main.m_SimpleSecurityManager.m_UserInfo.arChannels.Count - 1
                 Chn = g_main.m_SimpleSecurityManager.m_UserInfo.arChannels(i)
@@ -1428,7 +1428,7 @@ L0:
             Dim iwindow As New frmIconwindow
             ' The key is server&card&channel with spaces removed. Server "REC1" with channel name
             ' "Card 2 Channel 5" gives "REC1&2&5".
-            If Not IsChannelActive(Trim(msg.Server) & "&" & msg.strChannelName.Replace("Card", "").Replace("Channel", "&").Replace(" ", "")) Then
+            If Not IsChannelActive(UCase(Trim(msg.Server) & "&" & msg.strChannelName.Replace("Card", "").Replace("Channel", "&").Replace(" ", ""))) Then
                 Exit Sub
             End If
 

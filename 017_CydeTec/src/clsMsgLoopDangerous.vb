@@ -234,6 +234,8 @@ Public Class clsMsgLoopDangerous
 
         Loop
 
+        CloseHandle(hTimer)
+
     End Function
 
 End Class

@@ -79,7 +79,9 @@ Public Class clsOnlineReportCC
 
         Dim reader As SqlClient.SqlDataReader = Nothing
         ' Cleared first, so when there are no new rows Report returns an empty table.
-        m_tb.Clear()
+        SyncLock m_obj
+            m_tb.Clear()
+        End SyncLock
         Try
 
             reader = cm.ExecuteReader
@@ -96,9 +98,11 @@ Public Class clsOnlineReportCC
                     ' The query has a single "SELECT", so TOP is inserted only at its start.
                     cm.CommandText = Me.SelectQuery(bArchive).Replace("SELECT", "SELECT Top " + (lCount - g_main.Mdi.Records.m_arCC.Length + 1).ToString() + " ")
                     m_da.SelectCommand = cm
-                    m_tb.Clear()
-                    m_da.Fill(m_tb)
-                    m_prCount = lCount
+                    SyncLock m_obj
+                        m_tb.Clear()
+                        m_da.Fill(m_tb)
+                        m_prCount = lCount
+                    End SyncLock
 
                 End If
 

@@ -27,7 +27,7 @@ Public Class clsPlayedLog
 
             Return str
         Catch ex As Exception
-
+            If dataReaderSystemUsers IsNot Nothing Then dataReaderSystemUsers.Close()
             g_main.p_LogMgr.Addlog(ex.Message & " in gettting system names", enmLogState.high)
             Return ""
         End Try
@@ -162,9 +162,10 @@ Public Class clsPlayedLog
             Dim CM As SqlCommand = New SqlCommand( _
                                                       "INSERT INTO  [tblPlayLog] ( [chSystemUserName], [chUserName],[iUserId], [chIP], [CallId], [chDateP], [chDateG], " & _
                                                      "[chTime],[bProfPlay],[iProjectCd],[iType],[chComment]) " & _
-                                                      "VALUES( '' , @UserName ," & g_main.m_SimpleSecurityManager.m_UserInfo.iId.ToString & " , '" & getIP() & "' , @CallId , '" & _
+                                                      "VALUES( @SystemUserName , @UserName ," & g_main.m_SimpleSecurityManager.m_UserInfo.iId.ToString & " , '" & getIP() & "' , @CallId , '" & _
                                                       pd & "' , '" & d & "' , '" & _
                                                       t & "'," & IIf(bProfPlay, "1", "0") & ",1," & IT.ToString & ", @Comment )", m_con)
+            CM.Parameters.AddWithValue("@SystemUserName", If(NM, ""))
             CM.Parameters.AddWithValue("@UserName", If(g_main.m_SimpleSecurityManager.m_UserInfo.sUserName, ""))
             CM.Parameters.AddWithValue("@CallId", If(sGuid, ""))
             CM.Parameters.AddWithValue("@Comment", If(chComment, ""))

@@ -68,7 +68,7 @@ Public Class clsRecord
     End Function
 
     ''' <summary>
-    ''' Always returns True, because any exception from building or running the update is swallowed.
+    ''' Returns False, after logging, if building or running the update throws.
     ''' PhoneBookName is always written as an empty string.
     ''' </summary>
     Public Shared Function UpdatePhoneBookIdPercent(ByVal gCallId As Guid, ByVal iPhoneBookId As Integer, ByVal sPercent As String, Optional ByVal con As EnumMdl.enmConnectionType = EnumMdl.enmConnectionType.CP, Optional ByVal bArchive As Boolean = True) As Boolean
@@ -94,7 +94,8 @@ Public Class clsRecord
             End If
             cpcmd.ExecuteNonQuery()
         Catch ex As Exception
-
+            g_main.p_LogMgr.Addlog(ex.Message, enmLogState.Mediume)
+            Return False
         End Try
 
         Return True

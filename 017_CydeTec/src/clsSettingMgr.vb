@@ -17,13 +17,15 @@ Public Class clsSettingMgr
                 Dim files As Collections.ObjectModel.ReadOnlyCollection(Of String)
                 files = My.Computer.FileSystem.FindInFiles(Application.StartupPath, "CydeTecConfig", True, FileIO.SearchOption.SearchTopLevelOnly)
                 For i = 0 To files.Count - 1
-                    If files.Contains("CydeTecConfig") Then
+                    If files(i).Contains("CydeTecConfig") Then
                         File.Delete(files(i))
                     End If
 
                 Next i
             End If
+            Return True
         Catch
+            Return False
         End Try
     End Function
 

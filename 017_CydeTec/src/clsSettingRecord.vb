@@ -1012,6 +1012,8 @@ Public Class clsSettingRecord
             p.Dispose()
 
         Catch ex As Exception
+            g_main.p_LogMgr.Addlog("An Error Acoured in Save Settings : " & ex.Message, enmLogState.Mediume)
+            Return False
         End Try
         Return True
     End Function

@@ -12,6 +12,7 @@ Public Class clsSimpleVirtualCache
     Private m_Count As Long = 0
 
     Private m_evt As ManualResetEvent
+    Private ReadOnly m_lock As New Object
 
     Public ReadOnly Property Count() As Long
         Get
@@ -21,7 +22,7 @@ Public Class clsSimpleVirtualCache
 
     Public ReadOnly Property Ds() As DataSet
         Get
-            SyncLock (m_dsTotal)
+            SyncLock (m_lock)
                 Try
                     Dim d As DataSet = m_dsTotal
                     m_dsTotal = New DataSet
@@ -53,7 +54,7 @@ Retry:
             Exit Sub
         End If
         Dim dr As SqlDataReader = Nothing
-        SyncLock (m_dsTotal)
+        SyncLock (m_lock)
             Try
                 b = False
 
@@ -63,6 +64,7 @@ Retry:
                 m_Count = m_da.Fill(m_dsTotal)
 
             Catch ex As Exception
+                m_Count = 0
                 If (MsgBox(ex.Message & vbCrLf & "Do you want to retry?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes) Then
                     m_cn.Close()
                     b = True
@@ -141,10 +143,10 @@ Retry:
 
 
     Public Function IsUniqueCallNumbers(ByVal s As String) As Boolean
-        Dim strQuery As String = " Select Case count(callnumbers) " & _
+        Dim strQuery As String = " Select count(callnumbers) " & _
 " from " & g_main.Setting.strCallInfoTable & "  " & _
 " group by callnumbers,callerid " & _
-" having count(callnumbers) = 1 " & _
+" having count(callnumbers) > 1 " & _
 "and callnumbers like '%' + @s + '%' "
         Dim cmd As New SqlCommand(strQuery)
         cmd.Parameters.AddWithValue("@s", If(s, ""))
@@ -152,6 +154,7 @@ Retry:
         Dim blnIsDeleted As Boolean = False
         Dim SQL As New clsSQLConnection
         m_cn = SQL.SimpleConnectToDB(m_cn, "NorvivexCo")
+        cmd.Connection = m_cn
         If cmd.Connection Is Nothing Then
             Return False
         Else
@@ -169,7 +172,7 @@ Retry:
     End Function
 
     Public Function IsChannelCoIsEmpty(ByVal s As String) As Boolean
-        Dim strQuery As String = " Select Case count(callnumbers) " & _
+        Dim strQuery As String = " Select count(callnumbers) " & _
 " from " & g_main.Setting.strCallInfoTable & "  " & _
 " group by callnumbers,callerid " & _
 " having count(callnumbers) = 1 " & _
@@ -180,6 +183,7 @@ Retry:
         Dim blnIsDeleted As Boolean = False
         Dim SQL As New clsSQLConnection
         m_cn = SQL.SimpleConnectToDB(m_cn, "NorvivexCo")
+        cmd.Connection = m_cn
         If cmd.Connection Is Nothing Then
             Return False
         Else
@@ -199,7 +203,7 @@ Retry:
         Dim strQuery As String = " select count(callerid) " & _
 " from  " & g_main.Setting.strCallInfoTable & "  " & _
 " group by callerid " & _
-" having count(callerid) = 1 " & _
+" having count(callerid) > 1 " & _
 "and callerid like '%' + @s + '%' "
         Dim cmd As New SqlCommand(strQuery)
         cmd.Parameters.AddWithValue("@s", If(s, ""))

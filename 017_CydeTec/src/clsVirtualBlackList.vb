@@ -9,6 +9,7 @@ Public Class clsVirtualBlackList
     Private m_dsTotal As DataSet
     Private m_da As SqlDataAdapter
     Private m_cn As SqlConnection
+    Private ReadOnly m_lock As New Object
     Private m_Count As Long = 0
     Public Shared m_bE1 As Boolean = True
     Public m_sServer As String = ""
@@ -43,7 +44,7 @@ Public Class clsVirtualBlackList
         Get
             ' Hands out the loaded DataSet and leaves an empty one in its place. Each load is
             ' returned once; a second read before the next load gets an empty set.
-            SyncLock (Me.m_dsTotal)
+            SyncLock (Me.m_lock)
                 Try
                     Dim dsT As DataSet = Me.m_dsTotal
                     Me.m_dsTotal = New DataSet
@@ -59,8 +60,8 @@ Public Class clsVirtualBlackList
 
     ''' <summary>
     ''' Returns only undeleted recordings stored as a single file. When m_iStart &gt; 0, the
-    ''' first m_iStart+1 CallIDs in date order are skipped. For example, m_iStart = 2500 with
-    ''' m_iCount = 2500 skips 2501 ids and returns up to the next 2500. The skipped set always
+    ''' first m_iStart CallIDs in date order are skipped. For example, m_iStart = 2500 with
+    ''' m_iCount = 2500 skips 2500 ids and returns up to the next 2500. The skipped set always
     ''' follows date order, whatever m_sOrder is.
     ''' </summary>
     Public ReadOnly Property SelectQuery(Optional ByVal bArchive As Boolean = True) As String
@@ -106,7 +107,7 @@ Public Class clsVirtualBlackList
                           " inner join OfflineChannel c on i.ChannelId = c.ChannelId  " & _
                           " inner join OfflineRecordServers rs on  " & _
                           " i.[RecordServerID] = rs.[ServerId]  " & _
-                  " Where IsDeleted = 0 And (i.[FilesCount] = 1 ) " & clsVirtualCache.GetChannels + IIf(Me.m_iStart = 0, "", " AND i.CallID  NOT IN (Select TOP " & (Me.m_iStart + 1).ToString & " [CallID]  FROM [" & g_main.Setting.strCallInfoTable & "]  " & _
+                  " Where IsDeleted = 0 And (i.[FilesCount] = 1 ) " & clsVirtualCache.GetChannels + IIf(Me.m_iStart = 0, "", " AND i.CallID  NOT IN (Select TOP " & Me.m_iStart.ToString & " [CallID]  FROM [" & g_main.Setting.strCallInfoTable & "]  " & _
                 " Where IsDeleted = 0 And i.[Filenumber] = 1  " & _
                 " order by startsavedatepersian desc , startsavetime desc )") + " " + m_sOrder
 
@@ -162,7 +163,7 @@ Public Class clsVirtualBlackList
         If cm.Connection Is Nothing Then
             Exit Sub
         End If
-        SyncLock (Me.m_dsTotal)
+        SyncLock (Me.m_lock)
             Try
                 Me.m_da.SelectCommand = cm
                 ' Cleared first so rows from an earlier load do not pile up; m_Count then
@@ -170,6 +171,7 @@ Public Class clsVirtualBlackList
                 Me.m_dsTotal.Clear()
                 Me.m_Count = Me.m_da.Fill(Me.m_dsTotal)
             Catch ex As Exception
+                Me.m_Count = 0
                 g_main.p_LogMgr.Addlog(ex.Message & "accured in Top30", enmLogState.Mediume)
             End Try
 
@@ -185,6 +187,7 @@ Public Class clsVirtualBlackList
             ' connections.
             System.Data.SqlClient.SqlConnection.ClearAllPools()
             Me.m_da.Dispose()
+            If Me.m_cn IsNot Nothing Then Me.m_cn.Dispose()
         Catch ex As Exception
 
         End Try
@@ -202,7 +205,7 @@ Retry:
         Me.m_cn = sql.SimpleConnectToDB(Me.m_cn, "NorvivexCo")
 
         Dim cm As New SqlClient.SqlCommand
-        If Me.nBlackListCartableId = -1 Then
+        If Me.nBlackListCartableId = -1 AndAlso Me.m_cn IsNot Nothing Then
             cm.CommandText = "Select Id From SecurityCartable Where cartablename = 'BlackList'"
             cm.Connection = Me.m_cn
             Dim o As Object = cm.ExecuteScalar()
@@ -219,7 +222,8 @@ Retry:
         cm.CommandTimeout = 5000
         cm.Connection = Me.m_cn
         Dim dr As SqlClient.SqlDataReader = Nothing
-        SyncLock (Me.m_dsTotal)
+        Dim sError As String = Nothing
+        SyncLock (Me.m_lock)
             Try
                 bRetry = False
 
@@ -232,10 +236,8 @@ Retry:
                 If Me.m_bDisposed Then
                     Return
                 End If
-                If MsgBox(ex.Message & vbCrLf & "Do you want to retry?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    Me.m_cn.Close()
-                    bRetry = True
-                End If
+                sError = ex.Message
+                Me.m_Count = 0
 
                 ' These sentinels mark a failed load and are set whether or not a retry
                 ' follows.
@@ -246,6 +248,10 @@ Retry:
             End Try
 
         End SyncLock
+        If sError IsNot Nothing AndAlso MsgBox(sError & vbCrLf & "Do you want to retry?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+            Me.m_cn.Close()
+            bRetry = True
+        End If
         ' The jump is made after the SyncLock is left, so the lock is not held across the
         ' retry.
         If bRetry = True Then
@@ -275,14 +281,16 @@ Retry:
     End Function
 
     ''' <summary>
-    ''' Shares the adapter with All and Top30 but not the lock or m_dsTotal. On error it shows
+    ''' Shares the adapter and the lock with All and Top30 but not m_dsTotal. On error it shows
     ''' the message and returns Nothing.
     ''' </summary>
     Public Function Search(ByVal sq As SqlClient.SqlCommand) As DataSet
-        Me.m_da.SelectCommand = sq
         Try
             Dim ds As New DataSet
-            Me.m_da.Fill(ds)
+            SyncLock (Me.m_lock)
+                Me.m_da.SelectCommand = sq
+                Me.m_da.Fill(ds)
+            End SyncLock
             Return ds
         Catch ex As Exception
             ShowError(ex.Message, "Search Fax", enmLogState.Mediume)
@@ -291,8 +299,7 @@ Retry:
     End Function
     Public Sub New()
         Me.m_da = New SqlClient.SqlDataAdapter
-        ' Must exist before any load or Ds call, since those lock on this object and SyncLock
-        ' on Nothing throws.
+        ' Must exist before any load or Ds call, since those use this object directly.
         Me.m_dsTotal = New DataSet
 
     End Sub

@@ -23,6 +23,13 @@ Public Class frmAttention
 
     End Sub
 
+    Private Sub frmAttention_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If Not Me.PictureBox1.Image Is Nothing Then
+            Me.PictureBox1.Image.Dispose()
+            Me.PictureBox1.Image = Nothing
+        End If
+    End Sub
+
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Try
             ntime += 1

@@ -486,7 +486,7 @@ Public Class frmMapper
         ' This first query is also where InitQuery sets m_sDate, which GetTableName needs. The
         ' later builders that skip InitQuery rely on it having run here.
         i = GetCount(s)
-        ResetcheckBoxes()
+        If i <> 1 Then ResetcheckBoxes()
         If i > 1 Then
             'find with timeshift number
             s = UseNumber()
@@ -569,6 +569,7 @@ Public Class frmMapper
                 m_ar = Nothing
             End If
         Catch ex As Exception
+            m_ar = Nothing
         End Try
     End Sub
 
@@ -741,6 +742,7 @@ Public Class frmMapper
         Dim bnum As Boolean = False
         bid = m_vc.IsUniqueCallerId(cid)
         bnum = m_vc.IsUniqueCallNumbers(Num)
+        cm.Connection.Close()
         Dim chId As Integer = -1
         If Not Integer.TryParse(ChannelId, chId) Then Return ""
         If bid = False AndAlso bnum = False Then
@@ -1017,7 +1019,7 @@ Public Class frmMapper
             Dim FileCounter As Integer = 0
             Try
                 For i As Integer = 0 To dgv.SelectedRows.Count - 1
-                    Dim fullname As String = GetRealPath()
+                    Dim fullname As String = GetRowRealPath(dgv.SelectedRows(i))
                     If g_main.Mdi.Records.CheckFile(fullname) Then
                         Dim x() As String = fullname.Split("\")
                         My.Computer.FileSystem.CopyFile(fullname, strDirection + "\" + x(x.Length - 1), True)
@@ -1060,8 +1062,15 @@ Public Class frmMapper
     ''' this computer's name.
     ''' </summary>
     Public Function GetRealPath() As String
-        Dim CallId = dgv.SelectedRows(0).Cells("colCallId").Value.ToString
-        Dim fullname As String = clsFileInfo.GetFilePath(dgv.SelectedRows(0).Cells("colPath").Value)
+        Return GetRowRealPath(dgv.SelectedRows(0))
+    End Function
+
+    ''' <summary>
+    ''' Same as GetRealPath, for the given row.
+    ''' </summary>
+    Private Function GetRowRealPath(ByVal row As DataGridViewRow) As String
+        Dim CallId = row.Cells("colCallId").Value.ToString
+        Dim fullname As String = clsFileInfo.GetFilePath(row.Cells("colPath").Value)
 
         ' Authenticates against the archive server before the share path is used.
         ConnectToServer()
@@ -1161,10 +1170,10 @@ Public Class frmMapper
         Try
             If Not dgv.SelectedRows.Count > 0 Then Exit Sub
             Dim Row As Integer = dgv.SelectedRows(0).Index
-            If MsgBox(" زمان آرشیو سرور : " + m_TCallCenterMassages.m_sStartTime.Insert(2, ":").Insert(5, ":") + " و زمان سانترال : " + m_ar(Row).Item("SaveTime").ToString.Insert(2, ":").Insert(5, ":") + " می باشد " + vbCr + "آیا میخواهید این اطلاعات ذخیره و در تخمینهای بعدی مورد استفاده قرار گیرد؟", MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRight) = MsgBoxResult.Yes Then
+            If MsgBox(" زمان آرشیو سرور : " + m_TCallCenterMassages.m_sStartTime.Insert(2, ":").Insert(5, ":") + " و زمان سانترال : " + m_ar(Row).Item("SaveTime").ToString.PadLeft(6, "0"c).Insert(2, ":").Insert(5, ":") + " می باشد " + vbCr + "آیا میخواهید این اطلاعات ذخیره و در تخمینهای بعدی مورد استفاده قرار گیرد؟", MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRight) = MsgBoxResult.Yes Then
                 ' Saves the call-center start and the row's SaveTime as the newest offset sample;
                 ' the next search computes its window from it.
-                AddSubToTimeShiftting(m_TCallCenterMassages.m_sStartTime, m_ar(Row).Item("SaveTime").ToString)
+                AddSubToTimeShiftting(m_TCallCenterMassages.m_sStartTime, m_ar(Row).Item("SaveTime").ToString.PadLeft(6, "0"c))
             End If
 
         Catch ex As Exception

@@ -150,7 +150,7 @@ Partial Public Class frmRecords
             g_main.p_LogMgr.Addlog("strRes: " & strRes, enmLogState.None)
             Return strRes
         Catch ex As Exception
-
+            g_main.p_LogMgr.Addlog("ConstructPath failed: " & ex.ToString(), enmLogState.high)
         End Try
         ' Reached only when an exception was caught above.
         Return ""
@@ -408,10 +408,9 @@ Partial Public Class frmRecords
                     spath = "\\" & serverName & "\" & spath.Replace(":", "$")
                 End If
             End If
-        Else
+        ElseIf sDate.Length >= 6 Then
 
-            ' sDate must be at least six characters long, or Substring throws and the exception
-            ' reaches the caller.
+            ' The dated table is consulted only when sDate has at least six characters.
             k_table = GetDataTablePath("OfflineCallInfo_" & sDate.Substring(0, 6), sCallID)
             If k_table IsNot Nothing AndAlso k_table.Rows.Count > 0 Then
                 Dim ArchiveMode As Boolean

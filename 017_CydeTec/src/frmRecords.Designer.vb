@@ -653,7 +653,7 @@ Partial Class frmRecords
         'FindTargetToolStripMenuItem
         '
         Me.FindTargetToolStripMenuItem.Name = "FindTargetToolStripMenuItem"
-        Me.FindTargetToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.G), System.Windows.Forms.Keys)
+        Me.FindTargetToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.T), System.Windows.Forms.Keys)
         Me.FindTargetToolStripMenuItem.Size = New System.Drawing.Size(238, 22)
         Me.FindTargetToolStripMenuItem.Text = "Find Tar&get"
         '

@@ -3089,7 +3089,7 @@ Partial Class frmSearch
         Me.dFTTo.ShowUpDown = True
         Me.dFTTo.Size = New System.Drawing.Size(122, 21)
         Me.dFTTo.TabIndex = 3
-        Me.dFTTo.Value = New Date(2008, 2, 26, 12, 59, 0, 0)
+        Me.dFTTo.Value = New Date(2008, 2, 26, 23, 59, 0, 0)
         '
         'Label15
         '

@@ -34,7 +34,7 @@ Public Class frmSetDTMF
     End Sub
 
     Private Sub frmSetDTMF_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ChangeUI()
+        If g_main.Setting.iLanguage <> EnumMdl.enmLanguage.English_US Then ChangeUI()
 
     End Sub
 End Class

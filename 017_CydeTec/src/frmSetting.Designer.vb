@@ -2899,7 +2899,7 @@ Partial Class frmSetting
         '
         'sfd
         '
-        Me.sfd.Filter = "Text files(*.txt)|All files(*.*)"
+        Me.sfd.Filter = "Text files(*.txt)|*.txt|All files(*.*)|*.*"
         '
         'bw
         '

@@ -452,19 +452,22 @@ Partial Public Class frmSetting
         ' form at a time. ReleaseMutex must be called on the thread that called WaitOne, or the
         ' Mutex throws.
         m_mutexWait.WaitOne()
-        ' A new form is built first when the field is Nothing. The IsDisposed check below then
-        ' covers a form that was closed after an earlier call.
-        If m_frmWait Is Nothing Then m_frmWait = New frmWait
-        If m_frmWait.IsDisposed Then
-            m_frmWait = Nothing
-            m_frmWait = New frmWait
-        End If
-        If rank = enmConnectTarget.None Then
-        End If
-        ' The message is set before Show so the form never appears with the previous text.
-        m_frmWait.lblMsg.Text = strMsg
-        m_frmWait.Show()
-        m_mutexWait.ReleaseMutex()
+        Try
+            ' A new form is built first when the field is Nothing. The IsDisposed check below then
+            ' covers a form that was closed after an earlier call.
+            If m_frmWait Is Nothing Then m_frmWait = New frmWait
+            If m_frmWait.IsDisposed Then
+                m_frmWait = Nothing
+                m_frmWait = New frmWait
+            End If
+            If rank = enmConnectTarget.None Then
+            End If
+            ' The message is set before Show so the form never appears with the previous text.
+            m_frmWait.lblMsg.Text = strMsg
+            m_frmWait.Show()
+        Finally
+            m_mutexWait.ReleaseMutex()
+        End Try
     End Sub
     Public Sub ExitThreads()
         ' The flag is set before the event so any thread woken by Set already sees m_bExitAll as

@@ -70,8 +70,8 @@ Partial Public Class mdiRecordsList
             RecordsStatusToolStripMenuItem.Text = "&Record Status"
             tsbHelp.Text = "&Help"
             ViewLogToolStripMenuItem.Text = "&View log"
-            tsbtnDown.Text = "&Newer"
-            tsbtnUp.Text = "&Older"
+            tsbtnDown.Text = "&Older"
+            tsbtnUp.Text = "&Newer"
             tsbtnFirst.Text = "&Newest"
             tsbtnLast.Text = "&Oldest"
             CartableDashboardToolStripMenuItem.Text = "Telsa Dashboard"
@@ -552,9 +552,8 @@ Partial Public Class mdiRecordsList
     Private Sub tsbtnUp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbtnUp.Click
         ' This moves back one page. For example, start 40 with count 20 gives 20.
         Dim m_iStart As Integer = Records.s_Vch.m_iStart - Records.s_Vch.m_iCount
-        ' A negative start leaves the page unchanged instead of clamping to 0. With start 10 and
-        ' count 20, nothing happens.
-        If m_iStart < 0 Then Return
+        ' A negative start is clamped to 0. With start 10 and count 20, the first page is shown.
+        If m_iStart < 0 Then m_iStart = 0
         RefreshRecords(m_iStart)
     End Sub
 
@@ -578,9 +577,9 @@ Partial Public Class mdiRecordsList
     End Sub
 
     Private Sub txtCount_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtCount.KeyPress
-        ' Only characters that IsNumeric accepts reach the text box. All others are marked handled
-        ' and dropped.
-        If Not IsNumeric(e.KeyChar) Then
+        ' Only characters that IsNumeric accepts, and control keys such as Backspace, reach the
+        ' text box. All others are marked handled and dropped.
+        If Not IsNumeric(e.KeyChar) AndAlso Not Char.IsControl(e.KeyChar) Then
             e.Handled = True
         End If
     End Sub
@@ -617,12 +616,13 @@ Partial Public Class mdiRecordsList
                 If Records.dgvSearch.Visible = True Then
                     PlayW(True, enmRecordListTabs.RecordsSearchResult, True)
                 Else
+                    PlayWSearchCC(True)
                 End If
             ElseIf Records.tcMain.SelectedTab.Text = Records.tbgFax.Text Then
                 PlayW(True, enmRecordListTabs.Fax, True)
             ElseIf Records.tcMain.SelectedTab.Text = Records.tbgCartabl.Text Then
                 If m_Records.dgvCartablsCC.RowCount > 0 Then
-
+                    PlayWCC(True)
                 Else
                     PlayW(True, enmRecordListTabs.CartablesRecords, True)
                 End If

@@ -325,7 +325,8 @@ SearchDenied:
 SearchOk:
                     If nTab = enmRecordListTabs.CallCenter Then
                     Else
-                        If AdvancedSearchForm.tvFCard.Nodes.Count = 0 Then
+                        If AdvancedSearchForm.bwRefreshCards.IsBusy Then
+                        ElseIf AdvancedSearchForm.tvFCard.Nodes.Count = 0 Then
                             AdvancedSearchForm.bwRefreshCards.RunWorkerAsync()
                         ElseIf AdvancedSearchForm.tvFCard.Nodes(0).Nodes.Count = 0 Then
                             AdvancedSearchForm.bwRefreshCards.RunWorkerAsync()
@@ -359,7 +360,7 @@ SearchOk:
         If Not tstxt.Text.Length = 0 And tstxt.Text <> "واژه جستجو" Then
             Dim sSearchTerm As String = ""
             If ((tstxt.Text.StartsWith("'")) And (tstxt.Text.EndsWith("'"))) Or (tstxt.Text.StartsWith("""") And (tstxt.Text.EndsWith(""""))) Then
-                sSearchTerm = tstxt.Text
+                sSearchTerm = "'" & Mid(tstxt.Text, 2, Math.Max(0, tstxt.Text.Length - 2)).Replace("'", "''") & "'"
             Else
                 sSearchTerm = "'%" & tstxt.Text.Replace("'", "''") & "%'"
             End If
@@ -393,7 +394,7 @@ SearchOk:
 
         End If
         If Me.m_sAdvSearchDate.Length > 0 Then
-            If proccesswhereCommand().Length > 0 Then
+            If sTempSql.Length > 0 Then
                 sTempSql &= " And "
             End If
             sTempSql &= " ( "

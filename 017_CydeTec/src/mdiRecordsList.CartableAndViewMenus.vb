@@ -268,7 +268,7 @@ Partial Public Class mdiRecordsList
             ' Reversing the path and cutting from the first "\" keeps everything up to and
             ' including the last "\" of the original path, so for "D:\Rec\Box\a.wav" the folder
             ' "D:\Rec\Box\" is opened. A path with no "\" makes IndexOf return -1, Substring
-            ' throws, and the empty Catch ends the click silently.
+            ' throws, and the Catch reports the error to the user.
             rev = rev.Substring(rev.IndexOf("\"), rev.Length - rev.IndexOf("\"))
             sFileDictory = StrReverse(rev)
             System.Diagnostics.Process.Start(sFileDictory)
@@ -277,6 +277,7 @@ Partial Public Class mdiRecordsList
                 Records.UpdateCache(strDocCallId, enmRecordListTabs.Unknown, "played", 1, "")
             End If
         Catch ex As Exception
+            ShowError(ex.Message, "Find Target", enmLogState.Mediume)
         End Try
     End Sub
 

@@ -26,13 +26,13 @@ Public Class clsOnlinePlay
     Public Sub New(ByVal port As Integer, ByRef client As clsChannelClient, ByVal handle As IntPtr)
         Try
 
-            Me.m_Player = New DirectXWrapper.Player(16, 1, 7700, handle)
             m_Q = New Queue
             ' The queue is wrapped as synchronized so that enqueues from another thread and
             ' dequeues in tr_Play can run at the same time.
             m_Q = Queue.Synchronized(m_Q)
             m_client = client
             m_nPort = port
+            Me.m_Player = New DirectXWrapper.Player(16, 1, 7700, handle)
 
         Catch ex As Exception
 
@@ -41,6 +41,7 @@ Public Class clsOnlinePlay
     End Sub
 
     Public Sub StartPlay()
+        If m_Player Is Nothing Then Exit Sub
         ' The event is set before the thread starts so that its first WaitOne does not block.
         m_evt.Set()
         m_bOn = True
@@ -138,6 +139,7 @@ Public Class clsOnlinePlay
                 If (m_Q.Count = 0) Then
                     m_evt.Reset() 'if we are asking to dequeu from an empty queue, dont
                 End If
+                If Not m_bActive Then Exit While
                 m_evt.WaitOne() 'wait if there is nothign to play
                 ' The client's mutex is held for the whole drain and released in Finally. The
                 ' release is wrapped in Try because the catch path can reach Finally without

@@ -313,12 +313,12 @@ Public Class clsChannelClient
         Dim x As Int32
 
 
-        DirectCast(m_node.Tag, CChannelInfo).m_SignalForm.m_mutex.WaitOne(100, True)
         Dim mainform As frmSignal = DirectCast(m_node.Tag, CChannelInfo).m_SignalForm
         If mainform Is Nothing OrElse mainform.IsDisposed Then
 
             Return False
         End If
+        If Not mainform.m_mutex.WaitOne(100, True) Then Return False
         Try
             ' This draws once per Graphics object. Nothing more is drawn until the form hands out
             ' a new m_g.
@@ -346,6 +346,7 @@ Public Class clsChannelClient
 
                 End Try
 
+                p.Dispose()
                 m_g = mainform.m_g
 
 
@@ -385,7 +386,7 @@ Public Class clsChannelClient
                         ' A 255 byte is skipped by moving the offset on by one.
                         If m_ar(nRet) = 255 Then nRet += 1
 
-                        y0 = (h / 2 - 2) - m_ar(nRet) * (h - 2) / 65534
+                        y0 = h - 2 - (m_ar(nRet) * (h - 2)) / 255
                         For x = 1 To .m_bitmap.Width - 1
                             If m_ar(x + nRet) = 255 Then nRet += 1
 
@@ -402,6 +403,7 @@ Public Class clsChannelClient
 
                     End Try
 
+                    p.Dispose()
                     m_g = .m_g
                 End If
 
@@ -566,7 +568,11 @@ Public Class clsChannelClient
 
                     Finally
 
-                        m_iomutex.ReleaseMutex()
+                        Try
+                            m_iomutex.ReleaseMutex()
+                        Catch ex As Exception
+
+                        End Try
 
                     End Try
 
@@ -619,7 +625,11 @@ Public Class clsChannelClient
 
                     Finally
 
-                        m_iomutex.ReleaseMutex()
+                        Try
+                            m_iomutex.ReleaseMutex()
+                        Catch ex As Exception
+
+                        End Try
                     End Try
 
 

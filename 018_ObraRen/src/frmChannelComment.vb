@@ -14,6 +14,7 @@ Public Class frmChannelComment
                 Me.Close()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
 
         End Try
     End Sub

@@ -37,7 +37,7 @@ Public Class frmDC
     ''' For hMax 102 and pcm 32767: 102 - (100 - 50) = 52.
     ''' </summary>
     Public Shared Function ComputePCMPoint(ByVal b As Short, ByVal hMax As Integer) As Integer
-        Dim pcm As Short = (DCSearchEngine.CDC.g_pMulawToLinearTable(b) * 16) + System.Int16.MaxValue
+        Dim pcm As Integer = (CInt(DCSearchEngine.CDC.g_pMulawToLinearTable(b)) * 16) + System.Int16.MaxValue
         ComputePCMPoint = CInt(hMax - System.Math.Min((hMax - 2) - ((pcm * (hMax - 2)) / 65534), hMax - 2))
     End Function
 
@@ -116,10 +116,15 @@ Public Class frmDC
     Private Sub frmDC_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
 
         Try
-            m_mutex.WaitOne(100, True)
+            Dim bOwned As Boolean = m_mutex.WaitOne(100, True)
             Try
                 ShowChannels()
                 e.Graphics.DrawImage(m_bitmap, 0, 30, Me.Width, Me.Height - 30)
+                ' Disposed only while the mutex is held, so a reader still drawing is never cut off.
+                If bOwned Then
+                    m_g.Dispose()
+                    m_bitmap.Dispose()
+                End If
                 m_bitmap = New System.Drawing.Bitmap(Me.Width, Me.Height - 30, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
                 m_bitmap.MakeTransparent()
                 m_g = Graphics.FromImage(m_bitmap)

@@ -26,5 +26,6 @@ Public Class TNodeInfo
         m_sId = Id
         m_sName = Name
         m_Type = tp
+        m_nd = nd
     End Sub
 End Class

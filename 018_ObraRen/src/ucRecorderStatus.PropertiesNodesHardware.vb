@@ -434,9 +434,9 @@ Partial Public Class ucRecorderStatus
             Select Case sReadWriteMode
                 Case ReadWriteToolStripMenuItem.Text.ToUpper.Replace(" ", "").Replace("&", "")
                     ReadWriteToolStripMenuItem.Checked = True
-                Case ReadToolStripMenuItem.Text.ToUpper
+                Case ReadToolStripMenuItem.Text.ToUpper.Replace("&", "")
                     ReadToolStripMenuItem.Checked = True
-                Case WriteToolStripMenuItem.Text
+                Case WriteToolStripMenuItem.Text.ToUpper.Replace("&", "")
                     WriteToolStripMenuItem.Checked = True
             End Select
         Catch ex As Exception

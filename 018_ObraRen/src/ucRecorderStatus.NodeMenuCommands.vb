@@ -156,7 +156,6 @@ Partial Public Class ucRecorderStatus
                 ChannelInfo.SignalForm.m_Purechannels.Add(New clsChannelClient(CType(sPort, Integer), sServer, False, scard, sChanNum, nChannelCount, chnode))
                 ChannelInfo.SignalForm.m_Purechannels(sPort).m_color = Color.Red
             Else
-                ChannelInfo.SignalForm.m_Purechannels.Clear()
                 ChannelInfo.SignalForm.m_Purechannels(sPort).m_sCard = scard
                 ChannelInfo.SignalForm.m_Purechannels(sPort).m_sChannel = sChanNum
                 ChannelInfo.SignalForm.m_Purechannels(sPort).m_sServer = sServer
@@ -314,9 +313,11 @@ Partial Public Class ucRecorderStatus
             End If
             If Not m_play Is Nothing Then
                 m_play.StopPlay()
-                ChannelInfo.m_Client.m_bOnlinePlay = False
-                If ChannelInfo.m_Client(False, 0) Then
-                    ChannelInfo.m_Client(False, 0) = False
+                If Not ChannelInfo.m_Client Is Nothing Then
+                    ChannelInfo.m_Client.m_bOnlinePlay = False
+                    If ChannelInfo.m_Client(False, 0) Then
+                        ChannelInfo.m_Client(False, 0) = False
+                    End If
                 End If
                 m_play.m_nPort = Integer.Parse(ChannelInfo.m_sPort)
             Else

@@ -50,9 +50,10 @@ Public Class clsCompanyPerson
             End If
             tb.Close()
             cn = connect.SimpleConnectToDB(m_Connection)
+            tr = cn.BeginTransaction(IsolationLevel.Serializable)
             sSQL = "select max(iId)  as M from  tblIMS_CompanyPerson"
             Dim iId As Integer
-            cmd = New SqlCommand(sSQL, cn)
+            cmd = New SqlCommand(sSQL, cn, tr)
             tb = cmd.ExecuteReader
             If tb.HasRows Then
                 While tb.Read
@@ -66,8 +67,6 @@ Public Class clsCompanyPerson
                 iId = 1
             End If
             tb.Close()
-            cn = connect.SimpleConnectToDB(m_Connection)
-            tr = cn.BeginTransaction
             sSQL = "select * from tblIMS_CompanyPerson where bDelete =0 "
             cmd = New SqlCommand(sSQL, cn, tr)
             Dim adp As New SqlDataAdapter
@@ -147,7 +146,7 @@ Public Class clsCompanyPerson
             End Try
 
         Catch ex As Exception
-            tr.Rollback()
+            If tr IsNot Nothing AndAlso tr.Connection IsNot Nothing Then tr.Rollback()
             Return "Error|" & ex.Message
         Finally
             If cn.State = ConnectionState.Open Then cn.Close()
@@ -248,7 +247,7 @@ Public Class clsCompanyPerson
 
 
         Catch ex As Exception
-            tr.Rollback()
+            If tr IsNot Nothing AndAlso tr.Connection IsNot Nothing Then tr.Rollback()
             Return "Error|" & ex.Message
         Finally
             If cn.State = ConnectionState.Open Then cn.Close()
@@ -506,7 +505,7 @@ Public Class clsCompanyPerson
             Return "Z"
 
         Catch ex As Exception
-            tr.Rollback()
+            If tr IsNot Nothing AndAlso tr.Connection IsNot Nothing Then tr.Rollback()
             Return ex.Message
         Finally
             If cn.State = ConnectionState.Open Then cn.Close()
@@ -538,7 +537,7 @@ Public Class clsCompanyPerson
             tr.Commit()
             Return "Z"
         Catch ex As Exception
-            tr.Rollback()
+            If tr IsNot Nothing AndAlso tr.Connection IsNot Nothing Then tr.Rollback()
             Return "Error"
         Finally
             If cn.State = ConnectionState.Open Then cn.Close()

@@ -42,6 +42,8 @@ Public Class clsFax
             Finally
                 If Not dr Is Nothing AndAlso Not dr.IsClosed Then
                     dr.Close()
+                ElseIf dr Is Nothing AndAlso Not m_con Is Nothing Then
+                    m_con.Close()
                 End If
             End Try
             Return Me

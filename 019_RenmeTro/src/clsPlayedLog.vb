@@ -127,6 +127,7 @@ Public Class clsPlayedLog
             c.CommandText = sUpdate
             c.ExecuteNonQuery()
         End If
+        Return True
     End Function
 
     Function GetSystemNames() As String
@@ -150,6 +151,7 @@ Public Class clsPlayedLog
             Return sTemp
 
         Catch ex As Exception
+            If r IsNot Nothing Then r.Close()
             Return ""
         End Try
 
@@ -304,10 +306,11 @@ Public Class clsPlayedLog
     Public Function AddPlayedLogs(ByVal sGuid As String, ByVal bProfPlay As Boolean, ByVal iType As enmCallInfoActionType, ByVal chComment As String) As Boolean
         Try
             m_con = sql.SimpleConnectToDB(m_con)
-            Dim sGDate As String = Now.Year.ToString + "/" + Now.Month.ToString("00") + "/" + Now.Day.ToString("00")
-            Dim sTime As String = Now.Hour.ToString("00") + ":" + Now.Minute.ToString("00") + ":" + Now.Second.ToString("00")
-            Dim sPDate As String = m_p.GetYear(Now).ToString + "/" + m_p.GetMonth(Now).ToString("00") + "/" + _
-            m_p.GetDayOfMonth(Now).ToString("00")
+            Dim dtNow As DateTime = Now
+            Dim sGDate As String = dtNow.Year.ToString + "/" + dtNow.Month.ToString("00") + "/" + dtNow.Day.ToString("00")
+            Dim sTime As String = dtNow.Hour.ToString("00") + ":" + dtNow.Minute.ToString("00") + ":" + dtNow.Second.ToString("00")
+            Dim sPDate As String = m_p.GetYear(dtNow).ToString + "/" + m_p.GetMonth(dtNow).ToString("00") + "/" + _
+            m_p.GetDayOfMonth(dtNow).ToString("00")
 
             Dim iiType As Integer = iType
 

@@ -170,7 +170,7 @@ Public Class clsRenmeTro
                     End If
                     ' In ADD mode only the contact tab stays. The record is still loaded below,
                     ' where UpdateContactInfo runs again with the record's PhoneBookID.
-                    UpdateContactInfo(m_sCallId, GetActivePhone())
+                    UpdateContactInfo(DBNull.Value, GetActivePhone())
                     FileInfoForm.tcMain.SelectedTab = FileInfoForm.tbContactInfo
                 ElseIf sRes(2).Contains("PLAY") Then
                     FileInfoForm.tcMain.SelectedTab = FileInfoForm.tbPlayedLogs
@@ -340,6 +340,8 @@ Public Class clsRenmeTro
 
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            con.Dispose()
         End Try
     End Sub
 

@@ -32,9 +32,8 @@ Public Class clsSecurityObjects
             ' An object id of zero or less is stored as NULL.
             command.Parameters.AddWithValue("@iObjectId", IIf(iObjectId > 0, iObjectId, DBNull.Value))
             Try
-                command.ExecuteNonQuery()
-                ' The id returned is the largest iId in the table, followed by "|".
-                command.CommandText = " select max(iId) from tblSecurityObjects "
+                ' The id returned is the iId of the row just inserted, followed by "|".
+                command.CommandText = chSel + " select SCOPE_IDENTITY() "
                 Dim idobj As Object = command.ExecuteScalar
                 If IsDBNull(idobj) Then
                     Return "no Saved"
@@ -199,13 +198,13 @@ Public Class clsSecurityObjects
         Return obj
     End Function
     ''' <summary>
-    ''' Returns -1 when there is no connection or no row, and 0 when the query fails. Otherwise it
-    ''' returns the stored level.
+    ''' Returns -1 when there is no row, and 0 when there is no connection or the query fails.
+    ''' Otherwise it returns the stored level.
     ''' </summary>
     Public Function GetAccess(ByVal sUserId As String, ByVal sObjName As String) As Integer
         m_cn = m_sql.SimpleConnectToDB(m_cn)
         If m_cn Is Nothing Then
-            Return -1
+            Return 0
         End If
         sObjName = UCase(LTrim(RTrim(sObjName)))
         Dim command As New SqlClient.SqlCommand("Select iAccessLevel from tblSecurityObjects where iUserId = @iUserId and chObjectName = @chObjectName and chProject = 'TelsacontactManager'", m_cn)
@@ -347,7 +346,7 @@ Public Class clsSecurityObjects
             Catch ex As Exception
                 Return False
             End Try
-            Return res
+            Return True
         Catch ex As Exception
 
         End Try
@@ -398,7 +397,6 @@ Public Class clsSecurityObjects
                 ' because an open reader blocks other commands on it.
                 _reader.Close()
                 command.CommandText = "ALTER TABLE [dbo].[tblSecurityObjects] ADD [chAdv] ntext NULL"
-                command.ExecuteNonQuery()
             Else
                 _reader.Close()
             End If

@@ -24,7 +24,7 @@ Public Class clsUsers
     Private m_cr As HMACSHA1 = New HMACSHA1(m_HashedKey)
     ''' <summary>
     ''' Returns "Id~NAME~Level" on success, "Z2" if the name is already taken, "no Connection", or
-    ''' the error text from Find or the insert.
+    ''' the error text from Find, the Id query or the insert.
     ''' </summary>
     Public Function Save(ByVal chUserName As String, ByVal chPureUserPas As String, ByVal iLevel As enmSecurityUserLevel)
         chUserName = UCase(LTrim(RTrim(chUserName)))
@@ -65,6 +65,7 @@ Public Class clsUsers
                 objSave = objSave + 1
             End If
         Catch ex As Exception
+            Return ex.Message
 
 
         End Try
@@ -528,7 +529,7 @@ Public Class clsUsers
             cmd.ExecuteNonQuery()
             cmd.CommandText = " select Id from [User] where NickName = @NickName"
             iId = cmd.ExecuteScalar
-            If IsDBNull(iId) Then
+            If iId Is Nothing OrElse IsDBNull(iId) Then
                 Return "no Saved"
             End If
             Return iId.ToString & "~" & chUserName & "~" & iLevel

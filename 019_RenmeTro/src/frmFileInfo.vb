@@ -207,7 +207,7 @@ Public Class frmFileInfo
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -269,12 +269,12 @@ Public Class frmFileInfo
             ' successful save clears it, and btnClose_Click reads it.
             btnCommentchange.Enabled = False
 
-            ' Raised only after the update ran without an exception. On failure the exception is
-            ' swallowed and the button stays enabled.
+            ' Raised only after the update ran without an exception. On failure the error is
+            ' shown and the button stays enabled.
             RaiseEvent OnSaveComment(clsRenmeTro.m_sCallId, txtcComment.Text)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         Finally
             ' The connection is closed whether or not the update succeeded.
             If oCmd.Connection Is Nothing = False Then
@@ -302,6 +302,7 @@ Public Class frmFileInfo
         If btnCommentchange.Visible AndAlso btnCommentchange.Enabled Then
             If MsgBox("آیا مایلید تغییرات خود را ذخیره کنید؟", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 btnCommentchange_Click(Me, Nothing)
+                If btnCommentchange.Enabled Then Exit Sub
             End If
         End If
         Me.Close()

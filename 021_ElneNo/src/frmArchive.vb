@@ -108,6 +108,7 @@ Public Class frmArchive
             ' next record.
             Try
                 If e.Cancel Then Exit For
+                info.strFileName = ""
                 ' Cancellation is checked only between records. The record in progress finishes
                 ' all of its steps first.
                 If bwArchive.CancellationPending Then Exit For
@@ -153,6 +154,8 @@ Public Class frmArchive
                 End If
                 If IsDBNull(m_ar(index)("Lock")) Then
                     info.nLock = 0
+                Else
+                    info.nLock = m_ar(index)("Lock")
                 End If
                 info.nIsUsed = 0
                 Dim s As String = clsFileInfo.GetFilePath(info.strPath)

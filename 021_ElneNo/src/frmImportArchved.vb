@@ -29,8 +29,8 @@ Public Class frmImportArchved
             End If
 
             If m_access.OpenExistingFile(Me.txtPath.Text) Then
-                ' While an import is running RunWorkerAsync throws, and the Catch drops it, so
-                ' further clicks do nothing.
+                ' While an import is running RunWorkerAsync throws, and the Catch shows its message, so
+                ' further clicks start nothing.
                 Me.bwImport.RunWorkerAsync()
                 ' ProgressChanged runs on this thread after the handler returns, so this path is
                 ' soon replaced by the record count.
@@ -38,6 +38,7 @@ Public Class frmImportArchved
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
 
         End Try
 
@@ -118,6 +119,7 @@ Public Class frmImportArchved
 
             Next
         Catch ex As Exception
+            Throw
 
         End Try
 
@@ -192,5 +194,8 @@ Public Class frmImportArchved
 
     Private Sub bwImport_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwImport.RunWorkerCompleted
         Me.btnStopArchive.Enabled = False
+        If e.Error IsNot Nothing Then
+            Me.lblInfo.Text = "Error: " & e.Error.Message
+        End If
     End Sub
 End Class

@@ -338,6 +338,7 @@ Partial Public Class CDatabaseManager
             Dim value As Object = m_command.ExecuteScalar()
 
             If value Is Nothing OrElse IsDBNull(value) Then
+                m_command.Connection.Close()
                 Return 1
             Else
                 m_command.Connection.Close()
@@ -655,6 +656,10 @@ Partial Public Class CDatabaseManager
 
             Return True
         Catch ex As Exception
+            Try
+                connection.Close()
+            Catch ex2 As Exception
+            End Try
             Return False
         End Try
 
@@ -678,6 +683,10 @@ Partial Public Class CDatabaseManager
             End If
             Return Fld
         Catch ex As Exception
+            Try
+                connection.Close()
+            Catch ex2 As Exception
+            End Try
             Return -1
         End Try
 
@@ -772,6 +781,10 @@ Partial Public Class CDatabaseManager
             End If
 
         Catch ex As Exception
+            Try
+                connection.Close()
+            Catch ex2 As Exception
+            End Try
             Return True
         End Try
 nAnotherWay:
@@ -921,10 +934,10 @@ nAnotherWay:
 
     Public Function UpdateStatusOfMessageTable(ByVal iID As Int32, ByVal iStatus As TStatusMessage)
         Dim str As String
+        Dim command As New SqlCommand
         Try
             TestConnection()
 
-            Dim command As New SqlCommand
             ' Both values are concatenated as numbers. For example, status 2 and ID 15 give
             ' "UPDATE CallCenterMessage SET Status=2 WHERE MessageID=15".
             str = "UPDATE CallCenterMessage SET Status=" & iStatus & " WHERE MessageID=" & iID
@@ -939,6 +952,10 @@ nAnotherWay:
 
             Return True
         Catch ex As Exception
+            Try
+                command.Connection.Close()
+            Catch ex2 As Exception
+            End Try
             Return False
         End Try
 

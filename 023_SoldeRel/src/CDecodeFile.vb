@@ -57,6 +57,7 @@ Public Class CDecodeFile
                 If (Not m_strFileName.Contains(TPreFileName.Under_Read)) AndAlso _
                 (Not m_strFileName.Contains(TPreFileName.After_Read)) AndAlso (Not m_strFileName.Contains(TPreFileName.under_Process)) _
                 AndAlso (Not m_strFileName.Contains(TPreFileName.After_Process)) Then
+                    Try
                     Dim strOldPath As String = m_strFileName
                     Dim ParentPath As String = My.Computer.FileSystem.GetParentPath(strOldPath)
                     m_strFileName = GetNewFileName(strOldPath, "", TPreFileName.Under_Read)
@@ -65,16 +66,22 @@ Public Class CDecodeFile
                     My.Computer.FileSystem.RenameFile(strOldPath, m_strFileName)
                     m_strFileName = ParentPath + "\" + m_strFileName
                     m_fileStream = New System.IO.StreamReader(m_strFileName)
+                    Try
                     While (Not (m_fileStream.EndOfStream))
                         Dim strMsg As String
                         strMsg = m_fileStream.ReadLine()
                         m_DBMng.AddRowInCallCenterMessageTable("(Local)", strMsg)
                     End While
-                    m_fileStream.Close()
+                    Finally
+                        m_fileStream.Close()
+                    End Try
                     strOldPath = m_strFileName
                     ' Only after every line is stored does the file move to the after-read stage.
                     m_strFileName = GetNewFileName(strOldPath, TPreFileName.Under_Read, TPreFileName.After_Read)
                     My.Computer.FileSystem.RenameFile(strOldPath, m_strFileName)
+                    Catch ex As Exception
+
+                    End Try
                 End If
             Next
             ' About two seconds pass between folder scans.
@@ -122,12 +129,16 @@ Public Class CDecodeFile
                         Call ResetDecodedMsgStruct()
                         strAry = strRawMessage.Split(delemeter)
                         m_DecodedMsg.nMessageID = dataSetDecodeMessage.Tables(0).Rows(iRow).Item("MessageID")
-                        ' A date or time that does not parse throws to the outer handler, which
-                        ' skips the rest of this batch until the next poll.
-                        m_DecodedMsg.nStartDate = Integer.Parse(strAry(m_FormatMgr.m_InComFormat.DateMsgStruct.iOrder))
-                        ' Only field 1 loses its colons, e.g. "12:34" becomes "1234".
-                        strAry(1) = (strAry(1).Replace(":", ""))
-                        m_DecodedMsg.nStartTime = Integer.Parse(strAry(m_FormatMgr.m_InComFormat.TimeMsgStruct.iOrder))
+                        ' A date or time that does not parse marks the record as trash.
+                        Try
+                            m_DecodedMsg.nStartDate = Integer.Parse(strAry(m_FormatMgr.m_InComFormat.DateMsgStruct.iOrder))
+                            ' Only field 1 loses its colons, e.g. "12:34" becomes "1234".
+                            strAry(1) = (strAry(1).Replace(":", ""))
+                            m_DecodedMsg.nStartTime = Integer.Parse(strAry(m_FormatMgr.m_InComFormat.TimeMsgStruct.iOrder))
+                        Catch ex As Exception
+                            m_DBMng.UpdateStatusOfMessageTable(m_DecodedMsg.nMessageID, TStatusMessage.Trash)
+                            Continue For
+                        End Try
                         m_DecodedMsg.strCallerID = strAry(m_FormatMgr.m_InComFormat.CIDStruct.iOrder)
                         m_DecodedMsg.strCallNumber = strAry(m_FormatMgr.m_InComFormat.NumberMsgStruct.iOrder)
 

@@ -48,7 +48,7 @@ Public Class CDecoder
         End Try
 
         Try
-            If m_DecodedMsg.strExt.Length < 0 Then
+            If m_DecodedMsg.strExt.Length = 0 Then
                 Return False
             End If
         Catch ex2 As Exception
@@ -75,7 +75,7 @@ Public Class CDecoder
                 If bOK = True Then
                     valMF.nIOrderCd = CType(dt.Rows(i).Item("iOrderCd"), Integer)
                 Else
-                    dt.Rows(i).Item("iOrderCd") = -1
+                    valMF.nIOrderCd = -1
                 End If
                 bOK = Not IsDBNull(dt.Rows(i).Item("chFilter"))
                 If bOK = True Then
@@ -312,7 +312,10 @@ Public Class CDecoder
                         Continue For
                     End If
                     If strX.Contains("'") And Not strX.Contains(":") Then
-                        m_DecodedMsg.nRing = DecodeRing(strX)
+                        Try
+                            m_DecodedMsg.nRing = DecodeRing(strX)
+                        Catch exRing As Exception
+                        End Try
                         Continue For
                     End If
                     If strX.Contains("<") And strX.Contains(">") Then
@@ -441,12 +444,12 @@ Public Class CDecoder
             Else
                 arStr = str.Split(" "c)
                 Dim iX As Integer = 0
-                m_DecodedMsg.nStartus = TStatusMessage.Decoded
                 ' Lines with fewer tokens than the configured minimum are left with their fields
                 ' empty.
                 If arStr.Length < nLen Then
                     Exit Sub
                 End If
+                m_DecodedMsg.nStartus = TStatusMessage.Decoded
                 For nI As Integer = 0 To arStr.Length - 1
                     Dim strS As String = arStr(nI)
                     If Not strS = "" AndAlso Not strS.Length = 0 Then
@@ -517,7 +520,7 @@ Public Class CDecoder
             ' Select Case takes the first case whose position equals iOrder. If two fields share a
             ' position, the earlier case wins, so keep this case order when editing.
             Select Case iOrder
-                Case m_msgFormat.m_InComFormat.NumberMsgStruct.iOrder
+                Case msgForm.NumberMsgStruct.iOrder
                     If str.Contains(">") = True Then
                         m_DecodedMsg.nDirection = TDirection.Incomming
                         m_DecodedMsg.strCallerID = DecodeCallerID(str)
@@ -539,7 +542,7 @@ Public Class CDecoder
 
                 ' The date position is packed into the thousands of DateMsgStruct.iOrder, and the
                 ' layout code is in the rest. For example 3321 gives position CInt(3.321) = 3.
-                Case CInt(m_msgFormat.m_InComFormat.DateMsgStruct.iOrder / 1000) ' Date
+                Case CInt(msgForm.DateMsgStruct.iOrder / 1000) ' Date
                     If str.Contains("/") = True Then
                         m_DecodedMsg.nStartDate = DecodeDate(True, str, True)
                     Else
@@ -547,7 +550,7 @@ Public Class CDecoder
                         Continue While
                     End If
 
-                Case m_msgFormat.m_InComFormat.TimeMsgStruct.iOrder
+                Case msgForm.TimeMsgStruct.iOrder
                     If str.Contains(":") = True Then
                         m_DecodedMsg.nStartTime = DecodeTime(str)
                     Else
@@ -555,7 +558,7 @@ Public Class CDecoder
                         Continue While
                     End If
 
-                Case m_msgFormat.m_InComFormat.ExtMsgStruct.iOrder
+                Case msgForm.ExtMsgStruct.iOrder
                     ' iChNumber leading characters are stripped from the extension. When that is
                     ' not shorter than the token, strExt is left as it was.
                     If msgForm.ExtMsgStruct.iChNumber > 0 Then
@@ -811,8 +814,10 @@ Public Class CDecoder
         Dim physLay As TPhysicalLayer
         For iI = 0 To iMax - 1
             physLay = CType(g_PhysicalLayerList.Item(iI), TPhysicalLayer)
-            physLay.TcpClient.EnableCommands = False
-            physLay.TcpClient.EnableConnection = False
+            If physLay.TcpClient IsNot Nothing Then
+                physLay.TcpClient.EnableCommands = False
+                physLay.TcpClient.EnableConnection = False
+            End If
         Next
 
 

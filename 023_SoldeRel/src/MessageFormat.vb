@@ -109,11 +109,12 @@ Public Class CMessageFormat
                 End If
             End If
         Next
-        ' Adds to the stored order instead of replacing it, so a second call sums both results.
-        ' The add happens whether or not the result is marked sure, and a "000" result adds
-        ' nothing.
-        m_InComFormat.DateMsgStruct.iOrder = m_InComFormat.DateMsgStruct.iOrder + Integer.Parse(strDateO)
-        m_OutComFormat.DateMsgStruct.iOrder = m_OutComFormat.DateMsgStruct.iOrder + Integer.Parse(strDateO)
+        ' The layout replaces the one below the thousands, which hold the date's position, so a
+        ' second call keeps only its own result. For example, 1000 with "231" gives 1231. The
+        ' store happens whether or not the result is marked sure, and a "000" result leaves only
+        ' the position.
+        m_InComFormat.DateMsgStruct.iOrder = (m_InComFormat.DateMsgStruct.iOrder \ 1000) * 1000 + Integer.Parse(strDateO)
+        m_OutComFormat.DateMsgStruct.iOrder = (m_OutComFormat.DateMsgStruct.iOrder \ 1000) * 1000 + Integer.Parse(strDateO)
         ' A token is matched to the month before the day and to the day before the year. When any
         ' two of those values coincide the digit order can be wrong, so the result is only marked
         ' sure when all three differ.
@@ -132,7 +133,7 @@ Public Class CMessageFormat
         Else
             bSure = False
         End If
-        ' The return value reflects only the input string, not the accumulated iOrder above. With
+        ' The return value reflects only the input string, not the position in iOrder above. With
         ' fewer than three tokens it has fewer digits; for example, "03/15" gives 23.
         Return Integer.Parse(strDateO)
     End Function
@@ -381,11 +382,11 @@ Public Class CMessageFormat
                     End Try
                 End If
             End If
+            nTry = 0
         Catch Ex As Exception
-            ' nTry is Shared by every instance and is reset only when retries run out. A success
-            ' leaves the count where it stands, so a later failure starts from that count. From
-            ' zero, a read that keeps failing runs five times before the method returns silently
-            ' with mformat partly filled.
+            ' nTry is Shared by every instance and is reset when retries run out or a read
+            ' succeeds. From zero, a read that keeps failing runs five times before the method
+            ' returns silently with mformat partly filled.
             If nTry > 3 Then
                 nTry = 0
                 Exit Sub

@@ -9,9 +9,14 @@ Public Class clsRecordServersFinder
         End Get
         Set(ByVal Value As Boolean)
             If Value = True Then
-                m_DBMng = New CDatabaseManager
-                m_DBMng.OpenConnection()
+                If m_DBMng Is Nothing Then
+                    m_DBMng = New CDatabaseManager
+                    m_DBMng.OpenConnection()
+                End If
                 m_bActive = True
+                If (m_trFinder.ThreadState And Threading.ThreadState.Stopped) <> 0 Then
+                    m_trFinder = New System.Threading.Thread(AddressOf tr_finder)
+                End If
                 If m_trFinder.ThreadState <> Threading.ThreadState.Running Then
 
                     Try
@@ -23,12 +28,16 @@ Public Class clsRecordServersFinder
 
                 End If
             Else
-                m_DBMng.CloseConnection()
+                If Not m_DBMng Is Nothing Then
+                    m_DBMng.CloseConnection()
+                    m_DBMng = Nothing
+                End If
 
                 m_bActive = False
                 Try
                     If Not m_udpFinder Is Nothing Then
                         m_udpFinder.Close()
+                        m_udpFinder = Nothing
 
                     End If
                 Catch ex As Exception
@@ -62,6 +71,7 @@ Public Class clsRecordServersFinder
                 End If
             Catch ex
             End Try
+            If m_udpFinder Is Nothing Then Exit Sub
             Do While m_bActive = True
                 Try
 
@@ -93,6 +103,8 @@ Public Class clsRecordServersFinder
 
     End Sub
     Public Sub New()
+        m_DBMng = New CDatabaseManager
+        m_DBMng.OpenConnection()
         m_trFinder.Priority = Threading.ThreadPriority.Lowest
         m_trFinder.Start()
     End Sub

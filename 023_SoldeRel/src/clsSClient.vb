@@ -287,7 +287,7 @@ Public Class clsSClient
                         For i = LBound(sList) To UBound(sList)
                             GiveMsg((i + 1).ToString & ":" & sList(i) & vbLf & vbCr)
                         Next
-                        GiveMsg("***ERRORs : " & vbLf & vbCr & sList(i) & "$" & vbLf & vbCr)
+                        GiveMsg("***ERRORs : " & vbLf & vbCr & sList(UBound(sList)) & "$" & vbLf & vbCr)
 
                     End If
                 Case "CLIENTSCOUNT?"
@@ -373,10 +373,7 @@ Public Class clsSClient
                 End If
                 sReceive = m_qCommands.Dequeue()
                 If sReceive.Contains(vbCr) Then
-                    If m_sCommand.Length = 0 Then
-                        m_sCommand &= sReceive
-                        m_sCommand = m_sCommand.Remove(m_sCommand.Length - 1, 1)
-                    End If
+                    m_sCommand &= sReceive.Substring(0, sReceive.IndexOf(vbCr))
                     If Not CheckInputes(m_sCommand) Then
                         m_state = enmClientstate.Unknown
                         Return

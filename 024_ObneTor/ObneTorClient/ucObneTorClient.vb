@@ -287,7 +287,7 @@ Public Class ucObneTorClient
             ElseIf s.Contains("unsuccessfull Attemps") OrElse s.Contains("Incorrect") Then
                 Message(enmMsgType.ServerErroMsg, s)
             ElseIf s.Contains("WellCome") Then
-                ' A machine already logged in gets no prompt: it is in once nothing asks for a login.
+                ' A server that asks no login is in once nothing asks for one.
                 Dim nWelcome As Integer = Interlocked.Increment(m_nWelcome)
                 Dim t As New Thread(Sub()
                                         Thread.Sleep(1000)

@@ -79,12 +79,8 @@ Public Class clsClient
 
         End Try
         GiveMsg("*----WellCome To ObneTor Service----." & vbLf & vbCr)
-        If g_main.m_Server.Clients.CheckIP(m_myip) = True Then
-            m_state = enmClientstate.Autenticated
-        Else
-            m_state = enmClientstate.inGetUserName
-            GiveMsg("*Please Enter your UserName." & vbLf & vbCr)
-        End If
+        m_state = enmClientstate.inGetUserName
+        GiveMsg("*Please Enter your UserName." & vbLf & vbCr)
     End Sub
     Private Sub IntroduceHelp()
         GiveMsg("*Type ? And Press Enter for Help." & vbLf & vbCr)
@@ -423,7 +419,7 @@ Public Class clsClient
                 Else
                     cmds = m_sErrors.Split("|")
                     i = 0
-                    For i = LBound(cmds) To UBound(cmds)
+                    For i = LBound(cmds) To UBound(cmds) - 1
                         GiveMsg(((i + 1).ToString) & ":" & cmds(i) & vbLf & vbCr)
                     Next
                     GiveMsg("ERRORs : " & vbLf & vbCr & cmds(i) & "." & vbLf & vbCr)
@@ -539,7 +535,8 @@ Public Class clsClient
                 Return RecordServer(sServer, sS)
             End If
         Catch ex As Exception
-
+            g_main.m_l.Addlog(ex.Message + " in get command")
+            GiveMsg("COMMAND ERROR:" & ex.Message.Replace(".", " ") & "." & vbLf & vbCr)
         End Try
         Return True
     End Function
@@ -570,9 +567,9 @@ Public Class clsClient
                         m_state = enmClientstate.Autenticated
                         If g_main.m_Server.Clients.CheckIP(m_myip) = False Then
                             g_main.m_Server.Clients.LogIn(m_myip)
-                            Call IntroduceFormat()
-                            Call IntroduceHelp()
                         End If
+                        Call IntroduceFormat()
+                        Call IntroduceHelp()
                     Else
                         m_nTry = m_nTry + 1
                         If m_nTry >= 3 Then
@@ -619,10 +616,7 @@ Public Class clsClient
                 sMsg = m_qCommands.Dequeue()
 
                 If sMsg.Contains(vbCr) Then
-                    If m_sCommand.Length = 0 Then
-                        m_sCommand = m_sCommand & sMsg
-                        m_sCommand = m_sCommand.Remove(m_sCommand.Length - 1, 1)
-                    End If
+                    m_sCommand = m_sCommand & sMsg.Substring(0, sMsg.IndexOf(vbCr))
 
                     If CheckInputes(m_sCommand) = False Then
                         m_state = enmClientstate.Unknown

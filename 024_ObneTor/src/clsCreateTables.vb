@@ -237,6 +237,7 @@ Public Class clsCreateTables
                                 ") ON [PRIMARY] "
             cmd.CommandText = str
             cmd.ExecuteNonQuery()
+            Return True
         Catch ex As Exception
             Return False
         End Try
@@ -387,7 +388,9 @@ Public Class clsCreateTables
                                 ") ON [PRIMARY] "
             cmd.CommandText = str
             cmd.ExecuteNonQuery()
+            Return True
         Catch ex As Exception
+            Return False
         End Try
 
     End Function

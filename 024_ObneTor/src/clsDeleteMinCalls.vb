@@ -17,7 +17,7 @@ Public Class clsDeleteMinCalls
 
     ''' <summary>
     ''' Reading reports only whether m_tr is running. Setting True starts each thread that is not
-    ''' alive, but a Thread can be started only once, so starting one that already finished throws.
+    ''' alive, creating a new Thread first when the previous one has already finished.
     ''' Setting False only sets m_bActive.
     ''' </summary>
     Public Property Enable() As Boolean
@@ -29,9 +29,15 @@ Public Class clsDeleteMinCalls
             g_main.m_dbglg.Addlog("Enable: clsDeleteMinCalls")
             If value = True Then
                 If Not (m_tr.IsAlive) Then
+                    If (m_tr.ThreadState And ThreadState.Unstarted) = 0 Then
+                        m_tr = New Thread(AddressOf Me.tr_Main)
+                    End If
                     m_tr.Start()
                 End If
                 If Not (m_trDelete.IsAlive) Then
+                    If (m_trDelete.ThreadState And ThreadState.Unstarted) = 0 Then
+                        m_trDelete = New Thread(AddressOf Me.tr_DeletePhysicallyMain)
+                    End If
                     m_trDelete.Start()
                 End If
             Else

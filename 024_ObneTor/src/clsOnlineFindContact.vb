@@ -169,6 +169,8 @@ Public Class clsOnlineFindContact
         End Get
         Set(ByVal value As Boolean)
             If value = True = True Then
+                m_bStop = False
+                If (m_trMain.ThreadState And ThreadState.Stopped) <> 0 Then m_trMain = New Thread(AddressOf tr_Main)
                 m_trMain.Start()
             Else
                 ' Setting the event releases a worker blocked in WaitOne so it sees m_bStop.

@@ -8,6 +8,7 @@ Public Class clsLogManager
     Private m_timer As Timer
     Private m_sFileName As String = ""
     Public m_enable As Boolean = True
+    Private ReadOnly m_lock As New Object
 
     ''' <summary>
     ''' Runs on a thread-pool thread every 24 hours; exceptions are swallowed so a failed file
@@ -49,6 +50,7 @@ Public Class clsLogManager
 
     Private Sub Makefile()
         Dim sFullName As String = ""
+        SyncLock m_lock
         Try
             If Not fx Is Nothing Then
                 fx.Close()
@@ -68,6 +70,7 @@ Public Class clsLogManager
                 fx = Nothing
             End Try
         End Try
+        End SyncLock
     End Sub
 
     Private Sub GetTarget()
@@ -103,12 +106,14 @@ Public Class clsLogManager
             If m_enable = False Then
                 Exit Sub
             End If
+            SyncLock m_lock
             If Not fx Is Nothing Then
                 fx.WriteLine(Now.ToString + " " + log)
                 ' Flushing after every line gets each entry to disk even if the service stops
                 ' abruptly.
                 fx.Flush()
             End If
+            End SyncLock
 
         Catch ex As Exception
         End Try

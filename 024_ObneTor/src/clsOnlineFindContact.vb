@@ -197,7 +197,11 @@ Public Class clsOnlineFindContact
             g_main.m_dbglg.Addlog("tr_Main:clsOnlineFindContact reset")
             Try
                 If (Me.Count <= 0) Then
-                    m_evt.Reset()
+                    SyncLock m_evt
+                        If (Me.Count <= 0) Then
+                            m_evt.Reset()
+                        End If
+                    End SyncLock
                     m_evt.WaitOne()
                 End If
 
@@ -205,8 +209,10 @@ Public Class clsOnlineFindContact
                 ' More than 30 waiting entries are all dropped, and the worker then waits for the
                 ' next message.
                 If (Me.Count > 30) Then
-                    Me.Clear()
-                    m_evt.Reset()
+                    SyncLock m_evt
+                        Me.Clear()
+                        m_evt.Reset()
+                    End SyncLock
                     m_evt.WaitOne()
                 End If
                 If Me.Count > 0 Then

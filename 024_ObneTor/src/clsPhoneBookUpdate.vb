@@ -191,9 +191,11 @@ Public Class clsPhoneBookUpdate
             If Value Then
                 g_main.m_dbglg.addlog("clsPhoneBookUpdate: Enable")
                 REM Start the thread call.ing
+                m_bActive = True
                 If Not m_tr.IsAlive Then
-                    ' A Thread that has already finished cannot be started again; Start then
-                    ' throws ThreadStateException.
+                    ' A Thread that has already finished cannot be started again, so a new one
+                    ' takes its place.
+                    If (m_tr.ThreadState And ThreadState.Stopped) <> 0 Then m_tr = New Thread(AddressOf tr_Main)
                     m_tr.Start()
                 End If
 
@@ -251,14 +253,14 @@ Public Class clsPhoneBookUpdate
                 Catch ex As Exception
                     g_main.m_l.Addlog(ex.Message & " in tr_main in phoneBookupdate")
                 Finally
-                    Try
-                        m_con.Close()
-                    Catch ex As Exception
-                    End Try
                 End Try
 
 
             Loop
+            Try
+                m_con.Close()
+            Catch ex As Exception
+            End Try
         End If
 
 
@@ -352,7 +354,7 @@ Public Class clsPhoneBookUpdate
             End If
 
         Catch ex As Exception
-
+            g_main.m_l.Addlog(ex.Message & " in tr_UpdateCallcenterMessage in phoneBookupdate")
         End Try
     End Sub
     Private Function IsPhoneBookEmpty() As Boolean

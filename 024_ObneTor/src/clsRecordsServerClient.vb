@@ -131,7 +131,7 @@ Public Class clsRecordsServerClient
     End Property
     Public Property EnableMsg() As Boolean
         Get
-            Return m_trConnect.IsAlive
+            Return m_trMsg.IsAlive
         End Get
         Set(ByVal Value As Boolean)
             If Value = True Then
@@ -250,7 +250,9 @@ Public Class clsRecordsServerClient
 
 
         Catch ex As Exception
-
+            m_LogMgr.Addlog(ex.Message + " in Connect in client")
+            Dim srvNotice As New clsTCPServerMgr
+            srvNotice.GivMsg(Me.Server(True) & "=>", "", EncodeMsg(False, [Server](True)))
         End Try
     End Sub
     Public Sub GiveMsg(ByVal st As String)
@@ -314,14 +316,14 @@ Public Class clsRecordsServerClient
             m_comd.CommandText = " UPDATE [dbo].[tblActiveCheck] SET [bNorvivexAck] = 1 Where [bTibalSend] = 1 And iId = " + iId.ToString
             m_comd.ExecuteNonQuery()
         Catch ex As Exception
-
+            m_LogMgr.Addlog(ex.Message + " in UpdateLastCh")
         End Try
     End Function
     Private Function PackEvent(ByVal s As String, ByRef sPure As String) As clsSearchInfo
         'Parameterize msg
         Dim ss() As String = s.Split("|")
         Dim si As clsSearchInfo
-        If ss.Length < 4 Then
+        If ss.Length < 5 Then
             g_main.m_l.Addlog("PackEvent Nothing 1 ")
             Return Nothing
         End If
@@ -397,9 +399,7 @@ Public Class clsRecordsServerClient
                 If ss(5).Length > 0 Then
                     ss(3) = ss(3).Replace("***", "")
                     Dim i = New clsSearchInfo(ss(5), ss(0), ss(1), Me.Server(True))
-                    ' DecodeMsg also passes the returned object to OnlinePhoneBook, so non-NORDAREX
-                    ' events reach it from here and from there.
-                    g_main.OnlinePhoneBook.GiveMsg(i)
+                    ' DecodeMsg passes the returned object to OnlinePhoneBook.
                     ' The clock is set only when ss(3) contains "FSK" and ss(2) contains "Cid".
                     ' Both checks are case-sensitive.
                     If ss(3).Contains("FSK") AndAlso ss(2).Contains("Cid") Then
@@ -429,11 +429,11 @@ Public Class clsRecordsServerClient
     Dim sFSKtime As String = CStr(-1)
     Private Sub MyNormalize(ByRef smsg As String)
         Dim index = smsg.IndexOf(vbCrLf)
-        ' Acts only while the text begins with CR LF and removes one character per pass. A leading
+        ' Acts only while the text begins with CR LF and removes that pair per pass. A leading
         ' lone LF, or a CR not followed by LF, is left in place.
         While index = 0 And smsg.Length > 0
             If smsg(index) = Chr(10) Or smsg(index) = Chr(13) Then
-                smsg = smsg.Remove(index, 1)
+                smsg = smsg.Remove(index, vbCrLf.Length)
 
             Else
                 Exit While

@@ -99,11 +99,15 @@ Public Class clsRecordsServersMgr
         SyncLock m_obj
             Try
                 For i = 0 To Me.Count - 1
-                    ' NORDAREX recorders never get the time command. An exception stops the loop, so
-                    ' later servers are not synced.
-                    If Me.Item(i).m_Type <> enmRecorderType.NORDAREX Then
-                        Me.Item(i).SendCommand("SETTIME(" & sTime & ")")
-                    End If
+                    ' NORDAREX recorders never get the time command. An exception from one server is
+                    ' skipped, so later servers are still synced.
+                    Try
+                        If Me.Item(i).m_Type <> enmRecorderType.NORDAREX Then
+                            Me.Item(i).SendCommand("SETTIME(" & sTime & ")")
+                        End If
+                    Catch ex As Exception
+
+                    End Try
                 Next
             Catch ex As Exception
 
@@ -158,7 +162,10 @@ Public Class clsRecordsServersMgr
 
                 g_main.m_dbglg.Addlog("clsRecordsServerClient: AddIp")
                 bAdded = False
-                Return Me(sServer)
+                Dim rcOld As clsRecordsServerClient = Me(sServer)
+                If rcOld Is Nothing AndAlso sServer = "LOCALHOST" Then rcOld = Me(UCase(My.Computer.Name))
+                If rcOld Is Nothing AndAlso sServer = UCase(My.Computer.Name) Then rcOld = Me("LOCALHOST")
+                Return rcOld
             Else
                 Dim iAtive As enmIsActive = GetIsActive(sServer)
                 ' Servers whose status is Disable, UnKnown or Registered are never added.
@@ -234,12 +241,14 @@ Public Class clsRecordsServersMgr
     Public Function Connect(ByVal sServer As String) As String
         Try
             g_main.m_dbglg.Addlog("AddIp: Connect")
-            ' LOCALHOST is looked up under the machine name.
-            If sServer = "LOCALHOST" Then sServer = UCase(My.Computer.Name)
+            SyncLock m_obj
+                ' LOCALHOST is looked up under the machine name when it is not keyed as LOCALHOST.
+                If sServer = "LOCALHOST" AndAlso Not Me.Contains(sServer) Then sServer = UCase(My.Computer.Name)
 
-            Me(sServer).EnableConnection = True
-            Me(sServer).EnableMsg = True
-            Me(sServer).EnableCommands = True
+                Me(sServer).EnableConnection = True
+                Me(sServer).EnableMsg = True
+                Me(sServer).EnableCommands = True
+            End SyncLock
             ' An empty string means success. Otherwise the exception message is returned, e.g.
             ' when the name is unknown. GetRecordsServers kills the server on a non-empty result.
             Return ""
@@ -320,8 +329,8 @@ Public Class clsRecordsServersMgr
             Try
                 For Each rc In Me
                     If rc Is Nothing OrElse rc.FaildCount > 10 Then
-                        DisConnect(rc(False))
-                        m_diedArray.Add(rc(False))
+                        DisConnect(GetKeyForItem(rc))
+                        m_diedArray.Add(GetKeyForItem(rc))
                     End If
                 Next
                 ' Removal is deferred until after the For Each, because removing while enumerating
@@ -424,6 +433,7 @@ Partial Public Class clsUDPFinder
                 ' Thread.Start throws if the thread was already started. That error is ignored.
                 If Not m_trFinder.ThreadState = ThreadState.Running Then
                     Try
+                        If (m_trFinder.ThreadState And ThreadState.Stopped) <> 0 Then m_trFinder = New Thread(AddressOf Me.tr_finder)
                         m_trFinder.Start()
                     Catch ex As Exception
 

@@ -28,9 +28,9 @@ Public Class clsUDPGeneralAlarm
         Catch ex As Exception
         End Try
         Do While g_main.m_Server.Enable
+            Dim udpsocketLoopback As Socket = Nothing
             Try
                 g_main.m_dbglg.Addlog("timer_Alarm")
-                Dim udpsocketLoopback As Socket = Nothing
                 ' The socket is closed at the end of every pass, so new sockets are built on each
                 ' cycle.
                 If m_udpsocket Is Nothing OrElse Not m_udpsocket.Connected Then
@@ -55,6 +55,8 @@ Public Class clsUDPGeneralAlarm
                 If Not udpsocketLoopback Is Nothing Then udpsocketLoopback.Send(btIAmAliveHear)
                 m_udpsocket.Close()
             Catch ex As Exception
+            Finally
+                If Not udpsocketLoopback Is Nothing Then udpsocketLoopback.Close()
             End Try
             Dim i As Integer
             ' Eleven one-second sleeps, so messages go out about every 11 seconds. Enable is

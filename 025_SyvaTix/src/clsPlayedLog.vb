@@ -39,8 +39,8 @@ Public Class clsPlayedLog
     ''' </summary>
     Public Function GetSystemNames() As String
         Dim myReader As SqlDataReader = Nothing
+        Dim con As SqlConnection = Nothing
         Try
-            Dim con As SqlConnection = Nothing
             con = m_sql.SimpleConnectToDB(con)
             Dim sql As String = "select chSystemUserName from tblplaylog l " & " group by l.chSystemUserName"
             Dim cmd As SqlCommand = New SqlCommand(sql, con)
@@ -57,6 +57,11 @@ Public Class clsPlayedLog
             Return s
 
         Catch ex As Exception
+            Try
+                If myReader IsNot Nothing Then myReader.Close()
+                If con IsNot Nothing Then con.Close()
+            Catch
+            End Try
             Return ""
         End Try
     End Function

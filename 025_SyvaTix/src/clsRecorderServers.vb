@@ -61,6 +61,11 @@ Public Class clsRecorderServers
             Return ""
         Catch ex As Exception
             Return ex.Message
+        Finally
+            If m_con IsNot Nothing Then
+                m_con.Close()
+                m_con = Nothing
+            End If
         End Try
     End Function
     ''' <summary>
@@ -78,6 +83,11 @@ Public Class clsRecorderServers
             Return ""
         Catch ex As Exception
             Return ex.Message
+        Finally
+            If m_con IsNot Nothing Then
+                m_con.Close()
+                m_con = Nothing
+            End If
         End Try
     End Function
 

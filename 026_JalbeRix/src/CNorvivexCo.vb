@@ -798,6 +798,7 @@ Partial Public Class CNorvivexCo
     Public Function UpdateCartablList() As Boolean
         g_mutexCartablList.WaitOne()
         g_CartablList.Clear()
+        g_QueryCartablList.Clear()
         UpdateBl()
         ' This must run before GetValidBlTable and GetValidQueryTable, which read the Virtual and
         ' DelFiles columns.
@@ -1035,7 +1036,10 @@ Partial Public Class CNorvivexCo
 Lbl:
                 Next
             End If
+            Return True
         Catch ex As Exception
+            g_LogFile.AddLog("ex in UpdateCartablList, ex : " & ex.Message)
+            Return False
         End Try
     End Function
 #End Region

@@ -447,10 +447,7 @@ Public Class clsClient
                 If Me.m_state = enmClientstate.DisConnect Then Exit Sub
                 s = CStr(Me.m_qCommands.Dequeue)
                 If s.Contains(Chr(13)) Then
-                    If m_sCommand.Length = 0 Then
-                        m_sCommand &= s
-                        m_sCommand = m_sCommand.Remove(m_sCommand.Length - 1, 1)
-                    End If
+                    m_sCommand &= s.Substring(0, s.IndexOf(Chr(13)))
                     If Not CheckInputes(m_sCommand) Then
                         Me.m_state = enmClientstate.Unknown
                         Exit Sub

@@ -36,15 +36,19 @@ Public Class clsImportOldCartable
                     ' Parts that are not whole numbers are skipped, so "12||x|7" registers only 12
                     ' and 7 for the record.
                     If Int32.TryParse(arrcart(j), CartNo) Then
-                        If m_Telsaco.AddOfflineCartable(ID, CartNo) Then
-                            b_IsChanged = False
-                        End If
+                        Try
+                            If m_Telsaco.AddOfflineCartable(ID, CartNo) Then
+                                b_IsChanged = False
+                            End If
+                        Catch ex As Exception
+                            GVal.g_LogFile.AddLog("Error in add old cartable " & ID & ":" & ex.Message & "in import old cartables")
+                        End Try
                     End If
 
                 Next
             Next
         Catch ex As Exception
-
+            GVal.g_LogFile.AddLog("Error in Import old cartables:" & ex.Message & "in import old cartables")
         End Try
 
     End Sub

@@ -6,7 +6,7 @@ Public Class clsSecurityObjects
     Public Function GetAccess(ByVal sUserId As String, ByVal sObjName As String) As Integer
         m_cn = m_sql.SimpleConnectToDB(m_cn, "NorvivexCo")
         If m_cn Is Nothing Then
-            Return -1
+            Return 0
         End If
         sObjName = UCase(LTrim(RTrim(sObjName))) 'For precisely search!
         Dim com As New SqlClient.SqlCommand("Select iAccessLevel from tblSecurityObjects where iUserId = @iUserId and chObjectName = @chObjectName and chProject = 'TelsacontactManager'", m_cn)
@@ -105,7 +105,7 @@ Public Class clsSecurityObjects
                 End If
                 com.CommandText = "Update tblSecurityObjects Set chAdv = @chAdv where iUserId = @iUserId and chObjectName = 'CARTABLS' and chProject = 'TelsacontactManager'"
                 com.Parameters.AddWithValue("@chAdv", a)
-                com.ExecuteNonQuery()
+                i = com.ExecuteNonQuery()
             Catch ex As Exception
                 Return False
             End Try
@@ -153,7 +153,6 @@ Public Class clsSecurityObjects
             If IsDBNull(dr(0)) Then
                 dr.Close()
                 com.CommandText = "ALTER TABLE [dbo].[tblSecurityObjects] ADD [chAdv] ntext NULL"
-                com.ExecuteNonQuery()
             Else
                 dr.Close()
             End If

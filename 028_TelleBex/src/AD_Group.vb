@@ -19,14 +19,16 @@ Public Class AD_Group
         If DomainNameValue.Length < 2 Then
             ADPath = "WinNT://" + ServerNameValue
         End If
-        Dim mydomain As New DirectoryEntry(ADPath)
+        Using mydomain As New DirectoryEntry(ADPath)
         ' Iterate through all entries, listing the groups. 
         For Each child As DirectoryEntry In mydomain.Children
             ' Only group entries are added; users and other child entries are skipped.
             If child.SchemaClassName = "Group" Then
                 ar.Add(child.Name)
             End If
+            child.Dispose()
         Next
+        End Using
     End Sub
     Public Sub ReturnUserGroup(ByVal grname As String, ByRef ar As ArrayList)
         'connecting to the domain 
@@ -35,7 +37,7 @@ Public Class AD_Group
         If DomainNameValue.Length < 2 Then
             ADPath = "WinNT://" + ServerNameValue + "/" + grname + ",group"
         End If
-        Dim groupDE As New DirectoryEntry(ADPath)
+        Using groupDE As New DirectoryEntry(ADPath)
 
         ' Iterate through members of all groups, listing the users. 
         Try
@@ -49,6 +51,7 @@ Public Class AD_Group
             Next
         Catch ex As Exception
         End Try
+        End Using
     End Sub
     Public Function GetUserInfo(ByVal username As String) As String
         Dim rezult As String = ""
@@ -56,18 +59,18 @@ Public Class AD_Group
         If username = "" Or username = Nothing Then
             rezult = "Invalid Signature"
         Else
-            Dim password As String = Nothing
             Dim domain_name As String = DomainNameValue
-            Dim domain_and_username As String = domain_name & "\" & username
             Dim dom_path As String = "LDAP://" & domain_name
-            Dim objDom As New DirectoryEntry(dom_path, domain_and_username, password)
-            Dim objSearcher As New DirectorySearcher(objDom)
+            Using objDom As New DirectoryEntry(dom_path)
+            Using objSearcher As New DirectorySearcher(objDom)
             objSearcher.Filter = "(anr=" & EscapeLdapFilter(username) & ")"
             Dim myResult As SearchResult = objSearcher.FindOne
             ' No match leaves the result as an empty string.
             If Not IsNothing(myResult) Then
-                rezult = myResult.Properties("givenName")(0).ToString() & " " & myResult.Properties("sn")(0).ToString()
+                rezult = If(myResult.Properties("givenName").Count > 0, myResult.Properties("givenName")(0).ToString(), "") & " " & If(myResult.Properties("sn").Count > 0, myResult.Properties("sn")(0).ToString(), "")
             End If
+            End Using
+            End Using
         End If
         Return rezult
     End Function

@@ -22,11 +22,11 @@ Public Enum enmSecurityAccessMod
     CreateUser = 100000
     Search = 1000000
     ''' <summary>
-    ''' Each value is ten times the previous one, and OnlinePlay and Setting both equal
-    ''' 10,000,000.
+    ''' Each value is ten times the previous one: OnlinePlay is 10,000,000 and Setting is
+    ''' 100,000,000.
     ''' </summary>
     OnlinePlay = enmSecurityAccessMod.Search * 10
-    Setting = enmSecurityAccessMod.Search * 10
+    Setting = enmSecurityAccessMod.Search * 100
     ''' <summary>
     ''' RLStatus is 1,000,000 × 1000 = 1,000,000,000, within this enum's Integer range.
     ''' </summary>

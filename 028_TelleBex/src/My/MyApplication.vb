@@ -7,8 +7,9 @@ Namespace My
 
         Private Sub MyApplication_UnhandledException(ByVal sender As Object, ByVal e As ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
             Try
-                ' Keeps the application running after an unhandled exception; the message box
-                ' shows only if this assignment fails.
+                ' Reports the unhandled exception to the user; the application (and the plug-in
+                ' running in it) keeps running.
+                MsgBox(e.Exception.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical)
                 e.ExitApplication = False
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.OkOnly)

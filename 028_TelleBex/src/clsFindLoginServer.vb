@@ -84,10 +84,12 @@ Public Class clsFindLoginServer
             Catch ex As Exception
             End Try
             Try
-                If m_udpFinder IsNot Nothing Then
-                    m_udpFinder.Close()
+                If Not m_bActive Then
+                    If m_udpFinder IsNot Nothing Then
+                        m_udpFinder.Close()
+                    End If
+                    m_udpFinder = Nothing
                 End If
-                m_udpFinder = Nothing
             Catch ex As Exception
 
             End Try
@@ -98,5 +100,11 @@ Public Class clsFindLoginServer
     End Sub
     Private Sub timer_Tick(ByVal state As Object)
         m_bActive = False
+        Try
+            If Not m_udpFinder Is Nothing Then
+                m_udpFinder.Close()
+            End If
+        Catch ex As Exception
+        End Try
     End Sub
 End Class

@@ -182,8 +182,10 @@ Public Class clsSecurityManager
 
         Dim sChannels As String = ""
         sc.GetChannelAccess(iUserId, sChannels)
+        uf.sChannelAccess = sChannels
         Dim sCartables As String = ""
         sc.GetCartablsAccess(iUserId, sCartables)
+        uf.sCartableAccess = sCartables
         Dim iBlack As Integer = sc.GetBlackListCartableId()
 
         Return uf
@@ -285,6 +287,7 @@ Public Class clsSecurityManager
                         GetUserAccesses(m_UserInfo.iId.ToString(), m_UserInfo)
                 End Select
             Catch ex As Exception
+                Return False
 
             End Try
 

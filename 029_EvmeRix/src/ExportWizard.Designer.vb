@@ -457,7 +457,7 @@ Partial Class ExportWizard
         'btnNext
         '
         Me.btnNext.Anchor = System.Windows.Forms.AnchorStyles.None
-        Me.btnNext.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnNext.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnNext.Enabled = False
         Me.btnNext.Location = New System.Drawing.Point(168, 3)
         Me.btnNext.Name = "btnNext"
@@ -468,7 +468,7 @@ Partial Class ExportWizard
         'btnBack
         '
         Me.btnBack.Anchor = System.Windows.Forms.AnchorStyles.None
-        Me.btnBack.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnBack.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnBack.Location = New System.Drawing.Point(104, 3)
         Me.btnBack.Name = "btnBack"
         Me.btnBack.Size = New System.Drawing.Size(58, 23)

@@ -24,7 +24,7 @@ Public Class ExportWizard
             btnNext.Enabled = rbshare.Checked
         End If
         If rbshare.Checked Then
-            ' Clears any browsed file so it is not passed to the export.
+            ' Forgets any browsed file; while this is checked the export goes to the shared address book.
             sfdExport.FileName = ""
         End If
     End Sub
@@ -110,7 +110,7 @@ Public Class ExportWizard
                 ' Connecting before RunWorkerAsync means a failed connection shows its message and
                 ' the worker never starts.
                 mwab.ConnectToSqlServer(Me.lblServerName.Text)
-                bkwExport.RunWorkerAsync()
+                bkwExport.RunWorkerAsync(IIf(rbshare.Checked, "", txtWabFile.Text))
                 btnFinish.Enabled = False
                 btnStop.Select()
                 Me.MaximizeBox = True
@@ -161,7 +161,7 @@ Public Class ExportWizard
         If Not mwab Is Nothing Then
             ' Runs on the worker thread; the file name is empty when the shared address book is
             ' chosen.
-            mwab.Export(sfdExport.FileName)
+            mwab.Export(CStr(e.Argument))
         End If
     End Sub
 
@@ -213,7 +213,9 @@ Public Class ExportWizard
     End Sub
 
     Private Sub bkwExport_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bkwExport.RunWorkerCompleted
-        If e.Cancelled Then
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message)
+        ElseIf e.Cancelled Then
             MsgBox("Export canceled!")
         Else
             MsgBox("Export finished.", MsgBoxStyle.Information)

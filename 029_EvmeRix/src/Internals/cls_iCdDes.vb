@@ -148,12 +148,15 @@ Public Class cls_iCdDes
 
                 Return sReturn
             End If
+            dr.Close()
         Catch ex As Exception
             main.Addlog(ex.Message, main.LogLevel)
 
             Try
                 If Not dr Is Nothing Then
                     dr.Close()
+                Else
+                    cmdGet.Connection.Close()
                 End If
             Catch ex2 As Exception
                 main.Addlog(ex2.Message, main.LogLevel)

@@ -26,6 +26,7 @@ Namespace Internals
                              Optional ByVal iCId As Integer = 0, Optional ByVal iPJobTitleCd As Integer = -1) As Long
             Dim iNewId As Integer
             Dim dr As SqlClient.SqlDataReader = Nothing
+            tr = Nothing
             Try
 
                 ' Exact duplicate check on name and prefix name among non-deleted rows with the
@@ -53,7 +54,7 @@ Namespace Internals
 
                 ' False converts to 0 here, so this second check runs only for bC = 0 rows saved
                 ' with an empty prefix name.
-                If bC = False And chPFName.Length = 0 Then
+                If bC = False And If(chPFName, "").Length = 0 Then
                     sSQL = "select * from tblIMS_CompanyPerson where chName=@chName  and bDelete =0 and iCId=" & iCId & " and bc = 0"
                     cmd = New SqlClient.SqlCommand(sSQL, cn)
                     cmd.Parameters.AddWithValue("@chName", If(chName, ""))
@@ -67,7 +68,7 @@ Namespace Internals
                         ' insert. Any other case reports a duplicate.
                         If main.addAllreadyExist = enmAlreadyExitststate.None And IIf(IsDBNull(dr("chpfName")), "", dr("chpfName")).ToString.Length > 0 Then
                             f.lblExistContact.Text = IIf(IsDBNull(dr("chPFName")), "", dr("chPFName") & " ") & IIf(IsDBNull(dr("chName")), "", dr("chName"))
-                            f.lblNewContact.Text = IIf(chPFName.Length > 0, chPFName & " ", chPFName & " ") & chName
+                            f.lblNewContact.Text = IIf(If(chPFName, "").Length > 0, chPFName & " ", chPFName & " ") & chName
                             ' Cancel stores "no to all" and OK stores "yes to all". Yes inserts
                             ' this contact only and stores nothing, and any other result skips it.
                             Select Case f.ShowDialog()
@@ -149,6 +150,7 @@ Namespace Internals
                 cmd.Parameters.AddWithValue("@chTel10", If(chTel10, ""))
                 cmd.ExecuteNonQuery()
                 tr.Commit()
+                tr = Nothing
                 ' Raised only after the commit, with the new number.
                 RaiseEvent OnSendComplited(iNewId)
                 Return iNewId
@@ -157,7 +159,7 @@ Namespace Internals
                             iCityCd & "|" & chFax & "|" & chE_Mail & "|" & chWeb_Page & "|" & chPostalCode & "|" & chAddress & "|" & chNote _
                             & "|" & iDate & "|" & bC & "|" & iCId & "|" & iPJobTitleCd & "   --" & sSQL, main.LogLevel)
                 main.Addlog(sSQL, LogState.Errors)
-                tr.Rollback()
+                If tr IsNot Nothing Then tr.Rollback()
                 Return -1
             End Try
         End Function

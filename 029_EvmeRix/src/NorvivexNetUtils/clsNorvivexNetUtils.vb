@@ -95,7 +95,7 @@ Public Class clsNorvivexNetUtils
     ''' Passing Nothing for servername and domain means the local computer and its primary domain.
     ''' buffer receives a pointer that must be released with NetApiBufferFree.
     ''' </summary>
-    Private Declare Ansi Function NetServerEnum Lib "netapi32.dll" Alias "NetServerEnum" (ByVal servername As String, ByVal level As Integer, ByRef buffer As Integer, ByVal prefmaxlen As Integer, ByRef entriesread As Integer, ByRef totalentries As Integer, ByVal servertype As Integer, ByVal domain As String, ByVal resumehandle As Integer) As Integer
+    Private Declare Ansi Function NetServerEnum Lib "netapi32.dll" Alias "NetServerEnum" (ByVal servername As String, ByVal level As Integer, ByRef buffer As Integer, ByVal prefmaxlen As Integer, ByRef entriesread As Integer, ByRef totalentries As Integer, ByVal servertype As Integer, ByVal domain As String, ByRef resumehandle As Integer) As Integer
     Private Declare Function NetApiBufferFree Lib "netapi32.dll" (ByVal BufPtr As Integer) As Integer
     ''' <summary>
     ''' Same layout as SERVER_INFO_101 with 4-byte fields. RtlMoveMemory copies each entry from the
@@ -127,7 +127,8 @@ Public Class clsNorvivexNetUtils
     ''' <summary>
     ''' Copies the native UTF-16 string into a BSTR and wraps it in a string-typed VARIANT, which is
     ''' 16 bytes: four Shorts, then two Integers. Marshalling that into an Object yields a managed
-    ''' String. VariantClear then frees the BSTR held in the local copy.
+    ''' String. The marshaler frees that BSTR with the native VARIANT, so the local copy lets go of it
+    ''' before VariantClear.
     ''' </summary>
     Private Function PointerToString(ByVal lpszString As Integer) As String
         Dim szString As Object
@@ -136,6 +137,7 @@ Public Class clsNorvivexNetUtils
         vBStr.bstr = SysAllocString(lpszString)
         szString = Microsoft.VisualBasic.VariantType.Null
         RtlMoveMemory(szString, vBStr, 16)
+        vBStr.bstr = 0
         VariantClear(vBStr)
         Return szString
     End Function
@@ -177,7 +179,7 @@ Public Class clsNorvivexNetUtils
             End If
             ' Freed on every pass, including a failed call.
             NetApiBufferFree(buffer)
-        Loop While entries_read < total_entries
+        Loop While entries_read < total_entries And resume_handle <> 0
         Return arrServers
     End Function
     ''' <summary>
@@ -220,7 +222,7 @@ Public Class clsNorvivexNetUtils
                 MsgBox("NetServerEnum failed: " & res)
             End If
             NetApiBufferFree(buffer)
-        Loop While entries_read < total_entries
+        Loop While entries_read < total_entries And resume_handle <> 0
         Dim uServer As HostServer
         Dim arrSQLServers As Collections.ArrayList
         arrSQLServers = EnumSQLServers()

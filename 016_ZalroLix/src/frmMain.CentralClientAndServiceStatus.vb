@@ -530,6 +530,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub btnStartAchiveServer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartAchiveServer.Click, btnStartOfflineprocess.Click, btnStartCentralizer.Click
         Try
+            If bwSericeController.IsBusy Then Return
             Select Case sender.name
                 Case btnStartAchiveServer.Name
                     ServiceControllerChange.ServiceName = SynoVioService
@@ -558,6 +559,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub btnStopArchiveServer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStopArchiveServer.Click, btnStopOfflineprocess.Click, btnStopCentralizer.Click
         Try
+            If bwSericeController.IsBusy Then Return
             Select Case sender.name
                 Case btnStopArchiveServer.Name
                     ServiceControllerChange.ServiceName = SynoVioService
@@ -590,6 +592,7 @@ Partial Public Class frmMain
 
     Private Sub btnRestartArchiveServer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRestartArchiveServer.Click, btnRestartOfflineprocess.Click, btnRestartCentralizer.Click
         Try
+            If bwSericeController.IsBusy Then Return
             Select Case sender.name
                 Case btnRestartArchiveServer.Name
                     ServiceControllerChange.ServiceName = SynoVioService

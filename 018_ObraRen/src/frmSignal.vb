@@ -34,13 +34,18 @@ Namespace Global.Norvivex.Recorders.Players
 
         Private Sub frmSignal_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles Me.Paint
             Try
-                m_mutex.WaitOne(100, True)
+                Dim bOwned As Boolean = m_mutex.WaitOne(100, True)
                 Try
                     For i As Integer = 0 To m_Purechannels.Count - 1
                         m_brsh.Color = m_Purechannels(i).m_color
                         m_g.DrawString(m_Purechannels(i).m_sServer & ":Card" & m_Purechannels(i).m_sCard & " Ch" & m_Purechannels(i).m_sChannel, Me.Font, m_brsh, Me.ClientSize.Width - 160, (i + 1) * 15)
                     Next
                     e.Graphics.DrawImageUnscaled(m_bitmap, 0, 0)
+                    ' Disposed only while the mutex is held, so a reader still drawing is never cut off.
+                    If bOwned Then
+                        m_g.Dispose()
+                        m_bitmap.Dispose()
+                    End If
                     m_bitmap = New Bitmap(Math.Max(1, Me.ClientSize.Width), Math.Max(1, Me.ClientSize.Height))
                     m_g = Graphics.FromImage(m_bitmap)
                 Finally

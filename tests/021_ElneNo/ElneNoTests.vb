@@ -121,4 +121,21 @@ Public Class ElneNoTests
         Assert.Equal(1, CInt(TestDb.Scalar("SELECT IsDeleted FROM OfflineCallInfo WHERE CallID = @p0", free)))
         Assert.False(File.Exists(Path.Combine(sRec, free.Substring(0, 8) & ".wav")))
     End Sub
+
+    <Fact>
+    Public Sub Archive_KeepsTheCallsLockInTheStore()
+        Setup()
+        Dim sRec As String = NewDir("rec")
+        Dim sArchive As String = NewDir("archive")
+        Dim locked As String = TestDb.AddCall(iLock:=1), free As String = TestDb.AddCall()
+
+        Archive(sArchive, False, Rows(sRec, locked, free))
+
+        Dim ds As New DataSet
+        ds.ReadXml(Path.Combine(sArchive, "NorvivexCo.xml"), XmlReadMode.ReadSchema)
+        Assert.Equal(2, ds.Tables("CallInfo").Rows.Count)
+        For Each r As DataRow In ds.Tables("CallInfo").Rows
+            Assert.Equal(If(r("FileName").ToString = locked.Substring(0, 8) & ".wav", 1, 0), CInt(r("Lock")))
+        Next
+    End Sub
 End Class

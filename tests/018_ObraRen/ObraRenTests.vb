@@ -390,6 +390,12 @@ Public Class PlugInTests
     End Sub
 
     <Fact>
+    Public Sub DcLevelLineOfAPositiveCodeLiesInTheView()
+        ' the DC views draw a channel's hook level (a mu-law code, here one of the positive half) as a line
+        Assert.InRange(ObraRen.frmDC.ComputePCMPoint(200, 102), 2, 102)
+    End Sub
+
+    <Fact>
     Public Sub LiveListeningPlaysTheChannelsAudio()
         Dim pcm(47999) As Byte
         For i As Integer = 0 To pcm.Length - 1

@@ -149,7 +149,7 @@ Module MdlMsgLoop
 							TranslateMessage(msg)
 							DispatchMessage(msg)
 						Catch ex As Exception
-							
+							ucIconWindows.AddLog(ex.Message, "WaitWithMsgLoop")
 						End Try
 					Loop 
 			End Select

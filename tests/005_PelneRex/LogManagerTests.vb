@@ -36,4 +36,12 @@ Public Class LogManagerTests
         Dim mgr = CType(New PelneRex.clsMain().Main(dir, "All.log", 7), PelneRex.clsMain.clsTextLogManager)
         Assert.Equal(PelneRex.clsMain.enmLogType.All, mgr.m_logrange)
     End Sub
+
+    <Fact>
+    Public Sub Main_DefaultRangeAllWritesErrors()
+        Dim dir = NewFolder()
+        Dim mgr = CType(New PelneRex.clsMain().Main(dir, "Def.log", Nothing), PelneRex.clsMain.clsTextLogManager)
+        mgr.AddLog("an error", PelneRex.clsMain.enmLogType.Errors)
+        Assert.Contains("an error", File.ReadAllText(Path.Combine(dir, "Logs", "Def.log")))
+    End Sub
 End Class

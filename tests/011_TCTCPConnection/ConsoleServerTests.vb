@@ -72,4 +72,39 @@ Public Class ConsoleServerTests
             Assert.DoesNotContain("For LogOut", c.Text)
         End Using
     End Sub
+
+    ' A telnet client ends each line with CR LF, both in one packet.
+    <Fact>
+    Public Sub CrLfLinesLogInAndAreAnswered()
+        Using c As New ConsoleSession(Port())
+            c.WaitFor("Please Enter your UserName")
+            c.Send("Norvivex", vbCrLf)
+            c.WaitFor("Please Enter your Password")
+            c.Send(clsMain.g_Password, vbCrLf)
+            c.WaitFor("For LogOut")
+            Dim n = c.Text.Length
+            c.Send("ABOUT?", vbCrLf)
+            Assert.Contains("Version : 9.9", c.WaitFor("Version :", n))
+            c.Send("LOGOUT!", vbCrLf)
+            Assert.True(c.WaitClosed())
+        End Using
+    End Sub
+
+    ' A session dropped without LOGOUT! does not let the next session from that machine skip the login.
+    <Fact>
+    Public Sub SessionAfterADroppedOneLogsInAgain()
+        For k = 1 To 2
+            Using c As New ConsoleSession(Port())
+                c.WaitFor("Please Enter your UserName")
+                c.Send("Norvivex")
+                c.WaitFor("Please Enter your Password")
+                c.Send(clsMain.g_Password)
+                c.WaitFor("For LogOut")
+                If k = 2 Then
+                    c.Send("LOGOUT!")
+                    Assert.True(c.WaitClosed())
+                End If
+            End Using
+        Next
+    End Sub
 End Class

@@ -44,9 +44,9 @@ Public Class ConsoleSession
         End Get
     End Property
 
-    Public Sub Send(ByVal line As String)
+    Public Sub Send(ByVal line As String, Optional ByVal eol As String = vbCr)
         Threading.Thread.Sleep(300)
-        Dim b = Encoding.GetEncoding(1256).GetBytes(line & vbCr)
+        Dim b = Encoding.GetEncoding(1256).GetBytes(line & eol)
         m_tcp.GetStream().Write(b, 0, b.Length)
     End Sub
 

@@ -26,4 +26,20 @@ Public Class ClientTests
             End Try
         End Using
     End Sub
+
+    <Fact>
+    Public Sub GetLogs_GivesTheServersAnswer()
+        Using run As New ServiceRun()
+            run.StartService("JalvoVex.exe")
+            ServiceRun.WaitFor(Function() ServiceRun.CanConnect(2028), 30, "JalvoVex's console")
+            Dim client As New SelreDor.clsClient(2028, "127.0.0.1", Nothing)
+            client.Connect("127.0.0.1")
+            Try
+                ServiceRun.WaitFor(Function() client.About.Contains("JalvoVex Version"), 30, "the client to log in")
+                Assert.Contains("LOGS OF 127-0-0-1", client.GetLogs("127.0.0.1"))
+            Finally
+                client.DisConnect()
+            End Try
+        End Using
+    End Sub
 End Class

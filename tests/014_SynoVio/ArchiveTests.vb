@@ -185,13 +185,12 @@ Public Class ArchiveTests
                                                 s.Write(b, 0, b.Length)
                                             End Sub
             Assert.True(read("WellCome To SynoVioServer"), text.ToString())
-            ' An address that logged in before is let in without the login.
-            If read("UserName") Then
-                send("NORVIVEX")
-                Assert.True(read("Password"), text.ToString())
-                send("NORVIVEX")
-                Threading.Thread.Sleep(300)
-            End If
+            ' Every connection is asked for the login, also from an address that logged in before.
+            Assert.True(read("UserName"), text.ToString())
+            send("NORVIVEX")
+            Assert.True(read("Password"), text.ToString())
+            send("NORVIVEX")
+            Threading.Thread.Sleep(300)
             send("ABOUT?")
             Assert.True(read("SynoVioServer version"), text.ToString())
         End Using

@@ -70,6 +70,38 @@ Public Class DecoderTests
         End Try
     End Sub
 
+    ''' <summary>A date layout learned from the lines is stored once beside the date's position, however many lines it is learned from.</summary>
+    <Fact>
+    Public Sub DateLayout_LearnedFromLines_KeepsThePosition()
+        Dim d As Date = Date.Now
+        Dim sDate As String = String.Format("{0:00}/{1:00}", d.Month, d.Day)
+        ' Month and day give the layout 23; it is stored only when year, month and day all differ.
+        Dim nWant As Integer = If(d.Month <> d.Day AndAlso d.Month <> d.Year Mod 100 AndAlso d.Day <> d.Year Mod 100, 1023, 1000)
+        Dim sOld As String = DateOrder()
+        ' Position 1 with no layout yet, as a format learned from a header line leaves it.
+        ServiceRun.Execute("UPDATE CallCenterMsgFormat SET iOrder = @p WHERE ID = 1", "1000")
+        Try
+            For i As Integer = 0 To 1
+                Dim sLine As String = sDate & " 14:30 " & (m_nExt + i) & " 01 09121234567 00:01:23"
+                m_Run.WriteLine(sLine)
+                ServiceRun.WaitFor(Function()
+                                       Dim row As DataRow = ServiceRun.MessageRow(sLine)
+                                       Return row IsNot Nothing AndAlso CInt(row("Status")) <> 0
+                                   End Function, 30, "the decoding of " & sLine)
+            Next
+            Assert.Equal(nWant.ToString, DateOrder())
+        Finally
+            ServiceRun.Execute("UPDATE CallCenterMsgFormat SET iOrder = @p WHERE ID = 1", sOld)
+        End Try
+    End Sub
+
+    Private Shared Function DateOrder() As String
+        Using c As New System.Data.SqlClient.SqlConnection(ServiceRun.ConnectionString)
+            c.Open()
+            Return CStr(New System.Data.SqlClient.SqlCommand("SELECT iOrder FROM CallCenterMsgFormat WHERE ID = 1", c).ExecuteScalar())
+        End Using
+    End Function
+
     <Fact>
     Public Sub Console_AnswersAboutAfterNorvivexLogin()
         Using s As New ConsoleSession(2030)

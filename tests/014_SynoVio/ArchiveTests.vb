@@ -57,6 +57,12 @@ Public Class SynoVioRun
                     Scalar("SELECT CallID FROM OfflineCallInfo WHERE FileName = @p0", "G" & Tag) IsNot Nothing, 120)
     End Sub
 
+    ''' <summary>Stops the service and starts it again.</summary>
+    Public Sub Restart()
+        [Stop](m_service)
+        m_service = Start("SynoVio.exe")
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         [Stop](m_service)
         Scalar("UPDATE OfflineGeneralSetting SET ModeUse = 0 WHERE ID = 1")
@@ -160,6 +166,19 @@ Public Class ArchiveTests
             f.m_connectionInfo.SaveSetting(Nothing, False)
         End Using
         Assert.Equal(1, clsHighlevel.iUserId)
+    End Sub
+
+    ''' <summary>The cartable access rights given to users outlive a restart of the service.</summary>
+    <Fact>
+    Public Sub Restart_KeepsCartableAccessRights()
+        Dim nCartable As Integer = New Random().Next(100000, 999999)
+        Scalar("INSERT INTO SecurityCartableAccess (CartbleId, UserId, Creator, bRead, bWrite, bPlay, bDelete, Edit) VALUES (@p0, 1, 1, 1, 0, 1, 0, 0)", nCartable)
+        ' SecuritySections is made anew after SecurityCartableAccess on every start, so this row going shows the start is past it.
+        Scalar("INSERT INTO SecuritySections (SoftwareID, SectionName, CardSet, ReadSet, DeleteSet, EditSet, PlaySet) VALUES (0, @p0, 0, 0, 0, 0, 0)", r.Tag)
+        r.Restart()
+        Assert.True(WaitFor(Function() CInt(Scalar("SELECT COUNT(*) FROM SecuritySections WHERE SectionName = @p0", r.Tag)) = 0, 120))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM SecurityCartableAccess WHERE CartbleId = @p0", nCartable)))
+        Scalar("DELETE FROM SecurityCartableAccess WHERE CartbleId = @p0", nCartable)
     End Sub
 
     <Fact>

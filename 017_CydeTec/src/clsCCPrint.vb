@@ -28,6 +28,7 @@ Public Class clsCCPrint
     Private sHeader As String = "Records List On "
     Private sUserName As String = " NorvivexContactManager"
     Private nTotalPageWidth As Int16 = 600
+    Private nFirstPageBands As Int32
 
     Public ReadOnly Property PrintDocument() As PrintDocument
         Get
@@ -161,17 +162,19 @@ Public Class clsCCPrint
         ' NRowHeight keeps that base height so a tall message row does not stretch the record rows
         ' after it.
         Dim NRowHeight As Int32 = nHeight
-        Dim bFlag As Int32 = 0
+        Static bFlag As Int32
+        If nPageNo = 1 Then bFlag = 0
 
         ' oRow is always the first row and only supplies the cell list and font. Values come from
         ' workingRow.
         Dim oRow As DataGridViewRow = m_dgv.Rows(0)
         While nRowPos < m_dgv.RowCount
 
-            ' Print Top margin and Headers if New page
-            If nTop + nHeight >= e.MarginBounds.Height + e.MarginBounds.Top Then
-                ' bFlag is local, so a message still pending at a page break is not carried over.
-                ' The next page prints its record row again, then the message.
+            ' Print Top margin and Headers if New page. The next band must end above the bottom
+            ' margin; a message still pending in bFlag is carried over to the next page.
+            Dim nNext As Int32 = NRowHeight
+            If bFlag = 2 AndAlso Not NewPage Then nNext = e.Graphics.MeasureString(CStr(IIf(IsDBNull(m_dgv.Rows(nRowPos).Cells(25).Value), "", m_dgv.Rows(nRowPos).Cells(25).Value)), Inherited(oRow.InheritedStyle, m_dgv).Font, e.MarginBounds.Width - 4).Height + 11
+            If nTop + nHeight + nNext > e.MarginBounds.Height + e.MarginBounds.Top Then
                 DrawFooter(m_dgv, e, dw)
                 NewPage = True
                 nPageNo = nPageNo + 1
@@ -181,10 +184,11 @@ Public Class clsCCPrint
                 ' The title sits above the top margin, raised by its measured height plus 13.
                 If NewPage Then
                     ' Draw Header
-                    e.Graphics.DrawString(sHeader & m_sServer, New Font(m_dgv.Font, FontStyle.Bold), _
-                                          Brushes.Black, e.MarginBounds.Left, e.MarginBounds.Top - _
-                                          e.Graphics.MeasureString(sHeader, New Font(m_dgv.Font, _
-                                          FontStyle.Bold), e.MarginBounds.Width).Height - 13)
+                    Using oBoldFont As New Font(m_dgv.Font, FontStyle.Bold)
+                        e.Graphics.DrawString(sHeader & m_sServer, oBoldFont, _
+                                              Brushes.Black, e.MarginBounds.Left, e.MarginBounds.Top - _
+                                              e.Graphics.MeasureString(sHeader, oBoldFont, e.MarginBounds.Width).Height - 13)
+                    End Using
 
                     ' Draw Columns
                     nTop = e.MarginBounds.Top
@@ -196,17 +200,19 @@ Public Class clsCCPrint
                             If m_tab <> EnumMdl.enmRecordListTabs.CallCenter AndAlso _
                                  m_tab <> EnumMdl.enmRecordListTabs.CallCentersSearchResult AndAlso oColumn.HeaderText = m_dgv.Columns(25).HeaderText Then
                             Else
-                                e.Graphics.FillRectangle(New SolidBrush(Drawing.Color.LightGray), _
+                                e.Graphics.FillRectangle(Brushes.LightGray, _
                                           New Rectangle(oColumnLefts(nColumnCount), nTop, _
                                           oColumnWidths(nColumnCount), nHeight))
                                 e.Graphics.DrawRectangle(Pens.Black, _
                                           New Rectangle(oColumnLefts(nColumnCount), nTop, _
                                           oColumnWidths(nColumnCount), nHeight))
 
-                                e.Graphics.DrawString(oColumn.HeaderText, Inherited(oColumn.InheritedStyle, m_dgv).Font, _
-                                     New SolidBrush(Inherited(oColumn.InheritedStyle, m_dgv).ForeColor), _
-                                     New RectangleF(oColumnLefts(nColumnCount), nTop, _
-                                     oColumnWidths(nColumnCount), nHeight), oStringFormat)
+                                Using oBrush As New SolidBrush(Inherited(oColumn.InheritedStyle, m_dgv).ForeColor)
+                                    e.Graphics.DrawString(oColumn.HeaderText, Inherited(oColumn.InheritedStyle, m_dgv).Font, _
+                                         oBrush, _
+                                         New RectangleF(oColumnLefts(nColumnCount), nTop, _
+                                         oColumnWidths(nColumnCount), nHeight), oStringFormat)
+                                End Using
                                 ' nColumnCount advances only for drawn headers, matching the order
                                 ' of oColumnLefts.
                                 nColumnCount += 1
@@ -251,9 +257,11 @@ Public Class clsCCPrint
                          e.MarginBounds.Width - 4).Height + 11
 
 
-                e.Graphics.DrawString(strval, m_dgv.Font, _
-                                                New SolidBrush(m_dgv.ForeColor), _
-                                                New RectangleF(e.MarginBounds.Left, nTop, nTotalPageWidth, nHeight), oStringFormat)
+                Using oBrush As New SolidBrush(m_dgv.ForeColor)
+                    e.Graphics.DrawString(strval, m_dgv.Font, _
+                                                    oBrush, _
+                                                    New RectangleF(e.MarginBounds.Left, nTop, nTotalPageWidth, nHeight), oStringFormat)
+                End Using
 
                 e.Graphics.DrawRectangle(Pens.Black, _
                   New Rectangle(e.MarginBounds.Left, nTop, _
@@ -276,10 +284,12 @@ Public Class clsCCPrint
                             ' index.
                             strval = IIf(IsDBNull(workingRow.Cells(nCellCount).Value), "", workingRow.Cells(nCellCount).Value)
 
-                            e.Graphics.DrawString(strval, m_dgv.Font, _
-                                                New SolidBrush(m_dgv.ForeColor), _
-                                                New RectangleF(oColumnLefts(nColIndex), nTop, _
-                                                oColumnWidths(nColIndex), nHeight), oStringFormat)
+                            Using oBrush As New SolidBrush(m_dgv.ForeColor)
+                                e.Graphics.DrawString(strval, m_dgv.Font, _
+                                                    oBrush, _
+                                                    New RectangleF(oColumnLefts(nColIndex), nTop, _
+                                                    oColumnWidths(nColIndex), nHeight), oStringFormat)
+                            End Using
                             e.Graphics.DrawRectangle(Pens.Black, _
                               New Rectangle(oColumnLefts(nColIndex), nTop, _
                                oColumnWidths(nColIndex), nHeight))
@@ -315,9 +325,10 @@ Public Class clsCCPrint
     Private Sub DrawFooter(ByRef dgv As System.Windows.Forms.DataGridView, _
                 ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal RowsPerPage As Int32)
 
-        ' The total is RowCount divided by this page's band count, rounded up. For example, 95
-        ' rows with 40 bands gives "1 of 3".
-        Dim sPageNo As String = nPageNo.ToString + " of " + Math.Ceiling(dgv.RowCount / RowsPerPage).ToString
+        ' The total is RowCount divided by the first page's band count, rounded up. For example,
+        ' 95 rows with 40 bands on page 1 gives "1 of 3".
+        If nPageNo = 1 Then nFirstPageBands = RowsPerPage
+        Dim sPageNo As String = nPageNo.ToString + " of " + Math.Ceiling(dgv.RowCount / nFirstPageBands).ToString
 
         ' Right Align - User Name
         e.Graphics.DrawString(sUserName, dgv.Font, Brushes.Black, _

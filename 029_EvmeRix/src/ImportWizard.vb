@@ -129,7 +129,9 @@ Public Class ImportWizard
     Private Sub bkwImport_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bkwImport.RunWorkerCompleted
         mwab.closeSqlConnection()
         btnFinish.Enabled = True
-        If e.Cancelled Then
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message)
+        ElseIf e.Cancelled Then
             MsgBox("Import canceled!")
         Else
             MsgBox("Import finished.", MsgBoxStyle.Information)

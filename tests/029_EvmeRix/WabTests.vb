@@ -117,6 +117,52 @@ Public Class WabTests
         End Using
     End Sub
 
+    ' The wizard's Finish exports to the path typed into its box (no file browsed), and says so.
+    <Fact>
+    Public Sub ExportWizardFinishExportsToTheTypedFile()
+        Dim file As String = Path.Combine(dir, "typed.wab")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Using cn = Db()
+            AddRow(cn, 1, "Ahmadi", "Sara", 0, 0, "0912-1")
+        End Using
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim wizard As New ExportWizard(dir, Server)
+        wizard.Show()
+        Ctl(Of TextBox)(wizard, "txtWabFile").Text = file
+        Dim shown As New List(Of String)
+        Dim done As Boolean = False
+        AddHandler Ctl(Of System.ComponentModel.BackgroundWorker)(wizard, "bkwExport").RunWorkerCompleted, Sub() done = True
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If f.GetType().Name.Contains("MessageBox") Then
+                                       Dim fi = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                                       shown.Add(If(fi Is Nothing, f.Text, CStr(fi.GetValue(f))))
+                                       f.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Ctl(Of Button)(wizard, "btnFinish").PerformClick()
+        Dim until As Date = Now.AddSeconds(60)
+        While Not done AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        t.Stop()
+        wizard.Close()
+        wizard.Dispose()
+
+        Assert.True(done)
+        Assert.Equal({"Export finished."}, shown.ToArray())
+        Assert.True(IO.File.Exists(file))
+        Assert.Contains("Ahmadi", IO.File.ReadAllText(file))
+    End Sub
+
+    Private Shared Function Ctl(Of T)(ByVal target As Object, ByVal sName As String) As T
+        Return CType(target.GetType().GetProperty(sName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(target, Nothing), T)
+    End Function
+
     ' A contact of the address book whose name is already in the table is asked about through
     ' dlgMsgBox; answering Yes adds it.
     <Fact>

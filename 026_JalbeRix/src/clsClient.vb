@@ -83,12 +83,8 @@ Public Class clsClient
         End Try
 
         GiveMsg("*----WellCome To JalbeRixServer----$" & vbLf & vbCr)
-        If g_TCPServer.Clients.CheckIP(Me.m_myip) Then '    is ok
-            Me.m_state = enmClientstate.Autenticated
-        Else
-            Me.m_state = enmClientstate.inGetUserName
-            GiveMsg("*Please Enter your UserName$" & vbLf & vbCr)
-        End If
+        Me.m_state = enmClientstate.inGetUserName
+        GiveMsg("*Please Enter your UserName$" & vbLf & vbCr)
     End Sub
 
     ''' <summary>
@@ -370,6 +366,8 @@ Public Class clsClient
 
             End Select
         Catch ex As Exception
+            g_LogFile.AddLog("ex : " & ex.Message & " in get command")
+            Me.GiveMsg("***COMMAND ERROR : " & ex.Message.Replace("$", " ") & "$" & vbLf & vbCr)
         End Try
         Return True
     End Function
@@ -389,9 +387,9 @@ Public Class clsClient
                         g_TCPServer.Clients.m_nClientCounter += 1
                         If Not g_TCPServer.Clients.CheckIP(Me.m_myip) Then ' is not ok
                             g_TCPServer.Clients.LogIn(Me.m_myip)
-                            Me.IntroduceFormat()
-                            Me.IntroduceHelp()
                         End If
+                        Me.IntroduceFormat()
+                        Me.IntroduceHelp()
                     Else
                         Me.m_nTry += 1
                         If Me.m_nTry >= 3 Then

@@ -121,6 +121,45 @@ Public Class CentralizerTests
     End Sub
 
     <Fact>
+    Public Sub LinesEndingInCrLfLogIn()
+        Using tcp As New Net.Sockets.TcpClient("127.0.0.1", 2022)
+            Dim ns = tcp.GetStream()
+            ns.ReadTimeout = 10000
+            Dim sGot As String = ""
+            Dim waitFor = Sub(s As String)
+                              Dim buf(4095) As Byte
+                              Do Until sGot.Contains(s)
+                                  Dim n = ns.Read(buf, 0, buf.Length)
+                                  If n <= 0 Then Throw New Exception("closed; got: " & sGot)
+                                  sGot &= Text.Encoding.GetEncoding(1256).GetString(buf, 0, n)
+                              Loop
+                          End Sub
+            Dim send = Sub(s As String)
+                           Threading.Thread.Sleep(300)
+                           Dim b = Text.Encoding.ASCII.GetBytes(s & vbCrLf)
+                           ns.Write(b, 0, b.Length)
+                       End Sub
+            waitFor("Please Enter your UserName")
+            send("NORVIVEX")
+            waitFor("Please Enter your Password")
+            send("CHANGE_ME")
+            waitFor("Type ? And Press Enter for Help")
+            send("ABOUT?")
+            waitFor("ObneTor Version")
+            send("LOGOUT!")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SecondConsoleFromALoggedInMachineIsAskedToLogIn()
+        Using c1 = LogIn(), c2 = LogIn()
+            Ask(c2, "ABOUT?", "ObneTor Version")
+            c2.Send("LOGOUT!")
+            c1.Send("LOGOUT!")
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WrongPasswordIsRefused()
         Using c As New ConsoleSession(2022)
             c.WaitFor("Please Enter your UserName")

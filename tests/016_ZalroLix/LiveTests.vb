@@ -82,6 +82,25 @@ Public Class LiveTests
     End Sub
 
     <Fact>
+    Public Sub ChannelStatesAreShownWhenTheCardHasMoreChannelsThanTheDatabase()
+        Using f = ConnectedMain()
+            Dim client = GetPrivate(f, "UcObneTorClient1")
+            ' the recorder's first channel (the tree's channel) records
+            client.SendCommand("127.0.0.1:Startsave(0,0)!" & vbLf & vbCr)
+            Try
+                Assert.True(WaitFor(Function() CStr(client.AllChannelsStatus("127.0.0.1", 0)).Contains(vbCr & "0,1,")))
+                ' the card reports four channels, the database holds one of them
+                CallPrivate(f, "UcObneTorClient1_OnEvent", ObneTorClient.EventType.ServerStatus, "127.0.0.1", 0S, -1S, "",
+                            "Card0, Usb Index 0, Channels 4, NORDAREX, DataChannel=4", "", "")
+                Assert.Equal(ZalroLix.enmNORDAREXObjects.ChannelRecording, LiveChannel(f).State)
+            Finally
+                client.SendCommand("127.0.0.1:Stopsave(0,0)!" & vbLf & vbCr)
+                WaitFor(Function() CStr(client.AllChannelsStatus("127.0.0.1", 0)).Contains(vbCr & "0,0,"))
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ChannelSelectionShowsItsOnlineInfo()
         Using f = ConnectedMain()
             f.OnSelect(LiveChannel(f).Card)

@@ -34,6 +34,9 @@ Public Class Centralizer
         Loop
         Recorder.Start(2001)
         TestDb.Exec("DELETE FROM OfflineRecordServers WHERE ServerName = @p0", Server)
+        ' A LOCALHOST row (017's dialog tests add one) names this same machine: 024 would log in to the
+        ' stand-in under both names and pass on each event twice.
+        TestDb.Exec("DELETE FROM OfflineRecordServers WHERE ServerName = @p0", "LOCALHOST")
         TestDb.Exec("INSERT INTO OfflineRecordServers (ServerName, UserName, OfflineProcessShare, IsActive) VALUES (@p0, 'test', 0, 1)", Server)
         TestDb.Exec("DELETE FROM tblIMS_CompanyPerson WHERE iId = @p0", ContactId)
         TestDb.Exec("INSERT INTO tblIMS_CompanyPerson (iUserId, iId, chName, chPFName, chTel1, bDelete) VALUES (1, @p0, 'Nasrin', 'Karimi', @p1, 0)", ContactId, ContactPhone)

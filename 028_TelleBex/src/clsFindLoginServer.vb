@@ -99,12 +99,6 @@ Public Class clsFindLoginServer
 
     End Sub
     Private Sub timer_Tick(ByVal state As Object)
-        m_bActive = False
-        Try
-            If Not m_udpFinder Is Nothing Then
-                m_udpFinder.Close()
-            End If
-        Catch ex As Exception
-        End Try
+        Enable = False
     End Sub
 End Class

@@ -28,6 +28,11 @@ Public Class RecordsTests
                     Assert.True(ids.Skip(1).Any(Function(x) MainWindow.IndexOf(r.m_ar, x) >= 0))
                     mdi.tsbtnUp.PerformClick()
                     Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso MainWindow.IndexOf(r.m_ar, ids(0)) = 0))
+                    ' Newer from a page that starts inside the first page's range shows the first page
+                    mdi.RefreshRecords(1)
+                    Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso r.s_Vch.m_iStart = 1 AndAlso r.m_ar IsNot Nothing AndAlso MainWindow.IndexOf(r.m_ar, ids(0)) < 0))
+                    mdi.tsbtnUp.PerformClick()
+                    Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso MainWindow.IndexOf(r.m_ar, ids(0)) = 0))
                 Finally
                     r.s_Vch.m_iCount = 2500
                 End Try
@@ -147,28 +152,6 @@ Public Class RecordsTests
                 r.tsmiWPlay.PerformClick()
                 Assert.EndsWith("call0.WAV", main.m_mdi.m_MediaPlayer.CurrentFile)
                 Assert.Equal(1, CInt(MainWindow.Scalar("SELECT COUNT(*) FROM tblPlayLog WHERE CallID = @p0", ids(0))))
-            End Sub)
-    End Sub
-
-    ''' <summary>Newer from a page that starts inside the first page's range shows the first page.</summary>
-    <Fact>
-    Public Sub Paging_NewerFromAnOddStartShowsTheFirstPage()
-        MainWindow.Run(
-            Sub(main)
-                Dim tag As String = "4" & New Random().Next(100000, 999999)
-                Dim ids As List(Of String) = MainWindow.PutCalls("OfflineCallInfo", tag, 3)
-                Dim mdi As CydeTec.mdiRecordsList = main.m_mdi
-                MainWindow.Reload(main, ids(0))
-                Dim r As CydeTec.frmRecords = mdi.Records
-                Try
-                    r.s_Vch.m_iCount = 2
-                    mdi.RefreshRecords(1)
-                    Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso r.s_Vch.m_iStart = 1 AndAlso r.m_ar IsNot Nothing AndAlso MainWindow.IndexOf(r.m_ar, ids(0)) < 0))
-                    mdi.tsbtnUp.PerformClick()
-                    Assert.True(MainWindow.WaitFor(Function() Not r.bwRefresh.IsBusy AndAlso MainWindow.IndexOf(r.m_ar, ids(0)) = 0))
-                Finally
-                    r.s_Vch.m_iCount = 2500
-                End Try
             End Sub)
     End Sub
 End Class

@@ -38,17 +38,6 @@ Public Class TreeAndSettingsTests
             Assert.NotNull(ch1)
             Assert.Equal(m_sServer & "-1", GetPrivate(ch1, "lblChannelName").Text)
             Assert.Null(FindChannel(f, m_sServer, 5, m_ch2))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub TreeIsLoadedAgainForAUserWithAnInactiveChannel()
-        Exec("DELETE FROM [User] WHERE Id = @p0", UserId)
-        Exec("INSERT INTO [User] (Id, NickName, Password, iLevel) VALUES (@p0, @p1, 'x', 3)", UserId, "Z16USER")
-        Exec("INSERT INTO tblSecurityObjects (chProject, chObjectName, iAccessMode, iUserId, iAccessLevel, iDate, chAdv) VALUES ('TelsacontactManager', 'CHANNELS', 3, @p0, 4, 0, @p1)",
-             UserId, m_sServer & "~5~1~True~" & m_ch1 & "|" & m_sServer & "~5~2~False~" & m_ch2)
-        ZalroLix.frmMain.iUserId = UserId
-        Using f = LoadMain()
             ' a second load (F5) filters the channels the same way as the first
             Reload(f)
             Assert.NotNull(FindChannel(f, m_sServer, 5, m_ch1))

@@ -54,6 +54,7 @@ Public Class clsWapWrapper
             Return True
         Catch ex As Exception
             sError = ex.Message
+            objWAB = Nothing
             Return False
         End Try
     End Function
@@ -72,6 +73,7 @@ Public Class clsWapWrapper
             Return True
         Catch ex As Exception
             sError = ex.Message
+            objWAB = Nothing
             Return False
         End Try
     End Function
@@ -84,8 +86,10 @@ Public Class clsWapWrapper
                 objT = objWAB.Containers.Item(1).Elements.NewContact(False, c.DisplayName)
                 GetProperties(c, objT.Properties)
                 sError = ""
+                Return True
             Catch ex As Exception
                 sError = ex.Message
+                Return False
             End Try
         End If
     End Function

@@ -175,7 +175,7 @@ Public Class WabTests
         Dim c As New clsContact(0)
         c.DisplayName = "Rezaei"
         c.CompanyName = ""
-        wab.AddContact(c, err)
+        Assert.True(wab.AddContact(c, err))
         wab.Close()
         Using cn = Db()
             AddRow(cn, 1, "Rezaei", "Ali", 0, 0, "")

@@ -720,39 +720,39 @@ Partial Public Class CNorvivexCo
 
 
             ' Insert kind values in database
-            dvCartabl.nCartablID = 1
+            dvCartabl.nCartablID = TCartablValue.Fax
             ' The IDs are powers of two from 1 to 64, each a different bit, so any set of these
             ' cartables fits in one integer.
             dvCartabl.strNameC = "فکس"
             dvCartabl.strNameC_Eng = "Fax"
             AddRowInCartabl(dvCartabl)
 
-            dvCartabl.nCartablID = 2
+            dvCartabl.nCartablID = TCartablValue.Sell
             dvCartabl.strNameC = "فروش"
             dvCartabl.strNameC_Eng = "Sell"
             AddRowInCartabl(dvCartabl)
 
-            dvCartabl.nCartablID = 4
+            dvCartabl.nCartablID = TCartablValue.Suport
             dvCartabl.strNameC = "پشتیبانی"
             dvCartabl.strNameC_Eng = "Support"
             AddRowInCartabl(dvCartabl)
 
-            dvCartabl.nCartablID = 8
+            dvCartabl.nCartablID = TCartablValue.Order
             dvCartabl.strNameC = "سفارش"
             dvCartabl.strNameC_Eng = "Order"
             AddRowInCartabl(dvCartabl)
 
-            dvCartabl.nCartablID = 16
+            dvCartabl.nCartablID = TCartablValue.Technical
             dvCartabl.strNameC = "فنی"
             dvCartabl.strNameC_Eng = "Technical"
             AddRowInCartabl(dvCartabl)
 
-            dvCartabl.nCartablID = 32
+            dvCartabl.nCartablID = TCartablValue.Personal
             dvCartabl.strNameC = "شخصی"
             dvCartabl.strNameC_Eng = "Personal"
             AddRowInCartabl(dvCartabl)
 
-            dvCartabl.nCartablID = 64
+            dvCartabl.nCartablID = TCartablValue.Internet
             dvCartabl.strNameC = "اینترنت"
             dvCartabl.strNameC_Eng = "Internet"
             AddRowInCartabl(dvCartabl)

@@ -478,7 +478,7 @@ Partial Public Class CNorvivexCo
 #Region "Variables"
         Public Const tName As String = "OfflineGeneralSetting"
         ''' <summary>
-        ''' Version written into a new settings row. SetDefGeneralSetting also writes the literal 1.
+        ''' Version written into a new settings row.
         ''' </summary>
         Public Const nVersion As Integer = 1
 #End Region
@@ -773,7 +773,7 @@ Partial Public Class CNorvivexCo
             Dim datArchive As New CArchive
             Dim dvGeneralSetting As New CGeneralSetting.CValue
 
-            dvGeneralSetting.nVersion = 1
+            dvGeneralSetting.nVersion = CGeneralSetting.nVersion
             dvGeneralSetting.nModeUse = TModeUse.UserMode
             dvGeneralSetting.nHasLog = TValidation.No
             dvGeneralSetting.nLanguageSelection = TLanguage.English

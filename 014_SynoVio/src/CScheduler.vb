@@ -89,7 +89,7 @@ Public Class CScheduler
             End If
 
             Dim Weekdayrow As String = ""
-            Dim iWeekDay As Integer = -1
+            Dim iWeekDay As Integer = TWeekDay.unknown
             Select Case Now.DayOfWeek
                 Case DayOfWeek.Friday
                     iWeekDay = TWeekDay.Friday

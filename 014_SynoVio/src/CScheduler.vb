@@ -73,7 +73,7 @@ Public Class CScheduler
 
 
     Public Function CheckTime() As Boolean
-        Dim r As DataRow()
+        Dim arActiveRows As DataRow()
         Dim sTime As String = ""
 
         Try
@@ -82,9 +82,9 @@ Public Class CScheduler
             End If
 
             sTime = Now.Hour.ToString("00") & ":" & Now.Minute.ToString("00")
-            r = m_tb.Select("chStartTime <= '" & sTime & "' AND chStopTime >= '" & sTime & "'")
+            arActiveRows = m_tb.Select("chStartTime <= '" & sTime & "' AND chStopTime >= '" & sTime & "'")
 
-            If r.Length() = 0 Then
+            If arActiveRows.Length() = 0 Then
                 Return False
             End If
 
@@ -107,8 +107,8 @@ Public Class CScheduler
                     iWeekDay = TWeekDay.Wednesday
             End Select
 
-            For i As Integer = 0 To r.Length() - 1
-                Weekdayrow = r(i).Item("iWeekDay")
+            For i As Integer = 0 To arActiveRows.Length() - 1
+                Weekdayrow = arActiveRows(i).Item("iWeekDay")
 
                 If Not Weekdayrow.Contains("0") Then
                     Return True

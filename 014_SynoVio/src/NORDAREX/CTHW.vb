@@ -381,18 +381,18 @@ Public Class CTHW
             Next
             If n >= 10 Then Return TProcessFileResult.BadFormat
 
-            Dim s As String = Encoding.ASCII.GetString(b, n, 1000)
-            s = s.Replace(Chr(10), "")
+            Dim sHeader As String = Encoding.ASCII.GetString(b, n, 1000)
+            sHeader = sHeader.Replace(Chr(10), "")
 
-            Dim s1(), s0() As String
+            Dim arrLines(), arrServerParts() As String
             ' Line feeds are removed first, so CRLF endings split cleanly on CR. A header using
             ' only LF becomes one line and is rejected below.
-            s1 = s.Split(Chr(13))
+            arrLines = sHeader.Split(Chr(13))
 
             ' Exactly 10 lines passes this check but skips the block below, so Success is returned
-            ' with V unchanged. With 11 to 13 lines, indexing s1(13) throws and the file ends as
+            ' with V unchanged. With 11 to 13 lines, indexing arrLines(13) throws and the file ends as
             ' BadFormat.
-            If s1.Length < 10 Then Return TProcessFileResult.BadFormat
+            If arrLines.Length < 10 Then Return TProcessFileResult.BadFormat
 
             Dim d As Date = Nothing
             Dim bValid As Boolean = False
@@ -400,24 +400,24 @@ Public Class CTHW
             ' Lines by index: 1 start, 2 stop, 3 server, 4 card, 5 channel, 6 dial string, 7
             ' caller ID, 8 caller ID type, 9 rings, 10 subscriber, 11 start mode, 12 end mode, 13
             ' call type, 14 reference, 15 DTMF.
-            If s1.Length > 10 Then
+            If arrLines.Length > 10 Then
                 V.guidCallID = Guid.NewGuid
-                V.nCallType = GetCallType(s1(13))
+                V.nCallType = GetCallType(arrLines(13))
                 ' Spaces are stripped, the value is uppercased, and every part after the first
                 ' colon is joined, so NAME:a:b gives AB.
-                V.sServer = s1(3).Replace(" ", "").ToUpper
-                s0 = V.sServer.Split(":")
+                V.sServer = arrLines(3).Replace(" ", "").ToUpper
+                arrServerParts = V.sServer.Split(":")
                 V.sServer = ""
-                For i = 1 To s0.Length - 1
-                    V.sServer &= s0(i)
+                For i = 1 To arrServerParts.Length - 1
+                    V.sServer &= arrServerParts(i)
                 Next
-                V.nCardID = GetCardId(V.nRecordServerID, s1(4))
-                V.nChannelID = GetChannelId(V.nRecordServerID, V.nCardID, s1(5))
+                V.nCardID = GetCardId(V.nRecordServerID, arrLines(4))
+                V.nChannelID = GetChannelId(V.nRecordServerID, V.nCardID, arrLines(5))
                 V.nCartablID = 0
-                V.nEndSaveMode = GetSaveMode(s1(12))
+                V.nEndSaveMode = GetSaveMode(arrLines(12))
 
                 V.nFilesCount = 0
-                d = GetSaveDateTime(s1(1), bValid)
+                d = GetSaveDateTime(arrLines(1), bValid)
                 If bValid Then
                     V.nGregorianStartSaveDateTime = GetDateTimeLong(d)
                     V.nPersianStartSaveDateTime = GetPersianStartSaveDateTime(d)
@@ -425,7 +425,7 @@ Public Class CTHW
                     V.nStartSaveDatePersian = GetStartSaveDatePersian(d)
                     ' A span beyond the Integer range makes CInt throw, and the whole file then
                     ' ends as BadFormat.
-                    V.nDuration = CInt(GetDuration(d, s1(2)))
+                    V.nDuration = CInt(GetDuration(d, arrLines(2)))
                     V.nStartSaveTime = GetSaveTime(d)
                     ' Shifts DayOfWeek so the week starts on Saturday: Saturday 6 becomes 0,
                     ' Sunday 0 becomes 1 and Friday 5 becomes 6.
@@ -445,7 +445,7 @@ Public Class CTHW
                 V.nIsProcessed = TIsProcessedVaue.BeforeProcess
                 V.nPhoneBookID = -1
                 V.nPhoneBookPercent = 0
-                V.nRingCount = GetRingCount(s1(9))
+                V.nRingCount = GetRingCount(arrLines(9))
 
                 ' Any extension other than .mp3 or .tls, compared case-insensitively, is recorded
                 ' as A-law WAV.
@@ -457,23 +457,23 @@ Public Class CTHW
                     V.nSaveType = TFileType.wavAlaw_8000HZ
                 End If
 
-                V.nStartSaveMode = GetSaveMode(s1(11))
+                V.nStartSaveMode = GetSaveMode(arrLines(11))
 
                 V.strCallCenterCid = ""
                 V.strCallCenterSubscriber = ""
                 V.strCallCenterTone = ""
-                V.strCallerID = GetCallerId(s1(7))
-                V.strCallNumbers = GetNumber(s1(6), enmDiallingTarget.Tone)
-                V.strPRISubscriber = GetSubscriber(s1(10))
+                V.strCallerID = GetCallerId(arrLines(7))
+                V.strCallNumbers = GetNumber(arrLines(6), enmDiallingTarget.Tone)
+                V.strPRISubscriber = GetSubscriber(arrLines(10))
                 V.strChannelName = ""
                 V.strComment = ""
-                V.nCallerIDType = GetCallerIdType(s1(8))
+                V.nCallerIDType = GetCallerIdType(arrLines(8))
                 V.strFileName = GetFileName(sPath)
                 V.strMdc = ""
                 V.strOfflineCid = ""
                 V.strOfflineTone = ""
-                V.strPalsNumber = GetNumber(s1(6), enmDiallingTarget.Pulse)
-                V.strPRINumber = GetNumber(s1(6), enmDiallingTarget.All)
+                V.strPalsNumber = GetNumber(arrLines(6), enmDiallingTarget.Pulse)
+                V.strPRINumber = GetNumber(arrLines(6), enmDiallingTarget.All)
                 V.strPath = ""
                 V.strPhoneBookName = ""
                 V.strPRICallerID = ""
@@ -483,8 +483,8 @@ Public Class CTHW
                 End If
 
                 Try
-                    If (s1.Length > 15) Then
-                        V.strRefrence = s1(14)
+                    If (arrLines.Length > 15) Then
+                        V.strRefrence = arrLines(14)
                         ' Drops the first four characters. A shorter line makes Remove throw, and
                         ' strRefrence then keeps the whole line.
                         V.strRefrence = V.strRefrence.Remove(0, 4)
@@ -494,8 +494,8 @@ Public Class CTHW
 
                 V.strDTMFCode = ""
                 Try
-                    If (s1.Length > 16) Then
-                        V.strDTMFCode = GetDTMFCode(s1(15))
+                    If (arrLines.Length > 16) Then
+                        V.strDTMFCode = GetDTMFCode(arrLines(15))
                         If (V.strDTMFCode.Length > 0) Then
                             ' A DTMF code is appended to the dialled numbers, so 12345 becomes
                             ' 12345 User DTMF: 99.
@@ -527,10 +527,10 @@ Public Class CTHW
                 If V.strPRISubscriber IsNot Nothing AndAlso V.strCallerID IsNot Nothing Then
                     If V.strCallNumbers Is Nothing OrElse V.strCallNumbers.Length = 0 Then
                         If V.strPRISubscriber.Length > V.strCallerID.Length AndAlso V.strCallerID.Length > 0 Then
-                            Dim s2 = V.strPRISubscriber
+                            Dim sSubscriber = V.strPRISubscriber
                             V.strPRISubscriber = V.strCallerID
                             V.strCallerID = ""
-                            V.strCallNumbers = s2
+                            V.strCallNumbers = sSubscriber
                             V.nCallType = TCallType.Outgoing
                         End If
                     End If

@@ -95,7 +95,6 @@ Public Class CTHW
     ''' Persian date and time as the digits yyyyMMddHHmmss in one Long; the year is not zero-padded.
     ''' </summary>
     Private Function GetPersianStartSaveDateTime(ByVal d As Date) As Long
-        Dim nDateTime As String
         Dim nYear, nMonth, nDay, nHour, nMin, nSec As Integer
 
         Dim s(5) As String
@@ -105,9 +104,8 @@ Public Class CTHW
         s(3) = d.Hour.ToString("00")
         s(4) = d.Minute.ToString("00")
         s(5) = d.Second.ToString("00")
-        nDateTime = String.Concat(s)
 
-        Return Long.Parse(nDateTime)
+        Return Long.Parse(String.Concat(s))
 
     End Function
 

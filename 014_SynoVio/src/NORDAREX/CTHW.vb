@@ -227,7 +227,7 @@ Public Class CTHW
         Return s1(0)
     End Function
 
-    Private Function GetCardId(ByVal sRecordServerId As Integer, ByVal sCardName As String) As Integer
+    Private Function GetCardId(ByVal nRecordServerId As Integer, ByVal sCardName As String) As Integer
         Dim s() As String = sCardName.Split(":")
         If s.Length > 1 Then
             Dim i As Integer = 0
@@ -241,7 +241,7 @@ Public Class CTHW
     Private Function GetRecordServerId(ByVal sRecordServer As String) As Integer
     End Function
 
-    Private Function GetChannelId(ByVal sRecordServerid As Integer, ByVal sCardId As Integer, ByVal SchannelId As String) As Integer
+    Private Function GetChannelId(ByVal nRecordServerId As Integer, ByVal nCardId As Integer, ByVal SchannelId As String) As Integer
         Dim s() As String = SchannelId.Split(":")
         If s.Length > 1 Then
             Dim i As Integer = 0

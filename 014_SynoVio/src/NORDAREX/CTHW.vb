@@ -10,9 +10,9 @@ Namespace NORDAREX
 ''' </summary>
 Public Class CTHW
 
-    Private b(8000) As Byte
-    Dim f As FileStream = Nothing
-    Private p As New PersianCalendar()
+    Private m_Buffer(8000) As Byte
+    Dim m_File As FileStream = Nothing
+    Private m_PersianCalendar As New PersianCalendar()
 
 #Region "Properties"
 
@@ -98,9 +98,9 @@ Public Class CTHW
         Dim nYear, nMonth, nDay, nHour, nMin, nSec As Integer
 
         Dim s(5) As String
-        s(0) = p.GetYear(d).ToString
-        s(1) = p.GetMonth(d).ToString("00")
-        s(2) = p.GetDayOfMonth(d).ToString("00")
+        s(0) = m_PersianCalendar.GetYear(d).ToString
+        s(1) = m_PersianCalendar.GetMonth(d).ToString("00")
+        s(2) = m_PersianCalendar.GetDayOfMonth(d).ToString("00")
         s(3) = d.Hour.ToString("00")
         s(4) = d.Minute.ToString("00")
         s(5) = d.Second.ToString("00")
@@ -181,7 +181,7 @@ Public Class CTHW
     Private Function GetStartSaveDatePersian(ByVal d As Date) As Long
         Dim sSaveDate As String = ""
         Try
-            sSaveDate = p.GetYear(d).ToString & p.GetMonth(d).ToString("00") & p.GetDayOfMonth(d).ToString("00")
+            sSaveDate = m_PersianCalendar.GetYear(d).ToString & m_PersianCalendar.GetMonth(d).ToString("00") & m_PersianCalendar.GetDayOfMonth(d).ToString("00")
 
             Return Long.Parse(sSaveDate)
 
@@ -351,20 +351,20 @@ Public Class CTHW
     Private Function GetRecordInfo(ByVal sPath As String, ByRef V As CCallInfo.CValue) As TProcessFileResult
         Try
             ' Any failure to open, including a missing file, is reported as InUsed.
-            f = File.OpenRead(sPath)
+            m_File = File.OpenRead(sPath)
         Catch ex As Exception
             Return TProcessFileResult.InUsed
         End Try
         Try
             ' The header text starts after the first 52 bytes. Starting at n, which is at most 9,
             ' the 1000 decoded bytes stay within the 1050 read.
-            f.Seek(52, SeekOrigin.Begin)
+            m_File.Seek(52, SeekOrigin.Begin)
 
-            Array.Clear(b, 0, b.Length)
-            f.Read(b, 0, 1050)
+            Array.Clear(m_Buffer, 0, m_Buffer.Length)
+            m_File.Read(m_Buffer, 0, 1050)
 
-            f.Close()
-            f.Dispose()
+            m_File.Close()
+            m_File.Dispose()
 
             Dim n As Integer = 6
             Dim i As Integer = 0
@@ -372,14 +372,14 @@ Public Class CTHW
             ' The text begins at a T within the first 10 bytes. A T at index 10 is rejected; with
             ' no T at all, decoding starts at byte 6.
             For i = 0 To 10
-                If b(i) = Asc("T"c) Then
+                If m_Buffer(i) = Asc("T"c) Then
                     n = i
                     Exit For
                 End If
             Next
             If n >= 10 Then Return TProcessFileResult.BadFormat
 
-            Dim sHeader As String = Encoding.ASCII.GetString(b, n, 1000)
+            Dim sHeader As String = Encoding.ASCII.GetString(m_Buffer, n, 1000)
             sHeader = sHeader.Replace(Chr(10), "")
 
             Dim arrLines(), arrServerParts() As String

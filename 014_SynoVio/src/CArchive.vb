@@ -1428,14 +1428,14 @@ ENDT:
 
         End Try
     End Sub
-    Dim pr As New System.Globalization.PersianCalendar
+    Dim m_PersianCalendar As New System.Globalization.PersianCalendar
     Private Function getDate() As String
         ' Only the Persian date pads month and day to two digits. The Gregorian date and the time
         ' are not padded.
         If GVal.g_SettingMng.GetSaveGreguriaanDate = True Then
             Return (Now.Year.ToString & "." & Now.Month.ToString & "." & Now.Day.ToString)
         Else
-            Return (pr.GetYear(Now).ToString & "." & pr.GetMonth(Now).ToString("00") & "." & pr.GetDayOfMonth(Now).ToString("00"))
+            Return (m_PersianCalendar.GetYear(Now).ToString & "." & m_PersianCalendar.GetMonth(Now).ToString("00") & "." & m_PersianCalendar.GetDayOfMonth(Now).ToString("00"))
         End If
     End Function
     Private Function getTime() As String

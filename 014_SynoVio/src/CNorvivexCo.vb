@@ -1234,20 +1234,20 @@ CHECK_IF_CONNECTION_BROKE:
             ' 30 register card 1 with channels 1 to 30. If FirstChild is an XML declaration, it
             ' has no child nodes, the read throws, and the result is False.
             xdoc.Load(SPath)
-            Dim ncard As Integer
-            Dim nChnNo As Integer
-            ncard = xdoc.FirstChild.ChildNodes(0).InnerText
-            nChnNo = xdoc.FirstChild.ChildNodes(1).InnerText
-            ncard += 1
-            Dim nCardIdtempid As Integer = GetCardIdNORDAREX(v.nServerID, ncard)
-            If nCardIdtempid = 0 Then
+            Dim nCardNum As Integer
+            Dim nChannelCount As Integer
+            nCardNum = xdoc.FirstChild.ChildNodes(0).InnerText
+            nChannelCount = xdoc.FirstChild.ChildNodes(1).InnerText
+            nCardNum += 1
+            Dim nCardID As Integer = GetCardIdNORDAREX(v.nServerID, nCardNum)
+            If nCardID = 0 Then
                 Return False
             End If
             Dim sChannelName As String = ""
             ' Stops at the first channel that cannot be registered. Channels after it are left out
             ' and False is returned.
-            For nchni As Integer = 1 To nChnNo
-                If GetChannelIdNORDAREX(nCardIdtempid, ncard, nchni, v.strServerName, v.nServerID, sChannelName) = 0 Then
+            For nChannelNum As Integer = 1 To nChannelCount
+                If GetChannelIdNORDAREX(nCardID, nCardNum, nChannelNum, v.strServerName, v.nServerID, sChannelName) = 0 Then
                     Return False
                 End If
             Next

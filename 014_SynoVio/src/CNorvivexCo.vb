@@ -1385,20 +1385,20 @@ CHECK_IF_CONNECTION_BROKE:
             ' Spaces and line breaks are removed before matching, so " 12 3" followed by vbCrLf is
             ' looked up as "123".
             strDTMFCode = strDTMFCode.Replace(" ", "").Replace(vbLf, "").Replace(vbCr, "")
-            Dim strCartableID As Object
+            Dim oCartableID As Object
             Dim sCmd As String = "SELECT ID FROM SECURITYCARTABLE WHERE DTMFCODE  = @DTMFCode"
             m_Command.Connection = m_Connection
             m_Command.CommandText = sCmd
             m_Command.Parameters.Clear()
             m_Command.Parameters.AddWithValue("@DTMFCode", strDTMFCode)
 
-            strCartableID = m_Command.ExecuteScalar
+            oCartableID = m_Command.ExecuteScalar
             m_Command.Parameters.Clear()
-            If IsDBNull(strCartableID) OrElse strCartableID Is Nothing Then
+            If IsDBNull(oCartableID) OrElse oCartableID Is Nothing Then
                 Return ""
             End If
             ' The ID is returned between pipes, so 7 gives "|7|". "" means no cartable.
-            Return "|" & strCartableID.ToString & "|"
+            Return "|" & oCartableID.ToString & "|"
         Catch ex As Exception
             g_LogFile.AddLog(ex.Message & " in get cartableid")
             ' Errors are reported both to the log file and through g_TCPServer.

@@ -122,11 +122,11 @@ Partial Public Class CNorvivexCo
                 Dim o As Object = cm.ExecuteScalar()
                 If o IsNot Nothing AndAlso Not IsDBNull(o) Then Return CInt(o)
                 cm.CommandText = "SELECT ServerName FROM OfflineRecordServers WHERE ServerID = @RecordServerID"
-                Dim strServer As Object = cm.ExecuteScalar()
+                Dim oServerName As Object = cm.ExecuteScalar()
                 Dim dvCard As New CCard.CValue
                 dvCard.nRecordServerID = nRecordServerID
                 dvCard.nCardNum = nCardNum
-                dvCard.strName = MakeCardName(If(IsDBNull(strServer) OrElse strServer Is Nothing, "", CStr(strServer)), nCardNum)
+                dvCard.strName = MakeCardName(If(IsDBNull(oServerName) OrElse oServerName Is Nothing, "", CStr(oServerName)), nCardNum)
                 AddRowInCard(dvCard)
             Catch ex As Exception
                 g_LogFile.AddLog("ex in GetCardIdNORDAREX : " & ex.Message)

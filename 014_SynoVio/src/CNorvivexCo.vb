@@ -3008,18 +3008,18 @@ CHECK_IF_CONNECTION_BROKE:
         CreateSecurityChannelAccess()
         CreateSecurityCartable()
         Try
-            Dim csamts As New SqlCommand
-            csamts.Connection = m_Connection
+            Dim cm As New SqlCommand
+            cm.Connection = m_Connection
             ' ON DELETE CASCADE removes a user's SecurityChannelAccess rows when the SecurityUsers
             ' row is deleted. The key needs both tables, so it is added after they are created. An
             ' existing key makes it fail quietly.
-            csamts.CommandText = "ALTER TABLE [dbo].[SecurityChannelAccess] ADD" & _
+            cm.CommandText = "ALTER TABLE [dbo].[SecurityChannelAccess] ADD" & _
                        " CONSTRAINT [FK_SecurityChannelAccess_SecurityUsers] FOREIGN KEY" & _
                       " (   [UserID]" & _
                       ") REFERENCES [dbo].[SecurityUsers] (" & _
                     "   [ID]" & _
                     ") ON DELETE CASCADE  ON UPDATE CASCADE "
-            csamts.ExecuteNonQuery()
+            cm.ExecuteNonQuery()
         Catch ex As Exception
 
         End Try

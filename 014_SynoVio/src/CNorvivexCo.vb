@@ -2911,14 +2911,14 @@ CHECK_IF_CONNECTION_BROKE:
         Dim SWcount As Integer = SWArr.Count
         For i As Integer = 0 To SWcount - 1
             Dim Software As TSoftware = SWArr.Item(i)
-            Dim dscom As New SqlCommand
-            dscom.Connection = m_Connection
+            Dim cm As New SqlCommand
+            cm.Connection = m_Connection
             ' Runs on every start, once per software entry from the XML file.
-            dscom.CommandText = "INSERT INTO SecuritySoftware (Software) VALUES (@Software)"
-            dscom.Parameters.AddWithValue("@Software", If(Software.strName, ""))
+            cm.CommandText = "INSERT INTO SecuritySoftware (Software) VALUES (@Software)"
+            cm.Parameters.AddWithValue("@Software", If(Software.strName, ""))
 
             Try
-                dscom.ExecuteNonQuery()
+                cm.ExecuteNonQuery()
                 Dim ds As New DataSet
                 Dim strCmd As String = "SELECT ID FROM SecuritySoftware WHERE Software=@Software"
                 Dim dal As New SqlDataAdapter(strCmd, m_Connection)
@@ -2934,7 +2934,7 @@ CHECK_IF_CONNECTION_BROKE:
                         Dim ScNo As Integer = Software.SectionArr.Count
                         For n As Integer = 0 To ScNo - 1
                             Dim Section As TSection = Software.SectionArr.Item(n)
-                            dscom.Connection = m_Connection
+                            cm.Connection = m_Connection
                             ' Values follow the column list order: CardSet, ReadSet, DeleteSet,
                             ' EditSet, PlaySet, each as 1 or 0. For example, read and play only
                             ' give "..., @SectionName, 0, 1, 0, 0, 1)".
@@ -2972,15 +2972,15 @@ CHECK_IF_CONNECTION_BROKE:
                                 str = str & "0)"
                             End If
 
-                            dscom.CommandText = str
+                            cm.CommandText = str
                             ' Clear removes @Software left from the software insert and the
                             ' previous @SectionName, so each statement carries only one
                             ' @SectionName.
-                            dscom.Parameters.Clear()
-                            dscom.Parameters.AddWithValue("@SectionName", If(Section.strName, ""))
+                            cm.Parameters.Clear()
+                            cm.Parameters.AddWithValue("@SectionName", If(Section.strName, ""))
 
                             Try
-                                dscom.ExecuteNonQuery()
+                                cm.ExecuteNonQuery()
                             Catch ex As Exception
 
                             End Try

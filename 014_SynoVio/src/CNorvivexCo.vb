@@ -2905,9 +2905,8 @@ CHECK_IF_CONNECTION_BROKE:
     End Sub
 
     Private Sub InsertIntoSequrtySoftwareAndSection()
-        Dim SWArr As New ArrayList
         Dim xmlMng As New CXMLMng
-        SWArr = xmlMng.GetFile()
+        Dim SWArr As ArrayList = xmlMng.GetFile()
         Dim SWcount As Integer = SWArr.Count
         For i As Integer = 0 To SWcount - 1
             Dim Software As TSoftware = SWArr.Item(i)

@@ -30,7 +30,7 @@ Public Class CDatabase
     End Sub
     Public Sub DeleteDate(ByVal gdate As Integer)
         Try
-            Dim ss As String = " SELECT TOP 15 l.[DBFolderName] + l.[ArchiveFolderName]+ '\'+ " _
+            mSC.CommandText = " SELECT TOP 15 l.[DBFolderName] + l.[ArchiveFolderName]+ '\'+ " _
                                & " rs.[servername]  +  '\' + 'card' + " _
                                & "		ltrim(str(l.CardNum)) + 'channel' + ltrim(str(l.ChannelNum)) + '\' +  " _
                                & "      i.[FileName] +  CASE i.SaveType WHEN 0 THEN '.BIN' " _
@@ -40,7 +40,6 @@ Public Class CDatabase
                                & "        inner join OfflineChannel c on c.ChannelId = i.ChannelId " _
                                & "       inner join OfflineRecordServers rs on   rs.[ServerId] = i.[RecordServerID] " _
                                & "Where IsDeleted = 0 And  StartSaveDataGregorian = " & gdate.ToString
-            mSC.CommandText = ss
             AliveConnection(m_Connection)
             daDate.SelectCommand = mSC
             tbDate.Clear()

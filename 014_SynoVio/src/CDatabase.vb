@@ -150,9 +150,9 @@ Public Class CDatabase
         End Try
         Try
             Dim strConns As String = ""
-            Dim tmp As String = ""
-            Dim s As New NorvivexSqlConfig.clsNorvivexSQlConfig(CArchive.GetTarget())
-            strConns = s.GetConnectionString(tmp)
+            Dim strError As String = ""
+            Dim objSqlConfig As New NorvivexSqlConfig.clsNorvivexSQlConfig(CArchive.GetTarget())
+            strConns = objSqlConfig.GetConnectionString(strError)
             Dim ConnectionStringBuilder As New SqlConnectionStringBuilder(strConns)
             ConnectionStringBuilder.InitialCatalog = "Master"
             ConnectionString = ConnectionStringBuilder.ConnectionString
@@ -181,9 +181,9 @@ Public Class CDatabase
             g_TCPServer.SendReport("Can not Connect to local : " & ex.Message)
         End Try
         Try
-            Dim tmp As String = ""
-            Dim s As New NorvivexSqlConfig.clsNorvivexSQlConfig(CArchive.GetTarget())
-            ConnectionString = s.GetConnectionString(tmp)
+            Dim strError As String = ""
+            Dim objSqlConfig As New NorvivexSqlConfig.clsNorvivexSQlConfig(CArchive.GetTarget())
+            ConnectionString = objSqlConfig.GetConnectionString(strError)
             Dim ConnectionStringBuilder As New SqlConnectionStringBuilder(ConnectionString)
             ConnectionStringBuilder.InitialCatalog = strDatabaseName
             ConnectionString = ConnectionStringBuilder.ConnectionString
@@ -200,11 +200,11 @@ Public Class CDatabase
     Protected Function GetConnectionString() As String
         Try
             Dim strConns As String
-            Dim s As NorvivexSqlConfig.clsNorvivexSQlConfig
-            Dim tmp As String = ""
+            Dim objSqlConfig As NorvivexSqlConfig.clsNorvivexSQlConfig
+            Dim strError As String = ""
             strConns = ""
-            s = New NorvivexSqlConfig.clsNorvivexSQlConfig(CArchive.GetTarget())
-            strConns = s.GetConnectionString(tmp)
+            objSqlConfig = New NorvivexSqlConfig.clsNorvivexSQlConfig(CArchive.GetTarget())
+            strConns = objSqlConfig.GetConnectionString(strError)
             Return strConns
         Catch ex As Exception
             g_LogFile.AddLog(ex.Message & " in GetConnectionString")

@@ -149,10 +149,9 @@ Public Class CDatabase
             g_TCPServer.SendReport("Can not Connect to local : " & ex.Message)
         End Try
         Try
-            Dim strConns As String = ""
             Dim strError As String = ""
             Dim objSqlConfig As New NorvivexSqlConfig.clsNorvivexSQlConfig(CArchive.GetTarget())
-            strConns = objSqlConfig.GetConnectionString(strError)
+            Dim strConns As String = objSqlConfig.GetConnectionString(strError)
             Dim ConnectionStringBuilder As New SqlConnectionStringBuilder(strConns)
             ConnectionStringBuilder.InitialCatalog = "Master"
             ConnectionString = ConnectionStringBuilder.ConnectionString
@@ -199,13 +198,9 @@ Public Class CDatabase
     End Function
     Protected Function GetConnectionString() As String
         Try
-            Dim strConns As String
-            Dim objSqlConfig As NorvivexSqlConfig.clsNorvivexSQlConfig
+            Dim objSqlConfig As New NorvivexSqlConfig.clsNorvivexSQlConfig(CArchive.GetTarget())
             Dim strError As String = ""
-            strConns = ""
-            objSqlConfig = New NorvivexSqlConfig.clsNorvivexSQlConfig(CArchive.GetTarget())
-            strConns = objSqlConfig.GetConnectionString(strError)
-            Return strConns
+            Return objSqlConfig.GetConnectionString(strError)
         Catch ex As Exception
             g_LogFile.AddLog(ex.Message & " in GetConnectionString")
             Return ""

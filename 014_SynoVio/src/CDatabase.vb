@@ -140,9 +140,9 @@ Public Class CDatabase
             Dim ConnectionStringBuilder As New SqlConnectionStringBuilder(ConnectionString)
             ConnectionStringBuilder.InitialCatalog = "Master"
             ConnectionString = ConnectionStringBuilder.ConnectionString
-            Dim m_pConnection As New SqlClient.SqlConnection(ConnectionString)
-            m_pConnection.Open()
-            m_pConnection.Close()
+            Dim objConnection As New SqlClient.SqlConnection(ConnectionString)
+            objConnection.Open()
+            objConnection.Close()
             Return True
         Catch ex As Exception
             g_LogFile.AddLog("Can not Connect to local : " & ex.Message & vbCrLf & "Connecting String = " & HidePassword(ConnectionString))
@@ -155,9 +155,9 @@ Public Class CDatabase
             Dim ConnectionStringBuilder As New SqlConnectionStringBuilder(strConns)
             ConnectionStringBuilder.InitialCatalog = "Master"
             ConnectionString = ConnectionStringBuilder.ConnectionString
-            Dim m_pConnection As New SqlClient.SqlConnection(ConnectionString)
-            m_pConnection.Open()
-            m_pConnection.Close()
+            Dim objConnection As New SqlClient.SqlConnection(ConnectionString)
+            objConnection.Open()
+            objConnection.Close()
             Return True
         Catch ex As Exception
             g_LogFile.AddLog("Can not Connect to local : " & ex.Message & vbCrLf & "Connecting String = " & HidePassword(ConnectionString))
@@ -171,9 +171,9 @@ Public Class CDatabase
             Dim ConnectionStringBuilder As New SqlConnectionStringBuilder(ConnectionString)
             ConnectionStringBuilder.InitialCatalog = strDatabaseName
             ConnectionString = ConnectionStringBuilder.ConnectionString
-            Dim m_pConnection As New SqlClient.SqlConnection(ConnectionString)
-            m_pConnection.Open()
-            m_pConnection.Close()
+            Dim objConnection As New SqlClient.SqlConnection(ConnectionString)
+            objConnection.Open()
+            objConnection.Close()
             Return True
         Catch ex As Exception
             g_LogFile.AddLog("Can not Connect to local : " & ex.Message & vbCrLf & "Connecting String = " & HidePassword(ConnectionString))
@@ -186,9 +186,9 @@ Public Class CDatabase
             Dim ConnectionStringBuilder As New SqlConnectionStringBuilder(ConnectionString)
             ConnectionStringBuilder.InitialCatalog = strDatabaseName
             ConnectionString = ConnectionStringBuilder.ConnectionString
-            Dim m_pConnection As New SqlClient.SqlConnection(ConnectionString)
-            m_pConnection.Open()
-            m_pConnection.Close()
+            Dim objConnection As New SqlClient.SqlConnection(ConnectionString)
+            objConnection.Open()
+            objConnection.Close()
             Return True
         Catch ex As Exception
             g_LogFile.AddLog("Can not Connect to local : " & ex.Message & vbCrLf & "Connecting String = " & HidePassword(ConnectionString))
@@ -229,8 +229,8 @@ Public Class CDatabase
 
     Protected Function CreateDatabase(ByVal strDatabaseName As String, ByVal strPath As String)
         Dim connectionString As String
-        Dim m_pConnection As SqlClient.SqlConnection = Nothing
-        Dim m_pCommand As SqlClient.SqlCommand
+        Dim objConnection As SqlClient.SqlConnection = Nothing
+        Dim objCommand As SqlClient.SqlCommand
 
         Try
             connectionString = GetCreateDataBase()
@@ -240,23 +240,23 @@ Public Class CDatabase
             While CheckLocalConnectionString(connectionString) = False
                 System.Threading.Thread.Sleep(2000)
             End While
-            m_pConnection = New SqlClient.SqlConnection(connectionString)
-            m_pCommand = New SqlClient.SqlCommand
-            m_pCommand.CommandTimeout = 120
+            objConnection = New SqlClient.SqlConnection(connectionString)
+            objCommand = New SqlClient.SqlCommand
+            objCommand.CommandTimeout = 120
 
             If My.Computer.FileSystem.FileExists(strPath & "" & strDatabaseName & "_Data.MDF") _
             And My.Computer.FileSystem.FileExists(strPath & "" & strDatabaseName & "_Log.LDF") Then
                 g_LogFile.AddLog("The files of database is existed. So attach them.")
 
-                m_pCommand.CommandText = " sp_attach_db @dbname = N'" & strDatabaseName & "', " _
+                objCommand.CommandText = " sp_attach_db @dbname = N'" & strDatabaseName & "', " _
                     & " @filename1 = N'" & strPath & "" & strDatabaseName & "_Data.MDF', " _
                     & " @filename2 = N'" & strPath & "" & strDatabaseName & "_Log.LDF'"
 
-                m_pConnection.Open()
+                objConnection.Open()
                 sconnectionstring = connectionString
-                m_pCommand.Connection = m_pConnection
-                m_pCommand.ExecuteNonQuery()
-                m_pConnection.Close()
+                objCommand.Connection = objConnection
+                objCommand.ExecuteNonQuery()
+                objConnection.Close()
 
                 nTry = 0
                 g_LogFile.AddLog("Create NorvivexCo Database.")
@@ -272,72 +272,72 @@ Public Class CDatabase
 
             g_LogFile.AddLog(" Start Craete DB. ")
 
-            m_pCommand.CommandText = " IF NOT EXISTS (SELECT name FROM master.dbo.sysdatabases WHERE name = N'" & strDatabaseName & "') " _
+            objCommand.CommandText = " IF NOT EXISTS (SELECT name FROM master.dbo.sysdatabases WHERE name = N'" & strDatabaseName & "') " _
                 & " CREATE DATABASE [" & strDatabaseName & "] " _
                 & " ON (NAME = N'" & strDatabaseName & "_Data', FILENAME = N'" & strPath & "" & strDatabaseName & "_Data.MDF' , SIZE = 104, FILEGROWTH = 20) " _
                 & " LOG ON (NAME = N'" & strDatabaseName & "_Log', FILENAME = N'" & strPath & "" & strDatabaseName & "_Log.LDF' , SIZE = 23, FILEGROWTH = 10) COLLATE Arabic_CI_AS "
 
-            m_pConnection.Open()
+            objConnection.Open()
             sconnectionstring = connectionString
-            m_pCommand.Connection = m_pConnection
-            m_pCommand.ExecuteNonQuery()
+            objCommand.Connection = objConnection
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'autoclose', N'false'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'autoclose', N'false'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'bulkcopy', N'true'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'bulkcopy', N'true'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'trunc. log', N'true'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'trunc. log', N'true'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'torn page detection', N'true'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'torn page detection', N'true'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'read only', N'false'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'read only', N'false'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'dbo use', N'false'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'dbo use', N'false'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'single', N'false'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'single', N'false'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'autoshrink', N'true'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'autoshrink', N'true'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'ANSI null default', N'false'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'ANSI null default', N'false'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'recursive triggers', N'false'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'recursive triggers', N'false'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'ANSI nulls', N'false'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'ANSI nulls', N'false'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'concat null yields null', N'false'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'concat null yields null', N'false'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'cursor close on commit', N'false'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'cursor close on commit', N'false'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'default to local cursor', N'false'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'default to local cursor', N'false'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'quoted identifier', N'false'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'quoted identifier', N'false'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'ANSI warnings', N'false'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'ANSI warnings', N'false'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'auto create statistics', N'true'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'auto create statistics', N'true'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'auto update statistics', N'true'"
-            m_pCommand.ExecuteNonQuery()
+            objCommand.CommandText = "sp_dboption N'" & strDatabaseName & "', N'auto update statistics', N'true'"
+            objCommand.ExecuteNonQuery()
 
-            m_pCommand.Cancel()
-            m_pConnection.Close()
+            objCommand.Cancel()
+            objConnection.Close()
 
             g_LogFile.AddLog("Create NorvivexCo Database.")
             Return True
@@ -349,8 +349,8 @@ Public Class CDatabase
                 g_LogFile.AddLog("ex in Create " & strDatabaseName & " DB : " & ex.Message)
             End If
             g_TCPServer.SendReport("ex in Create " & strDatabaseName & " DB : " & ex.Message)
-            If Not (m_pConnection Is Nothing) Then
-                m_pConnection.Close()
+            If Not (objConnection Is Nothing) Then
+                objConnection.Close()
             End If
 
             nTry = 0

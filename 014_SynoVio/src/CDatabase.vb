@@ -473,7 +473,7 @@ Public Class CDatabase
             cmd.Connection = m_Connection
             cmd.CommandText = "UPDATE " & strTableName & " SET " & strFeildName & " = @Value WHERE " & strFeildNameCon & " = " & strValueCon
             cmd.Parameters.Clear()
-            cmd.Parameters.AddWithValue("@Value", CStr("" & oValue))
+            cmd.Parameters.AddWithValue("@Value", "" & oValue)
             Try
                 cmd.ExecuteNonQuery()
                 nTry = 0

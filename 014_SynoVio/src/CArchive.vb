@@ -1069,10 +1069,10 @@ ENDT:
     ''' </summary>
     Public Function ConnectToArchiveServer(ByVal strServerName As String) As Boolean
         Try
-            Dim isconnected As Integer
+            Dim nReturnValue As Integer
             Dim objSession As New NetworkApi.session
             If UCase(My.Computer.Name) = UCase(strServerName) Then
-                isconnected = 0
+                nReturnValue = 0
                 GVal.g_LogFile.AddLog("Local, Don't need to open a session.")
             Else
                 Try
@@ -1086,9 +1086,9 @@ ENDT:
 
                 End Try
 1000:
-                isconnected = objSession.AddSession_NetUseAdd(strServerName, GVal.g_SettingMng.UserName, GVal.g_SettingMng.Password)
+                nReturnValue = objSession.AddSession_NetUseAdd(strServerName, GVal.g_SettingMng.UserName, GVal.g_SettingMng.Password)
             End If
-            If isconnected = 0 Then
+            If nReturnValue = 0 Then
                 GVal.g_LogFile.AddLog("Open a session for RecordServer : " & strServerName)
                 Return (True)
             Else
@@ -1099,7 +1099,7 @@ ENDT:
                     GoTo 1000
                 Else
                     GVal.g_LogFile.AddLog("Can not open a session for RecordServer : " & strServerName)
-                    GVal.g_TCPServer.SendReport("Error in connecting to " & strServerName & ": " & isconnected.ToString & " **." & vbLf & vbCr)
+                    GVal.g_TCPServer.SendReport("Error in connecting to " & strServerName & ": " & nReturnValue.ToString & " **." & vbLf & vbCr)
                     nTry = 0
                     Return (False)
                 End If

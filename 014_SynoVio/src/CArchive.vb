@@ -695,8 +695,7 @@ ENDT:
                     GVal.g_TCPServer.SendReport("Less than min duration")
                     GVal.g_LogFile.AddLog("Less than min duration")
                     If GVal.g_SettingMng.GetModeUse() = TModeUse.AdminMode Then
-                        Dim str As String = CallInfoV.strPath.Replace("SynoVio", "MinCallsDeleted\LessThan" & GVal.g_SettingMng.GetDeleteMinCall)
-                        CopyFile(strVasPath, str)
+                        CopyFile(strVasPath, CallInfoV.strPath.Replace("SynoVio", "MinCallsDeleted\LessThan" & GVal.g_SettingMng.GetDeleteMinCall))
                     End If
                     If DeleteFile(strVasPath) Then
                         GVal.g_TCPServer.SendReport("Delete physical file from Recorder")
@@ -708,8 +707,7 @@ ENDT:
                     ' In admin mode the file is copied to InValidRecords. The recorder copy is
                     ' deleted afterwards by DeleteBadFormat in the caller.
                     If GVal.g_SettingMng.GetModeUse() = TModeUse.AdminMode Then
-                        Dim str As String = GetInvalidRecordsPath(strVasPath)
-                        CopyFile(strVasPath, str)
+                        CopyFile(strVasPath, GetInvalidRecordsPath(strVasPath))
                     End If
                 End If
 
@@ -762,8 +760,7 @@ ENDT:
                     GVal.g_TCPServer.SendReport("Less than min duration")
                     GVal.g_LogFile.AddLog("Less than min duration")
                     If GVal.g_SettingMng.GetModeUse() = TModeUse.AdminMode Then
-                        Dim str As String = CallInfoV.strPath.Replace("SynoVio", "MinCallsDeleted\LessThan" & GVal.g_SettingMng.GetDeleteMinCall)
-                        CopyFile(strVasPath, str)
+                        CopyFile(strVasPath, CallInfoV.strPath.Replace("SynoVio", "MinCallsDeleted\LessThan" & GVal.g_SettingMng.GetDeleteMinCall))
                     End If
                     If DeleteFile(strVasPath) Then
                         GVal.g_TCPServer.SendReport("Delete physical file from Recorder")

@@ -416,13 +416,13 @@ Partial Public Class CArchive
     Private Function SearchOneChannelFiles(ByRef sf() As String, ByRef V As CNorvivexCo.CRecordServer.CValue, ByRef nCounter As Integer) As Boolean
         Try
             Dim bExistFiles As Boolean = False
-            Dim s As ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(MakePath(IIf(V.iConnectionType = TConnectionType.byIP, V.strServerIP, V.strServerName), V.strPath), FileIO.SearchOption.SearchAllSubDirectories, sf)
-            If s.Count > 0 Then
+            Dim arrFiles As ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(MakePath(IIf(V.iConnectionType = TConnectionType.byIP, V.strServerIP, V.strServerName), V.strPath), FileIO.SearchOption.SearchAllSubDirectories, sf)
+            If arrFiles.Count > 0 Then
                 bExistFiles = True
-                GVal.g_TCPServer.SendReport("NORDAREX has " & s.Count & " files.")
-                GVal.g_LogFile.AddLog("NORDAREX has " & s.Count & " files.")
+                GVal.g_TCPServer.SendReport("NORDAREX has " & arrFiles.Count & " files.")
+                GVal.g_LogFile.AddLog("NORDAREX has " & arrFiles.Count & " files.")
                 Dim nResult As NORDAREX.TProcessFileResult = SynoVio.NORDAREX.TProcessFileResult.UnKnown
-                For i As Integer = 0 To s.Count - 1
+                For i As Integer = 0 To arrFiles.Count - 1
                     If CheckScheduler() = False Then
                         Exit For
                     End If
@@ -434,21 +434,21 @@ Partial Public Class CArchive
                         Exit For
                     End If
                     Dim CallInfoV As New CNorvivexCo.CCallInfo.CValue
-                    nResult = m_NORDAREXServer.m_NORDAREX.ProcessFile(s(i), CallInfoV)
+                    nResult = m_NORDAREXServer.m_NORDAREX.ProcessFile(arrFiles(i), CallInfoV)
                     If nResult = SynoVio.NORDAREX.TProcessFileResult.Success Then
-                        nResult = MapNORDAREXToNorvivexCo(V, CallInfoV, s(i))
+                        nResult = MapNORDAREXToNorvivexCo(V, CallInfoV, arrFiles(i))
                         If nResult = SynoVio.NORDAREX.TProcessFileResult.BadFormat Then
-                            BadFormat(V, CallInfoV, s(i))
+                            BadFormat(V, CallInfoV, arrFiles(i))
                             GVal.g_TCPServer.SendReport("this NORDAREX file has not correct parameters.")
                         End If
                     ElseIf nResult = SynoVio.NORDAREX.TProcessFileResult.InUsed Then
                         GVal.g_TCPServer.SendReport("this NORDAREX file is in used.")
                     ElseIf nResult = SynoVio.NORDAREX.TProcessFileResult.BadFormat Then
-                        BadFormat(V, CallInfoV, s(i))
+                        BadFormat(V, CallInfoV, arrFiles(i))
                         GVal.g_TCPServer.SendReport("this NORDAREX file has not enouph parameters.")
                     ElseIf nResult = SynoVio.NORDAREX.TProcessFileResult.UnKnown Then
                         GVal.g_TCPServer.SendReport("this NORDAREX file has Unknown error.")
-                        DeleteBadFormat(s(i))
+                        DeleteBadFormat(arrFiles(i))
                     End If
                 Next
             End If
@@ -464,13 +464,13 @@ Partial Public Class CArchive
     Private Function SearchGUIDFiles(ByRef V As CNorvivexCo.CRecordServer.CValue, ByRef nCounter As Integer) As Boolean
         Try
             Dim bExistFiles As Boolean = False
-            Dim s As ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(MakePath(IIf(V.iConnectionType = TConnectionType.byIP, V.strServerIP, V.strServerName), V.strPath), FileIO.SearchOption.SearchAllSubDirectories, msf)
-            If s.Count > 0 Then
+            Dim arrFiles As ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(MakePath(IIf(V.iConnectionType = TConnectionType.byIP, V.strServerIP, V.strServerName), V.strPath), FileIO.SearchOption.SearchAllSubDirectories, msf)
+            If arrFiles.Count > 0 Then
                 bExistFiles = True
-                GVal.g_TCPServer.SendReport("NORDAREX has " & s.Count & " files.")
-                GVal.g_LogFile.AddLog("NORDAREX has " & s.Count & " files.")
+                GVal.g_TCPServer.SendReport("NORDAREX has " & arrFiles.Count & " files.")
+                GVal.g_LogFile.AddLog("NORDAREX has " & arrFiles.Count & " files.")
                 Dim nResult As NORDAREX.TProcessFileResult = SynoVio.NORDAREX.TProcessFileResult.UnKnown
-                For i As Integer = 0 To s.Count - 1
+                For i As Integer = 0 To arrFiles.Count - 1
                     If CheckScheduler() = False Then
                         Exit For
                     End If
@@ -479,21 +479,21 @@ Partial Public Class CArchive
                         Exit For
                     End If
                     Dim CallInfoV As New CNorvivexCo.CCallInfo.CValue
-                    nResult = m_NORDAREXServer.m_NORDAREX.ProcessFile(s(i), CallInfoV)
+                    nResult = m_NORDAREXServer.m_NORDAREX.ProcessFile(arrFiles(i), CallInfoV)
                     If nResult = SynoVio.NORDAREX.TProcessFileResult.Success Then
-                        nResult = MapNORDAREXToNorvivexCo(V, CallInfoV, s(i))
+                        nResult = MapNORDAREXToNorvivexCo(V, CallInfoV, arrFiles(i))
                         If nResult = SynoVio.NORDAREX.TProcessFileResult.BadFormat Then
-                            BadFormat(V, CallInfoV, s(i))
+                            BadFormat(V, CallInfoV, arrFiles(i))
                             GVal.g_TCPServer.SendReport("this NORDAREX file has not correct parameters.")
                         End If
                     ElseIf nResult = SynoVio.NORDAREX.TProcessFileResult.InUsed Then
                         GVal.g_TCPServer.SendReport("this NORDAREX file is in used.")
                     ElseIf nResult = SynoVio.NORDAREX.TProcessFileResult.BadFormat Then
-                        BadFormat(V, CallInfoV, s(i))
+                        BadFormat(V, CallInfoV, arrFiles(i))
                         GVal.g_TCPServer.SendReport("this NORDAREX file has not enouph parameters.")
                     ElseIf nResult = SynoVio.NORDAREX.TProcessFileResult.UnKnown Then
                         GVal.g_TCPServer.SendReport("this NORDAREX file has Unknown error.")
-                        DeleteBadFormat(s(i))
+                        DeleteBadFormat(arrFiles(i))
                     End If
                 Next
             End If
@@ -509,13 +509,13 @@ Partial Public Class CArchive
     Private Function SearchOneDayFiles(ByRef sf() As String, ByRef sDir As String, ByRef V As CNorvivexCo.CRecordServer.CValue, ByRef nCounter As Integer) As Boolean
         Try
             Dim bExistFiles As Boolean = False
-            Dim s As ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(sDir, FileIO.SearchOption.SearchAllSubDirectories, sf)
-            If s.Count > 0 Then
+            Dim arrFiles As ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(sDir, FileIO.SearchOption.SearchAllSubDirectories, sf)
+            If arrFiles.Count > 0 Then
                 bExistFiles = True
-                GVal.g_TCPServer.SendReport("NORDAREX has " & s.Count & " files.")
-                GVal.g_LogFile.AddLog("NORDAREX has " & s.Count & " files.")
+                GVal.g_TCPServer.SendReport("NORDAREX has " & arrFiles.Count & " files.")
+                GVal.g_LogFile.AddLog("NORDAREX has " & arrFiles.Count & " files.")
                 Dim nResult As NORDAREX.TProcessFileResult = SynoVio.NORDAREX.TProcessFileResult.UnKnown
-                For i As Integer = 0 To s.Count - 1
+                For i As Integer = 0 To arrFiles.Count - 1
                     If CheckScheduler() = False Then
                         Exit For
                     End If
@@ -524,21 +524,21 @@ Partial Public Class CArchive
                         Exit For
                     End If
                     Dim CallInfoV As New CNorvivexCo.CCallInfo.CValue
-                    nResult = m_NORDAREXServer.m_NORDAREX.ProcessFile(s(i), CallInfoV)
+                    nResult = m_NORDAREXServer.m_NORDAREX.ProcessFile(arrFiles(i), CallInfoV)
                     If nResult = SynoVio.NORDAREX.TProcessFileResult.Success Then
-                        nResult = MapNORDAREXToNorvivexCo(V, CallInfoV, s(i))
+                        nResult = MapNORDAREXToNorvivexCo(V, CallInfoV, arrFiles(i))
                         If nResult = SynoVio.NORDAREX.TProcessFileResult.BadFormat Then
-                            BadFormat(V, CallInfoV, s(i))
+                            BadFormat(V, CallInfoV, arrFiles(i))
                             GVal.g_TCPServer.SendReport("this NORDAREX file has not correct parameters.")
                         End If
                     ElseIf nResult = SynoVio.NORDAREX.TProcessFileResult.InUsed Then
                         GVal.g_TCPServer.SendReport("this NORDAREX file is in used.")
                     ElseIf nResult = SynoVio.NORDAREX.TProcessFileResult.BadFormat Then
-                        BadFormat(V, CallInfoV, s(i))
+                        BadFormat(V, CallInfoV, arrFiles(i))
                         GVal.g_TCPServer.SendReport("this NORDAREX file has not enough parameters.")
                     ElseIf nResult = SynoVio.NORDAREX.TProcessFileResult.UnKnown Then
                         GVal.g_TCPServer.SendReport("this NORDAREX file has Unknown error.")
-                        DeleteBadFormat(s(i))
+                        DeleteBadFormat(arrFiles(i))
                     End If
                 Next
             Else
@@ -585,11 +585,11 @@ Partial Public Class CArchive
             ' Day folders are read only from the top level of Record. SearchGUIDFiles then scans
             ' all of V.strPath recursively, which includes Record as well.
             sSubPath = Path.Combine(V.strPath, "Record")
-            Dim s As ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetDirectories(MakePath(IIf(V.iConnectionType = TConnectionType.byIP, V.strServerIP, V.strServerName), sSubPath), FileIO.SearchOption.SearchTopLevelOnly, Nothing)
+            Dim arrDayDirs As ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetDirectories(MakePath(IIf(V.iConnectionType = TConnectionType.byIP, V.strServerIP, V.strServerName), sSubPath), FileIO.SearchOption.SearchTopLevelOnly, Nothing)
             Dim nFileCounter As Integer = 0
 
             Dim msf() As String = {"*.wav", "*.mp3"}
-            For Each sDayDir In s
+            For Each sDayDir In arrDayDirs
                 SearchOneDayFiles(msf, sDayDir, V, nFileCounter)
                 ' Stops all scanning for this server once the 1000-file cap is hit, and skips the
                 ' GUID scan too.

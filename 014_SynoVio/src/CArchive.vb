@@ -121,12 +121,12 @@ Partial Public Class CArchive
         Try
             Try
                 'Start JalbeRix Service
-                Dim s As New ServiceController
-                s.ServiceName = "JalbeRix"
+                Dim sc As New ServiceController
+                sc.ServiceName = "JalbeRix"
                 ' Each service is started only when fully Stopped. Each has its own Try, so a
                 ' failure on one does not block the other.
-                If s.Status = ServiceControllerStatus.Stopped Then
-                    s.Start()
+                If sc.Status = ServiceControllerStatus.Stopped Then
+                    sc.Start()
                     GVal.g_LogFile.AddLog("Start NorvivexOffflineProcess Service")
                 End If
             Catch ex As Exception
@@ -134,10 +134,10 @@ Partial Public Class CArchive
             End Try
 
             Try
-                Dim s As New System.ServiceProcess.ServiceController
-                s.ServiceName = "ObneTor"
-                If s.Status = ServiceControllerStatus.Stopped Then
-                    s.Start()
+                Dim sc As New System.ServiceProcess.ServiceController
+                sc.ServiceName = "ObneTor"
+                If sc.Status = ServiceControllerStatus.Stopped Then
+                    sc.Start()
                     GVal.g_LogFile.AddLog("Start ObneTor Service")
                 End If
             Catch ex As Exception
@@ -1185,10 +1185,10 @@ ENDT:
             Dim strFirstFolder As String = ""
             Dim nFirstFolderID As Integer
             nFirstFolderID = m_NorvivexCo.GetFirstArchiveFolderID()
-            Dim v As DataSet = m_NorvivexCo.GetLocationWithSpecifedArchiveFolder(nFirstFolderID)
+            Dim dsLocations As DataSet = m_NorvivexCo.GetLocationWithSpecifedArchiveFolder(nFirstFolderID)
 
-            For i = 0 To (v.Tables(0).Rows.Count - 1)
-                m_NorvivexCo.SetValue("OfflineCallInfo", "LocationID", v.Tables(0).Rows(i).Item("LocationID"), _
+            For i = 0 To (dsLocations.Tables(0).Rows.Count - 1)
+                m_NorvivexCo.SetValue("OfflineCallInfo", "LocationID", dsLocations.Tables(0).Rows(i).Item("LocationID"), _
                       "IsDeleted", TDeleted.DeletedByRecycle)
             Next
 

@@ -74,8 +74,7 @@ Check_Result:
         Dim strTarget As String
 
         If UCase(My.Computer.Name) = UCase(strServerName) Then
-            strTarget = strLocalPath
-            Return strTarget
+            Return strLocalPath
         End If
 
         strLocalPath = strLocalPath.Replace(":", "$")

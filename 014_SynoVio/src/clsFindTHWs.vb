@@ -355,9 +355,9 @@ Public Class clsFindTHWs
 
     End Function
 
-    Private Function CheckRecordServer(ByVal strRecordServerName As String, ByVal sPasth As String, ByVal sIP As String) As Boolean
+    Private Function CheckRecordServer(ByVal strRecordServerName As String, ByVal sPath As String, ByVal sIP As String) As Boolean
         Try
-            Dim tmpTHWC As CNorvivexCo.CRecordServer.CValue
+            Dim vServer As CNorvivexCo.CRecordServer.CValue
 
             If (sIP.Length < 3) Then
                 sIP = GetIpByName(strRecordServerName)
@@ -368,7 +368,7 @@ Public Class clsFindTHWs
                 For i As Integer = 0 To g_NORDAREXServerList.Count - 1
 
                     If g_NORDAREXServerList.Item(i).strServerName = strRecordServerName Then
-                        Repeated(g_NORDAREXServerList.Item(i), sPasth, sIP)
+                        Repeated(g_NORDAREXServerList.Item(i), sPath, sIP)
                         Return True
                     End If
 
@@ -376,19 +376,19 @@ Public Class clsFindTHWs
 
             End SyncLock
 
-            tmpTHWC = New CNorvivexCo.CRecordServer.CValue
-            tmpTHWC.strServerName = strRecordServerName
-            tmpTHWC.strUserName = "Administrator"
-            tmpTHWC.strPassword = "1"
-            tmpTHWC.strServerIP = sIP
-            If tmpTHWC.strServerIP.Length < 3 Then tmpTHWC.strServerIP = GetIpByName(strRecordServerName)
+            vServer = New CNorvivexCo.CRecordServer.CValue
+            vServer.strServerName = strRecordServerName
+            vServer.strUserName = "Administrator"
+            vServer.strPassword = "1"
+            vServer.strServerIP = sIP
+            If vServer.strServerIP.Length < 3 Then vServer.strServerIP = GetIpByName(strRecordServerName)
 
-            sPasth = sPasth.Replace(vbCr, "").Replace(vbLf, "")
+            sPath = sPath.Replace(vbCr, "").Replace(vbLf, "")
 
 
-            tmpTHWC.strPath = GetCheckedPath(sPasth)
-            tmpTHWC.nOfflineProcessShare = 100
-            NotRepeated(tmpTHWC)
+            vServer.strPath = GetCheckedPath(sPath)
+            vServer.nOfflineProcessShare = 100
+            NotRepeated(vServer)
 
             Return False
         Catch ex As Exception

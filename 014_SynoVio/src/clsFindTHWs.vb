@@ -107,8 +107,8 @@ Public Class clsFindTHWs
             Dim endPoint As New System.Net.IPEndPoint(IPAddress.Any, 2020)
             Dim feedBack As Boolean = False
             Dim buffer As Byte() = Nothing
-            Dim rec As String = ""
-            Dim vs As String() = Nothing
+            Dim sReceived As String = ""
+            Dim arrParts As String() = Nothing
 
             m_RecordServer = New RecorderServer.CRecordServer
             m_NorvivexCo = New CNorvivexCo
@@ -153,26 +153,26 @@ Public Class clsFindTHWs
                         End If
 
                         buffer = m_udpFinder.Receive(endPoint)
-                        rec = ""
-                        rec = System.Text.Encoding.GetEncoding(1256).GetString(buffer)
+                        sReceived = ""
+                        sReceived = System.Text.Encoding.GetEncoding(1256).GetString(buffer)
 
-                        If rec.Contains("|") Then
+                        If sReceived.Contains("|") Then
 
 
-                            vs = rec.Split("|"c)
-                            Dim sRegNumb As String = vs(1)
-                            Dim sNORDAREXName As String = vs(0)
+                            arrParts = sReceived.Split("|"c)
+                            Dim sRegNumb As String = arrParts(1)
+                            Dim sNORDAREXName As String = arrParts(0)
                             Dim sServerIP As String = ""
                             Try
-                                If vs.Length > 3 Then
-                                    sServerIP = vs(3).Replace("$", "")
+                                If arrParts.Length > 3 Then
+                                    sServerIP = arrParts(3).Replace("$", "")
                                 End If
                             Catch ex As Exception
 
                             End Try
 
                             If sNORDAREXName.Contains("NORDAREX") Then
-                                If CheckRecordServer(sRegNumb, vs(2), sServerIP) Then
+                                If CheckRecordServer(sRegNumb, arrParts(2), sServerIP) Then
                                     For iSleep As Integer = 0 To 4
                                         Thread.Sleep(500)
                                     Next

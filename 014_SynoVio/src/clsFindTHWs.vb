@@ -160,7 +160,7 @@ Public Class clsFindTHWs
 
 
                             arrParts = sReceived.Split("|"c)
-                            Dim sRegNumb As String = arrParts(1)
+                            Dim sServerName As String = arrParts(1)
                             Dim sNORDAREXName As String = arrParts(0)
                             Dim sServerIP As String = ""
                             Try
@@ -172,12 +172,12 @@ Public Class clsFindTHWs
                             End Try
 
                             If sNORDAREXName.Contains("NORDAREX") Then
-                                If CheckRecordServer(sRegNumb, arrParts(2), sServerIP) Then
+                                If CheckRecordServer(sServerName, arrParts(2), sServerIP) Then
                                     For iSleep As Integer = 0 To 4
                                         Thread.Sleep(500)
                                     Next
                                 Else
-                                    g_LogFile.AddLog("Founded Record Server : " & sRegNumb)
+                                    g_LogFile.AddLog("Founded Record Server : " & sServerName)
                                 End If
                             End If
 

@@ -424,7 +424,7 @@ Public Class clsClient
         Return (Me.m_state = enmClientstate.Autenticated Or Me.m_state = enmClientstate.inGetPassowrd Or Me.m_state = enmClientstate.inGetUserName)
     End Function
     Private Sub tr_Client()
-        Dim s As String = ""
+        Dim sMsg As String = ""
         g_LogFile.AddLog(m_state.ToString + " in starting the thread")
         stream = Me.m_Client.GetStream()
         Do While (Not m_state = enmClientstate.DisConnect) And (Not m_state = enmClientstate.Rejected)
@@ -439,9 +439,9 @@ Public Class clsClient
                 End If
 
                 If m_state = enmClientstate.DisConnect Then Exit Do
-                s = CType(m_qMsgs.Dequeue(), String)
+                sMsg = CType(m_qMsgs.Dequeue(), String)
 
-                If Not SendToClient(s) Or Not CheckState() Then
+                If Not SendToClient(sMsg) Or Not CheckState() Then
                     If Not CheckState() OrElse (Not m_Client Is Nothing AndAlso Not m_Client.Connected) Then Exit Do
                 End If
 

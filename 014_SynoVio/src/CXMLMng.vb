@@ -24,19 +24,19 @@ Public Class CXMLMng
         Dim doc As New XmlDocument
         doc.Load(strFile)
         For Each sw As XmlElement In doc.DocumentElement.SelectNodes("Software")
-            Dim s As New TSoftware
-            s.strName = sw.GetAttribute("Name")
+            Dim oSoftware As New TSoftware
+            oSoftware.strName = sw.GetAttribute("Name")
             For Each sc As XmlElement In sw.SelectNodes("Section")
-                Dim t As New TSection
-                t.strName = sc.GetAttribute("Name")
-                t.bCardSet = (sc.GetAttribute("CardSet") = "1")
-                t.bReadSet = (sc.GetAttribute("ReadSet") = "1")
-                t.bDeleteSet = (sc.GetAttribute("DeleteSet") = "1")
-                t.bEditSet = (sc.GetAttribute("EditSet") = "1")
-                t.bPlaySet = (sc.GetAttribute("PlaySet") = "1")
-                s.SectionArr.Add(t)
+                Dim oSection As New TSection
+                oSection.strName = sc.GetAttribute("Name")
+                oSection.bCardSet = (sc.GetAttribute("CardSet") = "1")
+                oSection.bReadSet = (sc.GetAttribute("ReadSet") = "1")
+                oSection.bDeleteSet = (sc.GetAttribute("DeleteSet") = "1")
+                oSection.bEditSet = (sc.GetAttribute("EditSet") = "1")
+                oSection.bPlaySet = (sc.GetAttribute("PlaySet") = "1")
+                oSoftware.SectionArr.Add(oSection)
             Next
-            arr.Add(s)
+            arr.Add(oSoftware)
         Next
         Return arr
     End Function

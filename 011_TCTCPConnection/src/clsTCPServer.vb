@@ -217,9 +217,9 @@ Public Class clsTCPClients
     ''' <summary>SEND(ip,Message): gives Message to the logged-in sessions of ip and tells the sender.</summary>
     Public Sub SendMsg(ByVal fromIp As IPAddress, ByVal sS As String, ByVal msg As String)
         Dim sArgs As String = Args(msg)
-        Dim n As Integer = sArgs.IndexOf(",")
-        Dim sTo As String = sArgs.Substring(0, n).Trim()
-        Dim sText As String = sArgs.Substring(n + 1)
+        Dim nComma As Integer = sArgs.IndexOf(",")
+        Dim sTo As String = sArgs.Substring(0, nComma).Trim()
+        Dim sText As String = sArgs.Substring(nComma + 1)
         Dim nSent As Integer = 0
         For Each c As Object In Sessions
             Try
@@ -258,9 +258,9 @@ Public Class clsTCPClients
 
     ''' <summary>The text between the first "(" and the last ")" of a command.</summary>
     Private Shared Function Args(ByVal s As String) As String
-        Dim a As Integer = s.IndexOf("(")
-        Dim b As Integer = s.LastIndexOf(")")
-        If a < 0 OrElse b <= a Then Return ""
-        Return s.Substring(a + 1, b - a - 1)
+        Dim nOpen As Integer = s.IndexOf("(")
+        Dim nClose As Integer = s.LastIndexOf(")")
+        If nOpen < 0 OrElse nClose <= nOpen Then Return ""
+        Return s.Substring(nOpen + 1, nClose - nOpen - 1)
     End Function
 End Class

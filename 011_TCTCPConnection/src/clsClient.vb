@@ -255,27 +255,27 @@ DoSend:
     Private Sub ar_CommandCallBack(ByVal ar As IAsyncResult)
 
         Dim nRead As Integer
-        Dim s As String
+        Dim sData As String
         Try
             If m_Client.Connected = False Then
                 Exit Sub
             End If
             nRead = m_Client.GetStream.EndRead(ar)
             If nRead > 0 Then
-                s = Encoding.GetEncoding(1256).GetString(bytes, 0, nRead)
+                sData = Encoding.GetEncoding(1256).GetString(bytes, 0, nRead)
                 If nRead = 1 Then
 
-                    If Asc(s) = 13 Then
-                        s &= vbLf
-                        GiveMsg(s)
+                    If Asc(sData) = 13 Then
+                        sData &= vbLf
+                        GiveMsg(sData)
                     Else
                         If m_state = enmClientstate.inGetPassowrd Then
                             GiveMsg("*")
                         Else
-                            GiveMsg(s)
+                            GiveMsg(sData)
                         End If
                     End If
-                    GiveCommand(s)
+                    GiveCommand(sData)
                 Else
 
                     GiveCommand(Encoding.GetEncoding(1256).GetString(bytes, 0, nRead))

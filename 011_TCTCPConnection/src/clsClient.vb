@@ -338,13 +338,13 @@ DoSend:
                 If m_sErrors = "" Then
                     GiveMsg("ERRORS : No Error." & vbLf & vbCr)
                 Else
-                    Dim sP() As String = m_sErrors.Split("|")
+                    Dim sError() As String = m_sErrors.Split("|")
                     Dim i As Integer = 0
-                    For i = LBound(sP) To UBound(sP)
-                        GiveMsg((i + 1).ToString & ":" & sP(i) & vbLf & vbCr)
+                    For i = LBound(sError) To UBound(sError)
+                        GiveMsg((i + 1).ToString & ":" & sError(i) & vbLf & vbCr)
 
                     Next
-                    GiveMsg("ERRORs : " & vbLf & vbCr & sP(UBound(sP)) & "." & vbLf & vbCr)
+                    GiveMsg("ERRORs : " & vbLf & vbCr & sError(UBound(sError)) & "." & vbLf & vbCr)
                 End If
                 Return True
             End If

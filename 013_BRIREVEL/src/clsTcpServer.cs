@@ -86,8 +86,7 @@ namespace BRIREVEL
                 {
                     try
                     {
-                        TcpClient c = new TcpClient();
-                        c = m_TCPServer.AcceptTcpClient();
+                        TcpClient c = m_TCPServer.AcceptTcpClient();
                         clsAcceptableClient client = new clsAcceptableClient(c,m_iClientId,m_strPassword);
                         m_iClientId++;
                         m_eventDisconnectClient += new DisconnectClientHandler(OnDisconnectClient);

@@ -202,9 +202,9 @@ namespace BriraTix
         {
             try
             {
-                FileInfo F = new FileInfo(m_strDirectory + m_strFileName + m_strExtention);
+                FileInfo fiLog = new FileInfo(m_strDirectory + m_strFileName + m_strExtention);
                 // Rolls over once the file exceeds 100 * 1024 * 1024 = 104,857,600 bytes.
-                if (F.Length > 100 * 1024 * 1024)
+                if (fiLog.Length > 100 * 1024 * 1024)
                 {
                     m_streamWriter.Close();
                     CreateFile();

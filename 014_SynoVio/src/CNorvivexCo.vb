@@ -2150,8 +2150,8 @@ CHECK_IF_CONNECTION_BROKE:
             ' inserted only when no 'BlackList' row exists.
             cm.CommandText = "select  Id From  [dbo].[SecurityCartable] Where CartableName = 'BlackList'"
             cm.Connection = m_Connection
-            Dim iId As Object = cm.ExecuteScalar
-            If IsDBNull(iId) OrElse iId Is Nothing Then
+            Dim oId As Object = cm.ExecuteScalar
+            If IsDBNull(oId) OrElse oId Is Nothing Then
                 cm.CommandText = "Insert into [dbo].[SecurityCartable] (CartableName, CartableColor, Comment,Editable) " & _
                 "Values  ('BlackList' ,'#0000', 'Build in Cartable by OfflineProcess service',1)  "
                 cm.ExecuteNonQuery()
@@ -2175,8 +2175,8 @@ CHECK_IF_CONNECTION_BROKE:
             ' created earlier in CreateTables.
             cm.CommandText = "select  Id From  [dbo].[SecurityCartable] Where CartableName = 'Fax'"
             cm.Connection = m_Connection
-            Dim iId As Object = cm.ExecuteScalar
-            If IsDBNull(iId) OrElse iId Is Nothing Then
+            Dim oId As Object = cm.ExecuteScalar
+            If IsDBNull(oId) OrElse oId Is Nothing Then
                 cm.CommandText = "Insert into [dbo].[SecurityCartable] (CartableName, CartableColor, Comment,Editable) " & _
                 "Values  ('Fax' ,'#0000FF', 'Build in Cartable by OfflineProcess service',1)  "
                 cm.ExecuteNonQuery()

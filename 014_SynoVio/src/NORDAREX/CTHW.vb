@@ -222,9 +222,9 @@ Public Class CTHW
     ''' Returns the last path segment up to its first dot, so C:\x\a.b.wav gives a.
     ''' </summary>
     Private Function GetFileName(ByVal sPath As String) As String
-        Dim s() As String = sPath.Split("\"c, "/"c)
-        Dim s1() As String = s(s.Length - 1).Split(".")
-        Return s1(0)
+        Dim arrSegments() As String = sPath.Split("\"c, "/"c)
+        Dim arrNameParts() As String = arrSegments(arrSegments.Length - 1).Split(".")
+        Return arrNameParts(0)
     End Function
 
     Private Function GetCardId(ByVal nRecordServerId As Integer, ByVal sCardName As String) As Integer
@@ -287,11 +287,11 @@ Public Class CTHW
     ''' 123P45 gives 12345 for Tone and 123 for All.
     ''' </summary>
     Private Function GetNumber(ByVal sNumber As String, ByVal target As enmDiallingTarget) As String
-        Dim s0() As String
+        Dim arrParts() As String
         Dim s As String = ""
-        s0 = sNumber.Split(":")
-        If s0.Length < 2 Then Return ""
-        s = s0(1)
+        arrParts = sNumber.Split(":")
+        If arrParts.Length < 2 Then Return ""
+        s = arrParts(1)
 
         If target = enmDiallingTarget.Tone Then
             s = s.Replace("t", "").Replace("T", "").Replace("p", "").Replace("P", "")

@@ -204,14 +204,14 @@ Public Class CTHW
 
     Private Function GetWeekDay(ByVal ld As Long) As Integer
         Try
-            Dim nYare, nmonth, nday As Integer
-            nYare = CInt(ld \ 10000)
-            ld = ld - nYare * 10000
+            Dim nYear, nmonth, nday As Integer
+            nYear = CInt(ld \ 10000)
+            ld = ld - nYear * 10000
             nmonth = CInt(ld \ 100)
             ld = ld - nmonth * 100
             nday = CInt(ld)
 
-            Dim d As Date = New Date(nYare, nmonth, nday)
+            Dim d As Date = New Date(nYear, nmonth, nday)
             Return d.DayOfWeek
         Catch ex As Exception
             Return -1

@@ -211,19 +211,19 @@ Public Class clsClient
             byteread = Me.m_Client.GetStream().EndRead(ar)
 
             If byteread > 0 Then
-                Dim ssData As String = System.Text.Encoding.GetEncoding(1256).GetString(bytes, 0, byteread)
+                Dim sData As String = System.Text.Encoding.GetEncoding(1256).GetString(bytes, 0, byteread)
                 System.Array.Clear(bytes, 0, 1024)
                 If byteread = 1 Then
-                    If Asc(ssData) = 13 Then
-                        ssData = ssData + Chr(10)
-                        GiveMsg(ssData)
+                    If Asc(sData) = 13 Then
+                        sData = sData + Chr(10)
+                        GiveMsg(sData)
                     ElseIf m_state = enmClientstate.Autenticated Or m_state = enmClientstate.inGetUserName Then
-                        GiveMsg(ssData)
+                        GiveMsg(sData)
                     Else
                         GiveMsg("*")
                     End If
                 End If
-                GiveCommand(ssData)
+                GiveCommand(sData)
             Else
                 Me.m_Client.Close()
                 Return

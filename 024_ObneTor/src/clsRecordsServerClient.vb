@@ -442,7 +442,7 @@ Public Class clsRecordsServerClient
         End While
     End Sub
     Private Sub PackAnswer(ByVal s As String)
-        Dim si As New clsTCPServerMgr
+        Dim srv As New clsTCPServerMgr
         If s.Contains(sAnsDel) Then
             s = s + "."
             ' "." is appended before splitting into at most two parts on the answer delimiter. For
@@ -450,13 +450,13 @@ Public Class clsRecordsServerClient
             ' part sends the whole text with no id.
             Dim sSplit() As String = s.Split(sAnsDel.ToCharArray, 2, StringSplitOptions.RemoveEmptyEntries)
             If sSplit.Length = 2 AndAlso IsNumeric(sSplit(0)) Then
-                si.GivMsg(Me.Server(True) & "=>", sSplit(0), sSplit(1))
+                srv.GivMsg(Me.Server(True) & "=>", sSplit(0), sSplit(1))
             Else
-                si.GivMsg(Me.Server(True) & "=>", "", s)
+                srv.GivMsg(Me.Server(True) & "=>", "", s)
             End If
 
         Else
-            si.GivMsg(Me.Server(True) & "=>", "", s & ".")
+            srv.GivMsg(Me.Server(True) & "=>", "", s & ".")
         End If
 
     End Sub
@@ -573,7 +573,7 @@ Public Class clsRecordsServerClient
 
     Private Sub tr_Msg()
         Dim s As String = String.Empty
-        Dim si As New clsTCPServerMgr
+        Dim srv As New clsTCPServerMgr
         While (Not m_bStop)
             g_main.m_dbglg.Addlog("clsRecordsServerClient: tr_Msg")
             Try
@@ -635,7 +635,7 @@ Nextmsg:
         End Try
 
         Dim s As String = String.Empty
-        Dim si As New clsTCPServerMgr
+        Dim srv As New clsTCPServerMgr
         While (Not m_bStop)
             g_main.m_dbglg.Addlog("clsRecordsServerClient: tr_Msg-retry")
             Try
@@ -675,7 +675,7 @@ Nextmsg:
                 ' echoed to clients. The masking happens after the bytes have been written.
                 s = s.Replace("Norvivex", "[****]")
                 m_qCommand.Dequeue()
-                si.GivMsg(Me.Server(True) + "<-", "", (s + ".").Replace("<-", ""))
+                srv.GivMsg(Me.Server(True) + "<-", "", (s + ".").Replace("<-", ""))
                 Interlocked.Add(m_nSentBytes, by.Length)
 
             Catch ex As Exception

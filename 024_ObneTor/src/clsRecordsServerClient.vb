@@ -742,12 +742,12 @@ Nextmsg:
     End Sub
     Private Function AddCommand(ByVal sS As String) As clsCommand
 
-        Dim si As clsCommand = m_CommandMgr.AddCommand(sS)
+        Dim cmd As clsCommand = m_CommandMgr.AddCommand(sS)
         m_mutexCommand.WaitOne()
         m_qCommand.Enqueue(sS + vbCr)
         m_evtCommand.Set()
         m_mutexCommand.ReleaseMutex()
-        Return si
+        Return cmd
 
     End Function
     Private Sub timer_Status(ByVal state As Object)
@@ -878,16 +878,16 @@ Nextmsg:
         ''' </summary>
         Private m_timerTimeOut As New System.Threading.Timer(AddressOf timer_TimeOut, Nothing, 5000, 2000)
         Public Function AddCommand(ByVal Command As String) As clsCommand
-            Dim si As clsCommand = Nothing
+            Dim cmd As clsCommand = Nothing
             SyncLock Me
                 Try
-                    si = New clsCommand(Command)
-                    Me.Add(si)
+                    cmd = New clsCommand(Command)
+                    Me.Add(cmd)
                 Catch ex As Exception
 
                 End Try
             End SyncLock
-            Return si
+            Return cmd
         End Function
         Public Function CheckCommand(ByVal sCommand As String) As Boolean
             SyncLock Me

@@ -37,12 +37,12 @@ Public Class clsRecordsServerClient
                     If m_dstarttime = DateTime.MinValue Then
                         Return "00:00:00"
                     Else
-                        Dim tts = Now - m_dstarttime
-                        If tts.Days > 0 Then
+                        Dim ts = Now - m_dstarttime
+                        If ts.Days > 0 Then
                             ' For example, 1 day 2 h 3 min 4 s gives "1day(s) and 02:03:04".
-                            Return tts.Days.ToString + "day(s) and " + tts.Hours.ToString("00") + ":" + tts.Minutes.ToString("00") + ":" + tts.Seconds.ToString("00")
+                            Return ts.Days.ToString + "day(s) and " + ts.Hours.ToString("00") + ":" + ts.Minutes.ToString("00") + ":" + ts.Seconds.ToString("00")
                         Else
-                            Return tts.Hours.ToString("00") + ":" + tts.Minutes.ToString("00") + ":" + tts.Seconds.ToString("00")
+                            Return ts.Hours.ToString("00") + ":" + ts.Minutes.ToString("00") + ":" + ts.Seconds.ToString("00")
                         End If
                     End If
                 Catch ex As Exception
@@ -1021,7 +1021,7 @@ TryAgain:
         Private Sub timer_TimeOut(ByVal state As Object)
             g_main.m_dbglg.Addlog("clsRecordsServerClient: timer_TimeOut")
 
-            Dim s As New TimeSpan
+            Dim ts As New TimeSpan
 
             If Me.Count > 0 Then
                 SyncLock Me
@@ -1030,8 +1030,8 @@ TryAgain:
 
 
                         For i = 0 To Me.Count - 1
-                            s = Now.Subtract(Item(i).SentTime)
-                            If s.TotalSeconds > 50 And Not Item(i).TimeOut Then
+                            ts = Now.Subtract(Item(i).SentTime)
+                            If ts.TotalSeconds > 50 And Not Item(i).TimeOut Then
 
                                 Item(i).TimeOut() = True
                                 Item(i).WaitHandle.Set()

@@ -398,7 +398,7 @@ Public Class clsRecordsServerClient
             If ss.Length > 5 Then
                 If ss(5).Length > 0 Then
                     ss(3) = ss(3).Replace("***", "")
-                    Dim i = New clsSearchInfo(ss(5), ss(0), ss(1), Me.Server(True))
+                    si = New clsSearchInfo(ss(5), ss(0), ss(1), Me.Server(True))
                     ' DecodeMsg passes the returned object to OnlinePhoneBook.
                     ' The clock is set only when ss(3) contains "FSK" and ss(2) contains "Cid".
                     ' Both checks are case-sensitive.
@@ -416,7 +416,7 @@ Public Class clsRecordsServerClient
                         End If
 
                     End If
-                    Return i
+                    Return si
                 End If
             End If
         End If

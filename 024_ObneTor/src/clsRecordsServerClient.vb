@@ -495,7 +495,6 @@ Public Class clsRecordsServerClient
         m_sMsg = m_sMsg + sM
         Dim nde As Integer = -1
         Dim s As String = ""
-        nde = -1
         ' The buffer is split on every ".", and only the pieces before the last "." are handled.
         ' The last piece is either empty or an unfinished message that is still arriving, so it
         ' stays in m_sMsg for the next chunk. For example, "**a|b.*WellCome.par" handles "**a|b"

@@ -493,7 +493,7 @@ Public Class clsRecordsServerClient
     End Function
     Private Sub DecodeMsg(ByVal sM As String)
         m_sMsg = m_sMsg + sM
-        Dim nde As Integer = -1
+        Dim nLastSep As Integer = -1
         Dim s As String = ""
         ' The buffer is split on every ".", and only the pieces before the last "." are handled.
         ' The last piece is either empty or an unfinished message that is still arriving, so it
@@ -555,13 +555,13 @@ Public Class clsRecordsServerClient
             ' This keeps only the text after the last "." (the unfinished message) and then drops
             ' everything up to the last "!". A change to either cut changes what carries over into
             ' the next call.
-            nde = m_sMsg.LastIndexOf(".")
-            If nde >= 0 Then
-                m_sMsg = m_sMsg.Remove(0, nde + 1)
+            nLastSep = m_sMsg.LastIndexOf(".")
+            If nLastSep >= 0 Then
+                m_sMsg = m_sMsg.Remove(0, nLastSep + 1)
             End If
-            nde = m_sMsg.LastIndexOf("!")
-            If nde >= 0 Then
-                m_sMsg = m_sMsg.Remove(0, nde + 1)
+            nLastSep = m_sMsg.LastIndexOf("!")
+            If nLastSep >= 0 Then
+                m_sMsg = m_sMsg.Remove(0, nLastSep + 1)
             End If
 
         Catch ex As Exception

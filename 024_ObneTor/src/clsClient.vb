@@ -167,19 +167,19 @@ Public Class clsClient
             dr = Nothing
             dr = sqlcnd.ExecuteReader(CommandBehavior.CloseConnection)
 
-            Dim ch As String = ""
-            Dim c As String = ""
-            Dim sm As String = ""
-            Dim sv As String = ""
+            Dim sChannelNum As String = ""
+            Dim sCardNum As String = ""
+            Dim sSaveMode As String = ""
+            Dim sServerName As String = ""
             If dr.HasRows = True Then
                 While dr.Read()
-                    sv = dr("ServerName")
-                    ch = dr("ChannelNum").ToString()
-                    c = dr("cardNum").ToString()
-                    sm = dr("SaveMode").ToString()
+                    sServerName = dr("ServerName")
+                    sChannelNum = dr("ChannelNum").ToString()
+                    sCardNum = dr("cardNum").ToString()
+                    sSaveMode = dr("SaveMode").ToString()
                     Try
-                        sv = UCase(sv.Replace(" ", ""))
-                        RecordServer(sv, "SETSAVEMODE(" & c & "," & ch & "," & sm & ")")
+                        sServerName = UCase(sServerName.Replace(" ", ""))
+                        RecordServer(sServerName, "SETSAVEMODE(" & sCardNum & "," & sChannelNum & "," & sSaveMode & ")")
                     Catch ex As Exception
                         GiveMsg("CHANGESTATE:" & ex.Message.Replace(".", " ") & "." & vbLf & vbCr)
 

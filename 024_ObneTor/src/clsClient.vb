@@ -164,7 +164,6 @@ Public Class clsClient
             cn = sqlCon.ConnectToDB(cn, "NorvivexCo")
             sqlcnd = New SqlClient.SqlCommand("SELECT rs.ServerName as ServerName, c.CardNum as CardNum, ch.ChannelNum as ChannelNum, ch.SaveMode as SaveMode  FROM OfflineChannel ch INNER JOIN  OfflineCard c ON ch.CardID = c.CardID INNER JOIN  OfflineRecordServers rs ON rs.ServerID = ch.RecordServerID  WHERE(Not (ch.SaveMode Is NULL)) ", cn)
 
-            dr = Nothing
             dr = sqlcnd.ExecuteReader(CommandBehavior.CloseConnection)
 
             Dim sChannelNum As String = ""

@@ -591,7 +591,7 @@ Public Class clsClient
         End Try
     End Function
     Private Sub tr_ProccessCommand()
-        Dim sMsg As String = ""
+        Dim sReceive As String = ""
         g_main.m_dbglg.Addlog("tr_ProccessCommand")
         Do While m_state <> enmClientstate.DisConnect And m_state <> enmClientstate.Rejected And m_state <> enmClientstate.Unknown
             g_main.m_dbglg.Addlog("tr_ProccessCommand:in")
@@ -612,10 +612,10 @@ Public Class clsClient
                 If m_state = enmClientstate.DisConnect Then
                     Exit Sub
                 End If
-                sMsg = m_qCommands.Dequeue()
+                sReceive = m_qCommands.Dequeue()
 
-                If sMsg.Contains(vbCr) Then
-                    m_sCommand = m_sCommand & sMsg.Substring(0, sMsg.IndexOf(vbCr))
+                If sReceive.Contains(vbCr) Then
+                    m_sCommand = m_sCommand & sReceive.Substring(0, sReceive.IndexOf(vbCr))
 
                     If CheckInputes(m_sCommand) = False Then
                         m_state = enmClientstate.Unknown
@@ -624,7 +624,7 @@ Public Class clsClient
                     m_sCommand = ""
                 Else
 
-                    m_sCommand = m_sCommand & sMsg
+                    m_sCommand = m_sCommand & sReceive
                 End If
             Catch ex As Exception
                 g_main.m_l.Addlog(ex.Message + " in proccess commands")
@@ -638,7 +638,7 @@ Public Class clsClient
         Return m_state = enmClientstate.Autenticated Or m_state = enmClientstate.inGetPassowrd Or m_state = enmClientstate.inGetUserName
     End Function
     Private Sub tr_Client()
-        Dim sCommand As String = ""
+        Dim sMsg As String = ""
         g_main.m_dbglg.Addlog("tr_Client:Main")
         Try
             stream = m_Client.GetStream
@@ -664,8 +664,8 @@ Public Class clsClient
                 If m_state = enmClientstate.DisConnect Then
                     Exit Do
                 End If
-                sCommand = m_qMsgs.Dequeue()
-                If Not SendToClient(sCommand) Or Not Me.CheckState() Then
+                sMsg = m_qMsgs.Dequeue()
+                If Not SendToClient(sMsg) Or Not Me.CheckState() Then
                     If Not Me.CheckState() OrElse (Not m_Client Is Nothing AndAlso m_Client.Connected = False) Then
 
                         Exit Do

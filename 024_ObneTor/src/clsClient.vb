@@ -487,26 +487,26 @@ Public Class clsClient
             mdlmain.g_main.RecordsServersMGR(SServer).SendCommand(m_iId.ToString & mdlmain.g_main.RecordsServersMGR(SServer).sAnsDel & sS)
 
             If sS.Contains("ONLINEPLAY(") Then
-                Dim capid As String = ""
-                Dim channel As String = ""
+                Dim sCardNum As String = ""
+                Dim sChannelNum As String = ""
 
                 sS = sS.Replace("ONLINEPLAY", "").Replace("?", "").Replace("(", "").Replace(")", "")
                 If Not sS.Contains("STOP") Then
 
                     Dim s(1) As String
                     s = sS.Split(",")
-                    capid = s(0)
-                    channel = s(1)
-                    m_sLogs &= capid & "|" & channel & "|" & Now.Year.ToString & Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & Now.Second.ToString("00") & ":" & SServer & "=>" & sS & vbLf & vbCr
-                    mdlmain.g_main.m_Server.SendMsgToClients("", "Archive Server=>**" & capid & "|" & channel & "|WantStartOnlinePlay|" & m_myip.ToString.Replace(".", "-") & "|" & SServer & "|" & sS & "|" & Now.Year.ToString & Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & Now.Second.ToString("00") & "." & vbLf & vbCr)
+                    sCardNum = s(0)
+                    sChannelNum = s(1)
+                    m_sLogs &= sCardNum & "|" & sChannelNum & "|" & Now.Year.ToString & Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & Now.Second.ToString("00") & ":" & SServer & "=>" & sS & vbLf & vbCr
+                    mdlmain.g_main.m_Server.SendMsgToClients("", "Archive Server=>**" & sCardNum & "|" & sChannelNum & "|WantStartOnlinePlay|" & m_myip.ToString.Replace(".", "-") & "|" & SServer & "|" & sS & "|" & Now.Year.ToString & Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & Now.Second.ToString("00") & "." & vbLf & vbCr)
                 Else
                     sS = sS.Replace("STOP", "")
                     Dim s(1) As String
                     s = sS.Split(",")
-                    capid = s(0)
-                    channel = s(1)
-                    m_sLogs &= capid & "|" & channel & "|" & Now.Year.ToString & Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & Now.Second.ToString("00") & ":" & SServer & "=>" & sS & vbLf & vbCr
-                    mdlmain.g_main.m_Server.SendMsgToClients("", "Archive Server=>**" & capid & "|" & channel & "|WantStopOnlinePlay|" & m_myip.ToString.Replace(".", "-") & "|" & SServer & "|" & sS & "|" & Now.Year.ToString & Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & Now.Second.ToString("00") & "." & vbLf & vbCr)
+                    sCardNum = s(0)
+                    sChannelNum = s(1)
+                    m_sLogs &= sCardNum & "|" & sChannelNum & "|" & Now.Year.ToString & Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & Now.Second.ToString("00") & ":" & SServer & "=>" & sS & vbLf & vbCr
+                    mdlmain.g_main.m_Server.SendMsgToClients("", "Archive Server=>**" & sCardNum & "|" & sChannelNum & "|WantStopOnlinePlay|" & m_myip.ToString.Replace(".", "-") & "|" & SServer & "|" & sS & "|" & Now.Year.ToString & Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & Now.Second.ToString("00") & "." & vbLf & vbCr)
                 End If
             End If
             Return True

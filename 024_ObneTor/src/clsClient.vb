@@ -493,16 +493,14 @@ Public Class clsClient
                 sS = sS.Replace("ONLINEPLAY", "").Replace("?", "").Replace("(", "").Replace(")", "")
                 If Not sS.Contains("STOP") Then
 
-                    Dim s(1) As String
-                    s = sS.Split(",")
+                    Dim s() As String = sS.Split(",")
                     sCardNum = s(0)
                     sChannelNum = s(1)
                     m_sLogs &= sCardNum & "|" & sChannelNum & "|" & Now.Year.ToString & Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & Now.Second.ToString("00") & ":" & SServer & "=>" & sS & vbLf & vbCr
                     mdlmain.g_main.m_Server.SendMsgToClients("", "Archive Server=>**" & sCardNum & "|" & sChannelNum & "|WantStartOnlinePlay|" & m_myip.ToString.Replace(".", "-") & "|" & SServer & "|" & sS & "|" & Now.Year.ToString & Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & Now.Second.ToString("00") & "." & vbLf & vbCr)
                 Else
                     sS = sS.Replace("STOP", "")
-                    Dim s(1) As String
-                    s = sS.Split(",")
+                    Dim s() As String = sS.Split(",")
                     sCardNum = s(0)
                     sChannelNum = s(1)
                     m_sLogs &= sCardNum & "|" & sChannelNum & "|" & Now.Year.ToString & Now.Month.ToString("00") & Now.Day.ToString("00") & Now.Hour.ToString("00") & Now.Minute.ToString("00") & Now.Second.ToString("00") & ":" & SServer & "=>" & sS & vbLf & vbCr

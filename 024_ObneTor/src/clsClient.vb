@@ -365,7 +365,7 @@ Public Class clsClient
 
         Dim sKey As String = sS
         Dim i As Integer
-        Dim cmds() As String
+        Dim sErrorList() As String
         Dim res As String
         Select Case sKey
             Case "?"
@@ -416,12 +416,12 @@ Public Class clsClient
                 If m_sErrors = "" Then
                     GiveMsg("ERRORS : No Error." & vbLf & vbCr)
                 Else
-                    cmds = m_sErrors.Split("|")
+                    sErrorList = m_sErrors.Split("|")
                     i = 0
-                    For i = LBound(cmds) To UBound(cmds) - 1
-                        GiveMsg(((i + 1).ToString) & ":" & cmds(i) & vbLf & vbCr)
+                    For i = LBound(sErrorList) To UBound(sErrorList) - 1
+                        GiveMsg(((i + 1).ToString) & ":" & sErrorList(i) & vbLf & vbCr)
                     Next
-                    GiveMsg("ERRORs : " & vbLf & vbCr & cmds(i) & "." & vbLf & vbCr)
+                    GiveMsg("ERRORs : " & vbLf & vbCr & sErrorList(i) & "." & vbLf & vbCr)
                 End If
                 Return True
 

@@ -417,7 +417,6 @@ Public Class clsClient
                     GiveMsg("ERRORS : No Error." & vbLf & vbCr)
                 Else
                     sErrorList = m_sErrors.Split("|")
-                    i = 0
                     For i = LBound(sErrorList) To UBound(sErrorList) - 1
                         GiveMsg(((i + 1).ToString) & ":" & sErrorList(i) & vbLf & vbCr)
                     Next

@@ -461,7 +461,6 @@ Public Class clsClient
                     GiveMsg("Syncronize All of Connected Record Server To : " & sS + vbLf & vbCr + "." & vbLf & vbCr)
                     Return True
                 ElseIf sS.Contains("SYNCALL") And Not sS.Contains(")") Then
-                    res = ""
                     Dim sTimeParts(4) As String
                     sTimeParts(0) = Now.Month.ToString("00")
                     sTimeParts(1) = Now.Day.ToString("00")

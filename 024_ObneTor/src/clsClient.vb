@@ -366,7 +366,7 @@ Public Class clsClient
         Dim sKey As String = sS
         Dim i As Integer
         Dim sErrorList() As String
-        Dim res As String
+        Dim sSyncTime As String
         Select Case sKey
             Case "?"
                 IntroduceCommands()
@@ -468,9 +468,9 @@ Public Class clsClient
                     sTimeParts(3) = Now.Minute.ToString("00")
                     sTimeParts(4) = Now.Second.ToString("00")
 
-                    res = String.Concat(sTimeParts)
-                    mdlmain.g_main.RecordsServersMGR.SyncAll(res)
-                    GiveMsg("Syncronize All of Connected Record Server To : " & res + vbLf & vbCr + "." & vbLf & vbCr)
+                    sSyncTime = String.Concat(sTimeParts)
+                    mdlmain.g_main.RecordsServersMGR.SyncAll(sSyncTime)
+                    GiveMsg("Syncronize All of Connected Record Server To : " & sSyncTime + vbLf & vbCr + "." & vbLf & vbCr)
                     Return True
                 End If
 

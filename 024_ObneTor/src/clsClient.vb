@@ -363,11 +363,10 @@ Public Class clsClient
 
     Private Function ArchiveServer(ByRef sS As String, ByRef msg As String)
 
-        Dim sKey As String = sS
         Dim i As Integer
         Dim sErrorList() As String
         Dim sSyncTime As String
-        Select Case sKey
+        Select Case sS
             Case "?"
                 IntroduceCommands()
                 Return True

@@ -456,10 +456,10 @@ end1:
 
 
     Public Function EncodeMsg(ByVal bConnect As Boolean, ByVal sServer As String) As String
-        Dim scom, sdate, scon, sserv, sstatus As String
-        scom = FormatMsg("0", 4) + "|"
-        sdate = FormatMsg("0", 3) + "|"
-        scon = FormatMsg("ConnectionChanged", 17) + "|"
+        Dim sChannel, sCards, sPrefix, sserv, sstatus As String
+        sChannel = FormatMsg("0", 4) + "|"
+        sCards = FormatMsg("0", 3) + "|"
+        sPrefix = FormatMsg("ConnectionChanged", 17) + "|"
         sserv = sServer
 
 
@@ -471,9 +471,9 @@ end1:
             sstatus = "DisConnected"
         End If
         sstatus = sstatus + "|"
-        ' The layout is "**", date field, command field, name, server (18 characters), status,
+        ' The layout is "**", card field, channel field, name, server (18 characters), status,
         ' then ".", LF and CR. Each field except the leading "**" ends with "|".
-        Return "**" + sdate + scom + scon + sserv + sstatus + "." + vbLf + vbCr
+        Return "**" + sCards + sChannel + sPrefix + sserv + sstatus + "." + vbLf + vbCr
     End Function
     Private Sub DecodeMsg(ByVal sM As String)
 

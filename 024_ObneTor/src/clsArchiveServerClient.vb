@@ -481,7 +481,7 @@ end1:
 
 
         Dim ii As Int32 = 0
-        Dim spack, dd As String
+        Dim spack As String
         spack = ""
         ii = -1
         ' The piece after the last "$" has no terminator yet, so the loop stops one short of it.
@@ -490,7 +490,6 @@ end1:
         For iii As Int32 = LBound(sall) To UBound(sall) - 1
             Try
                 spack = sall(iii)
-                dd = spack + "."
                 spack = spack.Normalize
                 MyNormalize(spack)
                 If spack Is Nothing Then Continue For

@@ -482,8 +482,6 @@ end1:
 
         Dim ii As Int32 = 0
         Dim spack As String
-        spack = ""
-        ii = -1
         ' The piece after the last "$" has no terminator yet, so the loop stops one short of it.
         ' For example, "A$B$C" processes "A" and "B" and keeps "C".
         Dim sall() As String = m_sMsg.Split(New Char() {"$"})

@@ -480,7 +480,7 @@ end1:
         m_sMsg = m_sMsg + sM
 
 
-        Dim ii As Int32 = 0
+        Dim nLastSep As Int32 = 0
         Dim spack As String
         ' The piece after the last "$" has no terminator yet, so the loop stops one short of it.
         ' For example, "A$B$C" processes "A" and "B" and keeps "C".
@@ -530,9 +530,9 @@ end1:
         Try
             ' Keep only the unterminated tail for the next call; if no "$" arrived, the whole
             ' buffer is kept.
-            ii = m_sMsg.LastIndexOf("$")
-            If ii >= 0 Then
-                m_sMsg = m_sMsg.Remove(0, ii + 1)
+            nLastSep = m_sMsg.LastIndexOf("$")
+            If nLastSep >= 0 Then
+                m_sMsg = m_sMsg.Remove(0, nLastSep + 1)
             End If
         Catch ex As Exception
 

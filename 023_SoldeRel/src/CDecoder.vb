@@ -725,13 +725,12 @@ Public Class CDecoder
         Return strCallerID
     End Function
     Private Function DecodeRing(ByVal strRing As String) As Integer
-        Dim decodedRing, sec As Integer
+        Dim sec As Integer
         Dim arStr As String()
         arStr = strRing.Split(":"c)
         ' Ring is minutes and seconds before and after ":". For example "1:05" gives 65 seconds.
         sec = Integer.Parse(arStr(0)) * 60 + Integer.Parse(arStr(1))
-        decodedRing = sec
-        Return decodedRing
+        Return sec
     End Function
     Private Function DecodeDuration(ByVal strDuration As String) As Integer
         GVar.g_LogManager.AddReportLog("start duration process on --> " + strDuration, 1)

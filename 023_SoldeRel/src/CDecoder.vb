@@ -274,7 +274,6 @@ Public Class CDecoder
 
             Else
                 arStr = str.Split(" "c)
-                Dim iX As Integer = 0
                 If arStr.Length < nLen Then
                     Exit Sub
                 End If

@@ -278,7 +278,7 @@ Public Class CDecoder
                     Exit Sub
                 End If
                 m_DecodedMsg.nStartus = TStatusMessage.Decoded
-                Dim j As Object = 0
+                Dim nPlainToken As Integer = 0
                 For Each strX As String In arStr
                     If strX.Length = 0 Then
                         Continue For
@@ -322,20 +322,20 @@ Public Class CDecoder
                         m_DecodedMsg.strCallerID = DecodeCallerID(strX)
                         Continue For
                     End If
-                    If j = 0 Then
+                    If nPlainToken = 0 Then
                         m_DecodedMsg.strExt = strX
-                        j += 1
+                        nPlainToken += 1
                         Continue For
                     End If
-                    If j = 1 Then
+                    If nPlainToken = 1 Then
                         m_DecodedMsg.strCo = strX
-                        j += 1
+                        nPlainToken += 1
                         Continue For
                     End If
-                    If j = 2 Then
+                    If nPlainToken = 2 Then
                         m_DecodedMsg.nDirection = TDirection.Outgoing
                         m_DecodedMsg.strCallNumber = strX
-                        j += 1
+                        nPlainToken += 1
                         Continue For
                     End If
 

@@ -25,10 +25,9 @@ Public Class CDecoder
 
         Try
             Dim dt As Date
-            Dim sR As String = ""
             ' Time is stored as hhmmss. For example 143000 formats as "14:30:00" and parses, while
             ' an unset time of 0 gives "00:00:00", which also parses.
-            sR = m_DecodedMsg.nStartTime.ToString("00:00:00")
+            Dim sR As String = m_DecodedMsg.nStartTime.ToString("00:00:00")
             dt = CType(sR, Date)
         Catch ex2 As Exception
             Return False
@@ -37,11 +36,10 @@ Public Class CDecoder
 
         Try
             Dim dt2 As Date
-            Dim sR As String = ""
             ' Date is stored as yyyymmdd. For example 20240315 formats as "2024/03/15", while an
             ' unset date of 0 gives "00/00/00", which does not parse, so a row without a date
             ' counts as failed.
-            sR = m_DecodedMsg.nStartDate.ToString("00/00/00")
+            Dim sR As String = m_DecodedMsg.nStartDate.ToString("00/00/00")
             dt2 = CType(sR, DateTime)
         Catch ex As Exception
             Return False

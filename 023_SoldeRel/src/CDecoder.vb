@@ -27,8 +27,8 @@ Public Class CDecoder
             Dim dt As Date
             ' Time is stored as hhmmss. For example 143000 formats as "14:30:00" and parses, while
             ' an unset time of 0 gives "00:00:00", which also parses.
-            Dim sR As String = m_DecodedMsg.nStartTime.ToString("00:00:00")
-            dt = CType(sR, Date)
+            Dim sTime As String = m_DecodedMsg.nStartTime.ToString("00:00:00")
+            dt = CType(sTime, Date)
         Catch ex2 As Exception
             Return False
         End Try
@@ -39,8 +39,8 @@ Public Class CDecoder
             ' Date is stored as yyyymmdd. For example 20240315 formats as "2024/03/15", while an
             ' unset date of 0 gives "00/00/00", which does not parse, so a row without a date
             ' counts as failed.
-            Dim sR As String = m_DecodedMsg.nStartDate.ToString("00/00/00")
-            dt2 = CType(sR, DateTime)
+            Dim sDate As String = m_DecodedMsg.nStartDate.ToString("00/00/00")
+            dt2 = CType(sDate, DateTime)
         Catch ex As Exception
             Return False
         End Try

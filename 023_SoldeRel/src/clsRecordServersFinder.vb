@@ -115,9 +115,8 @@ Public Class clsRecordServersFinder
         n = g_PhysicalLayerList.Count
         g_mutexPhysicalLayerList.ReleaseMutex()
         For nD = 0 To n - 1
-            Dim PL As New TPhysicalLayer
             g_mutexPhysicalLayerList.WaitOne()
-            PL = CType(g_PhysicalLayerList.Item(nD), TPhysicalLayer)
+            Dim PL As TPhysicalLayer = CType(g_PhysicalLayerList.Item(nD), TPhysicalLayer)
             g_mutexPhysicalLayerList.ReleaseMutex()
             If String.Compare(PL.Info.strTcpServerName, strRecordServerName) = 0 Then
                 Return True

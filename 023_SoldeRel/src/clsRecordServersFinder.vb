@@ -108,7 +108,7 @@ Public Class clsRecordServersFinder
         m_trFinder.Priority = Threading.ThreadPriority.Lowest
         m_trFinder.Start()
     End Sub
-    Private Function CheckPhysicalLayer(ByVal strRecordServerName As String) As Boolean
+    Private Function CheckPhysicalLayer(ByVal strPhysicalLayer As String) As Boolean
         Dim n As Integer
 
         g_mutexPhysicalLayerList.WaitOne()
@@ -118,16 +118,16 @@ Public Class clsRecordServersFinder
             g_mutexPhysicalLayerList.WaitOne()
             Dim PL As TPhysicalLayer = CType(g_PhysicalLayerList.Item(nD), TPhysicalLayer)
             g_mutexPhysicalLayerList.ReleaseMutex()
-            If String.Compare(PL.Info.strTcpServerName, strRecordServerName) = 0 Then
+            If String.Compare(PL.Info.strTcpServerName, strPhysicalLayer) = 0 Then
                 Return True
             End If
         Next
-        If Me.m_DBMng.CheckGeneralSettingTable(strRecordServerName) Then
+        If Me.m_DBMng.CheckGeneralSettingTable(strPhysicalLayer) Then
             Return True
         Else
             Dim PL As New TPhysicalLayer
             PL.Info = New CDatabaseManager.CGeneralSettingTable.CValue
-            PL.Info.strTcpServerName = strRecordServerName
+            PL.Info.strTcpServerName = strPhysicalLayer
             PL.Info.nIsActive = TIsActive.Active
             PL.Info.nPalseRate = 20
 

@@ -77,7 +77,6 @@ Public Class clsRecordServersFinder
 
                     recv = m_udpFinder.Receive(remoteIPEndPoint)
 
-                    SC_strMsg = ""
                     SC_strMsg = System.Text.Encoding.GetEncoding(1256).GetString(recv)
                     If SC_strMsg.Contains(":") Then
                         If SC_strMsg.Contains("PhysicalLayer") Then

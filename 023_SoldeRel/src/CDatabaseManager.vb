@@ -961,52 +961,52 @@ nAnotherWay:
 
     End Function
 
-    Public Function UpdateDecodedMessageTable(ByVal v1 As CDatabaseManager.CMessageTable.CValue) As Boolean
+    Public Function UpdateDecodedMessageTable(ByVal v As CDatabaseManager.CMessageTable.CValue) As Boolean
         Try
             TestConnection()
 
             Dim command As New SqlCommand
             ' Start times with fewer than three digits are rejected and nothing is written. For
             ' example, 59 is refused and 100 is accepted.
-            If (v1.nStartTime.ToString.Length < 3) Then
+            If (v.nStartTime.ToString.Length < 3) Then
                 Return False
             End If
-            Dim str As String = "UPDATE CallCenterMessage SET StartDate=" & v1.nStartDate & ", StartTime" & "=" & v1.nStartTime & ", " & "Ext" & "=@Ext, " & "Co" & "=@Co, " & "Direction=" & v1.nDirection & ", "
-            command.Parameters.AddWithValue("@Ext", If(v1.strExt, ""))
+            Dim str As String = "UPDATE CallCenterMessage SET StartDate=" & v.nStartDate & ", StartTime" & "=" & v.nStartTime & ", " & "Ext" & "=@Ext, " & "Co" & "=@Co, " & "Direction=" & v.nDirection & ", "
+            command.Parameters.AddWithValue("@Ext", If(v.strExt, ""))
             ' IIf evaluates both of its arguments, so strCo must not be Nothing. A null Co ends in
             ' the Catch and returns False. A Co longer than 10 characters cannot fit the
             ' nvarchar(10) column and is stored as "".
-            command.Parameters.AddWithValue("@Co", IIf(v1.strCo.Length < 11, v1.strCo, ""))
+            command.Parameters.AddWithValue("@Co", IIf(v.strCo.Length < 11, v.strCo, ""))
 
             ' Comparing a String with Nothing treats Nothing as "". So a null or empty number
             ' leaves the stored CallNumber unchanged instead of clearing it, and the same holds
             ' for CallerID.
-            If v1.strCallNumber <> Nothing Then
-                If (v1.strCallNumber.Length <> 0) Then
+            If v.strCallNumber <> Nothing Then
+                If (v.strCallNumber.Length <> 0) Then
                     str = str & "CallNumber=@CallNumber, "
-                    command.Parameters.AddWithValue("@CallNumber", v1.strCallNumber)
+                    command.Parameters.AddWithValue("@CallNumber", v.strCallNumber)
                 End If
             End If
-            If v1.strCallerID <> Nothing Then
-                If (v1.strCallerID.Length <> 0) Then
+            If v.strCallerID <> Nothing Then
+                If (v.strCallerID.Length <> 0) Then
                     str = str & "CallerID=@CallerID, "
-                    command.Parameters.AddWithValue("@CallerID", v1.strCallerID)
+                    command.Parameters.AddWithValue("@CallerID", v.strCallerID)
                 End If
             End If
-            str = str & "Ring=" & v1.nRing & ", "
-            str = str & "Duration=" & v1.nDuration & ", "
-            If v1.bIsInternal Then
+            str = str & "Ring=" & v.nRing & ", "
+            str = str & "Duration=" & v.nDuration & ", "
+            If v.bIsInternal Then
                 str = str & "IsInternal=1, "
             Else
                 str = str & "IsInternal=0, "
             End If
 
-            If v1.bIsTransfer Then
+            If v.bIsTransfer Then
                 str = str & "IsTransfer=1, "
             Else
                 str = str & "IsTransfer=0, "
             End If
-            If v1.bIsNotAnswer Then
+            If v.bIsNotAnswer Then
                 str = str & "IsNotAnswer=1, "
             Else
                 str = str & "IsNotAnswer=0, "
@@ -1015,13 +1015,13 @@ nAnotherWay:
             ' IsDeleted is reset to 0 on every decode.
             str = str & "IsDeleted=" & 0 & ", "
             ' This uses the same boundary as the Co check: an oversized Co forces Status 10 and
-            ' overrides v1.nStartus.
-            If v1.strCo.Length > 10 Then
+            ' overrides v.nStartus.
+            If v.strCo.Length > 10 Then
                 str = str & "Status=" & TStatusMessage.[Error]
             Else
-                str = str & "Status=" & v1.nStartus
+                str = str & "Status=" & v.nStartus
             End If
-            str = str & "    WHERE MessageID=" & v1.nMessageID
+            str = str & "    WHERE MessageID=" & v.nMessageID
             ' The full statement is logged before it runs. The log shows the parameter names, not
             ' the Ext, Co, number or caller values.
             GVar.g_LogManager.AddReportLog(str, 1)

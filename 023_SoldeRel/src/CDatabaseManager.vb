@@ -933,15 +933,13 @@ nAnotherWay:
     End Function
 
     Public Function UpdateStatusOfMessageTable(ByVal iID As Int32, ByVal iStatus As TStatusMessage)
-        Dim str As String
         Dim command As New SqlCommand
         Try
             TestConnection()
 
             ' Both values are concatenated as numbers. For example, status 2 and ID 15 give
             ' "UPDATE CallCenterMessage SET Status=2 WHERE MessageID=15".
-            str = "UPDATE CallCenterMessage SET Status=" & iStatus & " WHERE MessageID=" & iID
-            command.CommandText = str
+            command.CommandText = "UPDATE CallCenterMessage SET Status=" & iStatus & " WHERE MessageID=" & iID
 
             command.Connection = New SqlConnection(m_ConnectionString)
 

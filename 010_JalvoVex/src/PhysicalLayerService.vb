@@ -151,12 +151,10 @@ Public Class PhysicalLayerService
         Do While m_bContinue = True
             Dim bIsAllPropertyAreEqual As Boolean
             Try
-                Dim setting As New TComSettingItems
-
                 ' This is reset on each pass, so only differences found in this pass cause a
                 ' reopen.
                 bIsAllPropertyAreEqual = True
-                setting = g_DBMng.GetSetting()
+                Dim setting As TComSettingItems = g_DBMng.GetSetting()
 
                 ' Nothing leaves the port as it is, and the read is tried again on the next pass.
                 If Not (setting Is Nothing) Then

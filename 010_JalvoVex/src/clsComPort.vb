@@ -194,16 +194,16 @@ Public Class clsComPort
     ''' </summary>
     Private Function SetPortCommand(ByVal sS As String) As String
         Try
-            Dim a As Integer = sS.IndexOf("(")
-            Dim b As Integer = sS.LastIndexOf(")")
-            Dim p() As String = sS.Substring(a + 1, b - a - 1).Split(","c)
+            Dim iOpen As Integer = sS.IndexOf("(")
+            Dim iClose As Integer = sS.LastIndexOf(")")
+            Dim sValues() As String = sS.Substring(iOpen + 1, iClose - iOpen - 1).Split(","c)
             Dim v As New TComSettingItems
-            v.strPortName = p(0).Trim()
-            v.nHandShake = ToValue(GetType(Handshake), p(1))
-            v.nBaudRate = CInt(p(2).Trim())
-            v.nParity = ToValue(GetType(Parity), p(3))
-            v.nStopBit = ToValue(GetType(StopBits), p(4))
-            v.nDataBit = CInt(p(5).Trim())
+            v.strPortName = sValues(0).Trim()
+            v.nHandShake = ToValue(GetType(Handshake), sValues(1))
+            v.nBaudRate = CInt(sValues(2).Trim())
+            v.nParity = ToValue(GetType(Parity), sValues(3))
+            v.nStopBit = ToValue(GetType(StopBits), sValues(4))
+            v.nDataBit = CInt(sValues(5).Trim())
             If g_DBMng.SetSetting(v) Then Return "OK"
             Return "Not saved"
         Catch ex As Exception

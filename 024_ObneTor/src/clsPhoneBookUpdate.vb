@@ -376,9 +376,7 @@ Public Class clsPhoneBookUpdate
     End Function
     Private Sub tr_Main()
         g_main.m_dbglg.addlog("clsPhoneBookUpdate: tr_Main")
-        ' This local command hides the class field m_cm inside tr_Main. updateRow still uses the
-        ' field.
-        Dim m_cm As SqlCommand
+        Dim cm As SqlCommand
         'Creating an instance of phone book
         Dim g_phoneBook As New clsPhoneBook()
 
@@ -390,7 +388,7 @@ Public Class clsPhoneBookUpdate
         cT.AlterTableIndex()
         cT.Createtables(False)
         If Not g_Setting.m_bOfflinePhoneBookUpdater Then Exit Sub
-        m_cm = New SqlCommand("Select Count(*) as m from tblIMS_CompanyPerson  WHERE bDelete <> 1 ")
+        cm = New SqlCommand("Select Count(*) as m from tblIMS_CompanyPerson  WHERE bDelete <> 1 ")
         Do While m_bActive
             Try
                 ' The setting is read again on every pass, so turning it off ends the thread.
@@ -399,17 +397,17 @@ Public Class clsPhoneBookUpdate
                 'Checking if any update is needed for offline cid
                 If IsPhoneBookEmpty() Then
                     m_con = m_cnDB.ConnectToDB(m_con, "NorvivexCo")
-                    m_cm.CommandText = "Update OfflineCallInfo Set phoneBookId = 0 "
-                    m_cm.Connection = m_con
-                    m_cm.ExecuteNonQuery()
+                    cm.CommandText = "Update OfflineCallInfo Set phoneBookId = 0 "
+                    cm.Connection = m_con
+                    cm.ExecuteNonQuery()
                 Else
 
-                    m_cm.CommandText = "Select Count(*) as m from OfflineCallInfo where phoneBookId is NULL or phoneBookId = -2 "
+                    cm.CommandText = "Select Count(*) as m from OfflineCallInfo where phoneBookId is NULL or phoneBookId = -2 "
                     m_con = m_cnDB.ConnectToDB(m_con, "NorvivexCo")
                     If Not dr Is Nothing AndAlso Not dr.IsClosed Then dr.Close()
-                    UpdateCallInfo(m_cm, dr)
+                    UpdateCallInfo(cm, dr)
                     If Not dr Is Nothing AndAlso Not dr.IsClosed Then dr.Close()
-                    tr_UpdateCallcenterMessage(m_cm, dr)
+                    tr_UpdateCallcenterMessage(cm, dr)
                     If Not dr Is Nothing AndAlso Not dr.IsClosed Then dr.Close()
 
                 End If

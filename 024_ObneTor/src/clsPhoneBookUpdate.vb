@@ -89,7 +89,7 @@ Public Class clsPhoneBookUpdate
         ' "**" and ends with sMsgEnd.
         Return "**" & sTimeStamp & sId & sValue & sPercent & sFooter & sMsgEnd
     End Function
-    Public Sub UpdatePhoneBookFields(ByRef p As clsPhoneInfo, ByVal g As String, ByVal bReport As Boolean, Optional ByRef cn As SqlConnection = Nothing)
+    Public Sub UpdatePhoneBookFields(ByRef p As clsPhoneInfo, ByVal sCallId As String, ByVal bReport As Boolean, Optional ByRef cn As SqlConnection = Nothing)
         Try
 
             g_main.m_dbglg.addlog("clsPhoneBookUpdate: UpdatePhoneBookFields")
@@ -102,14 +102,14 @@ Public Class clsPhoneBookUpdate
                 ' CallId go as parameters. fPercent is written with "00", so 7 becomes 07.
                 m.CommandText = "Update OfflineCallInfo set PhoneBookId = " & p.iId.ToString & " , PhoneBookName = @PhoneBookName, PhoneBookPercent = " & p.fPercent.ToString("00") & " Where CallId = @CallId"
                 m.Parameters.AddWithValue("@PhoneBookName", If(p.sChName, ""))
-                sMsg = EncodeMsg(p.sChName & "{" & g & "} {" & p.iId.ToString & "}")
+                sMsg = EncodeMsg(p.sChName & "{" & sCallId & "} {" & p.iId.ToString & "}")
             Else
                 ' With no match the ids are set to 0 rather than left NULL, so the row no longer
                 ' matches the pending filter (NULL or -2) and is not fetched again.
                 m.CommandText = "Update OfflineCallInfo set PhoneBookId = 0 , PhoneBookName = '' ,PhoneBookPercent = 0  Where CallId = @CallId"
-                sMsg = EncodeMsg("{" & g & "} {0}")
+                sMsg = EncodeMsg("{" & sCallId & "} {0}")
             End If
-            m.Parameters.AddWithValue("@CallId", If(g, ""))
+            m.Parameters.AddWithValue("@CallId", If(sCallId, ""))
 
             ' Any exception here is swallowed before GivMsg, so a failed update sends no report
             ' and the record stays pending for a later pass.
@@ -119,7 +119,7 @@ Public Class clsPhoneBookUpdate
         Catch ex As Exception
         End Try
     End Sub
-    Public Sub UpdatePhoneBookFieldsCC(ByRef p As clsPhoneInfo, ByVal g As String, ByVal bReport As Boolean, Optional ByRef cn As SqlConnection = Nothing)
+    Public Sub UpdatePhoneBookFieldsCC(ByRef p As clsPhoneInfo, ByVal sMessageId As String, ByVal bReport As Boolean, Optional ByRef cn As SqlConnection = Nothing)
         Try
 
 
@@ -131,12 +131,12 @@ Public Class clsPhoneBookUpdate
                 ' CallCenterMessage has no PhoneBookPercent, so only the id and name are written.
                 m.CommandText = "Update CallCenterMessage set PhoneBookId = " & p.iId.ToString & " , PhoneBookName = @PhoneBookName  Where MessageId = @MessageId"
                 m.Parameters.AddWithValue("@PhoneBookName", If(p.sChName, ""))
-                sMsg = EncodeMsg(p.sChName & "{" & g & "} {" & p.iId.ToString & "}")
+                sMsg = EncodeMsg(p.sChName & "{" & sMessageId & "} {" & p.iId.ToString & "}")
             Else
                 m.CommandText = "Update CallCenterMessage set PhoneBookId = 0 , PhoneBookName = ''   Where MessageId = @MessageId"
-                sMsg = EncodeMsg("{" & g & "} {0}")
+                sMsg = EncodeMsg("{" & sMessageId & "} {0}")
             End If
-            m.Parameters.AddWithValue("@MessageId", If(g, ""))
+            m.Parameters.AddWithValue("@MessageId", If(sMessageId, ""))
 
 
             m.ExecuteNonQuery()
@@ -296,7 +296,7 @@ Public Class clsPhoneBookUpdate
             Loop
         End If
     End Sub
-    Private Sub updateRow(ByVal g As String)
+    Private Sub updateRow(ByVal sCallId As String)
         g_main.m_dbglg.addlog("clsPhoneBookUpdate: updateRow")
         Dim con As SqlConnection = m_cnDB.ConnectToDB(m_Upcon, "NorvivexCo")
         m_cm.Connection = con
@@ -307,7 +307,7 @@ Public Class clsPhoneBookUpdate
         ' m_cm is a class field reused on every call, so old parameters are cleared before @CallId
         ' is added again.
         m_cm.Parameters.Clear()
-        m_cm.Parameters.AddWithValue("@CallId", If(g, ""))
+        m_cm.Parameters.AddWithValue("@CallId", If(sCallId, ""))
         Try
             m_cm.ExecuteNonQuery()
         Catch ex As Exception

@@ -114,8 +114,8 @@ Public Class clsPhoneBookUpdate
             ' Any exception here is swallowed before GivMsg, so a failed update sends no report
             ' and the record stays pending for a later pass.
             m.ExecuteNonQuery()
-            Dim ts As New clsTCPServerMgr
-            ts.GivMsg("ArchiveServer=>", "", sMsg)
+            Dim srv As New clsTCPServerMgr
+            srv.GivMsg("ArchiveServer=>", "", sMsg)
         Catch ex As Exception
         End Try
     End Sub
@@ -140,8 +140,8 @@ Public Class clsPhoneBookUpdate
 
 
             m.ExecuteNonQuery()
-            Dim ts As New clsTCPServerMgr
-            ts.GivMsg("ArchiveServer=>", "", sMsg)
+            Dim srv As New clsTCPServerMgr
+            srv.GivMsg("ArchiveServer=>", "", sMsg)
         Catch ex As Exception
         End Try
     End Sub

@@ -94,26 +94,26 @@ Public Class clsPhoneBookUpdate
 
             g_main.m_dbglg.addlog("clsPhoneBookUpdate: UpdatePhoneBookFields")
             Dim con As SqlConnection = m_cnDB.ConnectToDB(cn, "NorvivexCo")
-            Dim m As New SqlCommand("", con)
+            Dim cmd As New SqlCommand("", con)
             Dim sMsg As String = ""
             If Not p Is Nothing Then
 
                 ' PhoneBookId and PhoneBookPercent are put into the SQL text, while the name and
                 ' CallId go as parameters. fPercent is written with "00", so 7 becomes 07.
-                m.CommandText = "Update OfflineCallInfo set PhoneBookId = " & p.iId.ToString & " , PhoneBookName = @PhoneBookName, PhoneBookPercent = " & p.fPercent.ToString("00") & " Where CallId = @CallId"
-                m.Parameters.AddWithValue("@PhoneBookName", If(p.sChName, ""))
+                cmd.CommandText = "Update OfflineCallInfo set PhoneBookId = " & p.iId.ToString & " , PhoneBookName = @PhoneBookName, PhoneBookPercent = " & p.fPercent.ToString("00") & " Where CallId = @CallId"
+                cmd.Parameters.AddWithValue("@PhoneBookName", If(p.sChName, ""))
                 sMsg = EncodeMsg(p.sChName & "{" & sCallId & "} {" & p.iId.ToString & "}")
             Else
                 ' With no match the ids are set to 0 rather than left NULL, so the row no longer
                 ' matches the pending filter (NULL or -2) and is not fetched again.
-                m.CommandText = "Update OfflineCallInfo set PhoneBookId = 0 , PhoneBookName = '' ,PhoneBookPercent = 0  Where CallId = @CallId"
+                cmd.CommandText = "Update OfflineCallInfo set PhoneBookId = 0 , PhoneBookName = '' ,PhoneBookPercent = 0  Where CallId = @CallId"
                 sMsg = EncodeMsg("{" & sCallId & "} {0}")
             End If
-            m.Parameters.AddWithValue("@CallId", If(sCallId, ""))
+            cmd.Parameters.AddWithValue("@CallId", If(sCallId, ""))
 
             ' Any exception here is swallowed before GivMsg, so a failed update sends no report
             ' and the record stays pending for a later pass.
-            m.ExecuteNonQuery()
+            cmd.ExecuteNonQuery()
             Dim srv As New clsTCPServerMgr
             srv.GivMsg("ArchiveServer=>", "", sMsg)
         Catch ex As Exception
@@ -125,21 +125,21 @@ Public Class clsPhoneBookUpdate
 
             g_main.m_dbglg.addlog("clsPhoneBookUpdate: UpdatePhoneBookFieldsCC")
             Dim con As SqlConnection = m_cnDB.ConnectToDB(cn, "NorvivexCo")
-            Dim m As New SqlCommand("", con)
+            Dim cmd As New SqlCommand("", con)
             Dim sMsg As String = ""
             If Not p Is Nothing Then
                 ' CallCenterMessage has no PhoneBookPercent, so only the id and name are written.
-                m.CommandText = "Update CallCenterMessage set PhoneBookId = " & p.iId.ToString & " , PhoneBookName = @PhoneBookName  Where MessageId = @MessageId"
-                m.Parameters.AddWithValue("@PhoneBookName", If(p.sChName, ""))
+                cmd.CommandText = "Update CallCenterMessage set PhoneBookId = " & p.iId.ToString & " , PhoneBookName = @PhoneBookName  Where MessageId = @MessageId"
+                cmd.Parameters.AddWithValue("@PhoneBookName", If(p.sChName, ""))
                 sMsg = EncodeMsg(p.sChName & "{" & sMessageId & "} {" & p.iId.ToString & "}")
             Else
-                m.CommandText = "Update CallCenterMessage set PhoneBookId = 0 , PhoneBookName = ''   Where MessageId = @MessageId"
+                cmd.CommandText = "Update CallCenterMessage set PhoneBookId = 0 , PhoneBookName = ''   Where MessageId = @MessageId"
                 sMsg = EncodeMsg("{" & sMessageId & "} {0}")
             End If
-            m.Parameters.AddWithValue("@MessageId", If(sMessageId, ""))
+            cmd.Parameters.AddWithValue("@MessageId", If(sMessageId, ""))
 
 
-            m.ExecuteNonQuery()
+            cmd.ExecuteNonQuery()
             Dim srv As New clsTCPServerMgr
             srv.GivMsg("ArchiveServer=>", "", sMsg)
         Catch ex As Exception

@@ -475,8 +475,8 @@ Public Class clsRecordsServerClient
         Return s
     End Function
     Public Function EncodeMsg(ByVal bConnect As Boolean, ByVal sServer As String) As String
-        Dim sTimeElapsed As String = FormatMsg("0", 4) + "|"
-        Dim sTotalBytes As String = FormatMsg("0", 3) + "|"
+        Dim sChannel As String = FormatMsg("0", 4) + "|"
+        Dim sCards As String = FormatMsg("0", 3) + "|"
         Dim sPrefix As String = FormatMsg("ConnectionChanged", 17) + "|"
         Dim sF1 As String = FormatMsg(sServer, 19) + "|"
         Dim sF2 As String = ""
@@ -486,9 +486,9 @@ Public Class clsRecordsServerClient
             sF2 = "DisConnected"
         End If
         sF2 = sF2 + "|"
-        ' Layout: "**", bytes field, time field, prefix, server name, state, then "." followed by
-        ' LF and CR. The bytes and time fields always hold "0".
-        Return "**" + sTotalBytes + sTimeElapsed + sPrefix + sF1 + sF2 + "." + vbLf + vbCr
+        ' Layout: "**", card field, channel field, prefix, server name, state, then "." followed by
+        ' LF and CR. The card and channel fields always hold "0".
+        Return "**" + sCards + sChannel + sPrefix + sF1 + sF2 + "." + vbLf + vbCr
 
     End Function
     Private Sub DecodeMsg(ByVal sM As String)

@@ -478,17 +478,17 @@ Public Class clsRecordsServerClient
         Dim sChannel As String = FormatMsg("0", 4) + "|"
         Dim sCards As String = FormatMsg("0", 3) + "|"
         Dim sPrefix As String = FormatMsg("ConnectionChanged", 17) + "|"
-        Dim sF1 As String = FormatMsg(sServer, 19) + "|"
-        Dim sF2 As String = ""
+        Dim sServerName As String = FormatMsg(sServer, 19) + "|"
+        Dim sStatus As String = ""
         If bConnect Then
-            sF2 = "Connected"
+            sStatus = "Connected"
         Else
-            sF2 = "DisConnected"
+            sStatus = "DisConnected"
         End If
-        sF2 = sF2 + "|"
+        sStatus = sStatus + "|"
         ' Layout: "**", card field, channel field, prefix, server name, state, then "." followed by
         ' LF and CR. The card and channel fields always hold "0".
-        Return "**" + sCards + sChannel + sPrefix + sF1 + sF2 + "." + vbLf + vbCr
+        Return "**" + sCards + sChannel + sPrefix + sServerName + sStatus + "." + vbLf + vbCr
 
     End Function
     Private Sub DecodeMsg(ByVal sM As String)

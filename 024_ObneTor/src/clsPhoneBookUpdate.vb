@@ -69,13 +69,13 @@ Public Class clsPhoneBookUpdate
     End Function
     Public Function EncodeMsg(ByVal sMsg As String) As String
         g_main.m_dbglg.addlog("EncodeMsg: clsPhoneBookUpdate")
-        Dim sId As String
-        Dim sTimeStamp As String
+        Dim sChannel As String
+        Dim sCards As String
         Dim sValue As String
         Dim sPercent As String
         Dim sFooter As String
-        sId = FormatMsg("0", 4) & "|"
-        sTimeStamp = FormatMsg("0", 3) & "|"
+        sChannel = FormatMsg("0", 4) & "|"
+        sCards = FormatMsg("0", 3) & "|"
         sValue = FormatMsg("UpdateRecords", 17) & "|"
         sPercent = GetCachePercent()
         sPercent = FormatMsg(sPercent, 19) & "|"
@@ -85,9 +85,9 @@ Public Class clsPhoneBookUpdate
         Else
             sFooter &= "|"
         End If
-        ' Field order is timestamp, then id, then value, then percent. Every message starts with
+        ' Field order is card, then channel, then value, then percent. Every message starts with
         ' "**" and ends with sMsgEnd.
-        Return "**" & sTimeStamp & sId & sValue & sPercent & sFooter & sMsgEnd
+        Return "**" & sCards & sChannel & sValue & sPercent & sFooter & sMsgEnd
     End Function
     Public Sub UpdatePhoneBookFields(ByRef p As clsPhoneInfo, ByVal sCallId As String, ByVal bReport As Boolean, Optional ByRef cn As SqlConnection = Nothing)
         Try

@@ -190,7 +190,7 @@ Public Class clsOnlineFindContact
 
         End Try
 
-        Dim tcp As New clsTCPServerMgr
+        Dim srv As New clsTCPServerMgr
 
         Do While (m_bStop = False)
 
@@ -234,7 +234,7 @@ Public Class clsOnlineFindContact
                             ' otherwise nothing goes to clients.
                             If Not ((f.m_PhoneInfo Is Nothing) OrElse Not (f.m_PhoneInfo.fPercent > 0) OrElse f.m_PhoneInfo.sChName Is Nothing OrElse f.m_PhoneInfo.sChName.Length <= 0) Then
                                 s = EncodeMsg(f)
-                                tcp.GivMsg("ArchiveServer=>", "", s)
+                                srv.GivMsg("ArchiveServer=>", "", s)
                             Else
                                 If Not f.m_PhoneInfo Is Nothing Then
 

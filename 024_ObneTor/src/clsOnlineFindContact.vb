@@ -217,26 +217,26 @@ Public Class clsOnlineFindContact
                 End If
                 If Me.Count > 0 Then
                     SyncLock m_evt
-                        Dim f As clsSearchInfo
+                        Dim si As clsSearchInfo
                         Dim s As String
-                        f = Me.Item(0)
+                        si = Me.Item(0)
 
-                        ' Above 20 the rest of the queue is dropped, but f, already taken, is
+                        ' Above 20 the rest of the queue is dropped, but si, already taken, is
                         ' still looked up.
                         If Me.Count > 20 Then
                             Me.Clear()
                         End If
 
-                        If f.m_sOriginalPhone.Length > 0 Then
-                            f.m_PhoneInfo = m_phoneBook.GetPhoneInformation2(f.m_sOriginalPhone)
+                        If si.m_sOriginalPhone.Length > 0 Then
+                            si.m_PhoneInfo = m_phoneBook.GetPhoneInformation2(si.m_sOriginalPhone)
                             Thread.Sleep(10)
                             ' Sends only for a match with a positive percent and a non-empty name;
                             ' otherwise nothing goes to clients.
-                            If Not ((f.m_PhoneInfo Is Nothing) OrElse Not (f.m_PhoneInfo.fPercent > 0) OrElse f.m_PhoneInfo.sChName Is Nothing OrElse f.m_PhoneInfo.sChName.Length <= 0) Then
-                                s = EncodeMsg(f)
+                            If Not ((si.m_PhoneInfo Is Nothing) OrElse Not (si.m_PhoneInfo.fPercent > 0) OrElse si.m_PhoneInfo.sChName Is Nothing OrElse si.m_PhoneInfo.sChName.Length <= 0) Then
+                                s = EncodeMsg(si)
                                 srv.GivMsg("ArchiveServer=>", "", s)
                             Else
-                                If Not f.m_PhoneInfo Is Nothing Then
+                                If Not si.m_PhoneInfo Is Nothing Then
 
                                 Else
                                     g_main.m_l.Addlog("Can not find because null phoneinfo")

@@ -168,7 +168,7 @@ Public Class clsOnlineFindContact
             Return m_trMain.IsAlive
         End Get
         Set(ByVal value As Boolean)
-            If value = True = True Then
+            If value = True Then
                 m_bStop = False
                 If (m_trMain.ThreadState And ThreadState.Stopped) <> 0 Then m_trMain = New Thread(AddressOf tr_Main)
                 m_trMain.Start()

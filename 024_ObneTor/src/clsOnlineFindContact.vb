@@ -128,8 +128,6 @@ Public Class clsOnlineFindContact
 
         Try
             If Not (Ph Is Nothing) Then
-                Key = ""
-                obj = Nothing
                 SyncLock m_evt
                     Try
                         Key = Ph.m_sServer + "|" + Ph.m_sCards + "|" + Ph.m_sChannel

@@ -370,8 +370,8 @@ Partial Public Class clsUDPFinder
 
     Private Sub AddLog(ByRef cmd As SqlCommand, ByVal ip As String, ByVal pc As String, ByVal port As String, ByVal prj As String)
 
-        Dim s1 As String = Now.Year & "/" & Now.Month & "/" & Now.Day.ToString
-        Dim s2 As String = Now.Hour & ":" & Now.Minute & ":" & Now.Second
+        Dim sDate As String = Now.Year & "/" & Now.Month & "/" & Now.Day.ToString
+        Dim sTime As String = Now.Hour & ":" & Now.Minute & ":" & Now.Second
         cmd.Parameters.Clear()
         cmd.Parameters.AddWithValue("@pc", If(pc, ""))
         cmd.Parameters.AddWithValue("@ip", If(ip, ""))
@@ -380,19 +380,19 @@ Partial Public Class clsUDPFinder
         ' Two rows are written with the same values, one with bFirst 1 and one with bFirst 0. The
         ' date and time have no zero padding, e.g. 9:04:07 is stored as 9:4:7.
         cmd.CommandText = "INSERT INTO [tblCZ_Progs]([chDate], [chTime], [bFirst], [chPCName], [chIP], [chProgram], [iPort])VALUES('" &
-            s1 & "', '" & s2 & "', 1, @pc, @ip, @prj , @port)"
+            sDate & "', '" & sTime & "', 1, @pc, @ip, @prj , @port)"
         cmd.ExecuteNonQuery()
         cmd.CommandText = "INSERT INTO [tblCZ_Progs]([chDate], [chTime], [bFirst], [chPCName], [chIP], [chProgram], [iPort])VALUES('" &
-            s1 & "', '" & s2 & "', 0, @pc, @ip, @prj , @port)"
+            sDate & "', '" & sTime & "', 0, @pc, @ip, @prj , @port)"
         cmd.ExecuteNonQuery()
         g_main.m_dbglg.Addlog("clsUDPFinder: Addlog")
     End Sub
     Private Sub updateLog(ByRef cmd As SqlCommand, ByVal iId As Integer)
 
-        Dim s1 As String = Now.Year & "/" & Now.Month & "/" & Now.Day.ToString
-        Dim s2 As String = Now.Hour & ":" & Now.Minute & ":" & Now.Second
+        Dim sDate As String = Now.Year & "/" & Now.Month & "/" & Now.Day.ToString
+        Dim sTime As String = Now.Hour & ":" & Now.Minute & ":" & Now.Second
         cmd.CommandText = "Update [tblCZ_Progs] Set [chDate] = '" &
-            s1 & "', [chTime] = '" & s2 & "' where iId = " & iId
+            sDate & "', [chTime] = '" & sTime & "' where iId = " & iId
         cmd.ExecuteNonQuery()
         g_main.m_dbglg.Addlog("clsUDPFinder: updateLog")
     End Sub

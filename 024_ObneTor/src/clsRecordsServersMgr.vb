@@ -405,10 +405,9 @@ Partial Public Class clsUDPFinder
         If b Is Nothing OrElse b.Length < 3 Then
             Return False
         End If
-        Dim sRec As String = ""
         Dim s() As String = Nothing
         ' Code page 1256 is used. Any other encoding would misread non-ASCII names.
-        sRec = Text.Encoding.GetEncoding(1256).GetString(b)
+        Dim sRec As String = Text.Encoding.GetEncoding(1256).GetString(b)
         If sRec.Contains(":") Then
             ' Splits at the first colon only. Empty parts are dropped, so "abc:" or ":abc" gives
             ' one part and fails.

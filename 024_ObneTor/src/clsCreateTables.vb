@@ -471,10 +471,10 @@ Public Class clsCreateTables
     Private Function Default_User() As Boolean
         mdlmain.g_main.m_dbglg.Addlog("Default_User")
         cmd.CommandText = "Select count(*) as m from tblSecurityUsers where bActive = 1"
-        Dim sCount As Object = cmd.ExecuteScalar
+        Dim oCount As Object = cmd.ExecuteScalar
         ' count(*) on an empty table returns 0, not NULL, so an empty table reaches the Else
         ' branch through the zero test.
-        If Not IsDBNull(sCount) AndAlso sCount <> 0 Then
+        If Not IsDBNull(oCount) AndAlso oCount <> 0 Then
 
         Else
             Dim m As New clsSecurityUsers

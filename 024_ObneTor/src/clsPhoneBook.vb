@@ -32,10 +32,10 @@ Public Class clsPhoneBook
     Private Shared Function Score(ByVal sStored As String, ByVal sPhone As String) As Double
         If sStored.Length = 0 Then Return 0
         If sStored = sPhone Then Return 1
-        Dim ss As String = sPhone
-        While ss.Length > 6
-            If sStored.Contains(ss) Then Return ss.Length * 2 / (sStored.Length + sPhone.Length)
-            ss = ss.Remove(0, 1)
+        Dim sTail As String = sPhone
+        While sTail.Length > 6
+            If sStored.Contains(sTail) Then Return sTail.Length * 2 / (sStored.Length + sPhone.Length)
+            sTail = sTail.Remove(0, 1)
         End While
         Return 0
     End Function

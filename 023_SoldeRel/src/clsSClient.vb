@@ -283,7 +283,6 @@ Public Class clsSClient
                     Else
                         Dim sList() As String = m_sErrors.Split(New Char() {"|"c})
                         Dim i As Integer
-                        i = 0
                         For i = LBound(sList) To UBound(sList)
                             GiveMsg((i + 1).ToString & ":" & sList(i) & vbLf & vbCr)
                         Next

@@ -774,10 +774,10 @@ Public Class CDecoder
         m_UDP.Enable = True
 
         g_mutexPhysicalLayerList.WaitOne()
-        Dim lNo As Integer = g_PhysicalLayerList.Count
+        Dim iMax As Integer = g_PhysicalLayerList.Count
         g_mutexPhysicalLayerList.ReleaseMutex()
         Dim physLay As TPhysicalLayer
-        For i As Integer = 0 To lNo - 1
+        For i As Integer = 0 To iMax - 1
             physLay = CType(g_PhysicalLayerList.Item(i), TPhysicalLayer)
             If physLay.Info.nIsActive <> TIsActive.DisableByUser Then
                 physLay.TcpClient = New clsClient(physLay.Info.strTcpServerName)

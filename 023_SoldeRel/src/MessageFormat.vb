@@ -180,7 +180,7 @@ Public Class CMessageFormat
                         ' fits no slot is ignored. If two rows fold to the same slot, the later
                         ' one overwrites the earlier.
                         Select Case id
-                            Case CType(mformat.DateMsgStruct.iID, Integer)
+                            Case mformat.DateMsgStruct.iID
                                 If Not IsDBNull(rows(i)("iOrder")) Then
                                     mformat.DateMsgStruct.iOrder = CType(rows(i)("iOrder"), Integer)
                                     GVar.g_TCPServer.SendMsgToClients("", "Date order Format : " & mformat.DateMsgStruct.iOrder)
@@ -199,7 +199,7 @@ Public Class CMessageFormat
                                 ElseIf bFileFormat Then
                                     mformat.DateMsgStruct.chFilter = ""
                                 End If
-                            Case CType(mformat.TimeMsgStruct.iID, Integer)
+                            Case mformat.TimeMsgStruct.iID
                                 If Not IsDBNull(rows(i)("iOrder")) Then
                                     mformat.TimeMsgStruct.iOrder = CType(rows(i)("iOrder"), Integer)
                                     GVar.g_TCPServer.SendMsgToClients("", "Time Order Format : " & mformat.TimeMsgStruct.iOrder)
@@ -218,7 +218,7 @@ Public Class CMessageFormat
                                 ElseIf bFileFormat Then
                                     mformat.TimeMsgStruct.chFilter = ""
                                 End If
-                            Case CType(mformat.ExtMsgStruct.iID, Integer)
+                            Case mformat.ExtMsgStruct.iID
                                 If Not IsDBNull(rows(i)("iOrder")) Then
                                     mformat.ExtMsgStruct.iOrder = CType(rows(i)("iOrder"), Integer)
                                     GVar.g_TCPServer.SendMsgToClients("", "Ext Order Format : " & mformat.ExtMsgStruct.iOrder)
@@ -237,7 +237,7 @@ Public Class CMessageFormat
                                 ElseIf bFileFormat Then
                                     mformat.ExtMsgStruct.chFilter = ""
                                 End If
-                            Case CType(mformat.CoMsgStruct.iID, Integer)
+                            Case mformat.CoMsgStruct.iID
                                 If Not IsDBNull(rows(i)("iOrder")) Then
                                     mformat.CoMsgStruct.iOrder = CType(rows(i)("iOrder"), Integer)
                                     GVar.g_TCPServer.SendMsgToClients("", "Co Order Format : " & mformat.CoMsgStruct.iOrder)
@@ -256,7 +256,7 @@ Public Class CMessageFormat
                                 ElseIf bFileFormat Then
                                     mformat.CoMsgStruct.chFilter = ""
                                 End If
-                            Case CType(mformat.NumberMsgStruct.iID, Integer)
+                            Case mformat.NumberMsgStruct.iID
                                 If Not IsDBNull(rows(i)("iOrder")) Then
                                     mformat.NumberMsgStruct.iOrder = CType(rows(i)("iOrder"), Integer)
                                     GVar.g_TCPServer.SendMsgToClients("", "Number Order Format : " & mformat.NumberMsgStruct.iOrder)
@@ -275,7 +275,7 @@ Public Class CMessageFormat
                                 ElseIf bFileFormat Then
                                     mformat.NumberMsgStruct.chFilter = ""
                                 End If
-                            Case CType(mformat.RingMsgStruct.iID, Integer)
+                            Case mformat.RingMsgStruct.iID
                                 If Not IsDBNull(rows(i)("iOrder")) Then
                                     mformat.RingMsgStruct.iOrder = CType(rows(i)("iOrder"), Integer)
                                     GVar.g_TCPServer.SendMsgToClients("", "Ring Order Format : " & mformat.RingMsgStruct.iOrder)
@@ -294,7 +294,7 @@ Public Class CMessageFormat
                                 ElseIf bFileFormat Then
                                     mformat.RingMsgStruct.chFilter = ""
                                 End If
-                            Case CType(mformat.DurationMsgStruct.iID, Integer)
+                            Case mformat.DurationMsgStruct.iID
                                 If Not IsDBNull(rows(i)("iOrder")) Then
                                     mformat.DurationMsgStruct.iOrder = CType(rows(i)("iOrder"), Integer)
                                     GVar.g_TCPServer.SendMsgToClients("", "Duration Order Format : " & mformat.DurationMsgStruct.iOrder)
@@ -313,7 +313,7 @@ Public Class CMessageFormat
                                 ElseIf bFileFormat Then
                                     mformat.DurationMsgStruct.chFilter = ""
                                 End If
-                            Case CType(mformat.AccCodeMsgStruct.iID, Integer)
+                            Case mformat.AccCodeMsgStruct.iID
                                 ' Unlike the other slots, a null account-code order gets no
                                 ' default, even in file-format mode.
                                 If Not IsDBNull(rows(i)("iOrder")) Then
@@ -332,7 +332,7 @@ Public Class CMessageFormat
                                 ElseIf bFileFormat Then
                                     mformat.AccCodeMsgStruct.chFilter = ""
                                 End If
-                            Case CType(mformat.CIDStruct.iID, Integer)
+                            Case mformat.CIDStruct.iID
                                 If Not IsDBNull(rows(i)("iOrder")) Then
                                     mformat.CIDStruct.iOrder = CType(rows(i)("iOrder"), Integer)
                                     GVar.g_TCPServer.SendMsgToClients("", "CID Order Format : " & mformat.CIDStruct.iOrder)
@@ -351,7 +351,7 @@ Public Class CMessageFormat
                                 ElseIf bFileFormat Then
                                     mformat.CIDStruct.chFilter = ""
                                 End If
-                            Case CType(mformat.CallTypeMsgStruct.iID, Integer)
+                            Case mformat.CallTypeMsgStruct.iID
                                 If Not IsDBNull(rows(i)("iOrder")) Then
                                     mformat.CallTypeMsgStruct.iOrder = CType(rows(i)("iOrder"), Integer)
                                     GVar.g_TCPServer.SendMsgToClients("", "CallType Order Format : " & mformat.CallTypeMsgStruct.iOrder)

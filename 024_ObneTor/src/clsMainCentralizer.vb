@@ -148,8 +148,8 @@ Public Class clsMainCentralizer
 
             ' Creates one alarm object per value from 2024 to 2027 inclusive, four in all, and
             ' keeps no reference to them.
-            For i As Integer = 2024 To 2027
-                Dim f As New clsUDPGeneralAlarm(i)
+            For iPort As Integer = 2024 To 2027
+                Dim alarm As New clsUDPGeneralAlarm(iPort)
 
             Next
             m_env.AuthorizeApplication()

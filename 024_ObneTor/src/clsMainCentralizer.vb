@@ -51,7 +51,7 @@ Public Class clsOfflineMaintenace
     ''' <summary>
     ''' Timer callback, run on a thread-pool thread.
     ''' </summary>
-    Private Sub tr(ByVal state As Object)
+    Private Sub timer_StartServices(ByVal state As Object)
         Try
             StartService("SynoVio")
             StartService("JalbeRix")
@@ -63,7 +63,7 @@ Public Class clsOfflineMaintenace
     Public Sub New()
         ' 900000 ms is 15 minutes, used as both due time and period, so the first check runs 15
         ' minutes after construction.
-        m_timer = New System.Threading.Timer(AddressOf tr, Nothing, 900000, 900000)
+        m_timer = New System.Threading.Timer(AddressOf timer_StartServices, Nothing, 900000, 900000)
 
     End Sub
 End Class

@@ -2,7 +2,7 @@ Imports System.Threading
 Imports System.IO
 
 Public Class clsLogManager
-    Private fx As StreamWriter
+    Private m_writer As StreamWriter
     Private m_sPath As String = "c:\"
     Private m_dDate As Date = Nothing
     Private m_timer As Timer
@@ -52,22 +52,22 @@ Public Class clsLogManager
         Dim sFullName As String = ""
         SyncLock m_lock
         Try
-            If Not fx Is Nothing Then
-                fx.Close()
+            If Not m_writer Is Nothing Then
+                m_writer.Close()
             End If
             sFullName = m_sPath + "TC" + GetFileName() + ".log"
             ' Opens in append mode, so a restart on the same day continues the existing file.
-            fx = New StreamWriter(sFullName, True)
+            m_writer = New StreamWriter(sFullName, True)
 
             DeletePrev()
         Catch ex As Exception
             Try
-                ' Reached only if the main file cannot be opened. If this also fails, fx stays
+                ' Reached only if the main file cannot be opened. If this also fails, m_writer stays
                 ' Nothing and Addlog drops entries.
                 sFullName = m_sPath + "TC" + GetFileName() + "_2.log"
-                fx = New StreamWriter(sFullName, True)
+                m_writer = New StreamWriter(sFullName, True)
             Catch exx As Exception
-                fx = Nothing
+                m_writer = Nothing
             End Try
         End Try
         End SyncLock
@@ -107,11 +107,11 @@ Public Class clsLogManager
                 Exit Sub
             End If
             SyncLock m_lock
-            If Not fx Is Nothing Then
-                fx.WriteLine(Now.ToString + " " + log)
+            If Not m_writer Is Nothing Then
+                m_writer.WriteLine(Now.ToString + " " + log)
                 ' Flushing after every line gets each entry to disk even if the service stops
                 ' abruptly.
-                fx.Flush()
+                m_writer.Flush()
             End If
             End SyncLock
 

@@ -380,7 +380,7 @@ end1:
     ''' is non-empty.
     ''' </summary>
     Private Sub PackEvent(ByVal s As String)
-        Dim sevents(), s1() As String
+        Dim sevents(), sT() As String
         sevents = s.Split(New Char() {"|"})
         If sevents.Length < 4 Then
             Exit Sub
@@ -398,11 +398,11 @@ end1:
                         sevents(3) = sevents(3).Replace(" ", "")
                         ' Only the text between the first and second ":" of field 3, with spaces
                         ' removed, is passed to SetSystemTime.
-                        s1 = sevents(3).Split(New Char() {":"})
-                        If s1.Length > 1 Then
+                        sT = sevents(3).Split(New Char() {":"})
+                        If sT.Length > 1 Then
 
-                            Dim t As New clsSetTime
-                            t.SetSystemTime(s1(1).Replace(" ", ""))
+                            Dim clsTime As New clsSetTime
+                            clsTime.SetSystemTime(sT(1).Replace(" ", ""))
 
 
                         End If

@@ -701,13 +701,13 @@ end1:
     End Sub
 
     Private Function AddCommand(ByVal sS As String) As clsCommand
-        Dim scommand As clsCommand = m_CommandMgr.AddCommand(sS)
+        Dim cmd As clsCommand = m_CommandMgr.AddCommand(sS)
         m_mutexCommand.WaitOne()
 
         m_qCommand.Enqueue(sS + Chr(13))
         m_evtCommand.Set()
         m_mutexCommand.ReleaseMutex()
-        Return scommand
+        Return cmd
     End Function
     Private Sub timer_Status(ByVal state As Object)
         If Me.FaildCount = 0 Then

@@ -145,10 +145,9 @@ Public Class DecoderService
     ''' empty result stays empty.
     ''' </summary>
     Private Function GetTarget() As String
-        Dim strTarget As String = ""
         Dim assembly As System.Reflection.Assembly
         assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        strTarget = System.IO.Path.GetDirectoryName(assembly.Location)
+        Dim strTarget As String = System.IO.Path.GetDirectoryName(assembly.Location)
 
         If strTarget.Length > 0 Then
             If strTarget.EndsWith("\") = False Then

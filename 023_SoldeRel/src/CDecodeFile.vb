@@ -112,7 +112,7 @@ Public Class CDecodeFile
         ' below.
         Call m_FormatMgr.GetFormat(m_FormatMgr.m_InComFormat, True, False)
         Call m_FormatMgr.GetFormat(m_FormatMgr.m_OutComFormat, True, False)
-        Dim strTemp As String = ""
+        Dim strCallType As String = ""
 
         While (m_bContinue)
             dataSetDecodeMessage = New DataSet()
@@ -146,8 +146,8 @@ Public Class CDecodeFile
                             ' Field 10 must read I, B or G after uppercasing and removing spaces,
                             ' or the record is trash. If the line has fewer than 11 fields, the
                             ' check is skipped.
-                            strTemp = strAry(10).ToUpper().Replace(" ", "")
-                            If (strTemp <> "I" AndAlso strTemp <> "B" AndAlso strTemp <> "G") Then
+                            strCallType = strAry(10).ToUpper().Replace(" ", "")
+                            If (strCallType <> "I" AndAlso strCallType <> "B" AndAlso strCallType <> "G") Then
                                 m_DecodedMsg.nStartus = TStatusMessage.Trash
                                 m_DBMng.UpdateDecodedMessageTable(m_DecodedMsg)
                                 Continue For

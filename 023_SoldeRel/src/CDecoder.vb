@@ -352,18 +352,18 @@ Public Class CDecoder
     ''' Removes spaces between the first "&lt;" and its "&gt;", so the caller-ID block survives the
     ''' later split on spaces as one token. Example: "&lt;12 34&gt;" becomes "&lt;1234&gt;".
     ''' </summary>
-    Private Sub DecodeInComming(ByRef sTemp As String)
-        Dim n As Integer
+    Private Sub DecodeInComming(ByRef strMsg As String)
+        Dim nSpace As Integer
         Dim nOpen As Integer
         Dim nClose As Integer
-        nOpen = sTemp.IndexOf("<")
-        nClose = sTemp.IndexOf(">", nOpen + 1)
-        n = sTemp.IndexOf(" ", nOpen + 1)
-        While n >= 0 And n < nClose
-            sTemp = sTemp.Remove(n, 1)
+        nOpen = strMsg.IndexOf("<")
+        nClose = strMsg.IndexOf(">", nOpen + 1)
+        nSpace = strMsg.IndexOf(" ", nOpen + 1)
+        While nSpace >= 0 And nSpace < nClose
+            strMsg = strMsg.Remove(nSpace, 1)
             nClose = nClose - 1
-            n = sTemp.IndexOf(" ", nOpen + 1)
-            nClose = sTemp.IndexOf(">", nOpen + 1)
+            nSpace = strMsg.IndexOf(" ", nOpen + 1)
+            nClose = strMsg.IndexOf(">", nOpen + 1)
         End While
 
     End Sub

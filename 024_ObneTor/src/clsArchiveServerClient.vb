@@ -256,7 +256,6 @@ Public Class clsArchiveServerClient
             End If
 
 
-            Dim ni As New clsNetInfo
 
 
             'Create NetworkStream to read data from our server

@@ -212,7 +212,6 @@ Public Class clsRecordsServerClient
             Else
                 m_client = New TcpClient(m_EP)
             End If
-            Dim ni = New clsNetInfo
             Dim ns As NetworkStream = m_client.GetStream()
 
             ' The array bounds make this buffer 257 bytes. Each chunk is decoded on its own, which

@@ -14,7 +14,7 @@ Public Class CLogEvent
     ''' </summary>
     Public Sub AddLog(ByVal strEvent As String, ByVal nLogOption As TLogType)
         Try
-            If g_SettingMng.GetHasLog() = 0 Then
+            If g_SettingMng.GetHasLog() = TValidation.No Then
                 Exit Sub
             End If
             Dim value As New CNorvivexCo.CLog.CValue

@@ -37,8 +37,8 @@ Public Class CSetting
         End Try
 
         Try
-            Dim nValue As Boolean = m_NorvivexCo.GetValue("OfflineGeneralSetting", "ID", 1, "bSaveGDate")
-            If nValue = False Then
+            Dim bValue As Boolean = m_NorvivexCo.GetValue("OfflineGeneralSetting", "ID", 1, "bSaveGDate")
+            If bValue = False Then
                 Return 0
             End If
         Catch ex As Exception
@@ -84,9 +84,9 @@ Public Class CSetting
     ''' </summary>
     Public Function GetFaxDetection(ByVal nChannelID As Integer) As TValidation
 
-        Dim nValue As Boolean
-        nValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "FaxDetection")
-        If nValue = True Then
+        Dim bValue As Boolean
+        bValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "FaxDetection")
+        If bValue = True Then
             Return TValidation.Yes
         Else
             Return TValidation.No
@@ -96,9 +96,9 @@ Public Class CSetting
 
     Public Function GetFaxDecoding(ByVal nChannelID As Integer) As TValidation
 
-        Dim nValue As Boolean
-        nValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "FaxDecoding")
-        If nValue = True Then
+        Dim bValue As Boolean
+        bValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "FaxDecoding")
+        If bValue = True Then
             Return TValidation.Yes
         Else
             Return TValidation.No
@@ -108,9 +108,9 @@ Public Class CSetting
 
     Public Function GetMdcDetection(ByVal nChannelID As Integer) As TValidation
 
-        Dim nValue As Boolean
-        nValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "MdcDetection")
-        If nValue = True Then
+        Dim bValue As Boolean
+        bValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "MdcDetection")
+        If bValue = True Then
             Return TValidation.Yes
         Else
             Return TValidation.No
@@ -120,9 +120,9 @@ Public Class CSetting
     End Function
 
     Public Function GetSilenceDetection(ByVal nChannelID As Integer) As TValidation
-        Dim nValue As Boolean
-        nValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "SilenceDetection")
-        If nValue = True Then
+        Dim bValue As Boolean
+        bValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "SilenceDetection")
+        If bValue = True Then
             Return TValidation.Yes
         Else
             Return TValidation.No
@@ -132,9 +132,9 @@ Public Class CSetting
 
     Public Function GetDeleteStars(ByVal nChannelID As Integer) As TValidation
 
-        Dim nValue As Boolean
-        nValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "DeleteStars")
-        If nValue = True Then
+        Dim bValue As Boolean
+        bValue = m_NorvivexCo.GetValue("OfflineChannel", "ChannelID", nChannelID, "DeleteStars")
+        If bValue = True Then
             Return TValidation.Yes
         Else
             Return TValidation.No

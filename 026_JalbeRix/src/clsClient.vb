@@ -328,13 +328,12 @@ Public Class clsClient
                     Dim p As Process
                     Dim start As String
                     start = strProcessPath & "\RestartService.exe "
-                    Dim b As Boolean
                     p = Nothing ' Initializes the variable to NULL 
                     Dim s As New System.Diagnostics.ProcessStartInfo(start)
                     s.WindowStyle = ProcessWindowStyle.Hidden
                     s.UseShellExecute = False
                     p = Process.Start(s)
-                    b = p.WaitForExit(180000) ' Waits the time-out period (3 minutes) for the process to exit 
+                    p.WaitForExit(180000) ' Waits the time-out period (3 minutes) for the process to exit 
 
                 Case "ERRORS?"
                     If Me.m_sErrors = "" Then

@@ -329,10 +329,10 @@ Public Class clsClient
                     Dim start As String
                     start = strProcessPath & "\RestartService.exe "
                     p = Nothing ' Initializes the variable to NULL 
-                    Dim s As New System.Diagnostics.ProcessStartInfo(start)
-                    s.WindowStyle = ProcessWindowStyle.Hidden
-                    s.UseShellExecute = False
-                    p = Process.Start(s)
+                    Dim startInfo As New System.Diagnostics.ProcessStartInfo(start)
+                    startInfo.WindowStyle = ProcessWindowStyle.Hidden
+                    startInfo.UseShellExecute = False
+                    p = Process.Start(startInfo)
                     p.WaitForExit(180000) ' Waits the time-out period (3 minutes) for the process to exit 
 
                 Case "ERRORS?"

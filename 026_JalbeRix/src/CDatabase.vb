@@ -50,8 +50,7 @@ Public Class CDatabase
 Jump:
         Try
             Dim sError As String = ""
-            Dim strConnectionString As String = ""
-            strConnectionString = Me.GetConnectionString(sError, JalbeRix.CProcess.GetTarget())
+            Dim strConnectionString As String = Me.GetConnectionString(sError, JalbeRix.CProcess.GetTarget())
 
             If m_Connection Is Nothing Then
                 m_Connection = New SqlConnection(strConnectionString)
@@ -315,8 +314,7 @@ Jump:
     Public Function ExecuteNonQuery(ByVal query As String) As Integer
 
         Dim sError As String = ""
-        Dim strConnectionString As String = ""
-        strConnectionString = Me.GetConnectionString(sError, JalbeRix.CProcess.GetTarget())
+        Dim strConnectionString As String = Me.GetConnectionString(sError, JalbeRix.CProcess.GetTarget())
 
         Dim objConnection As SqlConnection = New SqlConnection(strConnectionString)
         objConnection.Open()

@@ -189,7 +189,7 @@ Jump:
 
             Dim cmdQuery As SqlCommand
             cmdQuery = New SqlCommand(strCallQuery, m_Connection)
-            cmdQuery.Parameters.AddWithValue("@CallId", guid.ToString())
+            cmdQuery.Parameters.AddWithValue("@CallId", guid)
 
             Dim oValue As Object
             oValue = cmdQuery.ExecuteScalar()

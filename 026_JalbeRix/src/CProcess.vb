@@ -486,7 +486,7 @@ retry:
         Dim bConvertRet As Boolean = True
         Dim bMp3Ret As Boolean = True
         Dim Deleted As Boolean = True
-        Dim bDtmtRet As Boolean = True
+        Dim bDtmfRet As Boolean = True
         Dim bFskRet As Boolean = True
         Dim bMdcRet As Boolean = True
         Dim bFaxDetectionRet As Boolean = True
@@ -534,7 +534,7 @@ retry:
                 CheckStereo(callinfov)
 
                 bConvertRet = True
-                bDtmtRet = True
+                bDtmfRet = True
 
                 ' The CRM copy of the wave is taken before conversion. File.Copy is not wrapped
                 ' here, so a copy failure leaves Work through its outer handler and the call is
@@ -566,7 +566,7 @@ retry:
                 If (bConvertRet) Then
 
                     ' Every detector below reads the converted file in strOutWind, not the source.
-                    bDtmtRet = DetectDtmf(strOutWind, callinfov.strOfflineTone, callinfov.strOfflineCid, bExistStar)
+                    bDtmfRet = DetectDtmf(strOutWind, callinfov.strOfflineTone, callinfov.strOfflineCid, bExistStar)
 
                     ' A "***" already present in the hardware-captured numbers counts the same as
                     ' one heard in the audio.
@@ -683,7 +683,7 @@ retry:
 
                             ' A detector that was not run keeps its initial True, so only
                             ' detectors that ran and failed block conversion.
-                            If (bDtmtRet AndAlso bFskRet AndAlso bMdcRet AndAlso bSilenceRet AndAlso bFaxDetectionRet) Then
+                            If (bDtmfRet AndAlso bFskRet AndAlso bMdcRet AndAlso bSilenceRet AndAlso bFaxDetectionRet) Then
 
                                 Dim outputFileType As TFileType = GVal.g_SettingMng.GetOutputFileType(callinfov.nChannelID)
                                 g_TCPServer.SendReport("Output file type : " & outputFileType.ToString())
@@ -766,7 +766,7 @@ retry:
 
                             Else
                                 callinfov.nIsProcessed = TIsProcessedVaue.ProcessWithError
-                                g_TCPServer.SendReport("finish all the Process with error, bDtmfRet = " & bDtmtRet.ToString & " bFskRet = " & bFskRet.ToString & "bMdcRet = " & bMdcRet.ToString & "bSilenceRet = " & bSilenceRet.ToString & " bFaxDetectionRet = " & bFaxDetectionRet.ToString)
+                                g_TCPServer.SendReport("finish all the Process with error, bDtmfRet = " & bDtmfRet.ToString & " bFskRet = " & bFskRet.ToString & "bMdcRet = " & bMdcRet.ToString & "bSilenceRet = " & bSilenceRet.ToString & " bFaxDetectionRet = " & bFaxDetectionRet.ToString)
                             End If
 
                         Else
@@ -801,7 +801,7 @@ retry:
                 Else
 
                     callinfov.nIsProcessed = TIsProcessedVaue.ProcessWithError
-                    If (Not bDtmtRet) Then
+                    If (Not bDtmfRet) Then
                         g_TCPServer.SendReport("DTMF Detection error")
                     End If
                     If (Not bFskRet) Then

@@ -514,11 +514,11 @@ retry:
                 Dim bExistStar As Boolean = False
                 Dim bHasSilencePart As Boolean = False
                 Dim bFaxDetect As Boolean = False
-                Dim strTempInfo As String = ""
+                Dim strRecordInfo As String = ""
                 ' The text block is read from the original recording before any step rewrites or
                 ' replaces it; SetRecordInfo later writes it into the final file.
-                If (GetRecordInfo(strTempInfo, callinfov.strPath) = False) Then
-                    strTempInfo = ""
+                If (GetRecordInfo(strRecordInfo, callinfov.strPath) = False) Then
+                    strRecordInfo = ""
                 End If
 
                 If (callinfov.nSaveType = TFileType.wavAlaw_8000HZ) Then
@@ -749,8 +749,8 @@ retry:
                                         End If
                                         ' Writes the block saved at the start into the final file,
                                         ' whether MP3 or tls.
-                                        If (strTempInfo.Length > 0) Then
-                                            SetRecordInfo(strTempInfo, callinfov.strPath)
+                                        If (strRecordInfo.Length > 0) Then
+                                            SetRecordInfo(strRecordInfo, callinfov.strPath)
                                         End If
 
                                     Else

@@ -632,7 +632,6 @@ retry:
                     ' skip it, and only ActualDeleted is acted on, in the Else below.
                     If (eDeleteMode = TDeleteMode.NotDeleted Or eDeleteMode = TDeleteMode.DeleteFile) = True Then
 
-                        bFskRet = True
                         ' Overwrites strOfflineCid, including any CID that DTMF detection found;
                         ' on failure it is set to "".
                         bFskRet = DetectFsk(strOutWind, callinfov.strOfflineCid)

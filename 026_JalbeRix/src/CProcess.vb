@@ -410,8 +410,6 @@ retry:
             Dim ret As Boolean
             Dim strErr As String = ""
 
-            strErr = ""
-
             ret = (mp3convertion.CheckFormatIsMono(v.strPath, strErr) = False)
             If (ret) Then
 
@@ -1155,7 +1153,6 @@ retry:
         strOutWind = Nothing
 
         Dim strErr As String = ""
-        strErr = ""
         Try
             If (strErr.Length > 0) Then
                 g_LogFile.AddLog("ex in OnStartPcm16Convertion, ex : " & strErr)

@@ -1942,18 +1942,18 @@ retry:
     ''' For example, "02188776655" with "88776655" gives 72.7, a match at 70 percent.
     ''' </summary>
     Private Function IsContaints(ByVal sPure As String, ByVal sCartable As String, ByVal nPercent As Integer) As Boolean
-        Dim nSplitIn As String
+        Dim sSplitIn As String
         Dim Ret As Double = 0
         Try
             If (sPure.Length < 4) Then
                 Return sPure = sCartable
             End If
 
-            nSplitIn = sPure
+            sSplitIn = sPure
             Ret = 0
-            While (nSplitIn.Length > 4)
+            While (sSplitIn.Length > 4)
                 Try
-                    Ret = GetPercent(nSplitIn, sPure, sCartable)
+                    Ret = GetPercent(sSplitIn, sPure, sCartable)
 
                     Ret = Ret * 100
                     Return Ret >= nPercent
@@ -1961,7 +1961,7 @@ retry:
 
                 End Try
 
-                nSplitIn = nSplitIn.Remove(0, 1)
+                sSplitIn = sSplitIn.Remove(0, 1)
             End While
 
         Catch ex As Exception

@@ -1978,20 +1978,20 @@ retry:
     ''' since CDbl throws on non-numeric text.
     ''' </summary>
     Public Function GetPhoneInformation2(ByVal sOrigonalPhone As String, ByVal indbPhone As String) As Boolean
-        Dim ss As String
+        Dim sSuffix As String
         Dim nFindPercent As Double
         Try
             If (sOrigonalPhone <> Nothing) AndAlso (CDbl(sOrigonalPhone) <> 0) Then
-                ss = sOrigonalPhone
+                sSuffix = sOrigonalPhone
                 nFindPercent = 0
-                While (ss.Length > 6)
+                While (sSuffix.Length > 6)
 
-                    nFindPercent = GetPercent(indbPhone, sOrigonalPhone, ss)
+                    nFindPercent = GetPercent(indbPhone, sOrigonalPhone, sSuffix)
                     If (nFindPercent > 0.6) Then
                         Return True
                     End If
 
-                    ss = ss.Remove(0, 1)
+                    sSuffix = sSuffix.Remove(0, 1)
                 End While
             End If
         Catch ex As Exception

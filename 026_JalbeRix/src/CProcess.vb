@@ -2025,7 +2025,7 @@ retry:
         For n As Integer = 0 To nMax - 1
 
             Dim strCartabl As String = g_CartablList(n).strDTMFCode
-            Dim ncrtbl As Integer = g_CartablList(n).iID
+            Dim nCartablID As Integer = g_CartablList(n).iID
 
             If (g_CartablList(n).iPercent <= 10) Then
 
@@ -2036,8 +2036,8 @@ retry:
                       Or ((strsubscriber <> Nothing) AndAlso (strsubscriber.Length <> 0) AndAlso (strsubscriber.Contains(strCartabl))) _
                       Or ((strSWCallerID <> Nothing) AndAlso (strSWCallerID.Length <> 0) AndAlso (strSWCallerID.Contains(strCartabl)))) Then
 
-                    If (Not (strResult.Contains("|" & ncrtbl.ToString & "|"))) Then
-                        strResult += ncrtbl.ToString & "|"
+                    If (Not (strResult.Contains("|" & nCartablID.ToString & "|"))) Then
+                        strResult += nCartablID.ToString & "|"
 
                         If (Not (g_CartablList(n).bVirtual)) Then
                             MatchedCartable = g_CartablList(n)
@@ -2060,8 +2060,8 @@ retry:
                 If (((strHWNumber <> Nothing) AndAlso (strHWNumber.Length <> 0) AndAlso (strHWNumber.Contains(strCartabl))) _
                     Or ((strSWNumber <> Nothing) AndAlso (strSWNumber.Length <> 0) AndAlso (strSWNumber.Contains(strCartabl)))) Then
 
-                    If (Not (strResult.Contains("|" & ncrtbl.ToString & "|"))) Then
-                        strResult += ncrtbl.ToString & "|"
+                    If (Not (strResult.Contains("|" & nCartablID.ToString & "|"))) Then
+                        strResult += nCartablID.ToString & "|"
 
                         If (Not (g_CartablList(n).bVirtual)) Then
                             MatchedCartable = g_CartablList(n)
@@ -2078,7 +2078,7 @@ retry:
                 Else
                     ' The fuzzy fallback is tried only when the substring test on numbers failed
                     ' and the cartable is not already listed.
-                    If Not (strResult.Contains("|" & ncrtbl.ToString & "|")) Then
+                    If Not (strResult.Contains("|" & nCartablID.ToString & "|")) Then
 
 
                         If (GetPhoneInformation2(strHWNumber, strCartabl) _
@@ -2086,7 +2086,7 @@ retry:
                                 OrElse GetPhoneInformation2(strSWCallerID, strCartabl) _
                                     OrElse GetPhoneInformation2(strSWNumber, strCartabl)) Then
 
-                            strResult += ncrtbl.ToString & "|"
+                            strResult += nCartablID.ToString & "|"
 
                             If (Not (g_CartablList(n).bVirtual)) Then
                                 MatchedCartable = g_CartablList(n)
@@ -2107,8 +2107,8 @@ retry:
                    Or ((strsubscriber <> Nothing) AndAlso (strsubscriber.Length <> 0) AndAlso (strsubscriber.Contains(strCartabl))) _
                     Or ((strSWCallerID <> Nothing) AndAlso (strSWCallerID.Length <> 0) AndAlso (strSWCallerID.EndsWith(strCartabl)))) Then
 
-                    If (Not (strResult.Contains("|" & ncrtbl.ToString & "|"))) Then
-                        strResult += ncrtbl.ToString & "|"
+                    If (Not (strResult.Contains("|" & nCartablID.ToString & "|"))) Then
+                        strResult += nCartablID.ToString & "|"
 
                         If (Not (g_CartablList(n).bVirtual)) Then
                             MatchedCartable = g_CartablList(n)
@@ -2133,8 +2133,8 @@ retry:
                 If (((strHWNumber <> Nothing) AndAlso (strHWNumber.Length <> 0) AndAlso (strHWNumber.EndsWith(strCartabl))) _
                     Or ((strSWNumber <> Nothing) AndAlso (strSWNumber.Length <> 0) AndAlso (strSWNumber.EndsWith(strCartabl)))) Then
 
-                    If (Not (strResult.Contains("|" & ncrtbl.ToString & "|"))) Then
-                        strResult += ncrtbl.ToString & "|"
+                    If (Not (strResult.Contains("|" & nCartablID.ToString & "|"))) Then
+                        strResult += nCartablID.ToString & "|"
 
                         If (Not (g_CartablList(n).bVirtual)) Then
                             MatchedCartable = g_CartablList(n)
@@ -2154,8 +2154,8 @@ retry:
                 If (((strHWCallerID <> Nothing) AndAlso (strHWCallerID.Length <> 0) AndAlso (IsContaints(strHWCallerID, strCartabl, g_CartablList(n).iPercent))) _
                   Or ((strSWCallerID <> Nothing) AndAlso (strSWCallerID.Length <> 0) AndAlso (IsContaints(strSWCallerID, strCartabl, g_CartablList(n).iPercent)))) Then
 
-                    If (Not (strResult.Contains("|" & ncrtbl.ToString & "|"))) Then
-                        strResult += ncrtbl.ToString & "|"
+                    If (Not (strResult.Contains("|" & nCartablID.ToString & "|"))) Then
+                        strResult += nCartablID.ToString & "|"
 
                         If (Not (g_CartablList(n).bVirtual)) Then
                             MatchedCartable = g_CartablList(n)
@@ -2175,8 +2175,8 @@ retry:
                 If (((strHWNumber <> Nothing) AndAlso (strHWNumber.Length <> 0) AndAlso (IsContaints(strHWNumber, strCartabl, g_CartablList(n).iPercent))) _
                    Or ((strSWNumber <> Nothing) AndAlso (strSWNumber.Length <> 0) AndAlso (IsContaints(strSWNumber, strCartabl, g_CartablList(n).iPercent)))) Then
 
-                    If (Not (strResult.Contains("|" & ncrtbl.ToString & "|"))) Then
-                        strResult += ncrtbl.ToString & "|"
+                    If (Not (strResult.Contains("|" & nCartablID.ToString & "|"))) Then
+                        strResult += nCartablID.ToString & "|"
 
                         If (Not (g_CartablList(n).bVirtual)) Then
                             MatchedCartable = g_CartablList(n)

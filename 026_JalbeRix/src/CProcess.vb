@@ -1811,21 +1811,21 @@ retry:
         Dim FtxtInformation As FileInfo = New FileInfo(strFileName)
         Dim RtxtInformation As FileStream = FtxtInformation.OpenRead
         Dim nFileLen As Integer
-        Dim val1() As Byte
+        Dim arrReport() As Byte
         Dim nRet As Integer
         nFileLen = RtxtInformation.Length
         ' ReDim gives nFileLen + 1 elements, so the loop's last index, nRet, stays in range.
-        ReDim val1(nFileLen)
-        nRet = RtxtInformation.Read(val1, 0, nFileLen)
+        ReDim arrReport(nFileLen)
+        nRet = RtxtInformation.Read(arrReport, 0, nFileLen)
         iEnd = 0
 
         For iEnd = 0 To nRet
-            If (val1(iEnd) = 0) Then
-                val1(iEnd) = 32
+            If (arrReport(iEnd) = 0) Then
+                arrReport(iEnd) = 32
             End If
         Next
         Dim strFile As String
-        strFile = System.Text.Encoding.ASCII.GetChars(val1, 0, nRet)
+        strFile = System.Text.Encoding.ASCII.GetChars(arrReport, 0, nRet)
 
         Dim strLines() As String
         strLines = strFile.Split(vbCr)

@@ -1833,13 +1833,13 @@ retry:
 
         For Each strReadTextfile In strLines
             If (strReadTextfile.Length <> 0) Then
-                Dim strResult_ As String() = strReadTextfile.Split(">")
-                If (strResult_(0).Contains("TEDAD SAFAHAT")) Then
-                    strResult = strResult & "PageNo : " & strResult_(1)
+                Dim strKeyValue As String() = strReadTextfile.Split(">")
+                If (strKeyValue(0).Contains("TEDAD SAFAHAT")) Then
+                    strResult = strResult & "PageNo : " & strKeyValue(1)
 
-                ElseIf (strResult_(0).Contains("MODULATION_TYPE")) Then
+                ElseIf (strKeyValue(0).Contains("MODULATION_TYPE")) Then
                     strResult = strResult & " & Modulation type : "
-                    Dim str As String = strResult_(1).Replace(" ", "")
+                    Dim str As String = strKeyValue(1).Replace(" ", "")
                     If (str = "1") Then
                         strResult = strResult & "V27-2400bps"
                     ElseIf (str = "2") Then
@@ -1857,9 +1857,9 @@ retry:
                     ElseIf (str = "8") Then
                         strResult = strResult & "V17-7200bps"
                     End If
-                ElseIf (strResult_(0).Contains("MIN SCAN LINE TIME")) Then
+                ElseIf (strKeyValue(0).Contains("MIN SCAN LINE TIME")) Then
                     strResult = strResult & " & Min scan line time : "
-                    Dim str As String = strResult_(1).Replace(" ", "")
+                    Dim str As String = strKeyValue(1).Replace(" ", "")
                     If (str = "1") Then
                         strResult = strResult & "5ms"
                     ElseIf (str = "2") Then
@@ -1871,18 +1871,18 @@ retry:
                     ElseIf (str = "5") Then
                         strResult = strResult & "0ms"
                     End If
-                ElseIf (strResult_(0).Contains("SCAN_DIMENSIONAL")) Then
+                ElseIf (strKeyValue(0).Contains("SCAN_DIMENSIONAL")) Then
                     strResult = strResult & " & Scan dimensional : "
-                    Dim str As String = strResult_(1).Replace(" ", "")
+                    Dim str As String = strKeyValue(1).Replace(" ", "")
                     If (str = "1") Then
                         strResult = strResult & "one-dimensional"
                     ElseIf (str = "2") Then
                         strResult = strResult & "two-dimensional"
 
                     End If
-                ElseIf (strResult_(0).Contains("RECORDING_WIDTH")) Then
+                ElseIf (strKeyValue(0).Contains("RECORDING_WIDTH")) Then
                     strResult = strResult & " & Recording width : "
-                    Dim str As String = strResult_(1).Replace(" ", "")
+                    Dim str As String = strKeyValue(1).Replace(" ", "")
                     If (str = "1") Then
                         strResult = strResult & "215mm"
                     ElseIf (str = "2") Then

@@ -2302,11 +2302,6 @@ retry:
             Dim ncidtype As TCallerIDType
             Dim nChannel_Str_lenght As Integer
             Dim strChannelID As String
-            nSaveMode = Nothing
-            nCallType = Nothing
-            ncidtype = Nothing
-
-            strChannelID = ""
 
             'StartSaveMode
             nSaveMode = CallInfo.nStartSaveTime
@@ -2465,8 +2460,6 @@ retry:
 
             Dim nSavemode As TSaveMode
 
-            nSavemode = Nothing
-
             nSavemode = Callinfo.nStartSaveTime
             Select Case nSavemode
                 Case TSaveMode.Manual
@@ -2510,7 +2503,6 @@ retry:
 
             'EndsaveMode
             Dim nCallType As TCallType
-            nCallType = Nothing
 
             nCallType = Callinfo.nCallType
             'start calltype
@@ -2530,7 +2522,6 @@ retry:
             'end calltype
             'Start CallerIDtype
             Dim nCallerIDType As TCallerIDType
-            nCallerIDType = Nothing
 
             nCallerIDType = Callinfo.nCallerIDType
 

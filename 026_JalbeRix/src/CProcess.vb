@@ -1057,7 +1057,6 @@ retry:
 
             f2.Read(arrMp3, 0, FileSize)
 
-            ReDim arrHeader(12)
             ' Only the first 12 bytes of the encoded text are copied into the prefix.
             arrHeader = System.Text.ASCIIEncoding.ASCII.GetBytes("NorvivexCompany")
 

@@ -1317,10 +1317,6 @@ retry:
                     Return False
                 End If
 
-                Dim t As Date
-                Dim bConverted As Boolean = False
-
-
                 If (Strs.Length > 10) Then
                     sInfo = Str
                     Return True

@@ -1302,23 +1302,23 @@ retry:
                 End If
             Next
             If (nStartPos < 10) Then
-                Dim Str As String
-                Str = System.Text.Encoding.ASCII.GetString(b, nStartPos, 1000)
+                Dim strBlock As String
+                strBlock = System.Text.Encoding.ASCII.GetString(b, nStartPos, 1000)
 
                 ' Line feeds are removed so that splitting on carriage returns gives one entry per
                 ' line. Split with vbCrLf splits on its first character only, the carriage return.
-                Str = Str.Replace(vbLf, "")
+                strBlock = strBlock.Replace(vbLf, "")
 
-                Dim Strs() As String
-                Strs = Str.Split(vbCrLf)
+                Dim strLines() As String
+                strLines = strBlock.Split(vbCrLf)
                 ' Fewer than 10 entries returns False here, and exactly 10 also ends in False
                 ' below, so at least 11 lines are needed.
-                If (Strs.Length < 10) Then
+                If (strLines.Length < 10) Then
                     Return False
                 End If
 
-                If (Strs.Length > 10) Then
-                    sInfo = Str
+                If (strLines.Length > 10) Then
+                    sInfo = strBlock
                     Return True
                 End If
             End If

@@ -1217,14 +1217,14 @@ retry:
     ''' </summary>
     Private Function ConverToWav24(ByVal strOut As String, ByRef strWav24 As String, ByRef nSaveType As TFileType) As Boolean
         Try
-            Dim ConverToWav24_ As New CConvertor
+            Dim convertor As New CConvertor
 
             Dim Ret As Integer
 
             If (My.Computer.FileSystem.FileExists(strWav24)) Then
                 My.Computer.FileSystem.DeleteFile(strWav24)
             End If
-            Ret = ConverToWav24_.ConverWavFormat(strOut, strWav24, CConvertor.TPcmType.pcm16, 48000)
+            Ret = convertor.ConverWavFormat(strOut, strWav24, CConvertor.TPcmType.pcm16, 48000)
 
             If (Ret = 0) Then
                 nSaveType = TFileType.wav24_48000HZ

@@ -1701,11 +1701,11 @@ retry:
                 Case 0
                     If (bHasSilencePart) Then
                         g_LogFile.AddLog("Detect silence successfully. Part of file was silence.")
-                        Dim FilleInfo As FileInfo = New FileInfo(strOut)
-                        Dim FileStream As FileStream = FilleInfo.OpenRead()
+                        Dim fInfo As FileInfo = New FileInfo(strOut)
+                        Dim fsOut As FileStream = fInfo.OpenRead()
                         Dim nLen As Integer
-                        nLen = FileStream.Length
-                        FileStream.Close()
+                        nLen = fsOut.Length
+                        fsOut.Close()
 
                         ' Assigning to an Integer rounds half to even: 12,000 bytes gives 1.5 and
                         ' rounds to 2, while 20,000 bytes gives 2.5 and also rounds to 2.

@@ -21,14 +21,14 @@ Public Class CLogFile
 
     Private Sub DeleteFile()
         Dim fls As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
-        Dim str(0) As String
+        Dim WildcardsArray(0) As String
 
         Try
-            str(0) = "*.log"
+            WildcardsArray(0) = "*.log"
 
             ' Searches only the top level of m_strPath, not the Log\JalbeRix subfolder. A file that
             ' fails to delete is skipped so the rest are still tried.
-            fls = My.Computer.FileSystem.GetFiles(m_strPath, FileIO.SearchOption.SearchTopLevelOnly, str)
+            fls = My.Computer.FileSystem.GetFiles(m_strPath, FileIO.SearchOption.SearchTopLevelOnly, WildcardsArray)
             For i As Integer = 0 To fls.Count - 1
                 Try
                     If fls(i).Contains("OfflineProcess") = True Then

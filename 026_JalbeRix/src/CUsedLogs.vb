@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 
 
 Public Class CUsedLogs
-    Dim m_p As New System.Globalization.PersianCalendar
+    Dim m_PersianCalendar As New System.Globalization.PersianCalendar
     Private cmd As SqlCommand = New SqlCommand
 
 
@@ -16,8 +16,8 @@ Public Class CUsedLogs
             ' below uses the same padded layout.
             Dim strDate As String = Now.Year.ToString + "/" + Now.Month.ToString("00") + "/" + Now.Day.ToString("00")
             Dim strTime As String = Now.Hour.ToString("00") + ":" + Now.Minute.ToString("00") + ":" + Now.Second.ToString("00")
-            Dim strPersianDate As String = m_p.GetYear(Now).ToString + "/" + m_p.GetMonth(Now).ToString("00") + "/" _
-                + m_p.GetDayOfMonth(Now).ToString("00")
+            Dim strPersianDate As String = m_PersianCalendar.GetYear(Now).ToString + "/" + m_PersianCalendar.GetMonth(Now).ToString("00") + "/" _
+                + m_PersianCalendar.GetDayOfMonth(Now).ToString("00")
             Dim iType As Integer = 100
 
             ' The user name, user id, IP, play flag, project and type are fixed in the SQL text.

@@ -18,8 +18,6 @@ Public Class CUsedLogs
             Dim strTime As String = Now.Hour.ToString("00") + ":" + Now.Minute.ToString("00") + ":" + Now.Second.ToString("00")
             Dim strPersianDate As String = m_PersianCalendar.GetYear(Now).ToString + "/" + m_PersianCalendar.GetMonth(Now).ToString("00") + "/" _
                 + m_PersianCalendar.GetDayOfMonth(Now).ToString("00")
-            Dim iType As Integer = 100
-
             ' The user name, user id, IP, play flag, project and type are fixed in the SQL text.
             ' Only the values below vary per call.
             cmd.CommandText = "INSERT INTO  [tblPlayLog] ( [chSystemUserName], [chUserName],[iUserId]," _

@@ -117,7 +117,7 @@ Public Class CSilenceDetection
     Private Function CalculateAvgInEachWin(ByVal WinArrayList As ArrayList) As Integer
         Dim nCount As Integer
         Dim nCountOfSample As Integer = 0
-        Dim dAvg As Integer = 0
+        Dim nAvg As Integer = 0
         Dim nSumAvgOfWin As Integer = 0
         Dim nCountOfSignal As Integer
         nCountOfSignal = WinArrayList.Count
@@ -127,13 +127,13 @@ Public Class CSilenceDetection
                 nCountOfSample += 1
                 nCount += 10
             Next nCount
-            dAvg = nSumAvgOfWin / nCountOfSample
+            nAvg = nSumAvgOfWin / nCountOfSample
         Catch ex As Exception
 
         End Try
 
 
-        Return dAvg
+        Return nAvg
     End Function
 
     Private Function ReadASec(ByVal nSec As Integer, ByVal strPcm As String) As ArrayList

@@ -33,7 +33,6 @@ Public Class CSilenceDetection
         Dim nNumberOfByte As Int32
         Dim nNumberOfSec As Int32
         Dim nNumberOfWindow As Int32
-        Dim nIndcator As New Int32
         nNumberOfByte = Floor(nFileLength / 16)
         nNumberOfSec = Floor(nNumberOfByte / 1000)
         nNumberOfWindow = nFileLength / 2 / m_nWinSize
@@ -149,9 +148,7 @@ Public Class CSilenceDetection
             FStream.Close()
 
             Dim nCountOfArray As Integer
-            Dim nNumberOfSec As Integer
             nCountOfArray = Floor(16000 / (m_nWinSize * 2))
-            nNumberOfSec = Floor(1000)
             Dim i As Integer = 0
             Dim aWinArray As New ArrayList
 
@@ -186,8 +183,6 @@ Public Class CSilenceDetection
             nCountOfWin = Floor(nCount / (m_nWinSize * 2))
 
             nCountOfWin = nCountOfWin - 1
-            Dim nNumberOfByte As Int32
-            nNumberOfByte = Floor(nCount / 16)
 
             Dim i As Integer = 0
 

@@ -150,7 +150,7 @@ Public Class CSilenceDetection
             Dim nCountOfArray As Integer
             nCountOfArray = Floor(16000 / (m_nWinSize * 2))
             Dim i As Integer = 0
-            Dim aWinArray As New ArrayList
+            Dim aWinArray As ArrayList
 
             For i = 0 To nCountOfArray - 1
                 aWinArray = ReadFile_Window(ByteArray, i)
@@ -164,7 +164,7 @@ Public Class CSilenceDetection
     End Function
     Private Function ReadAllFile(ByVal strPcmFile As String) As ArrayList
         ReadAllFile = New Collections.ArrayList
-        Dim aWinArray As New ArrayList
+        Dim aWinArray As ArrayList
         Try
 
 

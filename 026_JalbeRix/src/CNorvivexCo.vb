@@ -805,36 +805,36 @@ Partial Public Class CNorvivexCo
         AlterTable()
         g_mutexCartablList.ReleaseMutex()
         Dim tb As New DataTable
-        Dim sCart As TCartabl
+        Dim oCart As TCartabl
         Try
             tb = GetValidBlTable()
             If tb.Rows.Count <> 0 Then
                 For i As Integer = 0 To tb.Rows.Count - 1
-                    sCart = New TCartabl
-                    sCart.iID = CType(tb.Rows(i).Item("iCartableId"), Integer)
-                    sCart.sName = CType(tb.Rows(i).Item("CartableName"), String)
+                    oCart = New TCartabl
+                    oCart.iID = CType(tb.Rows(i).Item("iCartableId"), Integer)
+                    oCart.sName = CType(tb.Rows(i).Item("CartableName"), String)
                     Try
                         ' If the conversion throws, the name stays as read.
-                        sCart.sName = GetUTF8(sCart.sName)
+                        oCart.sName = GetUTF8(oCart.sName)
                     Catch : End Try
 
 
                     If IsDBNull(tb.Rows(i).Item("chNum")) Then
-                        sCart.strDTMFCode = ""
+                        oCart.strDTMFCode = ""
                     Else
-                        sCart.strDTMFCode = CType(tb.Rows(i).Item("chNum"), String)
+                        oCart.strDTMFCode = CType(tb.Rows(i).Item("chNum"), String)
                     End If
 
                     If IsDBNull(tb.Rows(i).Item("iPercent")) Then
                         ' A missing match percentage defaults to 60.
-                        sCart.iPercent = 60
+                        oCart.iPercent = 60
                     Else
-                        sCart.iPercent = CInt(tb.Rows(i).Item("iPercent"))
+                        oCart.iPercent = CInt(tb.Rows(i).Item("iPercent"))
                     End If
 
                     ' A null Virtual counts as virtual.
                     If IsDBNull(tb.Rows(i).Item("Virtual")) Then
-                        sCart.bVirtual = True
+                        oCart.bVirtual = True
                     Else
                         Try
                             ' Each comparison sits in its own Try so that a test the stored type
@@ -842,25 +842,25 @@ Partial Public Class CNorvivexCo
                             ' Boolean or as a number, and when several tests match, the last
                             ' assignment wins.
                             If tb.Rows(i).Item("Virtual") = 1 Then
-                                sCart.bVirtual = True
+                                oCart.bVirtual = True
                             End If
                         Catch ex As Exception
                         End Try
                         Try
                             If tb.Rows(i).Item("Virtual") = 0 Then
-                                sCart.bVirtual = False
+                                oCart.bVirtual = False
                             End If
                         Catch ex As Exception
                         End Try
                         Try
                             If tb.Rows(i).Item("Virtual") = True Then
-                                sCart.bVirtual = True
+                                oCart.bVirtual = True
                             End If
                         Catch ex As Exception
                         End Try
                         Try
                             If tb.Rows(i).Item("Virtual") = False Then
-                                sCart.bVirtual = False
+                                oCart.bVirtual = False
                             End If
                         Catch ex As Exception
                         End Try
@@ -868,53 +868,53 @@ Partial Public Class CNorvivexCo
                     End If
 
                     If IsDBNull(tb.Rows(i).Item("Path")) Then
-                        sCart.strPath = ""
+                        oCart.strPath = ""
                     Else
-                        sCart.strPath = CType(tb.Rows(i).Item("Path"), String)
+                        oCart.strPath = CType(tb.Rows(i).Item("Path"), String)
                     End If
                     ' A null DelFiles keeps the files; DelLogs below follows the same rule.
                     If IsDBNull(tb.Rows(i).Item("DelFiles")) Then
-                        sCart.bDelFiles = False
+                        oCart.bDelFiles = False
                     Else
 
                         Try
                             If tb.Rows(i).Item("DelFiles") = 1 Then
-                                sCart.bDelFiles = True
+                                oCart.bDelFiles = True
                             End If
                         Catch ex As Exception
                         End Try
                         Try
                             If tb.Rows(i).Item("DelFiles") = 0 Then
-                                sCart.bDelFiles = False
+                                oCart.bDelFiles = False
                             End If
                         Catch ex As Exception
                         End Try
                         Try
                             If tb.Rows(i).Item("DelFiles") = True Then
-                                sCart.bDelFiles = True
+                                oCart.bDelFiles = True
                             End If
                         Catch ex As Exception
                         End Try
                         Try
                             If tb.Rows(i).Item("DelFiles") = False Then
-                                sCart.bDelFiles = False
+                                oCart.bDelFiles = False
                             End If
                         Catch ex As Exception
                         End Try
                     End If
 
                     If IsDBNull(tb.Rows(i).Item("DelLogs")) Then
-                        sCart.bDelLogs = False
+                        oCart.bDelLogs = False
                     Else
                         Try
                             If tb.Rows(i).Item("DelLogs") = 1 Then
-                                sCart.bDelLogs = True
+                                oCart.bDelLogs = True
                             End If
                         Catch ex As Exception
                         End Try
                         Try
                             If tb.Rows(i).Item("DelLogs") = 0 Then
-                                sCart.bDelLogs = False
+                                oCart.bDelLogs = False
                             End If
                         Catch ex As Exception
                         End Try
@@ -922,20 +922,20 @@ Partial Public Class CNorvivexCo
 
                         Try
                             If tb.Rows(i).Item("DelLogs") = True Then
-                                sCart.bDelLogs = True
+                                oCart.bDelLogs = True
                             End If
                         Catch ex As Exception
                         End Try
                         Try
                             If tb.Rows(i).Item("DelLogs") = False Then
-                                sCart.bDelLogs = False
+                                oCart.bDelLogs = False
                             End If
                         Catch ex As Exception
                         End Try
                     End If
 
                     g_mutexCartablList.WaitOne()
-                    g_CartablList.Add(sCart)
+                    g_CartablList.Add(oCart)
                     g_mutexCartablList.ReleaseMutex()
                 Next
             End If

@@ -716,7 +716,7 @@ Partial Public Class CNorvivexCo
     ''' partly filled and False is returned.
     ''' </summary>
     Public Function UpdateBlackListTelPhonelList() As Boolean
-        Dim myDs As New DataSet
+        Dim myDs As DataSet
         Dim lchNum As String = ""
         Try
             g_BlackListPhoneList.Clear()
@@ -804,7 +804,7 @@ Partial Public Class CNorvivexCo
         ' DelFiles columns.
         AlterTable()
         g_mutexCartablList.ReleaseMutex()
-        Dim tb As New DataTable
+        Dim tb As DataTable
         Dim oCart As TCartabl
         Try
             tb = GetValidBlTable()

@@ -693,9 +693,7 @@ Partial Public Class CNorvivexCo
     ''' </summary>
     Public Function GetOneCallInfo(ByVal CallId As String) As String
         TestConnection()
-        Dim ds As New DataSet
-        Dim sql As String
-        sql = " SELECT  l.[DBFolderName] + l.[ArchiveFolderName]+ '\'+          i.[FileName] +  CASE i.SaveType WHEN 0 THEN '.BIN'         WHEN 1 THEN '.BIN' WHEN 6 THEN '.MP3' ELSE '.WAV' END as Path  FROM [NorvivexCo].[dbo].[OfflineCallInfo] i        inner join OfflineLocation l  on  i.[LocationID] = l.[LocationID]         inner join OfflineChannel c on c.ChannelId = i.ChannelId        inner join OfflineRecordServers rs on   rs.[ServerId] = i.[RecordServerID] Where CallId = @CallId"
+        Dim sql As String = " SELECT  l.[DBFolderName] + l.[ArchiveFolderName]+ '\'+          i.[FileName] +  CASE i.SaveType WHEN 0 THEN '.BIN'         WHEN 1 THEN '.BIN' WHEN 6 THEN '.MP3' ELSE '.WAV' END as Path  FROM [NorvivexCo].[dbo].[OfflineCallInfo] i        inner join OfflineLocation l  on  i.[LocationID] = l.[LocationID]         inner join OfflineChannel c on c.ChannelId = i.ChannelId        inner join OfflineRecordServers rs on   rs.[ServerId] = i.[RecordServerID] Where CallId = @CallId"
         Dim objExec As Object = Nothing
         Try
             m_cmb.CommandText = sql

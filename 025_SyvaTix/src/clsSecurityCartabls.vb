@@ -108,7 +108,7 @@ Public Class clsSecurityCartabls
 
     Public Function MoveToPhisicalCartable(ByVal sCallID As String, ByVal scartableid As String, ByVal path As String, ByRef sqlcomm As SqlClient.SqlCommand) As Boolean
         Dim obj As Object = Nothing
-        Dim bBeginCall As Boolean = True
+        Dim bSaveGDate As Boolean = True
         Try
 
             Dim arC() As String = scartableid.Split("|")
@@ -131,12 +131,12 @@ Public Class clsSecurityCartabls
                     obj = sqlcomm.ExecuteScalar
                     If obj IsNot Nothing AndAlso IsDBNull(obj) = False Then
                         Try
-                            If obj = 0 Then bBeginCall = False
+                            If obj = 0 Then bSaveGDate = False
                         Catch ex As Exception
 
                         End Try
                         Try
-                            If obj = False Then bBeginCall = False
+                            If obj = False Then bSaveGDate = False
                         Catch ex As Exception
 
                         End Try
@@ -153,7 +153,7 @@ Public Class clsSecurityCartabls
                     If obj IsNot Nothing AndAlso IsDBNull(obj) = False Then
                         dbFolder = obj
                     End If
-                    If bBeginCall Then
+                    If bSaveGDate Then
                         sqlcomm.CommandText = "Select StartSaveDataGregorian From " & clsOfflineCallInfo.m_sCallInfoTable & " Where CallID = @CallID"
                     Else
                         sqlcomm.CommandText = "Select StartSaveDatePersian From " & clsOfflineCallInfo.m_sCallInfoTable & " Where CallID = @CallID"

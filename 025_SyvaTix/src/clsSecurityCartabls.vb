@@ -214,12 +214,6 @@ Public Class clsSecurityCartabls
                         Dim so As String = IIf(dbFolder.Length > 1, dbFolder, tb.Rows(0)("DBFolderName").ToString) & chcartableName & "\" & chdate & "\"
                         Dim tt As String = System.IO.Path.GetFileName(path)
                         Try
-                            Dim arr() As String = so.Split("\")
-                        Catch ex As Exception
-
-                        End Try
-
-                        Try
                             If so.StartsWith("\\") = False Then
                                 so = clsFileInfo.GetFilePath(so)
                             End If

@@ -211,16 +211,16 @@ Public Class clsSecurityCartabls
                         End If
                     End If
                     If obj IsNot Nothing AndAlso IsDBNull(obj) = False Then
-                        Dim so As String = IIf(dbFolder.Length > 1, dbFolder, tb.Rows(0)("DBFolderName").ToString) & chcartableName & "\" & chdate & "\"
+                        Dim sDestPath As String = IIf(dbFolder.Length > 1, dbFolder, tb.Rows(0)("DBFolderName").ToString) & chcartableName & "\" & chdate & "\"
                         Dim tt As String = System.IO.Path.GetFileName(path)
                         Try
-                            If so.StartsWith("\\") = False Then
-                                so = clsFileInfo.GetFilePath(so)
+                            If sDestPath.StartsWith("\\") = False Then
+                                sDestPath = clsFileInfo.GetFilePath(sDestPath)
                             End If
-                            Dim fn As String = tb.Rows(0)("StartSaveTime").ToString
-                            so &= fn & System.IO.Path.GetExtension(path)
-                            My.Computer.FileSystem.CopyFile(path, so, True)
-                            sqlcomm.CommandText = "Update " & clsOfflineCallInfo.m_sCallInfoTable & " Set FileName = " & fn & " Where CallID = @CallID"
+                            Dim sFileName As String = tb.Rows(0)("StartSaveTime").ToString
+                            sDestPath &= sFileName & System.IO.Path.GetExtension(path)
+                            My.Computer.FileSystem.CopyFile(path, sDestPath, True)
+                            sqlcomm.CommandText = "Update " & clsOfflineCallInfo.m_sCallInfoTable & " Set FileName = " & sFileName & " Where CallID = @CallID"
                             sqlcomm.ExecuteNonQuery()
                         Catch ex As Exception
 

@@ -324,7 +324,7 @@ Public Class clsSecurityCartabls
             ''   Delete For BlackList
             ''''''''''''''''''''''''''''''''
 
-            m_command.CommandText = "Delete From OfflineBlackList Where iCartableId = " & iID.ToString
+            m_command.CommandText = "Delete From OfflineBlackList Where iCartableId = " & iID
 
             m_command.ExecuteNonQuery()
 

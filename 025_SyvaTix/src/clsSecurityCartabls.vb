@@ -870,23 +870,23 @@ Public Class clsSecurityCartabls
     ''' Empty when the user has no cartable rights listed.
     ''' </summary>
     Shared Function GetCartablAccessID(ByVal uc As NorvivexSecurityManager.clsSecurityManager) As String
-        Dim str As String = ""
+        Dim sFilter As String = ""
         Try
             For i As Integer = 0 To uc.m_UserInfo.arCartabls.Count - 1
                 If uc.m_UserInfo.arCartabls(i).m_bRead Then
-                    If str.Length > 0 Then
-                        str &= " OR "
+                    If sFilter.Length > 0 Then
+                        sFilter &= " OR "
                     Else
-                        str &= " ( "
+                        sFilter &= " ( "
                     End If
-                    str &= "( CHARINDEX('|" + uc.m_UserInfo.arCartabls(i).m_sId + "|' ,'|' + Cast (ID as nvarchar(100)) + '|',0) > 0 )  "
+                    sFilter &= "( CHARINDEX('|" + uc.m_UserInfo.arCartabls(i).m_sId + "|' ,'|' + Cast (ID as nvarchar(100)) + '|',0) > 0 )  "
                 End If
             Next
         Catch ex As Exception
             Addlog(ex.Message + " in getting cardtabl names", enmLogState.high)
         End Try
-        If str.Length > 0 Then str &= " Or Creator = " & uc.m_UserInfo.iId.ToString & " ) "
-        Return str
+        If sFilter.Length > 0 Then sFilter &= " Or Creator = " & uc.m_UserInfo.iId.ToString & " ) "
+        Return sFilter
     End Function
 
 End Class

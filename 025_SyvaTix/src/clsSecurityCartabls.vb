@@ -244,16 +244,16 @@ Public Class clsSecurityCartabls
         sUpdateID = ""
         Dim com As New SqlCommand("", cn.SimpleConnectToDB(con, "TelsaCo"))
         If com.Connection Is Nothing Then Return False
-        Dim s As String = "|"
-        If s.Length = 0 Then Return False
+        Dim sCartableIds As String = "|"
+        If sCartableIds.Length = 0 Then Return False
 
         Dim ar() As String = sCartableID.Split("|")
         For i As Integer = 0 To ar.Length - 1
             If ar(i).Length > 0 Then
-                If s.Contains("|" & ar(i) & "|") Then
+                If sCartableIds.Contains("|" & ar(i) & "|") Then
 
                 Else
-                    s &= ar(i) & "|"
+                    sCartableIds &= ar(i) & "|"
                 End If
             End If
         Next
@@ -261,14 +261,14 @@ Public Class clsSecurityCartabls
         com.CommandText = "Update " & clsOfflineCallInfo.m_sCallInfoTable & " set SecurityCartablID = @s " & _
                             " Where CallID = @g " & _
                             " or PRISubscriber = @g"
-        com.Parameters.AddWithValue("@s", s)
+        com.Parameters.AddWithValue("@s", sCartableIds)
         com.Parameters.AddWithValue("@g", g.ToString)
 
         Try
             com.ExecuteNonQuery()
             Addlog("Add To Cartable successfully.", enmLogState.high)
             AddToCartable = True
-            sUpdateID = s
+            sUpdateID = sCartableIds
         Catch ex As Exception
             ShowError(ex.Message, "Add To Cartable", enmLogState.Mediume)
             AddToCartable = False
@@ -278,7 +278,7 @@ Public Class clsSecurityCartabls
 
         Try
             Dim data As New clsPlayedLog
-            data.AddPlayedLogs(g, False, enmCallInfoActionType.Cartable, s)
+            data.AddPlayedLogs(g, False, enmCallInfoActionType.Cartable, sCartableIds)
         Catch ex As Exception
 
         End Try

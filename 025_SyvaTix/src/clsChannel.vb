@@ -15,14 +15,9 @@ Public Class clsChannel
     Public Shared Function GetAlarms() As DataTable
         Try
             Dim myAdapter As New SqlDataAdapter
-            Dim sql As String
-            Dim dr As SqlDataReader
             Dim myDataTable As New DataTable
-            Dim dbDataTable As New DataTable
             m_con = m_sql.SimpleConnectToDB(m_con)
 
-            sql = ""
-            dr = Nothing
             If m_cmd Is Nothing Then
                 m_cmd = New SqlCommand("", m_con)
             End If
@@ -53,14 +48,9 @@ Public Class clsChannel
     Public Shared Function GetTopAlarms() As String
         Try
             Dim myAdapter As New SqlDataAdapter
-            Dim sql As String
-            Dim dr As SqlDataReader
             Dim myDataTable As New DataTable
-            Dim dbDataTable As New DataTable
             m_con = m_sql.SimpleConnectToDB(m_con)
 
-            sql = ""
-            dr = Nothing
             If m_cmd Is Nothing Then
                 m_cmd = New SqlCommand("", m_con)
             End If

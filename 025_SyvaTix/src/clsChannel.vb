@@ -30,7 +30,6 @@ Public Class clsChannel
               " FROM " & strCallInfoTable & "  i  inner join Offlinechannel ch  on i.channelid = ch.channelid  GROUP BY ch.[name],i.channelid  ORDER BY i.channelid"
             myAdapter.SelectCommand = m_cmd
 
-            myDataTable = New DataTable
             myDataTable.Clear()
             myAdapter.Fill(myDataTable)
 

@@ -131,25 +131,25 @@ Public Class clsPlayedLog
             Return False
         End If
         Dim iType As Integer = type
-        Dim sNickName As Object = Nothing
+        Dim oNickName As Object = Nothing
         Try
             m_command.Parameters.Clear()
             ' Any failure here is ignored, and the row is still written with an empty user name.
             m_command.CommandText = "Select NickName from [user] where id = " & iUserId.ToString
-            sNickName = m_command.ExecuteScalar
+            oNickName = m_command.ExecuteScalar
 
-            If IsDBNull(sNickName) OrElse sNickName Is Nothing Then
-                sNickName = ""
+            If IsDBNull(oNickName) OrElse oNickName Is Nothing Then
+                oNickName = ""
             End If
 
         Catch ex As Exception
 
         End Try
-        If IsDBNull(sNickName) OrElse sNickName Is Nothing Then
-            sNickName = ""
+        If IsDBNull(oNickName) OrElse oNickName Is Nothing Then
+            oNickName = ""
         End If
         ' Spaces are stripped from the nickname before it is stored.
-        sNickName = sNickName.ToString.Replace(" ", "")
+        oNickName = oNickName.ToString.Replace(" ", "")
         ' iType stores the enum ordinal, so reordering CallInfoActionType changes the meaning of
         ' rows already stored. iProjectCd is always 1 and chComment is always empty.
         m_command.CommandText = " Insert Into " & m_stblPlayLog & " ( " &
@@ -163,7 +163,7 @@ Public Class clsPlayedLog
         m_command.Parameters.Clear()
         m_command.Parameters.AddWithValue("@SystemUserName", If(My.User.Name, ""))
         m_command.Parameters.AddWithValue("@CallId", If(CallId, ""))
-        m_command.Parameters.AddWithValue("@UserName", sNickName.ToString)
+        m_command.Parameters.AddWithValue("@UserName", oNickName.ToString)
         Try
             m_command.ExecuteNonQuery()
             ' Played is only set after the insert succeeds. "1" goes into the SQL as a bare number

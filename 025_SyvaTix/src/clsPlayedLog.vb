@@ -47,14 +47,14 @@ Public Class clsPlayedLog
             ' CloseConnection ties the connection to the reader, so closing myReader also closes
             ' con.
             myReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
-            Dim s As String = ""
+            Dim sNames As String = ""
             If myReader.HasRows Then
                 While myReader.Read
-                    s += (myReader("chSystemUserName") + "~")
+                    sNames += (myReader("chSystemUserName") + "~")
                 End While
             End If
             myReader.Close()
-            Return s
+            Return sNames
 
         Catch ex As Exception
             Try

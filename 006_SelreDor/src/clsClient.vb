@@ -718,15 +718,15 @@ Public Class clsClient
         Private m_timerTimeOut As New Timer(AddressOf timer_TimeOut, Nothing, 5000, 2000)
 
         Public Function AddCommand(ByVal Command As String) As clsCommand
-            Dim ac As clsCommand = Nothing
+            Dim cmd As clsCommand = Nothing
             SyncLock Me
                 Try
-                    ac = New clsCommand(Command)
-                    Me.Add(ac)
+                    cmd = New clsCommand(Command)
+                    Me.Add(cmd)
                 Catch ex As Exception
                 End Try
             End SyncLock
-            Return ac
+            Return cmd
         End Function
         Public Function CheckCommand(ByVal sCommand As String) As Boolean
 

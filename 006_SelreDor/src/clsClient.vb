@@ -307,12 +307,11 @@ Public Class clsClient
     End Property
     Public Sub Connect()
         Try
-            Dim port As Int32 = m_nPort
             Dim stream As NetworkStream
             Dim data() As [Byte]
             ' Commands queued for an earlier connection are dropped before a new socket is opened.
             ClearCommands()
-            m_client = New TcpClient(m_sServer, port)
+            m_client = New TcpClient(m_sServer, m_nPort)
             stream = m_client.GetStream()
 
             ' VB array bounds are inclusive, so New Byte(256) holds 257 bytes per read.

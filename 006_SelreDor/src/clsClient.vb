@@ -429,16 +429,16 @@ Public Class clsClient
         m_sMsg &= sM
         Dim sRet As String = "", n As Integer = -1, sNewAccount As String = ""
         Dim bDisableInsertIntoQueue As Boolean = True
-        Dim temp() As String = m_sMsg.Split(".")
+        Dim sMsgs() As String = m_sMsg.Split(".")
 
 
         Dim x As Integer
         ' The last split element is skipped because it is the unterminated tail. For example, with
         ' m_sMsg = "TIME 10.ABO", only "TIME 10" is decoded here and "ABO" stays buffered.
-        For x = LBound(temp) To UBound(temp) - 1
+        For x = LBound(sMsgs) To UBound(sMsgs) - 1
             Try
                 MsgType = enmMsgType.Unknown
-                sRet = temp(x)
+                sRet = sMsgs(x)
                 sRet = sRet.Normalize()
                 Me.MyNormalize(sRet)
                 MyNormalize(sNewAccount)

@@ -395,8 +395,8 @@ Public Class clsClient
         Loop
     End Sub
     Private Sub PackEvent(ByVal s As String, ByVal sServer As String)
-        Dim temp As String() = s.Split("|")
-        If temp.Length < 4 Then
+        Dim sFields As String() = s.Split("|")
+        If sFields.Length < 4 Then
             Exit Sub
         End If
 

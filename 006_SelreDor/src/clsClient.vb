@@ -790,36 +790,36 @@ Public Class clsClient
         End Function
         Private Function CheckAnswer(ByVal sServer As String, ByVal scommand As String, ByVal sanswer As String) As Boolean
             Dim scom As String = scommand
-            Dim scom2 As String = ""
+            Dim sAnswerKey As String = ""
             ' CR and LF are removed before the Select so that a command text with line endings
             ' still matches its case.
             scom = scom.Replace(Chr(10), "").Replace(Chr(13), "")
             Select Case scom
                 Case "TIME?"
-                    scom2 = "TIME"
+                    sAnswerKey = "TIME"
                 Case "CLIENTSLIST?", "CLIENTS LIST?"
-                    scom2 = "CLIENTS LIST"
+                    sAnswerKey = "CLIENTS LIST"
                 Case "LOGOUT!"
-                    scom2 = ""
+                    sAnswerKey = ""
                 Case "ABOUT?"
-                    scom2 = "version"
+                    sAnswerKey = "version"
                 Case "PORTSETTING?"
                     ' The PORTSETTING? reply is recognised by "DataBit  :", with two spaces before
                     ' the colon. The text must match the server output exactly, ignoring case.
-                    scom2 = "DataBit  :"
+                    sAnswerKey = "DataBit  :"
                 Case Else
                     If scom.Contains("SETPORT") Then
-                        scom2 = "SET PORT"
+                        sAnswerKey = "SET PORT"
                     ElseIf scom.Contains("GETLOGS(") Then
                         ' The physical layer answers GETLOGS(ip) with "LOGS OF ip : ...".
-                        scom2 = "LOGS OF"
+                        sAnswerKey = "LOGS OF"
                     Else
                         CheckAnswer = False
                         Exit Function
                     End If
 
             End Select
-            If UCase(sanswer).Contains(UCase(scom2)) = True Then
+            If UCase(sanswer).Contains(UCase(sAnswerKey)) = True Then
                 CheckAnswer = True
             Else
                 CheckAnswer = False

@@ -3,14 +3,14 @@ Public Class clsMain
 
 
     Public Function Main(Optional ByVal param1 As Object = Nothing, Optional ByVal param2 As Object = Nothing, Optional ByVal param3 As Object = Nothing, Optional ByVal param4 As Object = Nothing, Optional ByVal param5 As Object = Nothing) As Object Implements NorvivexDlls.Main
-        Dim m_logrange As enmLogType = enmLogType.All
+        Dim logRange As enmLogType = enmLogType.All
         ' Values 0 to 3 map to Errors, Warning, Action and All; anything else, or no value, leaves
         ' the range at All.
         If (Not param3 Is Nothing) AndAlso ((param3 >= 0) AndAlso (param3 < 4)) Then
-            m_logrange = param3
+            logRange = param3
         End If
         ' The shared manager is replaced on every call to Main.
-        m_mgr = New clsTextLogManager(param1, param2, m_logrange)
+        m_mgr = New clsTextLogManager(param1, param2, logRange)
         m_mgr.Init()
         Return m_mgr
     End Function

@@ -46,8 +46,8 @@ Public Class clsMain
                 End If
                 ' The timestamp is joined straight to the text with no separator, and non-ASCII
                 ' characters do not survive ASCII encoding.
-                Dim temp As Byte() = System.Text.ASCIIEncoding.ASCII.GetBytes(Now.ToString & sLog & ControlChars.NewLine)
-                f.Write(temp, 0, temp.Length)
+                Dim arrLine As Byte() = System.Text.ASCIIEncoding.ASCII.GetBytes(Now.ToString & sLog & ControlChars.NewLine)
+                f.Write(arrLine, 0, arrLine.Length)
                 f.Flush()
             Catch ex As Exception
 
@@ -95,9 +95,9 @@ Public Class clsMain
                 CheckPath()
                 Dim path As String = m_sPath & "\" & m_sLogFileName
                 f = New System.IO.FileStream(path, IO.FileMode.Append)
-                Dim temps As String = ControlChars.NewLine & "--------" & Now.ToString & ControlChars.NewLine
-                Dim temp As Byte() = System.Text.ASCIIEncoding.ASCII.GetBytes(temps)
-                f.Write(temp, 0, temp.Length)
+                Dim sHeader As String = ControlChars.NewLine & "--------" & Now.ToString & ControlChars.NewLine
+                Dim arrHeader As Byte() = System.Text.ASCIIEncoding.ASCII.GetBytes(sHeader)
+                f.Write(arrHeader, 0, arrHeader.Length)
                 Return "Success"
             Catch ex As Exception
                 ' Failure is reported by returning the message instead of throwing, so callers

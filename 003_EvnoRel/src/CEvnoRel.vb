@@ -173,13 +173,13 @@ Partial Public Class CEvnoRel
     End Sub
 
     Public Function GetSetting2(Optional ByRef f As IO.Stream = Nothing) As Boolean
-        Dim xs1 As New Xml.XmlDocument
+        Dim xmlDoc As New Xml.XmlDocument
 
         If Not f Is Nothing Then fxs = CType(f, FileStream)
 
 
         Try
-            xs1.Load(fxs)
+            xmlDoc.Load(fxs)
 
         Catch ex As Exception
 
@@ -191,19 +191,19 @@ Partial Public Class CEvnoRel
             Dim constr As String = ""
 
             With Me
-                .iPacketSize = Integer.Parse(xs1.FirstChild("PacketSize").InnerText)
-                .iExecutiontimeout = Integer.Parse(xs1.FirstChild("Executiontimeout").InnerText)
-                .iConnectionTimeOut = Integer.Parse(xs1.FirstChild("ConnectionTimeOut").InnerText)
-                .iTCPPort = CShort(Integer.Parse(xs1.FirstChild("TCPPort").InnerText))
-                constr = xs1.FirstChild("ConnectingString").InnerText
+                .iPacketSize = Integer.Parse(xmlDoc.FirstChild("PacketSize").InnerText)
+                .iExecutiontimeout = Integer.Parse(xmlDoc.FirstChild("Executiontimeout").InnerText)
+                .iConnectionTimeOut = Integer.Parse(xmlDoc.FirstChild("ConnectionTimeOut").InnerText)
+                .iTCPPort = CShort(Integer.Parse(xmlDoc.FirstChild("TCPPort").InnerText))
+                constr = xmlDoc.FirstChild("ConnectingString").InnerText
                 DecodeConstring(constr)
-                susers = xs1.FirstChild("LastLoginUsers").InnerText
+                susers = xmlDoc.FirstChild("LastLoginUsers").InnerText
                 SetUsers(susers)
 
             End With
 
             Try
-                sLoadingDll = xs1.FirstChild("DllPath").InnerText
+                sLoadingDll = xmlDoc.FirstChild("DllPath").InnerText
             Catch ex As Exception
                 sLoadingDll = ""
             End Try

@@ -128,10 +128,10 @@ Partial Public Class CEvnoRel
         Else
             If create = True Then
 
-                Dim st1 As New IO.StreamWriter(fxs)
-                st1.WriteLine(s)
-                st1.Flush()
-                st1.Dispose()
+                Dim swStream As New IO.StreamWriter(fxs)
+                swStream.WriteLine(s)
+                swStream.Flush()
+                swStream.Dispose()
                 Return True
             End If
         End If
@@ -145,12 +145,12 @@ Partial Public Class CEvnoRel
             fxs.Dispose()
         End If
         fxs = New FileStream(sPath & "\" & sconfigfileName, FileMode.Create, FileAccess.ReadWrite)
-        Dim st2 As New IO.StreamWriter(fxs)
+        Dim swFile As New IO.StreamWriter(fxs)
 
-        st2.WriteLine(s)
-        st2.Flush()
-        st2.Close()
-        st2.Dispose()
+        swFile.WriteLine(s)
+        swFile.Flush()
+        swFile.Close()
+        swFile.Dispose()
 
 
         Return True

@@ -187,7 +187,6 @@ Partial Public Class CEvnoRel
 
         Try
             Dim susers As String = ""
-            Dim st As String = ""
             Dim constr As String = ""
 
             With Me

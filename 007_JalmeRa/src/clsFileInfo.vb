@@ -31,9 +31,9 @@ Public Class clsFileInfo
         Return strPath
     End Function
     Private Shared Function ConnectToServer() As Boolean
-        Dim nci As New clsNorvivexNetUtils
+        Dim NetObj As New clsNorvivexNetUtils
         ' Only a zero result counts as a successful connection.
-        Return nci.ConnectToServer(NetCommand.connect, m_sServerName) = 0UL
+        Return NetObj.ConnectToServer(NetCommand.connect, m_sServerName) = 0UL
     End Function
     Public Shared Function GetCheckedPath(ByRef sPath As String, ByVal sServer As String) As Boolean
         ' This sets the shared server name used by every later call, not just this one.

@@ -61,11 +61,11 @@ Public Class clsFileInfo
 #Region "GetCheckedPath"
     Private Shared Function GetLabel(ByVal sf As String) As String
         Dim c() As Char = {"\"c}
-        Dim sg() As String = sf.Split(c, StringSplitOptions.RemoveEmptyEntries)
+        Dim sSegments() As String = sf.Split(c, StringSplitOptions.RemoveEmptyEntries)
         ' Paths with more than seven segments take the fifth segment, others the fourth. Fewer
         ' than four segments give an empty label.
-        If sg.Length > 7 Then Return sg(4)
-        Return If(sg.Length > 3, sg(3), "")
+        If sSegments.Length > 7 Then Return sSegments(4)
+        Return If(sSegments.Length > 3, sSegments(3), "")
     End Function
 
     Private Shared Function GetCdPath(ByVal sf As String) As String

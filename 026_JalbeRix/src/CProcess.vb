@@ -151,8 +151,6 @@ Public Class CProcess
     ''' worker never sees the lists before these calls have run.
     ''' </summary>
     Public Sub StartWork()
-        Dim n As Integer
-
         m_bContiniu = True
 
         ' The report server is created first because every later step, including the connect loop,
@@ -483,7 +481,6 @@ retry:
 
         Dim bConvertRet As Boolean = True
         Dim bMp3Ret As Boolean = True
-        Dim Deleted As Boolean = True
         Dim bDtmfRet As Boolean = True
         Dim bFskRet As Boolean = True
         Dim bMdcRet As Boolean = True

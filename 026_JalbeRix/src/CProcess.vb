@@ -2292,7 +2292,7 @@ retry:
             Dim nSaveMode As TSaveMode
             Dim nCallType As TCallType
             Dim ncidtype As TCallerIDType
-            Dim nChannel_Str_lenght As Integer
+            Dim nChannelIdLength As Integer
             Dim strChannelID As String
 
             'StartSaveMode
@@ -2394,11 +2394,11 @@ retry:
             strReturn += "-"
             strChannelID = CallInfo.nChannelID
 
-            nChannel_Str_lenght = strChannelID.Length
+            nChannelIdLength = strChannelID.Length
 
 
-            If (nChannel_Str_lenght < 6) Then
-                For n = 0 To 6 - nChannel_Str_lenght
+            If (nChannelIdLength < 6) Then
+                For n = 0 To 6 - nChannelIdLength
                     strReturn += " "
                 Next
                 strReturn += strChannelID

@@ -587,7 +587,6 @@ Partial Public Class CNorvivexCo
     ''' </summary>
     Public Function GetCartableLocationId(ByRef callinfov As CCallInfo.CValue, ByVal name As String, ByVal path As String) As Guid
         TestConnection()
-        Dim RtnLocationIdGuid As Guid
         Dim objExec As Object = Nothing
         Try
 

@@ -334,7 +334,6 @@ Jump:
             dirpath = dirpath.Remove(dirpath.Length - 1, 1)
         End If
 
-        Dim errSrc As String = ""
         Dim file As String = dirpath
         Dim strconnection As String = ""
         If FileSystem.FileExists(file + "\SqlConfig\NorvivexSqlConfig.xml") Then

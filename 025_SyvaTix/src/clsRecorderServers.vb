@@ -6,7 +6,7 @@ Imports System.Data.SqlClient
 Public Class clsRecorderServers
 
     Private m_con As SqlConnection = Nothing
-    Private sql As New NorvivexSecurityManager.clsSQLConnection
+    Private m_sql As New NorvivexSecurityManager.clsSQLConnection
 
     ''' <summary>
     ''' The card is looked up within one server, so the same card number on other servers is not
@@ -15,7 +15,7 @@ Public Class clsRecorderServers
     ''' </summary>
     Private ReadOnly Property CardId(ByVal iServerId As Integer, ByVal sCard As String) As Integer
         Get
-            m_con = sql.SimpleConnectToDB(m_con)
+            m_con = m_sql.SimpleConnectToDB(m_con)
 
             Dim cmd As New SqlCommand("SELECT CardID FROM [OfflineCard] WHERE [RecordServerID] = " & iServerId.ToString() & " AND CardNum = @CardNum", m_con)
             cmd.Parameters.AddWithValue("@CardNum", sCard.ToString())
@@ -33,7 +33,7 @@ Public Class clsRecorderServers
     ''' </summary>
     Private ReadOnly Property ServerId(ByVal sServer As String) As Integer
         Get
-            m_con = sql.SimpleConnectToDB(m_con)
+            m_con = m_sql.SimpleConnectToDB(m_con)
 
             Dim cmd As New SqlCommand("SELECT ServerID FROM [OfflineRecordServers] WHERE [ServerName] = @ServerName", m_con)
             cmd.Parameters.AddWithValue("@ServerName", If(sServer, ""))
@@ -52,7 +52,7 @@ Public Class clsRecorderServers
     ''' </summary>
     Public Function ChangeState(ByVal sServer As String, ByVal sSaveMode As String) As String
         Try
-            m_con = sql.SimpleConnectToDB(m_con)
+            m_con = m_sql.SimpleConnectToDB(m_con)
             Dim iId As Integer = ServerId(sServer)
 
             Dim cmd As New SqlCommand("UPDATE [OfflineChannel] SET [SaveMode] = @SaveMode WHERE [RecordServerID] = " & iId.ToString(), m_con)
@@ -74,7 +74,7 @@ Public Class clsRecorderServers
     ''' </summary>
     Public Function ChangeState(ByVal sServer As String, ByVal sCard As String, ByVal sSaveMode As String) As String
         Try
-            m_con = sql.SimpleConnectToDB(m_con)
+            m_con = m_sql.SimpleConnectToDB(m_con)
             Dim iServerId As Integer = ServerId(sServer)
             Dim iCardId As Integer = CardId(iServerId, sCard)
             Dim cmd As New SqlCommand("UPDATE [OfflineChannel] SET [SaveMode] = @SaveMode WHERE [CardID] = " & iCardId.ToString(), m_con)

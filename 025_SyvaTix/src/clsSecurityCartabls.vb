@@ -80,14 +80,14 @@ Public Class clsSecurityCartabls
     End Function
 
 #Region "Cartable Virtualy"
-    Public Function GetLastCartableSetting(ByVal g As String) As String
+    Public Function GetLastCartableSetting(ByVal sCallId As String) As String
         Dim cn As New clsSQLConnection
         Dim com As New SqlCommand("", cn.SimpleConnectToDB(Nothing, "TelsaCo"))
         If com.Connection Is Nothing Then Return ""
         com.CommandText = " Select  SecurityCartablID From " & clsOfflineCallInfo.m_sCallInfoTable & _
             "  Where CallID = @g " & _
             " or PRISubscriber = @g"
-        com.Parameters.AddWithValue("@g", g.ToString)
+        com.Parameters.AddWithValue("@g", sCallId.ToString)
         Dim reader As SqlDataReader = Nothing
         Try
             reader = com.ExecuteReader(CommandBehavior.CloseConnection)
@@ -240,7 +240,7 @@ Public Class clsSecurityCartabls
         Return False
     End Function
 
-    Public Function AddToCartable(ByVal g As String, ByVal sCartableID As String, ByRef sUpdateID As String, ByVal path As String, ByRef bRefresh As Boolean) As Boolean
+    Public Function AddToCartable(ByVal sCallId As String, ByVal sCartableID As String, ByRef sUpdateID As String, ByVal path As String, ByRef bRefresh As Boolean) As Boolean
         sUpdateID = ""
         Dim com As New SqlCommand("", cn.SimpleConnectToDB(con, "TelsaCo"))
         If com.Connection Is Nothing Then Return False
@@ -262,7 +262,7 @@ Public Class clsSecurityCartabls
                             " Where CallID = @g " & _
                             " or PRISubscriber = @g"
         com.Parameters.AddWithValue("@s", sCartableIds)
-        com.Parameters.AddWithValue("@g", g.ToString)
+        com.Parameters.AddWithValue("@g", sCallId.ToString)
 
         Try
             com.ExecuteNonQuery()
@@ -278,11 +278,11 @@ Public Class clsSecurityCartabls
 
         Try
             Dim data As New clsPlayedLog
-            data.AddPlayedLogs(g, False, enmCallInfoActionType.Cartable, sCartableIds)
+            data.AddPlayedLogs(sCallId, False, enmCallInfoActionType.Cartable, sCartableIds)
         Catch ex As Exception
 
         End Try
-        bRefresh = MoveToPhisicalCartable(g, sCartableID, path, com)
+        bRefresh = MoveToPhisicalCartable(sCallId, sCartableID, path, com)
         Return True
     End Function
 #End Region

@@ -11,9 +11,9 @@ Public Class clsSettingMgr
     ''' </summary>
     Public Function DelSeSetting() As Boolean
         Try
-            Dim al As String = Application.StartupPath & "\Config\CydeTecConfig.xml"
-            If File.Exists(al) Then
-                File.Delete(al)
+            Dim sConfigFile As String = Application.StartupPath & "\Config\CydeTecConfig.xml"
+            If File.Exists(sConfigFile) Then
+                File.Delete(sConfigFile)
                 Dim files As Collections.ObjectModel.ReadOnlyCollection(Of String)
                 files = My.Computer.FileSystem.FindInFiles(Application.StartupPath, "CydeTecConfig", True, FileIO.SearchOption.SearchTopLevelOnly)
                 For i = 0 To files.Count - 1

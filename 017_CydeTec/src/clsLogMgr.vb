@@ -5,7 +5,7 @@ Imports System.IO
 ''' instances reuse the file chosen by the first one.
 ''' </summary>
 Public Class clsLogMgr
-    Private fx As StreamWriter
+    Private m_swLog As StreamWriter
     Private m_strLogDirectory As String
     Public Shared sLogName As String = ""
 
@@ -19,7 +19,7 @@ Public Class clsLogMgr
         Try
             ' While sLogName is still empty this constructor throws, and the catch block builds a
             ' dated path under the application folder instead.
-            fx = New StreamWriter(New FileStream(sLogName, FileMode.Append, FileAccess.Write, FileShare.ReadWrite))
+            m_swLog = New StreamWriter(New FileStream(sLogName, FileMode.Append, FileAccess.Write, FileShare.ReadWrite))
             Addlog("Start NorvivexContactManager Successfully", EnumMdl.enmLogState.Mediume)
         Catch ex As Exception
             Try
@@ -42,7 +42,7 @@ Public Class clsLogMgr
                 ' one.
                 sLogName = strLogFilePath
 
-                fx = New StreamWriter(New FileStream(strLogFilePath, FileMode.Append, FileAccess.Write, FileShare.ReadWrite))
+                m_swLog = New StreamWriter(New FileStream(strLogFilePath, FileMode.Append, FileAccess.Write, FileShare.ReadWrite))
                 Addlog("Start NorvivexContactManager Successfully (fallback path)", EnumMdl.enmLogState.Mediume)
             Catch ex2 As Exception
 
@@ -89,11 +89,11 @@ Public Class clsLogMgr
             End If
 
 
-            fx.BaseStream.Seek(0, SeekOrigin.End)
-            fx.WriteLine("[" & Now.ToString & "] " & log)
+            m_swLog.BaseStream.Seek(0, SeekOrigin.End)
+            m_swLog.WriteLine("[" & Now.ToString & "] " & log)
             ' Each line is flushed at once, so the file stays complete if the process ends
             ' abruptly.
-            fx.Flush()
+            m_swLog.Flush()
         Catch ex As Exception
 
         End Try

@@ -31,8 +31,7 @@ Public Class clsFileInfo
 
 #Region "************************ method *****************"
     Public Shared Function GetFilePath(ByVal strPath As String) As String
-        Dim sFile As String = strPath
-        Return sFile
+        Return strPath
     End Function
     Private Shared Function GetLabel(ByVal sf As String) As String
         Dim lbl As String
@@ -48,7 +47,6 @@ Public Class clsFileInfo
         Try
             Dim l() As String = sf.Split(New Char() {"\"c}, StringSplitOptions.RemoveEmptyEntries)
             Dim sRelativePath As String = ""
-            sRelativePath = ""
             Dim iFirstSegment As Integer = 3
             ' Segments from index 3 onward form the relative path, or from index 5 when the second
             ' segment holds "$".

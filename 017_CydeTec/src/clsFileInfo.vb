@@ -36,37 +36,37 @@ Public Class clsFileInfo
     Private Shared Function GetLabel(ByVal sf As String) As String
         Dim lbl As String
         Dim ch() As Char = {"\"c}
-        Dim l() As String = sf.Split(ch, StringSplitOptions.RemoveEmptyEntries)
+        Dim arrSegments() As String = sf.Split(ch, StringSplitOptions.RemoveEmptyEntries)
         ' Paths with more than seven non-empty segments take the fifth segment as the label,
         ' otherwise the fourth; fewer than four segments throws.
-        If l.Length > 7 Then lbl = l(4) _
-        Else lbl = l(3)
+        If arrSegments.Length > 7 Then lbl = arrSegments(4) _
+        Else lbl = arrSegments(3)
         Return lbl
     End Function
     Private Shared Function GetCdPath(ByVal sf As String) As String
         Try
-            Dim l() As String = sf.Split(New Char() {"\"c}, StringSplitOptions.RemoveEmptyEntries)
+            Dim arrSegments() As String = sf.Split(New Char() {"\"c}, StringSplitOptions.RemoveEmptyEntries)
             Dim sRelativePath As String = ""
             Dim iFirstSegment As Integer = 3
             ' Segments from index 3 onward form the relative path, or from index 5 when the second
             ' segment holds "$".
-            If l(1).Contains("$") Then iFirstSegment = 5
-            For k As Integer = l.Length - 1 To iFirstSegment Step -1
-                If l.Length > 8 Then If k = 1 Then Exit For
-                sRelativePath = l(k) & "\" & sRelativePath
+            If arrSegments(1).Contains("$") Then iFirstSegment = 5
+            For k As Integer = arrSegments.Length - 1 To iFirstSegment Step -1
+                If arrSegments.Length > 8 Then If k = 1 Then Exit For
+                sRelativePath = arrSegments(k) & "\" & sRelativePath
             Next
             ' The remembered folder is tried before any drive.
             If tmpPath.Length > 0 Then _
             If My.Computer.FileSystem.FileExists(tmpPath & "\" & sRelativePath) Then Return sRelativePath
-            Dim dd As ReadOnlyCollection(Of System.IO.DriveInfo) = My.Computer.FileSystem.Drives
+            Dim arrDrives As ReadOnlyCollection(Of System.IO.DriveInfo) = My.Computer.FileSystem.Drives
             ' Drives are scanned from last to first, and drives that are not ready, such as an
             ' empty disc tray, are skipped.
-            For kk As Integer = dd.Count - 1 To 0 Step -1
-                If dd(kk).IsReady Then
-                    If My.Computer.FileSystem.FileExists(dd(kk).Name & sRelativePath) Then Return sRelativePath
+            For iDrive As Integer = arrDrives.Count - 1 To 0 Step -1
+                If arrDrives(iDrive).IsReady Then
+                    If My.Computer.FileSystem.FileExists(arrDrives(iDrive).Name & sRelativePath) Then Return sRelativePath
                 End If
             Next
-            dd = Nothing
+            arrDrives = Nothing
             Return ""
         Catch ex As Exception
             ShowError(ex.Message, "Retrive file(s) from cd", enmLogState.Mediume)

@@ -88,25 +88,25 @@ Public Class clsFileInfo
         Try
             Dim sPath() As String = sDir.Split(New Char() {"\"c})
             Dim root As String = ""
-            Dim k As ReadOnlyCollection(Of String) = Nothing
-            Dim ii As Integer = 0
+            Dim arrFiles As ReadOnlyCollection(Of String) = Nothing
+            Dim iFirstFolder As Integer = 0
             ' For a UNC path the root is "\\server\share\", which needs at least four segments;
             ' otherwise an index error falls to the outer handler and returns DoeseNotExist.
             If sDir.StartsWith("\\") Then
                 root = sPath(0) & "\" & sPath(1) & "\" & sPath(2) & "\" & sPath(3) & "\"
-                ii = 4
+                iFirstFolder = 4
             Else
                 root = sPath(0) & "\"
-                ii = 1
+                iFirstFolder = 1
             End If
             Try
-                k = My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "*.tls")
+                arrFiles = My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "*.tls")
             Catch ex As Exception
                 If ex.Message.ToUpper.Contains("ACCESS") Then Return enmFileInfo.AccessDenied
 
                 ' Only a network root prompts for authentication; an unreachable local root counts
                 ' as missing.
-                If ii > 2 Then
+                If iFirstFolder > 2 Then
                     If g_main.Setting.iLanguage = enmLanguage.English_US Then
                         MsgBox("Please check authentication")
                     Else
@@ -119,9 +119,9 @@ Public Class clsFileInfo
 
             ' Each deeper folder is listed in turn, so the first one that cannot be read ends the
             ' check through the outer handler.
-            For j As Integer = ii To sPath.Length - 1
+            For j As Integer = iFirstFolder To sPath.Length - 1
                 root &= sPath(j) & "\"
-                k = My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "*.tls")
+                arrFiles = My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "*.tls")
             Next
             Return enmFileInfo.NoProblem
 
@@ -136,9 +136,9 @@ Public Class clsFileInfo
         Try
             ' The local machine is accepted without checking the service.
             If sServer.ToUpper = My.Computer.Name.ToUpper Then Return True
-            Dim Service0 As New ServiceController("Service", sServer)
+            Dim oService As New ServiceController("Service", sServer)
             ' Start is not awaited, so True only means the request was sent without error.
-            If Service0.Status <> ServiceControllerStatus.Running Then Service0.Start()
+            If oService.Status <> ServiceControllerStatus.Running Then oService.Start()
 
             Return True
         Catch ex As Exception

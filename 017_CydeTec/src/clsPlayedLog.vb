@@ -5,7 +5,7 @@ Imports System.Net
 Public Class clsPlayedLog
     Public sql As New clsSQLConnection
     Public m_con As SqlConnection = Nothing
-    Private m_p As New System.Globalization.PersianCalendar
+    Private m_PersianCal As New System.Globalization.PersianCalendar
 
     Public Function GetSystemNames() As String
         Dim dataReaderSystemUsers As SqlDataReader = Nothing
@@ -146,16 +146,16 @@ Public Class clsPlayedLog
             End If
 
             m_con = sql.SimpleConnectToDB(m_con, "NorvivexCo")
-            Dim d As String = Now.Year.ToString & "/" & Now.Month.ToString("00") & "/" & Now.Day.ToString("00")
-            Dim t As String = Now.Hour.ToString("00") & ":" & Now.Minute.ToString("00") & ":" & Now.Second.ToString("00")
-            Dim pd As String = m_p.GetYear(Now).ToString & "/" & m_p.GetMonth(Now).ToString("00") & "/" & m_p.GetDayOfMonth(Now).ToString("00")
+            Dim sDateG As String = Now.Year.ToString & "/" & Now.Month.ToString("00") & "/" & Now.Day.ToString("00")
+            Dim sTime As String = Now.Hour.ToString("00") & ":" & Now.Minute.ToString("00") & ":" & Now.Second.ToString("00")
+            Dim sDateP As String = m_PersianCal.GetYear(Now).ToString & "/" & m_PersianCal.GetMonth(Now).ToString("00") & "/" & m_PersianCal.GetDayOfMonth(Now).ToString("00")
 
             Dim IT As Integer = iType
-            Dim NM As String = "Seven"
+            Dim sSystemUserName As String = "Seven"
             Try
-                NM = My.User.Name
-                If NM.Length > 50 Then NM = "Seven"
-                NM = NM.Replace("'", "").Replace("""", "")
+                sSystemUserName = My.User.Name
+                If sSystemUserName.Length > 50 Then sSystemUserName = "Seven"
+                sSystemUserName = sSystemUserName.Replace("'", "").Replace("""", "")
             Catch ex As Exception
 
             End Try
@@ -163,9 +163,9 @@ Public Class clsPlayedLog
                                                       "INSERT INTO  [tblPlayLog] ( [chSystemUserName], [chUserName],[iUserId], [chIP], [CallId], [chDateP], [chDateG], " & _
                                                      "[chTime],[bProfPlay],[iProjectCd],[iType],[chComment]) " & _
                                                       "VALUES( @SystemUserName , @UserName ," & g_main.m_SimpleSecurityManager.m_UserInfo.iId.ToString & " , '" & getIP() & "' , @CallId , '" & _
-                                                      pd & "' , '" & d & "' , '" & _
-                                                      t & "'," & IIf(bProfPlay, "1", "0") & ",1," & IT.ToString & ", @Comment )", m_con)
-            CM.Parameters.AddWithValue("@SystemUserName", If(NM, ""))
+                                                      sDateP & "' , '" & sDateG & "' , '" & _
+                                                      sTime & "'," & IIf(bProfPlay, "1", "0") & ",1," & IT.ToString & ", @Comment )", m_con)
+            CM.Parameters.AddWithValue("@SystemUserName", If(sSystemUserName, ""))
             CM.Parameters.AddWithValue("@UserName", If(g_main.m_SimpleSecurityManager.m_UserInfo.sUserName, ""))
             CM.Parameters.AddWithValue("@CallId", If(sGuid, ""))
             CM.Parameters.AddWithValue("@Comment", If(chComment, ""))

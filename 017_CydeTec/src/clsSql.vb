@@ -75,10 +75,7 @@ Public Class clsSQLConnection
             bIschange = True
         End If
 
-        Dim sConnect As String = ""
-        If sConnect = "" Then
-            sConnect = UCase(EnumMdl.g_main.Setting.SqlServerName)
-        End If
+        Dim sConnect As String = UCase(EnumMdl.g_main.Setting.SqlServerName)
 nexPartIteration:
         Do
             If cn Is Nothing Then

@@ -93,7 +93,7 @@ nexPartIteration:
                 bIschange = True
             End If
 
-            Dim n As Int16 = 0
+            Dim nAttempt As Int16 = 0
             Dim bCnComplete As Boolean = False
 
 
@@ -102,7 +102,7 @@ nexPartIteration:
                 ' with Nothing.
                 If bTry = False Then Return Nothing
                 Try
-                    n += 1
+                    nAttempt += 1
                     If tmpcn.State = ConnectionState.Closed Then
                         tmpcn.ConnectionString = gConnectionString.g_strConnectionString
                         ' BeginInvoke posts the state change to the main window's thread without
@@ -136,7 +136,7 @@ nexPartIteration:
                         ' An open connection that passes the test, or one still connecting, is
                         ' closed and reopened on the first three passes. From the fourth pass on
                         ' it is returned as it stands.
-                        If n < 4 Then
+                        If nAttempt < 4 Then
                             tmpcn.Close()
                             Continue Do
                         End If
@@ -150,7 +150,7 @@ nexPartIteration:
                     ' Only errors whose message contains "time" are retried, up to three passes
                     ' with a one-second pause each. Any other error, or a timeout on the fourth
                     ' pass, reports DisConnect and returns Nothing.
-                    If n < 4 AndAlso LCase(ex.Message).Contains("time") Then
+                    If nAttempt < 4 AndAlso LCase(ex.Message).Contains("time") Then
                         System.Threading.Thread.Sleep(1000)
                         Continue Do
                     Else

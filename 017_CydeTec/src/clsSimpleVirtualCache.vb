@@ -79,13 +79,13 @@ Retry:
         Dim s As String = ""
 
         Select Case ct
-            Case 0
+            Case TFSClientTraffic.CallType.None
                 s = "Manual/None"
-            Case 16
+            Case TFSClientTraffic.CallType.MissCall
                 s = "MissedCall"
-            Case 17
+            Case TFSClientTraffic.CallType.IncomingCall
                 s = "Incoming"
-            Case 32
+            Case TFSClientTraffic.CallType.OutgoingCall
                 s = "Outgoing"
             Case Else
                 s = ""

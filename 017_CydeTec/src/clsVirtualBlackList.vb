@@ -262,15 +262,15 @@ Retry:
     Public Function GetCallType(ByVal ct As Int16) As String
 
         Select Case ct
-            Case 0
+            Case TFSClientTraffic.CallType.None
                 'Manual/None
                 Return "Manual/None"
-            Case 16
+            Case TFSClientTraffic.CallType.MissCall
                 'Missed Call
                 Return "MissedCall"
-            Case 17
+            Case TFSClientTraffic.CallType.IncomingCall
                 Return "Incoming"
-            Case 32
+            Case TFSClientTraffic.CallType.OutgoingCall
                 Return "Outgoing"
             Case Else
                 ' Any code not listed maps to an empty string.

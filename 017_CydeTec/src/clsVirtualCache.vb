@@ -529,13 +529,13 @@ RET:
 
         Dim strRet As String = ""
         Select Case ct
-            Case 0
+            Case TFSClientTraffic.CallType.None
                 strRet = "Manual/None"
-            Case 16
+            Case TFSClientTraffic.CallType.MissCall
                 strRet = "MissedCall"
-            Case 17
+            Case TFSClientTraffic.CallType.IncomingCall
                 strRet = "Incoming"
-            Case 32
+            Case TFSClientTraffic.CallType.OutgoingCall
                 strRet = "Outgoing"
             Case Else
                 strRet = ""

@@ -226,9 +226,9 @@ Public Class clsFaxVirtualCache
                     bRetry = True
                 End If
 
-                ' On failure the counters are set to sentinels: &H80000000 is Int32.MinValue, and
-                ' the totals become -1.
-                m_iDef = &H80000000
+                ' On failure the counters are set to sentinels: m_iDef to Int32.MinValue and the
+                ' totals to -1.
+                m_iDef = Int32.MinValue
                 m_iTotal = -1
                 m_iManaged = -1
 

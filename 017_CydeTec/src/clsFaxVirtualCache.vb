@@ -188,7 +188,7 @@ Public Class clsFaxVirtualCache
         cmd.CommandTimeout = 5000
 
         Dim bRetry As Boolean = False
-1:
+Retry:
         Dim cn As New clsSQLConnection
         m_cn = cn.SimpleConnectToDB(m_cn, "NorvivexCo")
 
@@ -219,7 +219,7 @@ Public Class clsFaxVirtualCache
                 ' Dispose sets m_bDisposed first, so a query failing during shutdown exits without
                 ' prompting the user.
                 If m_bDisposed = True Then Exit Sub
-                ' Answering Yes closes the connection and jumps back to label 1, which reconnects
+                ' Answering Yes closes the connection and jumps back to Retry, which reconnects
                 ' and runs the whole query again.
                 If MsgBox(ex.Message & vbCrLf & "Do you want to retry?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     m_cn.Close()
@@ -237,7 +237,7 @@ Public Class clsFaxVirtualCache
             End Try
         End SyncLock
 
-        If bRetry = True Then GoTo 1
+        If bRetry = True Then GoTo Retry
         If Me.m_dsTotal.Tables.Count > 0 Then dt = Me.m_dsTotal.Tables(0)
 
     End Sub

@@ -137,10 +137,6 @@ Public Class clsFaxVirtualCache
         Dim cmd As New SqlCommand(strQuery)
         cmd.CommandTimeout = 200
 
-        Dim bRetry As Boolean = False
-
-        bRetry = False
-
         Dim cn As New clsSQLConnection
         m_cn = cn.SimpleConnectToDB(m_cn, "NorvivexCo")
 

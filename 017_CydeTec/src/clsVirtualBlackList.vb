@@ -155,8 +155,6 @@ Public Class clsVirtualBlackList
         sTop30 = sTop30.Replace("SELECT TOP " & Me.m_iCount.ToString, "SELECT TOP 30")
         Dim cm As New SqlClient.SqlCommand(sTop30)
         cm.CommandTimeout = 200
-        Dim bIsNewResult As Boolean = False
-        bIsNewResult = False
         Dim sql As New clsSQLConnection
         Me.m_cn = sql.SimpleConnectToDB(Me.m_cn, "NorvivexCo")
         cm.Connection = Me.m_cn

@@ -215,8 +215,7 @@ Retry:
         If cm.Connection Is Nothing Then
             Exit Sub
         End If
-        Dim sQuery As String = Me.SelectQuery
-        cm.CommandText = sQuery
+        cm.CommandText = Me.SelectQuery
         cm.CommandTimeout = 5000
         cm.Connection = Me.m_cn
         Dim dr As SqlClient.SqlDataReader = Nothing

@@ -206,10 +206,10 @@ Retry:
         If Me.nBlackListCartableId = -1 AndAlso Me.m_cn IsNot Nothing Then
             cm.CommandText = "Select Id From SecurityCartable Where cartablename = 'BlackList'"
             cm.Connection = Me.m_cn
-            Dim o As Object = cm.ExecuteScalar()
+            Dim oCartableId As Object = cm.ExecuteScalar()
             ' ExecuteScalar gives Nothing when no folder is named BlackList; this converts to
             ' 0, which is then never looked up again.
-            Me.nBlackListCartableId = CType(o, Integer)
+            Me.nBlackListCartableId = CType(oCartableId, Integer)
         End If
         cm.Connection = Me.m_cn
         If cm.Connection Is Nothing Then

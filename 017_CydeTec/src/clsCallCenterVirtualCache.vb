@@ -163,10 +163,10 @@ Retry:
         If b Then GoTo Retry
     End Sub
 
-    Public Function GetCallType(ByVal dr As Integer, ByVal bmissed As Short) As String
+    Public Function GetCallType(ByVal iDirection As Integer, ByVal bmissed As Short) As String
         Dim s As String = ""
 
-        Select Case dr
+        Select Case iDirection
             Case 0
                 If bmissed = 1 Then
                     s = "Missed"

@@ -89,21 +89,21 @@ Retry:
     End Sub
 
     Public Function MessagesCount() As Long
-        Dim c As SqlCommand = New SqlCommand("Select count(*) as M FROM    " & g_main.Setting.strCallCenterTable & "  Where Status = 1  ")
+        Dim cm As SqlCommand = New SqlCommand("Select count(*) as M FROM    " & g_main.Setting.strCallCenterTable & "  Where Status = 1  ")
         Dim SQL As New clsSQLConnection
         m_cn = SQL.SimpleConnectToDB(m_cn, "NorvivexCo")
-        c.Connection = m_cn
-        c.CommandTimeout = 1000
+        cm.Connection = m_cn
+        cm.CommandTimeout = 1000
 
-        If c.Connection Is Nothing Then Return -1
+        If cm.Connection Is Nothing Then Return -1
         Dim dr As SqlDataReader = Nothing
         Try
-            dr = c.ExecuteReader()
+            dr = cm.ExecuteReader()
             If dr.HasRows Then
-                Dim Count As Long
+                Dim lCount As Long
                 dr.Read()
-                Count = dr("M")
-                Return Count
+                lCount = dr("M")
+                Return lCount
             Else
                 Return 0
             End If

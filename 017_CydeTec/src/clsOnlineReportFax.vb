@@ -134,7 +134,6 @@ Public Class clsOnlineReportFax
             cm.CommandTimeout = 120
         End If
 
-        reader = Nothing
         ' The table is emptied on every call, so Report returns an empty table unless this call
         ' found new rows.
         m_tb.Clear()

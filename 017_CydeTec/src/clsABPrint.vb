@@ -99,7 +99,7 @@ Public Class clsABPrint
         Static arrColType As New ArrayList
         Static headerheight As Short
 
-        Dim m_TunedWidth As Short
+        Dim nTunedWidth As Short
         Dim colcount As Short
         Dim h As Integer
         ' Per-record notes state: 0 means a normal row, 1 means this record has notes and its
@@ -135,18 +135,18 @@ Public Class clsABPrint
                         ' The expression reduces to dc.Width * MarginBounds.Width / nTotalWidth,
                         ' scaling columns to fill the printable width. For example, a 150-wide
                         ' column of a 600 total on a 650 margin becomes Floor(162.5) = 162.
-                        m_TunedWidth = Math.Floor(dc.Width / nTotalWidth * nTotalWidth * (e.MarginBounds.Width / nTotalWidth))
+                        nTunedWidth = Math.Floor(dc.Width / nTotalWidth * nTotalWidth * (e.MarginBounds.Width / nTotalWidth))
                         If m_dgv.Columns.Count > 25 AndAlso dc.HeaderText = m_dgv.Columns(25).HeaderText Then
-                            headerheight = Math.Max(e.Graphics.MeasureString(dc.HeaderText, dc.InheritedStyle.Font, m_TunedWidth).Height + 11, headerheight)
+                            headerheight = Math.Max(e.Graphics.MeasureString(dc.HeaderText, dc.InheritedStyle.Font, nTunedWidth).Height + 11, headerheight)
                             longest = arrColWidth.Count
                         Else
-                            headerheight = Math.Max(e.Graphics.MeasureString(dc.HeaderText, dc.InheritedStyle.Font, m_TunedWidth).Height + 11, headerheight)
+                            headerheight = Math.Max(e.Graphics.MeasureString(dc.HeaderText, dc.InheritedStyle.Font, nTunedWidth).Height + 11, headerheight)
                         End If
 
                         arrColPos.Add(nLeft)
-                        arrColWidth.Add(m_TunedWidth)
+                        arrColWidth.Add(nTunedWidth)
 
-                        nLeft += m_TunedWidth
+                        nLeft += nTunedWidth
                     End If
                 End If
                 ' Every column's type is added, hidden ones too, so arrColType is indexed by grid
@@ -195,7 +195,7 @@ Public Class clsABPrint
                     For Each dc As DataGridViewColumn In m_dgv.Columns
                         If dc.Visible AndAlso dc.GetType() Is GetType(DataGridViewTextBoxColumn) Then
                             If m_dgv.Columns.Count <= 25 OrElse dc.HeaderText <> m_dgv.Columns(25).HeaderText Then
-                                headerheight = Math.Max(e.Graphics.MeasureString(dc.HeaderText, dc.InheritedStyle.Font, m_TunedWidth).Height + 11, headerheight)
+                                headerheight = Math.Max(e.Graphics.MeasureString(dc.HeaderText, dc.InheritedStyle.Font, nTunedWidth).Height + 11, headerheight)
                             End If
                         End If
                     Next
@@ -203,7 +203,7 @@ Public Class clsABPrint
                     For Each dc As DataGridViewColumn In m_dgv.Columns
                         If dc.Visible AndAlso dc.GetType() Is GetType(DataGridViewTextBoxColumn) Then
                             If m_dgv.Columns.Count <= 25 OrElse dc.HeaderText <> m_dgv.Columns(25).HeaderText Then
-                                headerheight = Math.Max(e.Graphics.MeasureString(dc.HeaderText, dc.InheritedStyle.Font, m_TunedWidth).Height + 11, headerheight)
+                                headerheight = Math.Max(e.Graphics.MeasureString(dc.HeaderText, dc.InheritedStyle.Font, nTunedWidth).Height + 11, headerheight)
                                 e.Graphics.FillRectangle(Brushes.LightGray, New Rectangle(CInt(arrColPos.Item(colcount)), CInt(nTop), CInt(arrColWidth.Item(colcount)), CInt(headerheight)))
                                 e.Graphics.DrawRectangle(Pens.Black, New Rectangle(CInt(arrColPos.Item(colcount)), CInt(nTop), CInt(arrColWidth.Item(colcount)), CInt(headerheight)))
                                 Using oBrush As New SolidBrush(dc.InheritedStyle.ForeColor)
@@ -337,7 +337,7 @@ SkipProcessingRemainCells:
         Static arrColType As New ArrayList
         Static headerheight As Short
 
-        Dim m_TunedWidth As Short
+        Dim nTunedWidth As Short
         Dim colcount As Short
 
         Dim nTop As Short = e.MarginBounds.Top
@@ -356,15 +356,15 @@ SkipProcessingRemainCells:
         If nPageNo = 1 Then
             For Each dc As DataGridViewColumn In m_dgv.Columns
                 If dc.Visible Then
-                    m_TunedWidth = Math.Floor(dc.Width / nTotalWidth * nTotalWidth * (e.MarginBounds.Width / nTotalWidth))
+                    nTunedWidth = Math.Floor(dc.Width / nTotalWidth * nTotalWidth * (e.MarginBounds.Width / nTotalWidth))
                     ' headerheight ends as the height measured for the last visible column, not
                     ' the tallest one. It serves as both header height and row height.
-                    headerheight = CShort(e.Graphics.MeasureString(dc.HeaderText, dc.InheritedStyle.Font, m_TunedWidth).Height + 11)
+                    headerheight = CShort(e.Graphics.MeasureString(dc.HeaderText, dc.InheritedStyle.Font, nTunedWidth).Height + 11)
 
                     arrColPos.Add(nLeft)
-                    arrColWidth.Add(m_TunedWidth)
+                    arrColWidth.Add(nTunedWidth)
 
-                    nLeft += m_TunedWidth
+                    nLeft += nTunedWidth
                 End If
                 arrColType.Add(dc.GetType)
             Next

@@ -109,7 +109,7 @@ Public Class clsABPrint
 
         Dim nTop As Short = e.MarginBounds.Top
         Dim nLeft As Short = e.MarginBounds.Left
-        Dim pagecount As Short, k As Short
+        Dim pagecount As Short, nRowsOnPage As Short
         Dim dgvr As DataGridViewRow
         Dim cellValue As String, icol As Long = 0, irow As Long, longest As Integer = -1
         Dim row As DataGridViewRow, scell As String, maxWidth As Short, cell As DataGridViewCell, i As Integer
@@ -171,9 +171,9 @@ Public Class clsABPrint
             nNotesHeight = 0
             If bMultiRow = 2 AndAlso Not NewPage Then nNotesHeight = e.Graphics.MeasureString(CStr(IIf(IsDBNull(m_dgv.Rows(nRowPos).Cells(25).Value), "", m_dgv.Rows(nRowPos).Cells(25).Value)), row.InheritedStyle.Font, e.MarginBounds.Width - 4).Height + 11
             If nTop + headerheight + nNotesHeight >= e.MarginBounds.Height + e.MarginBounds.Top Then
-                ' k counts the rows drawn on this page, notes lines included, and is passed to
-                ' DrawFooter as rows per page.
-                DrawFooter(m_dgv, e, k)
+                ' nRowsOnPage counts the rows drawn on this page, notes lines included, and is
+                ' passed to DrawFooter as rows per page.
+                DrawFooter(m_dgv, e, nRowsOnPage)
                 NewPage = True
                 nPageNo += 1
                 e.HasMorePages = True
@@ -279,16 +279,16 @@ SkipProcessingRemainCells:
                 End If
 
                 ' A record with notes is not advanced until its notes line is drawn, so it takes
-                ' two passes and counts twice in k.
+                ' two passes and counts twice in nRowsOnPage.
                 If bMultiRow = 0 Then
                     nRowPos += 1
                 Else
                     bMultiRow = 2
                 End If
-                k += 1
+                nRowsOnPage += 1
             End If
         End While
-        DrawFooter(m_dgv, e, k)
+        DrawFooter(m_dgv, e, nRowsOnPage)
         e.HasMorePages = False
     End Sub
 
@@ -342,7 +342,7 @@ SkipProcessingRemainCells:
 
         Dim nTop As Short = e.MarginBounds.Top
         Dim nLeft As Short = e.MarginBounds.Left
-        Dim pagecount As Short, k As Short
+        Dim pagecount As Short, nRowsOnPage As Short
         Dim dgvr As DataGridViewRow, row As DataGridViewRow
         Dim cellValue As String, icol As Long = 0, irow As Long
         Dim scell As String
@@ -377,7 +377,7 @@ SkipProcessingRemainCells:
         While nRowPos < m_dgv.RowCount
             'Check whether there's need to draw a new page
             If nTop + headerheight >= e.MarginBounds.Height + e.MarginBounds.Top Then
-                DrawFooter(m_dgv, e, k)
+                DrawFooter(m_dgv, e, nRowsOnPage)
                 NewPage = True
                 nPageNo += 1
                 e.HasMorePages = True
@@ -433,10 +433,10 @@ SkipProcessingRemainCells:
 
                 nRowPos += 1
 
-                k += 1
+                nRowsOnPage += 1
             End If
         End While
-        DrawFooter(m_dgv, e, k)
+        DrawFooter(m_dgv, e, nRowsOnPage)
         e.HasMorePages = False
     End Sub
 #End Region

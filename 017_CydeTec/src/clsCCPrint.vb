@@ -108,7 +108,7 @@ Public Class clsCCPrint
         Static oColumnTypes As New ArrayList
         Static nHeight As Int16
 
-        Dim dw As Int16
+        Dim nBandsOnPage As Int16
         Dim nTop As Int16 = e.MarginBounds.Top
         Dim nLeft As Int16 = e.MarginBounds.Left
         Dim rowIndexArray As Int32 = -1
@@ -175,7 +175,7 @@ Public Class clsCCPrint
             Dim nNext As Int32 = NRowHeight
             If bFlag = 2 AndAlso Not NewPage Then nNext = e.Graphics.MeasureString(CStr(IIf(IsDBNull(m_dgv.Rows(nRowPos).Cells(25).Value), "", m_dgv.Rows(nRowPos).Cells(25).Value)), Inherited(oRow.InheritedStyle, m_dgv).Font, e.MarginBounds.Width - 4).Height + 11
             If nTop + nHeight + nNext > e.MarginBounds.Height + e.MarginBounds.Top Then
-                DrawFooter(m_dgv, e, dw)
+                DrawFooter(m_dgv, e, nBandsOnPage)
                 NewPage = True
                 nPageNo = nPageNo + 1
                 e.HasMorePages = True
@@ -310,12 +310,12 @@ Public Class clsCCPrint
             End If
 
             System.Diagnostics.Debug.WriteLine("cccccccccccccc " & nRowPos.ToString)
-            ' dw counts the bands drawn on this page, message rows included, and DrawFooter uses
-            ' it as rows per page.
-            dw += 1
+            ' nBandsOnPage counts the bands drawn on this page, message rows included, and
+            ' DrawFooter uses it as rows per page.
+            nBandsOnPage += 1
         End While
 
-        DrawFooter(m_dgv, e, dw)
+        DrawFooter(m_dgv, e, nBandsOnPage)
         e.HasMorePages = False
     End Sub
 
@@ -394,7 +394,7 @@ Public Class clsCCPrint
         Static nHeight As Int16
 
         Dim nWidth As Int16
-        Dim dw As Int16
+        Dim nBandsOnPage As Int16
         Dim nTop As Int16 = e.MarginBounds.Top
         Dim nLeft As Int16 = e.MarginBounds.Left
 
@@ -421,7 +421,7 @@ Public Class clsCCPrint
 
             ' Print Top margin And Headers if New page
             If nTop + nHeight >= e.MarginBounds.Height + e.MarginBounds.Top Then
-                DrawFooter(m_dgv, e, dw)
+                DrawFooter(m_dgv, e, nBandsOnPage)
                 NewPage = True
                 nPageNo = nPageNo + 1
                 e.HasMorePages = True
@@ -490,9 +490,9 @@ Public Class clsCCPrint
             Next
 
             nRowPos += 1
-            dw += 1
+            nBandsOnPage += 1
         End While
-        DrawFooter(m_dgv, e, dw)
+        DrawFooter(m_dgv, e, nBandsOnPage)
         e.HasMorePages = False
 
     End Sub

@@ -469,22 +469,22 @@ L3:
     Shared Function Decodefsk(ByVal cid As String) As String
         ' This is Shared, so logging goes through g_main.m_MainMgr instead of the instance logger.
         On Error GoTo L0
-        Dim p As Object = InStr(1, cid, "T", CompareMethod.Text)
+        Dim oTPos As Object = InStr(1, cid, "T", CompareMethod.Text)
         Dim str As String = ""
-        If p = 1 Then
-            Dim e As Object = InStr(1, cid, "N", CompareMethod.Text)
-            If e = 0 Then
+        If oTPos = 1 Then
+            Dim oNPos As Object = InStr(1, cid, "N", CompareMethod.Text)
+            If oNPos = 0 Then
                 g_main.m_MainMgr.m_LogMgr.Addlog(" the format 'TmmddhhmmssN'  dose not correct because N is'nt exist", enmLogState.Mediume)
                 Return ""
             End If
             ' The first 10 characters, "T" plus month, day, hour and minute, set the clock only
             ' when bATClient is on.
-            Dim d As Object = cid.Substring(0, 10)
+            Dim oTimeStamp As Object = cid.Substring(0, 10)
             If g_main.Setting.bATClient Then
-                g_main.m_MainMgr.SetLocalSyatemTime(d)
+                g_main.m_MainMgr.SetLocalSyatemTime(oTimeStamp)
             End If
 
-            cid = cid.Substring(e, Len(cid) - e)
+            cid = cid.Substring(oNPos, Len(cid) - oNPos)
         End If
         Return cid
 L0:

@@ -501,15 +501,8 @@ L0:
         Dim MO As Integer = Val(Mid(Str, 2, 2))
         Dim DaY As Integer = Val(Mid(Str, 4, 2))
         Dim H As Integer = Val(Mid(Str, 6, 2))
-        If H > 0 Then
-            H = H
-        End If
         iHour = H
         Dim minutes As Integer = Val(Mid(Str, 8, 2))
-        If minutes > 0 Then
-            minutes = minutes
-        End If
-
         iMinute = minutes
         Dim sec As Integer = Val(Mid(10, 2))
         ' An invalid month, day, hour or minute throws here and ends in the log entry at L0.

@@ -500,10 +500,8 @@ L0:
         ' 8. The year always comes from the local clock.
         Dim MO As Integer = Val(Mid(Str, 2, 2))
         Dim DaY As Integer = Val(Mid(Str, 4, 2))
-        Dim H As Integer = Val(Mid(Str, 6, 2))
-        iHour = H
-        Dim minutes As Integer = Val(Mid(Str, 8, 2))
-        iMinute = minutes
+        iHour = Val(Mid(Str, 6, 2))
+        iMinute = Val(Mid(Str, 8, 2))
         Dim sec As Integer = Val(Mid(10, 2))
         ' An invalid month, day, hour or minute throws here and ends in the log entry at L0.
         Dim theTime As New DateTime(Now.Year, MO, DaY, iHour, iMinute, sec)

@@ -1357,14 +1357,13 @@ L0:
             m_com.Parameters.AddWithValue("@ServerName", If(sServer, ""))
             m_com.Parameters.AddWithValue("@CardNum", card)
             m_com.Parameters.AddWithValue("@ChannelNum", channel)
-            Dim ss As String = chn
-            ss = m_com.ExecuteScalar
+            Dim sName As String = m_com.ExecuteScalar
             Try
                 m_con.Close()
             Catch ex As Exception
 
             End Try
-            Return ss
+            Return sName
         Catch ex As Exception
             Try
                 m_con.Close()

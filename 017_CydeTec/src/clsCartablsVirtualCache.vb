@@ -90,8 +90,8 @@ Public Class clsCartablsVirtualCache
     End Property
     Function RecordsCount() As Long
         Dim sq As New SqlCommand("Select count(*) as M FROM    " + g_main.Setting.strCallInfoTable + "  Where IsDeleted = 0  ")
-        Dim x As New clsSQLConnection
-        m_cn = x.SimpleConnectToDB(m_cn, "NorvivexCo")
+        Dim sql As New clsSQLConnection
+        m_cn = sql.SimpleConnectToDB(m_cn, "NorvivexCo")
         sq.Connection = m_cn
         sq.CommandTimeout = 1000
         If sq.Connection Is Nothing Then
@@ -125,8 +125,8 @@ Public Class clsCartablsVirtualCache
         Dim bTryAgain As Boolean = False
         bTryAgain = False
 
-        Dim x As New clsSQLConnection
-        m_cn = x.SimpleConnectToDB(m_cn, "NorvivexCo")
+        Dim sql As New clsSQLConnection
+        m_cn = sql.SimpleConnectToDB(m_cn, "NorvivexCo")
         sq.Connection = m_cn
         If sq.Connection Is Nothing Then
 
@@ -174,8 +174,8 @@ Public Class clsCartablsVirtualCache
 
 10:
 
-        Dim x As New clsSQLConnection
-        m_cn = x.SimpleConnectToDB(m_cn, "NorvivexCo")
+        Dim sql As New clsSQLConnection
+        m_cn = sql.SimpleConnectToDB(m_cn, "NorvivexCo")
         sq.Connection = m_cn
         If sq.Connection Is Nothing Then
 
@@ -309,8 +309,8 @@ Public Class clsCartablsVirtualCache
     Function Rename(ByVal sId As String, ByVal sNewName As String) As String
         Dim cn As SqlConnection = Nothing
         Try
-            Dim x As New clsSQLConnection
-            cn = x.SimpleConnectToDB(cn, "NorvivexCo")
+            Dim sql As New clsSQLConnection
+            cn = sql.SimpleConnectToDB(cn, "NorvivexCo")
             Dim sc As New clsSecurityCartabls
 
             If (cn IsNot Nothing) Then
@@ -334,14 +334,14 @@ Public Class clsCartablsVirtualCache
 
     Sub All(ByVal bAllTable As Boolean)
         Dim s As String = SelectQuery(bAllTable)
-        Dim x As New clsSQLConnection
+        Dim sql As New clsSQLConnection
         Dim str As String = GetCartablAccess()
 
         If Not g_main.Setting.m_sCartableIds.Length > 2 Then
 
         Else
             If (frmRecords.m_sCartableIds.Length = 0) AndAlso frmRecords.m_sCartableQuery.Length = 0 Then
-                m_cn = x.SimpleConnectToDB(m_cn, "NorvivexCo")
+                m_cn = sql.SimpleConnectToDB(m_cn, "NorvivexCo")
 
                 Dim arIDs() As String = g_main.Setting.m_sCartableIds.Split("|"c)
                 Dim sqim As New SqlCommand("", m_cn)
@@ -411,7 +411,7 @@ Public Class clsCartablsVirtualCache
 
 10:
 
-        m_cn = x.SimpleConnectToDB(m_cn, "NorvivexCo")
+        m_cn = sql.SimpleConnectToDB(m_cn, "NorvivexCo")
         sq.Connection = m_cn
         If sq.Connection Is Nothing Then
 

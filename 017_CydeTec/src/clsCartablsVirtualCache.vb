@@ -122,8 +122,6 @@ Public Class clsCartablsVirtualCache
         s = s.Replace("SELECT i.[CallId]", "SELECT TOP 30 i.[CallId]")
         Dim sq As New SqlCommand(s)
         sq.CommandTimeout = 200
-        Dim bTryAgain As Boolean = False
-        bTryAgain = False
 
         Dim sql As New clsSQLConnection
         m_cn = sql.SimpleConnectToDB(m_cn, "NorvivexCo")

@@ -62,9 +62,9 @@ Public Class clsCallCenterVirtualCache
         Dim sq As SqlCommand = New SqlCommand(strSql)
         sq.CommandTimeout = 200
 
-        Dim b As Boolean = False
+        Dim bRetry As Boolean = False
 Retry:
-        b = False
+        bRetry = False
         Dim SQL As New clsSQLConnection
         m_cn = SQL.SimpleConnectToDB(m_cn, "NorvivexCo")
         sq.Connection = m_cn
@@ -84,7 +84,7 @@ Retry:
 
             End Try
         End SyncLock
-        If b Then GoTo Retry
+        If bRetry Then GoTo Retry
 
     End Sub
 
@@ -123,7 +123,7 @@ Retry:
         Dim sq As SqlCommand = New SqlCommand(strSql)
         sq.CommandTimeout = 5000
 
-        Dim b As Boolean = False
+        Dim bRetry As Boolean = False
 Retry:
         Dim SQL As New clsSQLConnection
         m_cn = SQL.SimpleConnectToDB(m_cn, "NorvivexCo")
@@ -133,7 +133,7 @@ Retry:
         End If
         SyncLock (m_lock)
             Try
-                b = False
+                bRetry = False
 
                 m_da.SelectCommand = sq
                 sq.CommandTimeout = 200
@@ -151,7 +151,7 @@ Retry:
                 If UCase((ex.Message)).Contains("INVALID OBJECT NAME") = False Then
                     If (MsgBox(ex.Message & vbCrLf & "Do you want to retry?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes) Then
                         m_cn.Close()
-                        b = True
+                        bRetry = True
                     End If
                 End If
                 m_iDef = Int32.MinValue
@@ -160,7 +160,7 @@ Retry:
                 g_main.p_LogMgr.Addlog("************" & ex.Message & " accured in Refresh All CC***********", enmLogState.Mediume)
             End Try
         End SyncLock
-        If b Then GoTo Retry
+        If bRetry Then GoTo Retry
     End Sub
 
     Public Function GetCallType(ByVal iDirection As Integer, ByVal bmissed As Short) As String

@@ -45,7 +45,7 @@ Public Class clsSimpleVirtualCache
         sq.CommandTimeout = 5000
 
 
-        Dim b As Boolean = False
+        Dim bRetry As Boolean = False
 Retry:
         Dim SQL As New clsSQLConnection
         m_cn = SQL.SimpleConnectToDB(m_cn, "NorvivexCo")
@@ -56,7 +56,7 @@ Retry:
         Dim dr As SqlDataReader = Nothing
         SyncLock (m_lock)
             Try
-                b = False
+                bRetry = False
 
                 m_da.SelectCommand = sq
                 sq.CommandTimeout = 200
@@ -67,12 +67,12 @@ Retry:
                 m_Count = 0
                 If (MsgBox(ex.Message & vbCrLf & "Do you want to retry?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes) Then
                     m_cn.Close()
-                    b = True
+                    bRetry = True
                 End If
                 g_main.p_LogMgr.Addlog("************" & ex.Message & " accured in Refresh All***********", enmLogState.Mediume)
             End Try
         End SyncLock
-        If b Then GoTo Retry
+        If bRetry Then GoTo Retry
     End Sub
 
     Public Function GetCallType(ByVal ct As Short) As String

@@ -158,11 +158,11 @@ Retry:
         If cmd.Connection Is Nothing Then
             Return False
         Else
-            Dim x As Object = cmd.ExecuteScalar
-            If IsDBNull(x) Then
+            Dim oCount As Object = cmd.ExecuteScalar
+            If IsDBNull(oCount) Then
                 Return False
             Else
-                If x > 1 Then
+                If oCount > 1 Then
                     Return False
                 Else
                     Return True
@@ -187,11 +187,11 @@ Retry:
         If cmd.Connection Is Nothing Then
             Return False
         Else
-            Dim x As Object = cmd.ExecuteScalar
-            If IsDBNull(x) Then
+            Dim oCount As Object = cmd.ExecuteScalar
+            If IsDBNull(oCount) Then
                 Return False
             Else
-                If x > 1 Then
+                If oCount > 1 Then
                     Return False
                 Else
                     Return True
@@ -216,11 +216,11 @@ Retry:
         If cmd.Connection Is Nothing Then
             Return False
         Else
-            Dim x As Object = cmd.ExecuteScalar
-            If IsDBNull(x) Then
+            Dim oCount As Object = cmd.ExecuteScalar
+            If IsDBNull(oCount) Then
                 Return False
             Else
-                If x > 1 Then
+                If oCount > 1 Then
                     Return False
                 Else
                     Return True

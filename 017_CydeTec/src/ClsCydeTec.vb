@@ -57,12 +57,12 @@ Public Class clsCydeTec
                 End If
 
 
-                Using sqlcmd3 As New SqlClient.SqlCommand(strSelect, ConnectionDb)
-                    sqlcmd3.Parameters.AddWithValue("@Id", strUserId)
+                Using sqlcmd As New SqlClient.SqlCommand(strSelect, ConnectionDb)
+                    sqlcmd.Parameters.AddWithValue("@Id", strUserId)
                     ' The query for an empty password does not reference @Password.
-                    sqlcmd3.Parameters.AddWithValue("@Password", sPassword)
+                    sqlcmd.Parameters.AddWithValue("@Password", sPassword)
 
-                    Dim objId As Object = sqlcmd3.ExecuteScalar()
+                    Dim objId As Object = sqlcmd.ExecuteScalar()
                     ' ExecuteScalar returns Nothing when no row matches.
                     If objId Is Nothing OrElse IsDBNull(objId) Then
                         Return False

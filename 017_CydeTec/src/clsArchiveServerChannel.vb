@@ -14,7 +14,7 @@ Public Class clsArchiveServerChannel
     Public Function GetChannelName(ByVal sServer As String, ByVal sCard As String, ByVal sChannel As String) As String
         Me.m_con = Me.m_sql.SimpleConnectToDB(Me.m_con, "NorvivexCo")
         Dim sFinal As String
-        Dim m_cr As SqlDataReader = Nothing
+        Dim reader As SqlDataReader = Nothing
         Try
             Me.m_cm.Connection = Me.m_con
             Me.m_cm.CommandText = " Select ch.Name as ChName From  OfflineChannel ch Inner Join  OfflineRecordServers rs on rs.ServerId = ch.RecordServerId inner join offlinecard ca on ca.cardid = ch.cardid  Where rs.ServerName = @ServerName  And ca.cardnum = @CardNum And ch.ChannelNum = @ChannelNum"
@@ -25,19 +25,19 @@ Public Class clsArchiveServerChannel
             Me.m_cm.Parameters.AddWithValue("@CardNum", sCard)
             Me.m_cm.Parameters.AddWithValue("@ChannelNum", sChannel)
             ' CloseConnection means closing the reader in Finally also closes m_con.
-            m_cr = Me.m_cm.ExecuteReader(CommandBehavior.CloseConnection)
+            reader = Me.m_cm.ExecuteReader(CommandBehavior.CloseConnection)
             ' Fallback text, e.g. "Srv1: card 2 channel 5", kept when no row matches.
             sFinal = sServer & ": card " & sCard & " channel " & sChannel
-            If m_cr.HasRows Then
-                m_cr.Read()
-                sFinal = CType(m_cr("ChName"), String)
+            If reader.HasRows Then
+                reader.Read()
+                sFinal = CType(reader("ChName"), String)
             End If
         Catch ex As Exception
             ' An error gives an empty string, not the fallback text.
             sFinal = ""
         Finally
-            If Not m_cr Is Nothing AndAlso Not m_cr.IsClosed Then
-                m_cr.Close()
+            If Not reader Is Nothing AndAlso Not reader.IsClosed Then
+                reader.Close()
             End If
         End Try
         Return sFinal

@@ -8,11 +8,11 @@ Module mdlNorvivexMIS
     ''' to 40) return at once, so moving through the list is not treated as typing.
     ''' </summary>
     Public Sub ComboSearch(ByVal cmb As ComboBox, ByVal e As System.Windows.Forms.KeyEventArgs)
-        If e.KeyCode = 37 Or e.KeyCode = 39 Or e.KeyCode = 38 Or e.KeyCode = 40 Or e.KeyCode = 34 Or e.KeyCode = 33 Or e.KeyCode = 36 Or e.KeyCode = 35 Then Exit Sub
+        If e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Or e.KeyCode = Keys.PageDown Or e.KeyCode = Keys.PageUp Or e.KeyCode = Keys.Home Or e.KeyCode = Keys.End Then Exit Sub
 
         ' Backspace (8) drops the last typed character. Otherwise the highlighted completion would
         ' only be deleted and the prefix would stay the same.
-        If cmb.Text <> "" And e.KeyValue = 8 Then cmb.Text = Mid(cmb.Text, 1, Len(cmb.Text) - 1)
+        If cmb.Text <> "" And e.KeyValue = Keys.Back Then cmb.Text = Mid(cmb.Text, 1, Len(cmb.Text) - 1)
 
         If (cmb.Text <> "") Then
             Dim s As String = cmb.Text

@@ -16,17 +16,17 @@ Public Class clsEventManager
             ' A Nothing server throws here. The exception is logged at 120 and not rethrown.
             server = server.Replace("$", ".")
 
-            Dim lre As New clsRecMessage
-            lre.Type = mtype
-            lre.strlm = lm
-            lre.strlp = lp
-            lre.strlr = lr
-            lre.Obj = obj
-            lre.strChannelName = sChn
-            lre.Refrence = sRef
+            Dim oMsg As New clsRecMessage
+            oMsg.Type = mtype
+            oMsg.strlm = lm
+            oMsg.strlp = lp
+            oMsg.strlr = lr
+            oMsg.Obj = obj
+            oMsg.strChannelName = sChn
+            oMsg.Refrence = sRef
 
-            lre.Server = server
-            If g_main.m_MainMgr IsNot Nothing Then g_main.m_MainMgr.GiveMassage(lre)
+            oMsg.Server = server
+            If g_main.m_MainMgr IsNot Nothing Then g_main.m_MainMgr.GiveMassage(oMsg)
 
         Catch ex As Exception
             g_main.p_LogMgr.Addlog(ex.Message & " in AddMessage ", EnumMdl.enmLogState.Mediume)

@@ -63,7 +63,7 @@ Public Class clsRecord
         If lg = enmLanguage.English_US Then
             Return WeekdayName(i + 1, False, vbSaturday)
         Else
-            Return FarsiLibrary.Utils.PersianDate.PersianWeekDayNames.Default.Item(CType(i, Integer))
+            Return FarsiLibrary.Utils.PersianDate.PersianWeekDayNames.Default.Item(i)
         End If
     End Function
 

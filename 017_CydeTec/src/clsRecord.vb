@@ -135,15 +135,15 @@ Public Class clsRecord
     ''' "123:45:67".
     ''' </summary>
     Public Function formatTime(ByVal t As Integer) As String
-        Dim sh As String = ""
+        Dim sTime As String = ""
         Try
-            sh = t.ToString("00:00:00")
+            sTime = t.ToString("00:00:00")
         Catch ex As Exception
 
         End Try
 
 
-        Return sh
+        Return sTime
     End Function
     ''' <summary>
     ''' Separators go after the 4th and 6th original characters, so "12345678" becomes "1234\56\78".

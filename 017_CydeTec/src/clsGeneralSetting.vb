@@ -190,7 +190,7 @@ Public Class clsGeneralSetting
             End If
 
 
-            Dim sRet As Object = ""
+            Dim sRet As String = ""
             ' With no channels, both counts equal the channel count of 0 and match this branch
             ' first, so an empty table yields "1|1".
             If iFaxDetect = iChannel Then

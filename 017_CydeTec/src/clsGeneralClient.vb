@@ -476,11 +476,11 @@ Public Class clsGeneralClient
 
             End Try
 
-            Dim ss As String = "Card " & card.ToString & " Channel " & ch.Replace(" ", "")
-            If Me.m_Channels.Contains(ss) Then
-                Return Me.m_Channels.Item(ss).m_sName
+            Dim sKey As String = "Card " & card.ToString & " Channel " & ch.Replace(" ", "")
+            If Me.m_Channels.Contains(sKey) Then
+                Return Me.m_Channels.Item(sKey).m_sName
             Else
-                Return ss
+                Return sKey
             End If
 
         Catch ex As Exception
@@ -603,8 +603,8 @@ BackToA:
                             ' its first "*" and re-handled as an event.
                             If sServer.Contains("<") = False Then
                                 If scom.Contains("**") Then
-                                    Dim x As Int32 = scom.IndexOf("*")
-                                    scom = scom.Remove(0, x)
+                                    Dim iFirstStar As Int32 = scom.IndexOf("*")
+                                    scom = scom.Remove(0, iFirstStar)
                                     GoTo BackToA
                                 End If
                                 PackAnswer(sServer, scom)

@@ -1038,16 +1038,16 @@ Public Class clsASClient
         Return s
     End Function
     Private Sub DecodeMsg(ByVal sM As String)
-        Dim r As enmMsgType = enmMsgType.Unknown
+        Dim mtype As enmMsgType = enmMsgType.Unknown
         m_sMsg &= sM
         Dim s As String = ""
-        Dim j As Integer = -1
+        Dim iLastSep As Integer = -1
         Dim sServer As String = ""
         Dim bOut As Boolean = True
-        Dim sa() As String = m_sMsg.Split(".")
-        For i As Integer = LBound(sa) To UBound(sa) - 1
+        Dim arrParts() As String = m_sMsg.Split(".")
+        For i As Integer = LBound(arrParts) To UBound(arrParts) - 1
             Try
-                s = sa(i)
+                s = arrParts(i)
                 Do While s.Length > 2 AndAlso (s.Chars(0) = Chr(10) OrElse s.Chars(0) = Chr(13) OrElse s.Chars(0) = " ")
                     s = s.Substring(1, s.Length - 1)
 
@@ -1070,7 +1070,7 @@ Public Class clsASClient
                 If s.StartsWith("**") Then
                     s = s.Remove(0, 2)
                     s = s.Replace("***", "")
-                    r = enmMsgType.Event
+                    mtype = enmMsgType.Event
                     PackEvent(s, sServer)
 
                 ElseIf s.StartsWith("*") Then
@@ -1092,20 +1092,20 @@ Public Class clsASClient
                         msgmgr.AddMessage(MsgType.DestroyAll, sServer, "", "", "", Nothing, "", "")
                     End If
 
-                    r = enmMsgType.Comment
+                    mtype = enmMsgType.Comment
                 Else
                     If Not sServer.Contains("<") Then
                         If s.Contains("**") Then
-                            Dim l As Integer = s.IndexOf("*")
-                            s = s.Remove(0, l)
+                            Dim iFirstStar As Integer = s.IndexOf("*")
+                            s = s.Remove(0, iFirstStar)
                             s = s.Remove(0, 2)
                             s = s.Replace("***", "")
 
-                            r = enmMsgType.Event
+                            mtype = enmMsgType.Event
                             PackEvent(s, sServer)
                         Else
                             PackAnswer(sServer, s)
-                            r = enmMsgType.Report
+                            mtype = enmMsgType.Report
                         End If
                     End If
                 End If
@@ -1115,9 +1115,9 @@ Public Class clsASClient
 
         Next
         Try
-            j = m_sMsg.LastIndexOf(".")
-            If j >= 0 Then
-                m_sMsg = m_sMsg.Remove(0, j + 1)
+            iLastSep = m_sMsg.LastIndexOf(".")
+            If iLastSep >= 0 Then
+                m_sMsg = m_sMsg.Remove(0, iLastSep + 1)
             End If
         Catch ex As Exception
 

@@ -845,16 +845,16 @@ Public Class clsASClient
                 g_main.BeginInvoke(g_main._dlgConnectionStateChanged, m_sServer, enmConnectionState.Connecting)
                 Connect()
 
-                Dim r As IAsyncResult
+                Dim ia As IAsyncResult
 
 
                 m_Count += 1
                 If m_bStop Then Exit Sub
-                r = g_main.BeginInvoke(g_main._dlgTryToConnect, m_sServer, m_Count)
+                ia = g_main.BeginInvoke(g_main._dlgTryToConnect, m_sServer, m_Count)
                 g_main.BeginInvoke(g_main._dlgConnectionStateChanged, m_sServer, enmConnectionState.DisConnect)
                 msgmgr.AddMessage(MsgType.DestroyAll, "", "", "", "", Nothing, "", "")
 
-                While Not r.IsCompleted
+                While Not ia.IsCompleted
                     Threading.Thread.Sleep(100)
                     If m_bStop Then
                         Exit Sub
@@ -883,17 +883,17 @@ Public Class clsASClient
             If Not Integer.TryParse(c, iCard) Then
                 Return "Card " & c & " Channel " & ch
             End If
-            Dim sname As String
+            Dim sKey As String
             Try
                 iCard = c
             Catch ex As Exception
 
             End Try
-            sname = "Card " & iCard.ToString & " Channel " & ch.Replace(" ", "")
-            If m_Channels.Contains(sname) Then
-                Return m_Channels(sname).m_sName
+            sKey = "Card " & iCard.ToString & " Channel " & ch.Replace(" ", "")
+            If m_Channels.Contains(sKey) Then
+                Return m_Channels(sKey).m_sName
             Else
-                Return sname
+                Return sKey
             End If
         Catch ex As Exception
             Return "Card " & c & " Channel " & ch

@@ -1389,10 +1389,10 @@ Public Class clsASClient
     End Sub
 #End Region
     Private Function AddCommand(ByVal sS As String) As clsCommand
-        Dim r As clsCommand = Nothing
+        Dim oCommand As clsCommand = Nothing
         If Not m_CommandMgr Is Nothing Then
 
-            r = m_CommandMgr.AddCommand(sS)
+            oCommand = m_CommandMgr.AddCommand(sS)
         End If
 
         m_mutexCommand.WaitOne()
@@ -1400,7 +1400,7 @@ Public Class clsASClient
         m_qCommand.Enqueue(sS & Chr(13))
         m_evtCommand.Set()
         m_mutexCommand.ReleaseMutex()
-        Return r
+        Return oCommand
     End Function
     Public Sub New(ByRef m As clsLogMgr)
         m_trConnect = New Threading.Thread(AddressOf tr_Connect)
@@ -1436,16 +1436,16 @@ Public Class clsASClient
         Inherits Collections.ObjectModel.Collection(Of clsCommand)
         Dim m_timerTimeOut As Threading.Timer
         Public Function AddCommand(ByVal Command As String) As clsCommand
-            Dim r As clsCommand = Nothing
+            Dim oCommand As clsCommand = Nothing
             SyncLock Me
                 Try
-                    r = New clsCommand(Command)
-                    MyBase.Add(r)
+                    oCommand = New clsCommand(Command)
+                    MyBase.Add(oCommand)
                 Catch ex As Exception
 
                 End Try
             End SyncLock
-            Return r
+            Return oCommand
         End Function
         Public Sub Dispose()
             If m_timerTimeOut IsNot Nothing Then

@@ -557,415 +557,415 @@ Public Class clsSettingRecord
             fxs = f
         End If
         Dim xmldoc As New XmlDocument
-        Dim b As XmlNode
-        b = xmldoc.CreateNode(XmlNodeType.Element, "NorvivexContactManagerV" & g_main.AboutForm.LabelVersion.Text.Replace("-", ""), "")
-        xmldoc.AppendChild(b)
+        Dim node As XmlNode
+        node = xmldoc.CreateNode(XmlNodeType.Element, "NorvivexContactManagerV" & g_main.AboutForm.LabelVersion.Text.Replace("-", ""), "")
+        xmldoc.AppendChild(node)
 
         Dim root As XmlNode
         ' Each setting becomes one element named after its list entry, holding a single text node.
         ' The name passed for the text node is not used by XmlDocument.
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(0), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(0), "")
-        b.Value = bAutocheckserver.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(0), "")
+        node.Value = bAutocheckserver.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(1), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(1), "")
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(1), "")
         ' Enum values are stored as their integer value, matching the Integer.Parse on load;
         ' renumbering an enum changes the meaning of saved files.
-        b.Value = CInt(TAutoRun)
-        root.AppendChild(b)
+        node.Value = CInt(TAutoRun)
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(2), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(2), "")
-        b.Value = bCGFPBX.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(2), "")
+        node.Value = bCGFPBX.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(3), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(3), "")
-        b.Value = icommport.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(3), "")
+        node.Value = icommport.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(4), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(4), "")
-        b.Value = CInt(icontypeShowIcon)
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(4), "")
+        node.Value = CInt(icontypeShowIcon)
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(5), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(5), "")
-        b.Value = iLongtimeCall.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(5), "")
+        node.Value = iLongtimeCall.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(6), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(6), "")
-        b.Value = iOpacity.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(6), "")
+        node.Value = iOpacity.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(7), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(7), "")
-        b.Value = CInt(LogStateLogRank)
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(7), "")
+        node.Value = CInt(LogStateLogRank)
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(8), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(8), "")
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(8), "")
         ' ServerNames is always written empty.
         Dim strSRecordingMachine As String = ""
-        b.Value = strSRecordingMachine
-        root.AppendChild(b)
+        node.Value = strSRecordingMachine
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(9), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(9), "")
-        b.Value = bTopmostIconWindow.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(9), "")
+        node.Value = bTopmostIconWindow.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(10), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(10), "")
-        b.Value = iIconWindowHeight.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(10), "")
+        node.Value = iIconWindowHeight.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(11), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(11), "")
-        b.Value = iIconWindowWidth.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(11), "")
+        node.Value = iIconWindowWidth.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(12), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(12), "")
-        b.Value = bShowtooltip.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(12), "")
+        node.Value = bShowtooltip.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(13), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(13), "")
-        b.Value = bFullTransparentBKG.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(13), "")
+        node.Value = bFullTransparentBKG.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(14), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(14), "")
-        b.Value = CInt(iLanguage)
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(14), "")
+        node.Value = CInt(iLanguage)
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(15), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(15), "")
-        b.Value = strShowingColumn
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(15), "")
+        node.Value = strShowingColumn
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(16), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(16), "")
-        b.Value = bPrintDefalutcolumn.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(16), "")
+        node.Value = bPrintDefalutcolumn.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(17), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(17), "")
-        b.Value = bSecureMax.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(17), "")
+        node.Value = bSecureMax.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(18), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(18), "")
-        b.Value = bSecureOnline.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(18), "")
+        node.Value = bSecureOnline.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(19), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(19), "")
-        b.Value = bSecureOffline.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(19), "")
+        node.Value = bSecureOffline.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(20), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(20), "")
-        b.Value = bSecureRecordList.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(20), "")
+        node.Value = bSecureRecordList.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(21), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(21), "")
-        b.Value = bSecureIconWindows.ToString
-        root.AppendChild(b)
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(21), "")
+        node.Value = bSecureIconWindows.ToString
+        root.AppendChild(node)
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(22), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(22), "")
-        b.Value = bAutoLogOut.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(22), "")
+        node.Value = bAutoLogOut.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(23), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(23), "")
-        b.Value = iLogoutTime.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(23), "")
+        node.Value = iLogoutTime.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(24), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(24), "")
-        b.Value = iWaitTime.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(24), "")
+        node.Value = iWaitTime.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(25), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(25), "")
-        b.Value = bEnalbePoll.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(25), "")
+        node.Value = bEnalbePoll.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(26), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(26), "")
-        b.Value = bEnableIconWindows.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(26), "")
+        node.Value = bEnableIconWindows.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(27), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(27), "")
-        b.Value = SqlServerName
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(27), "")
+        node.Value = SqlServerName
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(28), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(28), "")
-        b.Value = bATRecordServer.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(28), "")
+        node.Value = bATRecordServer.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(29), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(29), "")
-        b.Value = bATArchiveServer.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(29), "")
+        node.Value = bATArchiveServer.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(30), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(30), "")
-        b.Value = iAlaramHour.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(30), "")
+        node.Value = iAlaramHour.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(31), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(31), "")
-        b.Value = iCallCenterShift.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(31), "")
+        node.Value = iCallCenterShift.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(32), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(32), "")
-        b.Value = CInt(dblClickAction)
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(32), "")
+        node.Value = CInt(dblClickAction)
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(33), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(33), "")
-        b.Value = bDecodeFSK.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(33), "")
+        node.Value = bDecodeFSK.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(34), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(34), "")
-        b.Value = bTCPSQL.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(34), "")
+        node.Value = bTCPSQL.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(35), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(35), "")
-        b.Value = iTCPPort.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(35), "")
+        node.Value = iTCPPort.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(36), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(36), "")
-        b.Value = strLastLoginUser
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(36), "")
+        node.Value = strLastLoginUser
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(37), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(37), "")
-        b.Value = bShowInActiveCard.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(37), "")
+        node.Value = bShowInActiveCard.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(38), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(38), "")
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(38), "")
         ' A null table name or connection string is replaced here so the element always gets a
         ' value. The other string fields are written as they stand.
         If strCallInfoTable Is Nothing Then
-            b.Value = "OfflineCallInfo"
+            node.Value = "OfflineCallInfo"
         Else
-            b.Value = strCallInfoTable.ToString
+            node.Value = strCallInfoTable.ToString
         End If
-        root.AppendChild(b).ToString()
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(39), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(39), "")
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(39), "")
         If sConnectionString Is Nothing Then
-            b.Value = ""
+            node.Value = ""
         Else
-            b.Value = sConnectionString
+            node.Value = sConnectionString
         End If
-        root.AppendChild(b).ToString()
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(40), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(40), "")
-        b.Value = iConnectionTimeOut.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(40), "")
+        node.Value = iConnectionTimeOut.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(41), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(41), "")
-        b.Value = iExecutiontimeout.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(41), "")
+        node.Value = iExecutiontimeout.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(42), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(42), "")
-        b.Value = iPacketsize.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(42), "")
+        node.Value = iPacketsize.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(43), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(43), "")
-        b.Value = m_bShowMediaPlayer.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(43), "")
+        node.Value = m_bShowMediaPlayer.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(44), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(44), "")
-        b.Value = m_bShowSearch.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(44), "")
+        node.Value = m_bShowSearch.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(45), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(45), "")
-        b.Value = m_bShowRecorderStatus.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(45), "")
+        node.Value = m_bShowRecorderStatus.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(46), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(46), "")
-        b.Value = m_iVolume.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(46), "")
+        node.Value = m_iVolume.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(47), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(47), "")
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(47), "")
         ' Widths come from the live grid columns, not from m_nDgvWidth. A save made when the grid
         ' cannot be reached writes an empty value, which loads back as Nothing.
-        b.Value = GetColumsWidthSetting()
-        root.AppendChild(b).ToString()
+        node.Value = GetColumsWidthSetting()
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(48), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(48), "")
-        b.Value = m_sCartableIds
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(48), "")
+        node.Value = m_sCartableIds
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(49), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(49), "")
-        b.Value = FTPUN
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(49), "")
+        node.Value = FTPUN
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(50), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(50), "")
-        b.Value = FTPPWD
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(50), "")
+        node.Value = FTPPWD
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(51), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(51), "")
-        b.Value = bAnonymously.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(51), "")
+        node.Value = bAnonymously.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(52), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(52), "")
-        b.Value = m_nMaxWinCount.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(52), "")
+        node.Value = m_nMaxWinCount.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(53), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(53), "")
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(53), "")
         ' ShowCartabledRecord is always written as True, and GetSetting does not read it back.
-        b.Value = True.ToString
-        root.AppendChild(b).ToString()
+        node.Value = True.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(54), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(54), "")
-        b.Value = bShowArchivedRecord.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(54), "")
+        node.Value = bShowArchivedRecord.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(55), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(55), "")
-        b.Value = bShowFaxRecord.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(55), "")
+        node.Value = bShowFaxRecord.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(56), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(56), "")
-        b.Value = bRemoveRepeatedPhune.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(56), "")
+        node.Value = bRemoveRepeatedPhune.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(57), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(57), "")
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(57), "")
         ' SearchQuery must not be Nothing here, since ToString is called on it.
-        b.Value = SearchQuery.ToString
-        root.AppendChild(b).ToString()
+        node.Value = SearchQuery.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(58), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(58), "")
-        b.Value = bIconwindShowAddress.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(58), "")
+        node.Value = bIconwindShowAddress.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(59), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(59), "")
-        b.Value = bIconwindShowNote.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(59), "")
+        node.Value = bIconwindShowNote.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(60), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(60), "")
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(60), "")
         If strCallCenterTable Is Nothing Then
-            b.Value = "CallCenterMessage"
+            node.Value = "CallCenterMessage"
         Else
-            b.Value = strCallCenterTable.ToString
+            node.Value = strCallCenterTable.ToString
         End If
-        root.AppendChild(b).ToString()
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         root = xmldoc.CreateNode(XmlNodeType.Element, Me.SettingRecName.Item(61), "")
-        b = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(61), "")
-        b.Value = nLastCountArchive.ToString
-        root.AppendChild(b).ToString()
+        node = xmldoc.CreateNode(XmlNodeType.Text, Me.SettingRecName.Item(61), "")
+        node.Value = nLastCountArchive.ToString
+        root.AppendChild(node).ToString()
         xmldoc.FirstChild.AppendChild(root)
 
         ' Every branch of this test ends at label 1, either by falling through or by the jump. So
@@ -1001,15 +1001,15 @@ Public Class clsSettingRecord
             System.Threading.Thread.Sleep(500)
             fxs = New FileStream(Application.StartupPath & "\Config\CydeTecConfig.xml", IO.FileMode.Create, FileAccess.ReadWrite)
 
-            Dim p As New StreamWriter(fxs)
+            Dim writer As New StreamWriter(fxs)
             ' Only InnerXml is written, with no XML declaration, followed by a line break; the
             ' StreamWriter encodes it as UTF-8.
-            p.WriteLine(xmldoc.InnerXml)
-            p.Flush()
+            writer.WriteLine(xmldoc.InnerXml)
+            writer.Flush()
             ' Disposing the writer also closes fxs, so after a save the shared field holds a
             ' closed stream. A later GetSetting called without a stream argument would then fail
             ' in Load.
-            p.Dispose()
+            writer.Dispose()
 
         Catch ex As Exception
             g_main.p_LogMgr.Addlog("An Error Acoured in Save Settings : " & ex.Message, enmLogState.Mediume)

@@ -445,13 +445,13 @@ Public Class clsSettingRecord
                 ' array of three boxed Integers. An empty element splits to one empty piece that
                 ' CInt rejects. Any bad piece leaves m_nDgvWidth as Nothing rather than a partial
                 ' list.
-                Dim sw As String = xmldoc.FirstChild.Item(SettingRecName.Item(47)).InnerXml
-                Dim ws() As String = sw.Split("~"c)
-                Dim wn As New ArrayList
-                For i As Integer = 0 To ws.Length - 1
-                    wn.Add(CInt(ws(i)))
+                Dim sWidths As String = xmldoc.FirstChild.Item(SettingRecName.Item(47)).InnerXml
+                Dim arrWidths() As String = sWidths.Split("~"c)
+                Dim alWidths As New ArrayList
+                For i As Integer = 0 To arrWidths.Length - 1
+                    alWidths.Add(CInt(arrWidths(i)))
                 Next
-                m_nDgvWidth = wn.ToArray()
+                m_nDgvWidth = alWidths.ToArray()
             Catch ex As Exception
                 m_nDgvWidth = Nothing
                 g_main.p_LogMgr.Addlog(ex.Message + " in get new Setting", enmLogState.Mediume)

@@ -121,7 +121,6 @@ Public Class clsSecurityManager
             g_main.p_LogMgr.Addlog(" an error acooured in change password: " & ex.Message, EnumMdl.enmLogState.Mediume)
             Return False
         End Try
-        msg = ""
         msg = dbu.UpdateById(m_UserInfo.iId, sUserName, newpass)
         If msg.Contains("~") Then
             MsgBox("Successfully changed password!")
@@ -144,9 +143,7 @@ Public Class clsSecurityManager
 
     Public Function AdminChangePass(ByVal scleitnid As Integer, ByVal sClientUserName As String, ByVal newpass As String) As Boolean
         Dim dbu As New clsUsers
-        Dim msg As String
-        msg = ""
-        msg = dbu.UpdateById(scleitnid, sClientUserName, newpass)
+        Dim msg As String = dbu.UpdateById(scleitnid, sClientUserName, newpass)
         If msg.Contains("~") Then
             MsgBox("Successfully changed password!")
             Return True

@@ -141,9 +141,9 @@ Public Class clsSecurityManager
     End Function
 
 
-    Public Function AdminChangePass(ByVal scleitnid As Integer, ByVal sClientUserName As String, ByVal newpass As String) As Boolean
+    Public Function AdminChangePass(ByVal iClientId As Integer, ByVal sClientUserName As String, ByVal newpass As String) As Boolean
         Dim dbu As New clsUsers
-        Dim msg As String = dbu.UpdateById(scleitnid, sClientUserName, newpass)
+        Dim msg As String = dbu.UpdateById(iClientId, sClientUserName, newpass)
         If msg.Contains("~") Then
             MsgBox("Successfully changed password!")
             Return True

@@ -312,9 +312,9 @@ Private m_bHasE1 As Boolean = True
 
         End Try
         cmd.CommandTimeout = 200
-        Dim mNeedRetry As Boolean = False
+        Dim bRetry As Boolean = False
 RET:
-        mNeedRetry = False
+        bRetry = False
         Dim obj As New clsSQLConnection
         m_cn = obj.SimpleConnectToDB(m_cn, "NorvivexCo")
         cmd.Connection = m_cn
@@ -345,7 +345,7 @@ RET:
             If m_bDisposed = True Then Exit Sub
             If MsgBox(ex.Message & vbCrLf & "Do you want to retry?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 m_cn.Close()
-                mNeedRetry = True
+                bRetry = True
             End If
             ' Sentinel values mark the statistics as unavailable. They are set even when the user
             ' chooses to retry.
@@ -355,7 +355,7 @@ RET:
             g_main.p_LogMgr.Addlog("************" & ex.Message & " accured in Validate infos***********", enmLogState.Mediume)
         End Try
         ' Loops until validation succeeds or the user declines, reconnecting on each pass.
-        If mNeedRetry Then GoTo RET
+        If bRetry Then GoTo RET
     End Sub
     ''' <summary>
     ''' ClearAllPools empties every SqlClient connection pool in the process, not just this
@@ -377,7 +377,7 @@ RET:
         Dim obj As New clsSQLConnection
         cmd.CommandText = s
         cmd.CommandTimeout = 5000
-        Dim mneedRetry As Boolean = False
+        Dim bRetry As Boolean = False
 RET:
         m_cn = obj.SimpleConnectToDB(m_cn, "NorvivexCo")
         cmd.Connection = m_cn
@@ -385,7 +385,7 @@ RET:
         ' Unlike Top30, here a failed fill also leads to the retry prompt.
         SyncLock m_dsTotal
             Try
-                mneedRetry = False
+                bRetry = False
 
                 m_da.SelectCommand = cmd
                 ' Overrides the 5000 set above, so the fill and the statistics queries run with
@@ -404,7 +404,7 @@ RET:
                 If m_bDisposed = True Then Exit Sub
                 If MsgBox(ex.Message & vbCrLf & "Do you want to retry?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     m_cn.Close()
-                    mneedRetry = True
+                    bRetry = True
                 End If
                 m_iDef = Integer.MinValue
                 m_iTotal = -1
@@ -412,7 +412,7 @@ RET:
                 g_main.p_LogMgr.Addlog("************" & ex.Message & " accured in Refresh All***********", enmLogState.Mediume)
             End Try
         End SyncLock
-        If mneedRetry Then GoTo RET
+        If bRetry Then GoTo RET
     End Sub
 
     ''' <summary>

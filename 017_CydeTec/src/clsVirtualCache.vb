@@ -375,7 +375,6 @@ RET:
         Dim s As String = SelectQuery(False, True, True, True, True, True, True)
         Dim cmd As New SqlCommand(s)
         Dim obj As New clsSQLConnection
-        cmd.CommandText = s
         cmd.CommandTimeout = 5000
         Dim bRetry As Boolean = False
 RET:
@@ -496,7 +495,6 @@ RET:
         Try
             Dim cmd As New SqlCommand(s)
             cmd.CommandTimeout = 5000
-            Dim mneedRetry As Boolean = False
             Dim obj As New clsSQLConnection
 
             If con Is Nothing Then

@@ -418,24 +418,24 @@ RET:
     ''' Reuses the caller's command and overwrites its CommandText, so afterwards it no longer holds
     ''' the original query. In Top30 and All this same object is also m_da.SelectCommand.
     ''' </summary>
-    Public Sub ValidateCallinfo(ByRef m As SqlCommand)
-        m.CommandText = "select count(*) as T from " & g_main.Setting.strCallInfoTable
-        Dim o As Object = m.ExecuteScalar
+    Public Sub ValidateCallinfo(ByRef cmd As SqlCommand)
+        cmd.CommandText = "select count(*) as T from " & g_main.Setting.strCallInfoTable
+        Dim o As Object = cmd.ExecuteScalar
         If IsDBNull(o) = False Then
             m_iTotal = o
         Else
             m_iTotal = 0
         End If
-        m.CommandText = " SELECT Count(*) as M " & _
+        cmd.CommandText = " SELECT Count(*) as M " & _
         " FROM [" & g_main.Setting.strCallInfoTable & "]" & " i " & _
         " inner join OfflinePath p  on  i.[LocationID] = p.[TF_Id]   inner join OfflineChannel c on c.ChannelId = i.ChannelId  inner join OfflineRecordServers rs on   rs.[ServerId] = i.[RecordServerID] Where IsDeleted = 0 "
-        o = m.ExecuteScalar
+        o = cmd.ExecuteScalar
         If IsDBNull(o) = False Then
             m_iManaged = o
         Else
             m_iManaged = 0
         End If
-        m.CommandText = " SELECT Sum(i.Duration) as M " & _
+        cmd.CommandText = " SELECT Sum(i.Duration) as M " & _
         " FROM [" & g_main.Setting.strCallInfoTable & "]" & " i " & _
         " inner join OfflinePath p  on  i.[LocationID] = p.[TF_Id]   inner join OfflineChannel c on c.ChannelId = i.ChannelId  inner join OfflineRecordServers rs on   rs.[ServerId] = i.[RecordServerID] Where IsDeleted = 0 "
         ' o starts as zero, so a failed sum query still yields "00:00:00".
@@ -444,7 +444,7 @@ RET:
         Dim dr As SqlDataReader = Nothing
         Try
 
-            dr = m.ExecuteReader
+            dr = cmd.ExecuteReader
             If dr.HasRows Then
                 dr.Read()
                 o = dr("M")

@@ -552,7 +552,6 @@ RET:
         Dim ds As DataSet
 RET:
         Try
-            Dim strtst As String = sq.CommandText
             ds = New DataSet
             m_da.Fill(ds)
             Return ds

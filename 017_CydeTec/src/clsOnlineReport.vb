@@ -207,28 +207,28 @@ Public Class clsOnlineReport
         ' If a poll returns 0, m_iCount stays 0 and the next non-zero count becomes the baseline
         ' with no rows loaded. A count lower than m_iCount changes nothing until the count passes
         ' the old value again.
-        Dim iRow As Long = reader("M")
+        Dim iCount As Long = reader("M")
 
         g_main.p_LogMgr.Addlog("In prepare online report", EnumMdl.enmLogState.high)
         If m_iCount = 0 Then
           'first time
-          m_iCount = iRow
+          m_iCount = iCount
 
         Else
           'n-1 time
-          If iRow > m_iCount Then
+          If iCount > m_iCount Then
             ' The reader must be closed before the same connection runs the fill query.
             reader.Close()
-            g_main.p_LogMgr.Addlog("In prepare online report count " & iRow.ToString, EnumMdl.enmLogState.high)
+            g_main.p_LogMgr.Addlog("In prepare online report count " & iCount.ToString, EnumMdl.enmLogState.high)
             ' The query loads the new rows plus the newest already seen. For example, a count
             ' going from 120 to 123 gives TOP 4.
-            cmd.CommandText = SelectQuery(False).Replace("SELECT", "SELECT Top " & (iRow - m_iCount + 1).ToString & " ")
+            cmd.CommandText = SelectQuery(False).Replace("SELECT", "SELECT Top " & (iCount - m_iCount + 1).ToString & " ")
 
             m_da.SelectCommand = cmd
             m_tb.Clear()
             m_da.Fill(m_tb)
 
-            m_iCount = iRow
+            m_iCount = iCount
 
           End If
         End If

@@ -61,7 +61,7 @@ Public Class clsContact
         ' A zero id returns before any connection is opened.
         If iId = 0 Then Return Nothing
 
-        Dim clsContact As clsContact = Nothing
+        Dim oContact As clsContact = Nothing
 
         Dim DReader As SqlDataReader = Nothing
         Dim Con As SqlConnection = Nothing
@@ -101,36 +101,36 @@ Public Class clsContact
                 ' The caller's object is overwritten, not copied. Fields the query does not
                 ' return, such as chMobile's neighbours iCityCd and iPJobTitleCd, keep their old
                 ' values.
-                clsContact = Me
-                clsContact.bDelete = False
-                clsContact.chAddress = DReader("chAddress").ToString
-                clsContact.chE_Mail = DReader("chE_Mail").ToString
-                clsContact.chFax = DReader("chFax").ToString
-                clsContact.chMobile = DReader("chMobile").ToString
-                clsContact.chName = DReader("chName").ToString
-                clsContact.chNote = DReader("chNote").ToString
-                clsContact.chPFName = DReader("chPFName").ToString
-                clsContact.chPostalCode = DReader("chPostalCode").ToString
-                clsContact.chTel1 = DReader("chTel1").ToString
-                clsContact.chTel2 = DReader("chTel2").ToString
-                clsContact.chTel3 = DReader("chTel3").ToString
-                clsContact.chTel4 = DReader("chTel4").ToString
-                clsContact.chTel5 = DReader("chTel5").ToString
-                clsContact.chTel6 = DReader("chTel6").ToString
-                clsContact.chTel7 = DReader("chTel7").ToString
-                clsContact.chTel8 = DReader("chTel8").ToString
-                clsContact.chTel9 = DReader("chTel9").ToString
-                clsContact.chTel10 = DReader("chTel10").ToString
-                clsContact.chWeb_Page = DReader("chWeb_Page").ToString
+                oContact = Me
+                oContact.bDelete = False
+                oContact.chAddress = DReader("chAddress").ToString
+                oContact.chE_Mail = DReader("chE_Mail").ToString
+                oContact.chFax = DReader("chFax").ToString
+                oContact.chMobile = DReader("chMobile").ToString
+                oContact.chName = DReader("chName").ToString
+                oContact.chNote = DReader("chNote").ToString
+                oContact.chPFName = DReader("chPFName").ToString
+                oContact.chPostalCode = DReader("chPostalCode").ToString
+                oContact.chTel1 = DReader("chTel1").ToString
+                oContact.chTel2 = DReader("chTel2").ToString
+                oContact.chTel3 = DReader("chTel3").ToString
+                oContact.chTel4 = DReader("chTel4").ToString
+                oContact.chTel5 = DReader("chTel5").ToString
+                oContact.chTel6 = DReader("chTel6").ToString
+                oContact.chTel7 = DReader("chTel7").ToString
+                oContact.chTel8 = DReader("chTel8").ToString
+                oContact.chTel9 = DReader("chTel9").ToString
+                oContact.chTel10 = DReader("chTel10").ToString
+                oContact.chWeb_Page = DReader("chWeb_Page").ToString
 
-                clsContact.iCId = DReader("iCId")
-                clsContact.bC = DReader("bC")
-                clsContact.iCType = DReader("iCType")
-                clsContact.iDate = DReader("iDate").ToString
+                oContact.iCId = DReader("iCId")
+                oContact.bC = DReader("bC")
+                oContact.iCType = DReader("iCType")
+                oContact.iDate = DReader("iDate").ToString
                 ' Prefix, space and name, or just the name when the prefix is NULL. For example,
                 ' "Mr" and "X" give "Mr X".
-                clsContact.sCauser = IIf(IsDBNull(DReader("uchpfName")), "", DReader("uchpfName") & " ") & DReader("uchName")
-                clsContact.iId = DReader("iId")
+                oContact.sCauser = IIf(IsDBNull(DReader("uchpfName")), "", DReader("uchpfName") & " ") & DReader("uchName")
+                oContact.iId = DReader("iId")
 
 
             End If
@@ -139,18 +139,18 @@ Public Class clsContact
 
 
             ' The follow-up queries run only for a found contact, on the same open connection.
-            If Not clsContact Is Nothing Then
+            If Not oContact Is Nothing Then
 
                 ' A positive iCId points to the company's own row, whose name is loaded. Otherwise
                 ' the quarantine is loaded. Each branch sets only its own fields, so the other
                 ' branch's fields keep whatever this instance held before.
-                If clsContact.iCId > 0 Then
-                    Cmd.CommandText = "Select chName From tblIMS_CompanyPerson Where iId = " & clsContact.iCId.ToString
+                If oContact.iCId > 0 Then
+                    Cmd.CommandText = "Select chName From tblIMS_CompanyPerson Where iId = " & oContact.iCId.ToString
                     DReader = Cmd.ExecuteReader
 
                     If DReader.HasRows Then
                         DReader.Read()
-                        clsContact.Companyname = DReader.Item("chName")
+                        oContact.Companyname = DReader.Item("chName")
                     End If
                     DReader.Close()
                 Else
@@ -159,14 +159,14 @@ Public Class clsContact
                     Cmd.CommandText = "select cp.ChName as ChName , cp.chpfname as chpfname , q.iStartDatep as iStartDatep , q.iEndDatep as iEndDatep  from tblIMS_Quarantine q  " &
                                     "inner join tblIms_CompanyPerson cp   " &
                                     "on cp.iid = q.ipid " &
-                                    "where q.iCPId = " & clsContact.iId.ToString
+                                    "where q.iCPId = " & oContact.iId.ToString
                     DReader = Cmd.ExecuteReader
 
                     If DReader.HasRows Then
                         DReader.Read()
-                        clsContact.sEndQ = DReader.Item("iEndDatep").ToString
-                        clsContact.sStartQ = DReader.Item("iStartDatep").ToString
-                        clsContact.sQurantine = IIf(IsDBNull(DReader.Item("chpfname")), "", DReader.Item("chpfname") & " ") & DReader("chName")
+                        oContact.sEndQ = DReader.Item("iEndDatep").ToString
+                        oContact.sStartQ = DReader.Item("iStartDatep").ToString
+                        oContact.sQurantine = IIf(IsDBNull(DReader.Item("chpfname")), "", DReader.Item("chpfname") & " ") & DReader("chName")
                     End If
                     DReader.Close()
 
@@ -192,7 +192,7 @@ Public Class clsContact
         End If
 
         If Not Con Is Nothing Then Con.Close()
-        Return clsContact
+        Return oContact
     End Function
 
     ''' <summary>

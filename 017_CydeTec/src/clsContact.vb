@@ -200,11 +200,11 @@ Public Class clsContact
     ''' first "|" field is "Z", "" for any other reply, and the retry text when an exception occurs.
     ''' </summary>
     Public Function Save() As String
-        Dim ClsCompanyPerson As New clsCompanyPerson
+        Dim oCompanyPerson As New clsCompanyPerson
         Dim sMsg As String
         Try
 
-            sMsg = ClsCompanyPerson.Save(g_main.m_SimpleSecurityManager.m_UserInfo.iId, chName, chPFName, iCJobGroupCd, iCType, iCityCd, _
+            sMsg = oCompanyPerson.Save(g_main.m_SimpleSecurityManager.m_UserInfo.iId, chName, chPFName, iCJobGroupCd, iCType, iCityCd, _
                   chFax, chMobile, chE_Mail, chWeb_Page, chPostalCode, chAddress, chNote, _
                   0, chTel1, chTel2, chTel3, chTel4, chTel5, chTel6, chTel7, _
                   chTel8, chTel9, chTel10, bC, iCId, iPJobTitleCd)
@@ -240,11 +240,11 @@ cm:     Return "Can not Add Now Retry again..."
     ''' </summary>
     Public Function update() As String
 
-        Dim clsCompanyPerson As New clsCompanyPerson
+        Dim oCompanyPerson As New clsCompanyPerson
 
 
         Dim sMsg As String
-        sMsg = clsCompanyPerson.Update(iId, 1, chName, chPFName, iCJobGroupCd, iCType, iCityCd, _
+        sMsg = oCompanyPerson.Update(iId, 1, chName, chPFName, iCJobGroupCd, iCType, iCityCd, _
               chFax, chMobile, chE_Mail, chWeb_Page, chPostalCode, chAddress, chNote, _
               0, chTel1, chTel2, chTel3, chTel4, chTel5, chTel6, chTel7, _
               chTel8, chTel9, chTel10, bC, iCId, iPJobTitleCd)

@@ -606,7 +606,6 @@ L0:
     Private Function GetPercent(ByVal d As Double) As String
         Dim sPercent As String
         Try
-            sPercent = ""
             sPercent = (d * 100).ToString
             If sPercent.Length > 5 Then
                 sPercent = sPercent.Remove(5, sPercent.Length - 5)

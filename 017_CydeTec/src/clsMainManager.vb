@@ -540,16 +540,16 @@ L0:
     Private Function FindIconWindow(ByVal sServer As String, ByVal strcardid As String, ByVal strchannelid As String) As frmIconwindow
         Try
             Dim f As frmIconwindow = Nothing
-            Dim i As frmIconwindow
-            Dim S As String = "Card: " & Trim(strcardid) & " Channel: " & Trim(strchannelid)
-            For Each i In Me
-                If i.m_sChannelName = S And i.m_bEnableTimer And i.m_sServer.Replace("-", "") = sServer.Replace("-", "") Then
-                    f = i
+            Dim icw As frmIconwindow
+            Dim sChannelName As String = "Card: " & Trim(strcardid) & " Channel: " & Trim(strchannelid)
+            For Each icw In Me
+                If icw.m_sChannelName = sChannelName And icw.m_bEnableTimer And icw.m_sServer.Replace("-", "") = sServer.Replace("-", "") Then
+                    f = icw
                     Exit For
                 End If
             Next
             If f Is Nothing Then
-                m_LogMgr.Addlog("Can not find this channelid " & S, enmLogState.high)
+                m_LogMgr.Addlog("Can not find this channelid " & sChannelName, enmLogState.high)
             Else
                 FindIconWindow = f
                 Exit Function
@@ -566,17 +566,17 @@ L0:
     Private Function FindExistingIconWindow(ByVal sServer As String, ByVal strcardid As String, ByVal strchannelid As String) As frmIconwindow
         Try
             Dim f As frmIconwindow = Nothing
-            Dim i As frmIconwindow
-            Dim S As String = "Card: " & Trim(strcardid) & " Channel: " & Trim(strchannelid)
+            Dim icw As frmIconwindow
+            Dim sChannelName As String = "Card: " & Trim(strcardid) & " Channel: " & Trim(strchannelid)
 
-            For Each i In Me
-                If i.m_sChannelName = S And i.m_sServer = sServer Then
-                    f = i
+            For Each icw In Me
+                If icw.m_sChannelName = sChannelName And icw.m_sServer = sServer Then
+                    f = icw
                     Exit For
                 End If
             Next
             If f Is Nothing Then
-                m_LogMgr.Addlog("Can not find this channelid " & S, enmLogState.high)
+                m_LogMgr.Addlog("Can not find this channelid " & sChannelName, enmLogState.high)
             Else
                 FindExistingIconWindow = f
                 Exit Function

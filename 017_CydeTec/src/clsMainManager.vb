@@ -126,7 +126,7 @@ Public Class clsMainManager : Inherits ObjectModel.Collection(Of frmIconwindow)
 
         ' Peeking once makes Windows create this thread's message queue before any window is built
         ' or any pumped wait begins.
-        If Environment.OSVersion.Platform = PlatformID.Win32NT Then MdlMsgLoop.PeekMessage(msg, 0, 1024, 1024, 0)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then MdlMsgLoop.PeekMessage(msg, 0, MdlMsgLoop.WM_USER, MdlMsgLoop.WM_USER, MdlMsgLoop.PM_NOREMOVE)
         m_LogMgr.Addlog("Active tr manager", enmLogState.Mediume)
         ' Messages queued before the loop starts and windows left from an earlier run are dropped,
         ' so the loop begins with an empty set.
@@ -161,8 +161,8 @@ L:
 
                     ' On Windows this waits with a message pump, not a plain WaitOne, because the icon
                     ' windows are created on this STA thread and their window messages are
-                    ' processed only while this thread pumps. A timeout of -1 waits without limit.
-                    MdlMsgLoop.WaitWithMsgLoop(m_mEvt, -1)
+                    ' processed only while this thread pumps. INFINITE waits without limit.
+                    MdlMsgLoop.WaitWithMsgLoop(m_mEvt, MdlMsgLoop.INFINITE)
                 Else
                     m_mutexMsg.ReleaseMutex()
                 End If

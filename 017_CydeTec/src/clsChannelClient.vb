@@ -106,7 +106,7 @@ Public Class clsChannelClient
     Public Sub pcm(ByRef stream As NetworkStream)
         Dim bGet As Boolean = False
         Dim nCount As Integer = 0
-        Dim nd As Integer = 0
+        Dim nFree As Integer = 0
         Dim data(512) As Byte
         Dim s As String = ""
         While True
@@ -114,8 +114,8 @@ Public Class clsChannelClient
                 bGet = m_iomutex.WaitOne
                 If bGet Then
                     If m_Count < 2048 Then
-                        nd = 2048 - m_Count
-                        bytes = stream.Read(dataS, m_Count, nd - (nd Mod 2))
+                        nFree = 2048 - m_Count
+                        bytes = stream.Read(dataS, m_Count, nFree - (nFree Mod 2))
                         nRead += bytes
                         For nCount = 0 To dataS.Length - 2 Step 2
                             m_arS(nCount \ 2) = BitConverter.ToInt16(dataS, nCount)
@@ -148,11 +148,11 @@ Public Class clsChannelClient
     Public Sub onlineplay(ByRef stream As NetworkStream)
         Dim bGet As Boolean = False
         Dim nCount As Integer = 0
-        Dim nd As Integer = 0
+        Dim nFree As Integer = 0
         Dim data(2049) As Byte
         Dim s As String = ""
         Dim nLength As Integer = 0
-        nd = 2048 - m_Count
+        nFree = 2048 - m_Count
         While m_bOnline
             Try
                 Try
@@ -199,10 +199,10 @@ Public Class clsChannelClient
     Public Sub pcm2(ByRef stream As NetworkStream)
         Dim bGet As Boolean = False
         Dim nCount As Integer = 0
-        Dim nd As Integer = 0
+        Dim nFree As Integer = 0
         Dim data(2049) As Byte
         Dim s As String = ""
-        nd = 2048 - m_Count
+        nFree = 2048 - m_Count
         While True
             Try
                 Try
@@ -212,14 +212,14 @@ Public Class clsChannelClient
 
                 If bGet Then
                     If m_Count < 2048 Then
-                        nd = 2047 - m_Count
-                        If nd < 2 Then
+                        nFree = 2047 - m_Count
+                        If nFree < 2 Then
                             m_Count = 0
-                            nd = 2047 - m_Count
+                            nFree = 2047 - m_Count
                         End If
                         Try
 
-                            bytes = stream.Read(data, 0, nd - (nd Mod 2))
+                            bytes = stream.Read(data, 0, nFree - (nFree Mod 2))
                         Catch ex As Exception
                             Return
                         End Try

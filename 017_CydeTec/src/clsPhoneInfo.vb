@@ -32,7 +32,6 @@ Public Class clsPhoneInfo
         sQStartTime = ""
         sNotes = ""
         sCompany = ""
-        sQStartTime = ""
         sQEndTime = ""
 
     End Sub

@@ -465,10 +465,10 @@ Public Class clsCreateTables
             ' The trailing bar makes Split return one empty item after the last name, and stopping
             ' at UBound - 1 skips it. Example: "a|b|" splits into three items, UBound is 2, and
             ' the loop saves items 0 and 1.
-            Dim Array() As String = Split(sTmp, "|")
+            Dim arrNames() As String = Split(sTmp, "|")
             Dim clsiCdDes As New cls_iCdDes
-            For i = 0 To UBound(Array) - 1
-                sResult = clsiCdDes.Save("tblIMS_City", Array(i))
+            For i = 0 To UBound(arrNames) - 1
+                sResult = clsiCdDes.Save("tblIMS_City", arrNames(i))
             Next i
             ' Only the last Save result is tested. Under Option Compare Text the comparison
             ' ignores case, so "ERROR" also counts as failure.
@@ -483,12 +483,12 @@ Public Class clsCreateTables
     Private Function Default_tblIMS_PJobTitle() As Boolean
         Try
             Dim i As Integer, sTmp As String = "مدیر عامل|"
-            Dim Array() As String = Split(sTmp, "|")
+            Dim arrNames() As String = Split(sTmp, "|")
             Dim clsiCdDes As New cls_iCdDes
             ' Same split as in Default_tblIMS_City, so the empty item after the trailing bar is
             ' never saved.
-            For i = 0 To UBound(Array) - 1
-                sResult = clsiCdDes.Save("tblIMS_PJobTitle", Array(i))
+            For i = 0 To UBound(arrNames) - 1
+                sResult = clsiCdDes.Save("tblIMS_PJobTitle", arrNames(i))
             Next i
             If sResult <> "Error" Then Return True
             Return False

@@ -72,7 +72,7 @@ Public Class clsQickCP
             Return ""
         End Try
     End Function
-    Public ReadOnly Property sQuerty As String
+    Public ReadOnly Property sQuery As String
         Get
             Return " SELECT " & _
                       "[iUserId],   " & _
@@ -123,7 +123,7 @@ Public Class clsQickCP
         Dim sql As New clsSQLConnection
         m_cn = sql.SimpleConnectToDB(m_cn, "NorvivexCo")
         If m_cn Is Nothing Then Return False
-        Dim cmd As New SqlClient.SqlCommand(sQuerty, m_cn)
+        Dim cmd As New SqlClient.SqlCommand(sQuery, m_cn)
         Try
             ' A fresh DataSet on every call means callers still holding the previous one keep the
             ' old rows.

@@ -154,8 +154,8 @@ Public Class clsOfflineBlackList
             sError = ""
             ' Two separate Now calls, so the two times can differ by a second; the lookup reuses
             ' these same strings.
-            Dim stime As String = Now.ToString
-            Dim stime2 As String = Now.ToString
+            Dim sLastEditTime As String = Now.ToString
+            Dim sCreateTime As String = Now.ToString
             ' The trailing SELECT finds the new row by number, user and both times, with @chNum
             ' serving both statements. Two identical adds within one second match two rows, and
             ' ExecuteScalar returns only the first.
@@ -164,11 +164,11 @@ Public Class clsOfflineBlackList
                                   "[chCreateTime])  " & _
                                   "VALUES  (@chNum  ,@chDes  , " & _
                                                     blacklistitem.iUserId.ToString() & " , '" & _
-                                                    stime & "'  , '" & stime2 & "' )  " & vbNewLine & _
+                                                    sLastEditTime & "'  , '" & sCreateTime & "' )  " & vbNewLine & _
                                           " Select  iId from OfflineBlackList Where (chNum = @chNum  AND " & _
                                           "[iUserId] = " & blacklistitem.iUserId.ToString() & " AND " & _
-                                           "[chCreateTime] = '" & stime2 & "'   AND " & _
-                                           "[chLastEditTime] = '" & stime & "'  )"
+                                           "[chCreateTime] = '" & sCreateTime & "'   AND " & _
+                                           "[chLastEditTime] = '" & sLastEditTime & "'  )"
             command.Parameters.Clear()
             command.Parameters.AddWithValue("@chNum", If(blacklistitem.ChNum, ""))
             command.Parameters.AddWithValue("@chDes", If(blacklistitem.chDes, ""))
@@ -195,14 +195,14 @@ Public Class clsOfflineBlackList
     Public Function Add(ByVal chNum As String, ByVal chDes As String, ByVal iUserId As String, ByRef sError As String) As Boolean
         Try
             sError = ""
-            Dim stime As String = Now.ToString
-            Dim stime2 As String = Now.ToString
+            Dim sLastEditTime As String = Now.ToString
+            Dim sCreateTime As String = Now.ToString
             command.CommandText = "INSERT INTO [OfflineBlackList]" & _
                                   "([chNum] ,[chDes] ,[iUserId] ,[chLastEditTime] ," & _
                                   "[chCreateTime])  " & _
                                   "VALUES  (@chNum  ,@chDes  , " & _
                                                     "@iUserId , '" & _
-                                                    stime & "'  , '" & stime2 & "' )"
+                                                    sLastEditTime & "'  , '" & sCreateTime & "' )"
             command.Parameters.Clear()
             command.Parameters.AddWithValue("@chNum", If(chNum, ""))
             command.Parameters.AddWithValue("@chDes", If(chDes, ""))

@@ -74,11 +74,11 @@ Public Class frmArchive
     ''' <summary>
     ''' Returns the last path segment up to its first dot, so "C:\rec\a.b.wav" gives "a".
     ''' </summary>
-    Private Function GetFileName(ByVal s As String) As String
-        Dim st As String() = s.Split(New Char() {"\"})
-        Dim s2 As String = st(st.Length - 1)
-        st = s2.Split(New Char() {"."})
-        Return st(0)
+    Private Function GetFileName(ByVal sPath As String) As String
+        Dim arParts As String() = sPath.Split(New Char() {"\"})
+        Dim sLastSegment As String = arParts(arParts.Length - 1)
+        arParts = sLastSegment.Split(New Char() {"."})
+        Return arParts(0)
     End Function
     ''' <summary>
     ''' Runs on the worker thread. It reads the grid, m_ar and the delete checkbox set up by Init

@@ -87,7 +87,7 @@ Public Class frmArchive
     Private Sub bwArchive_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwArchive.DoWork
         Dim info As New TAccess
         Dim state As TArchiveState = TArchiveState.Error
-        Dim st As String()
+        Dim arDotParts As String()
         Dim rec As New clsRecord
         Dim dr As DataGridViewRow = Nothing
         Dim count As Integer = 0
@@ -158,20 +158,20 @@ Public Class frmArchive
                     info.nLock = m_ar(index)("Lock")
                 End If
                 info.nIsUsed = 0
-                Dim s As String = clsFileInfo.GetFilePath(info.strPath)
+                Dim sSourcePath As String = clsFileInfo.GetFilePath(info.strPath)
                 info.strFileName = GetFileName(info.strPath)
-                st = info.strPath.Split("."c)
-                info.strExt = st(st.Length - 1)
+                arDotParts = info.strPath.Split("."c)
+                info.strExt = arDotParts(arDotParts.Length - 1)
                 Dim p As New TProgress
                 p.Action = enmAction.CopyFile
-                If st.Length = 0 Then
+                If arDotParts.Length = 0 Then
                 Else
-                    If m_arch.CopyFile(s, info.strFileName, p.sDes) Then
+                    If m_arch.CopyFile(sSourcePath, info.strFileName, p.sDes) Then
                         ' Replaces the last three characters with "tif" to find the fax image, so
                         ' "a.wav" gives "a.tif". A three-character extension is assumed.
-                        Dim sPath As String = s.Remove(s.Length - 3, 3)
-                        sPath &= "tif"
-                        Dim copyTiff As Boolean = m_arch.CopyTiffFile(sPath, info.strFileName, p.sDes)
+                        Dim sTiffPath As String = sSourcePath.Remove(sSourcePath.Length - 3, 3)
+                        sTiffPath &= "tif"
+                        Dim copyTiff As Boolean = m_arch.CopyTiffFile(sTiffPath, info.strFileName, p.sDes)
 
                         ' A missing image is logged only for calls that already have a FaxID. When
                         ' a copy succeeds, the call is marked as fax either way.
@@ -210,7 +210,7 @@ Public Class frmArchive
                                     ' not 1, and the database delete returned Success. Otherwise
                                     ' the log text is chosen from that state.
                                     If Not IsDBNull(m_ar(index)("Lock")) AndAlso m_ar(index)("Lock") <> 1 AndAlso state = TArchiveState.Success Then
-                                        If m_arch.DeleteFile(s, p.sDes) Then p.sDes = "Success"
+                                        If m_arch.DeleteFile(sSourcePath, p.sDes) Then p.sDes = "Success"
                                     Else
                                         Select Case state
                                             Case TArchiveState.Success

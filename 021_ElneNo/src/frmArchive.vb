@@ -286,9 +286,6 @@ Public Class frmArchive
         ' The delete option is cleared on every Init, so it must be chosen again for each batch.
         chkDel.Checked = False
         If dgv Is Nothing Then Return False
-        Dim buf As String = ""
-        Dim l As String = 0
-        Dim sum As Long = 0
 
         Dim count As Integer = 0
         If bselected Then

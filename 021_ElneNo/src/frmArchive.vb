@@ -89,7 +89,6 @@ Public Class frmArchive
         Dim state As TArchiveState = TArchiveState.Error
         Dim arDotParts As String()
         Dim rec As New clsRecord
-        Dim dr As DataGridViewRow = Nothing
         Dim count As Integer = 0
         Dim index As Integer
 

@@ -136,28 +136,28 @@ Public Class clsRenmeTro
             FileInfoForm.tcMain.TabPages.Remove(FileInfoForm.tbPlayedLogs)
         Else
         End If
-        Dim sRes As String()
+        Dim sQueryParts As String()
 
         Try
 
 
-            sRes = sQuery.Split("|"c)
-            m_sCallId = sRes(0)
+            sQueryParts = sQuery.Split("|"c)
+            m_sCallId = sQueryParts(0)
             ' With no table part, the record is read from OfflineCallInfo.
-            If sRes.Length < 2 Then
+            If sQueryParts.Length < 2 Then
                 m_sTableName = "OfflineCallInfo"
 
 
             Else
-                m_sTableName = sRes(1)
+                m_sTableName = sQueryParts(1)
 
 
             End If
 
-            If sRes.Length > 2 Then
+            If sQueryParts.Length > 2 Then
                 ' Only "ADD" is compared upper-cased, so it matches in any case. "PLAY" and "CC"
                 ' must already be upper case.
-                If sRes(2).ToUpper.Contains("ADD") Then
+                If sQueryParts(2).ToUpper.Contains("ADD") Then
                     If FileInfoForm.tcMain.TabPages.Contains(FileInfoForm.tbAdvanced) Then
                         FileInfoForm.tcMain.TabPages.Remove(FileInfoForm.tbAdvanced)
                     End If
@@ -172,9 +172,9 @@ Public Class clsRenmeTro
                     ' where UpdateContactInfo runs again with the record's PhoneBookID.
                     UpdateContactInfo(DBNull.Value, GetActivePhone())
                     FileInfoForm.tcMain.SelectedTab = FileInfoForm.tbContactInfo
-                ElseIf sRes(2).Contains("PLAY") Then
+                ElseIf sQueryParts(2).Contains("PLAY") Then
                     FileInfoForm.tcMain.SelectedTab = FileInfoForm.tbPlayedLogs
-                ElseIf sRes(2).Contains("CC") Then
+                ElseIf sQueryParts(2).Contains("CC") Then
                     ' CC leaves Init before the archive server and the record are loaded, so no
                     ' label is filled.
                     Return

@@ -604,9 +604,9 @@ Public Class clsRenmeTro
         Return strPath
 
     End Function
-    Private Sub UpdateFaxInfo(ByVal g As String, ByVal sPath As String)
+    Private Sub UpdateFaxInfo(ByVal sFaxId As String, ByVal sPath As String)
         Dim ofax As New clsFax()
-        ofax = ofax.GetFaxInfo(g)
+        ofax = ofax.GetFaxInfo(sFaxId)
         If Not ofax Is Nothing Then
             Try
                 sPath = GetTiffPath(sPath)

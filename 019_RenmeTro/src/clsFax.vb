@@ -15,7 +15,7 @@ Public Class clsFax
     ''' Fills nPageNo and sDescription on this object and returns it. It returns Nothing when no row
     ''' matches or on any error. sTiffName is never set.
     ''' </summary>
-    Public Function GetFaxInfo(ByVal gid As String) As clsFax
+    Public Function GetFaxInfo(ByVal sFaxId As String) As clsFax
         Try
             m_con = m_cs.SimpleConnectToDB(m_con)
             If m_con Is Nothing Then
@@ -23,7 +23,7 @@ Public Class clsFax
             End If
 
             Dim cmd As New SqlCommand("Select * From OfflineFax Where FaxId = @FaxId", m_con)
-            cmd.Parameters.AddWithValue("@FaxId", gid)
+            cmd.Parameters.AddWithValue("@FaxId", sFaxId)
             Dim dr As SqlDataReader = Nothing
             Try
                 ' Closing the reader also closes the connection.

@@ -537,12 +537,10 @@ Public Class clsRenmeTro
     ''' Input is whole seconds: 3725 gives "01:02:05". A day or more shows as "1.00:00:00".
     ''' </summary>
     Private Function GetFormatedDuration(ByVal iDuration As Integer) As String
-        Dim sDuration As String
         Try
             Dim span As New TimeSpan(0, 0, iDuration)
-            sDuration = span.ToString
 
-            Return sDuration
+            Return span.ToString
 
         Catch ex As Exception
             Return iDuration.ToString

@@ -627,7 +627,7 @@ Public Class clsRenmeTro
     ''' Every field is cleared first so that a contact shown earlier on this form can't remain when
     ''' the new id has no contact.
     ''' </summary>
-    Private Sub UpdateContactInfo(ByVal iid As Object, ByVal sPhone As String)
+    Private Sub UpdateContactInfo(ByVal oPhoneBookId As Object, ByVal sPhone As String)
         'clear contact infoitems
         ContactInfoForm.txtchAddress.Text = ""
         ContactInfoForm.txtchE_Mail.Text = ""
@@ -665,12 +665,12 @@ Public Class clsRenmeTro
 
 
         ' The tag keeps the id exactly as given, which may be DBNull.
-        ContactInfoForm.btnEdit.Tag = iid
+        ContactInfoForm.btnEdit.Tag = oPhoneBookId
 
         ' AndAlso stops before DBNull is compared with zero.
-        If Not IsDBNull(iid) AndAlso iid > 0 Then
+        If Not IsDBNull(oPhoneBookId) AndAlso oPhoneBookId > 0 Then
             Dim ocontact As New clsContact()
-            ocontact = ocontact.GetContatcInfo(iid)
+            ocontact = ocontact.GetContatcInfo(oPhoneBookId)
 
             If Not ocontact Is Nothing Then
 

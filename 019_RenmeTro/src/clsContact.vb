@@ -62,8 +62,8 @@ Public Class clsContact
         cn = Nothing
         Try
             cmd = New SqlCommand
-            Dim mdbTools As New clsSQLConnection
-            cn = mdbTools.SimpleConnectToDB(cn)
+            Dim oSql As New clsSQLConnection
+            cn = oSql.SimpleConnectToDB(cn)
             If (cn Is Nothing) Then Return Nothing
             cmd.Connection = cn
             cmd.CommandText = " SELECT cp.chTel1 as chTel1, cp.chTel2 as chTel2 ," & _

@@ -10,7 +10,7 @@ Public Class clsPlayedLog
     Dim tbUsers As New DataTable
 
 
-    Public Function UpdateOfflineCallInfo(ByVal sCallInd As String, ByVal iId As Integer, ByVal chName As String, ByVal chTel1 As String, _
+    Public Function UpdateOfflineCallInfo(ByVal sCallId As String, ByVal iId As Integer, ByVal chName As String, ByVal chTel1 As String, _
      ByVal chTel2 As String, ByVal chTel3 As String, ByVal chTel4 As String, ByVal chTel5 As String, ByVal chTel6 As String, _
      ByVal chTel7 As String, ByVal chTel8 As String, ByVal chTel9 As String, ByVal chTel10 As String, ByVal chMobile As String, _
      ByVal chFax As String, ByVal bAll As Boolean) As Boolean
@@ -20,7 +20,7 @@ Public Class clsPlayedLog
         m_con = sql.SimpleConnectToDB(m_con)
         Dim c As New SqlClient.SqlCommand(sUpdate + " Where CallId= @CallId ", m_con)
         c.Parameters.AddWithValue("@PhoneBookName", chName)
-        c.Parameters.AddWithValue("@CallId", sCallInd)
+        c.Parameters.AddWithValue("@CallId", sCallId)
         c.ExecuteNonQuery()
 
         If Not bAll Then

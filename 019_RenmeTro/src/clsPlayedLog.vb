@@ -18,10 +18,10 @@ Public Class clsPlayedLog
 
         Dim sUpdate As String = "Update " + clsRenmeTro.m_sTableName + " Set PhoneBookId = " + iId.ToString + ", PhoneBookName = @PhoneBookName "
         m_con = sql.SimpleConnectToDB(m_con)
-        Dim c As New SqlClient.SqlCommand(sUpdate + " Where CallId= @CallId ", m_con)
-        c.Parameters.AddWithValue("@PhoneBookName", chName)
-        c.Parameters.AddWithValue("@CallId", sCallId)
-        c.ExecuteNonQuery()
+        Dim comm As New SqlClient.SqlCommand(sUpdate + " Where CallId= @CallId ", m_con)
+        comm.Parameters.AddWithValue("@PhoneBookName", chName)
+        comm.Parameters.AddWithValue("@CallId", sCallId)
+        comm.ExecuteNonQuery()
 
         If Not bAll Then
             Return True
@@ -31,7 +31,7 @@ Public Class clsPlayedLog
 
         If chTel1.Length > 0 Then
             sWhere += " ( CallNumbers = @Tel1 or CallerID = @Tel1 or OfflineTone = @Tel1 or OfflineCid = @Tel1 ) "
-            c.Parameters.AddWithValue("@Tel1", chTel1)
+            comm.Parameters.AddWithValue("@Tel1", chTel1)
         End If
 
         If chTel2.Length > 0 Then
@@ -39,7 +39,7 @@ Public Class clsPlayedLog
                 sWhere += " or "
             End If
             sWhere += " ( CallNumbers = @Tel2 or CallerID = @Tel2 or OfflineTone = @Tel2 or OfflineCid = @Tel2 ) "
-            c.Parameters.AddWithValue("@Tel2", chTel2)
+            comm.Parameters.AddWithValue("@Tel2", chTel2)
         End If
 
         If chTel3.Length > 0 Then
@@ -47,7 +47,7 @@ Public Class clsPlayedLog
                 sWhere += " or "
             End If
             sWhere += " ( CallNumbers = @Tel3 or CallerID = @Tel3 or OfflineTone = @Tel3 or OfflineCid = @Tel3 ) "
-            c.Parameters.AddWithValue("@Tel3", chTel3)
+            comm.Parameters.AddWithValue("@Tel3", chTel3)
         End If
 
         If chTel4.Length > 0 Then
@@ -55,7 +55,7 @@ Public Class clsPlayedLog
                 sWhere += " or "
             End If
             sWhere += " ( CallNumbers = @Tel4 or CallerID = @Tel4 or OfflineTone = @Tel4 or OfflineCid = @Tel4 ) "
-            c.Parameters.AddWithValue("@Tel4", chTel4)
+            comm.Parameters.AddWithValue("@Tel4", chTel4)
         End If
 
         If chTel5.Length > 0 Then
@@ -63,7 +63,7 @@ Public Class clsPlayedLog
                 sWhere += " or "
             End If
             sWhere += " ( CallNumbers = @Tel5 or CallerID = @Tel5 or OfflineTone = @Tel5 or OfflineCid = @Tel5 ) "
-            c.Parameters.AddWithValue("@Tel5", chTel5)
+            comm.Parameters.AddWithValue("@Tel5", chTel5)
         End If
 
         If chTel6.Length > 0 Then
@@ -71,7 +71,7 @@ Public Class clsPlayedLog
                 sWhere += " or "
             End If
             sWhere += " ( CallNumbers = @Tel6 or CallerID = @Tel6 or OfflineTone = @Tel6 or OfflineCid = @Tel6 ) "
-            c.Parameters.AddWithValue("@Tel6", chTel6)
+            comm.Parameters.AddWithValue("@Tel6", chTel6)
         End If
 
         If chTel7.Length > 0 Then
@@ -79,7 +79,7 @@ Public Class clsPlayedLog
                 sWhere += " or "
             End If
             sWhere += " ( CallNumbers = @Tel7 or CallerID = @Tel7 or OfflineTone = @Tel7 or OfflineCid = @Tel7 ) "
-            c.Parameters.AddWithValue("@Tel7", chTel7)
+            comm.Parameters.AddWithValue("@Tel7", chTel7)
         End If
 
         If chTel8.Length > 0 Then
@@ -87,7 +87,7 @@ Public Class clsPlayedLog
                 sWhere += " or "
             End If
             sWhere += " ( CallNumbers = @Tel8 or CallerID = @Tel8 or OfflineTone = @Tel8 or OfflineCid = @Tel8 ) "
-            c.Parameters.AddWithValue("@Tel8", chTel8)
+            comm.Parameters.AddWithValue("@Tel8", chTel8)
         End If
 
         If chTel9.Length > 0 Then
@@ -95,7 +95,7 @@ Public Class clsPlayedLog
                 sWhere += " or "
             End If
             sWhere += " ( CallNumbers = @Tel9 or CallerID = @Tel9 or OfflineTone = @Tel9 or OfflineCid = @Tel9 ) "
-            c.Parameters.AddWithValue("@Tel9", chTel9)
+            comm.Parameters.AddWithValue("@Tel9", chTel9)
         End If
 
         If chTel10.Length > 0 Then
@@ -103,7 +103,7 @@ Public Class clsPlayedLog
                 sWhere += " or "
             End If
             sWhere += " ( CallNumbers = @Tel10 or CallerID = @Tel10 or OfflineTone = @Tel10 or OfflineCid = @Tel10 ) "
-            c.Parameters.AddWithValue("@Tel10", chTel10)
+            comm.Parameters.AddWithValue("@Tel10", chTel10)
         End If
 
         If chMobile.Length > 0 Then
@@ -111,7 +111,7 @@ Public Class clsPlayedLog
                 sWhere += " or "
             End If
             sWhere += " ( CallNumbers = @Mobile or CallerID = @Mobile or OfflineTone = @Mobile or OfflineCid = @Mobile ) "
-            c.Parameters.AddWithValue("@Mobile", chMobile)
+            comm.Parameters.AddWithValue("@Mobile", chMobile)
         End If
 
         If chFax.Length > 0 Then
@@ -119,13 +119,13 @@ Public Class clsPlayedLog
                 sWhere += " or "
             End If
             sWhere += " ( CallNumbers = @Fax or CallerID = @Fax or OfflineTone = @Fax or OfflineCid = @Fax ) "
-            c.Parameters.AddWithValue("@Fax", chFax)
+            comm.Parameters.AddWithValue("@Fax", chFax)
         End If
 
         If sWhere.Length > 0 Then
             sUpdate = sUpdate + " Where " + sWhere
-            c.CommandText = sUpdate
-            c.ExecuteNonQuery()
+            comm.CommandText = sUpdate
+            comm.ExecuteNonQuery()
         End If
         Return True
     End Function

@@ -133,22 +133,22 @@ Public Class clsPlayedLog
     Function GetSystemNames() As String
         Dim r As SqlClient.SqlDataReader = Nothing
         Try
-            Dim sTemp As String
+            Dim sNames As String
             Dim con As SqlClient.SqlConnection = Nothing
             con = sql.SimpleConnectToDB(con)
 
             Dim sSelect As String = "select chSystemUserName from tblplaylog l  group by l.chSystemUserName"
-            Dim sc As New SqlClient.SqlCommand(sSelect, con)
-            r = sc.ExecuteReader(CommandBehavior.CloseConnection)
-            sTemp = ""
+            Dim comm As New SqlClient.SqlCommand(sSelect, con)
+            r = comm.ExecuteReader(CommandBehavior.CloseConnection)
+            sNames = ""
             If r.HasRows Then
                 While r.Read()
-                    sTemp += r("chSystemUserName") + "~"
+                    sNames += r("chSystemUserName") + "~"
 
                 End While
             End If
             r.Close()
-            Return sTemp
+            Return sNames
 
         Catch ex As Exception
             If r IsNot Nothing Then r.Close()

@@ -170,18 +170,18 @@ Public Class clsPlayedLog
             Return False
         End If
 
-        Dim c As New SqlClient.SqlCommand(" SELECT [Id], [NickName],[iLevel]  FROM [User] Where [id] = " + iUser.ToString + " or [Id] not in " & _
+        Dim comm As New SqlClient.SqlCommand(" SELECT [Id], [NickName],[iLevel]  FROM [User] Where [id] = " + iUser.ToString + " or [Id] not in " & _
         " ( Select Id From [User] u Inner join tblSecurityObjects obj " & _
         " On obj.iUserid = u.id Where obj.chObjectName = 'USERPARENT' And  iAccessLevel <> 1 ) ", m_con)
         If Not (iUser = 1) Then
-            c.CommandText += " And [Id] <>  1 "
+            comm.CommandText += " And [Id] <>  1 "
         End If
-        c.CommandText += " Order by NickName "
+        comm.CommandText += " Order by NickName "
 
         Dim sw As String = ""
 
         Dim da As New SqlClient.SqlDataAdapter
-        da.SelectCommand = c
+        da.SelectCommand = comm
         If tb Is Nothing Then
             tb = New System.Data.DataTable
         End If

@@ -178,8 +178,6 @@ Public Class clsPlayedLog
         End If
         comm.CommandText += " Order by NickName "
 
-        Dim sw As String = ""
-
         Dim da As New SqlClient.SqlDataAdapter
         da.SelectCommand = comm
         If tb Is Nothing Then

@@ -243,15 +243,15 @@ Public Class clsPlayedLog
             comm.CommandText = sSelect
 
             dap.SelectCommand = comm
-            Dim dtb2 As New DataTable
+            Dim dtbIMS As New DataTable
             If bIMS Then
-                dap.Fill(dtb2)
+                dap.Fill(dtbIMS)
             End If
 
             If bContact Then
-                dtb.Merge(dtb2)
+                dtb.Merge(dtbIMS)
             Else
-                dtb = dtb2
+                dtb = dtbIMS
             End If
 
             sSelect = "Select p.[chSystemUserName] as SystemUserName, 'JalbeRix' as UserName , p.[chDateP] as Date,p.[chTime] as Time,p.[iProjectCd],   p.[iType] As iType , 'AutoCartable' as PlayType,p.[chIP] as IP,p.[chDateG] as GregorianDate  ,p.[chComment] as chComment  " + _
@@ -262,10 +262,10 @@ Public Class clsPlayedLog
             comm.CommandText = sSelect
 
             dap.SelectCommand = comm
-            Dim dtb3 As New DataTable
-            dap.Fill(dtb3)
+            Dim dtbAutoCartable As New DataTable
+            dap.Fill(dtbAutoCartable)
 
-            dtb.Merge(dtb3)
+            dtb.Merge(dtbAutoCartable)
 
             Return True
 

@@ -66,7 +66,6 @@ Public Class AddPhoneBookUC
         Catch ex As Exception
         End Try
 
-        Dim iUser As Integer = 0
         If txtchName.Text.Length = 0 Then
             MsgBox("Please Insert Contact Name!")
             txtchName.Focus()

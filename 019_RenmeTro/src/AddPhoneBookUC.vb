@@ -159,15 +159,15 @@ Public Class AddPhoneBookUC
 
     Private Sub bwLoad_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwLoad.RunWorkerCompleted
         Try
-            Dim RowCount As Integer
+            Dim iRow As Integer
             ' Both lists are cleared and refilled together to keep their indexes aligned.
             cmbCompanyids.Items.Clear()
             cmbCompanies.Items.Clear()
 
             If (clsCompanyPerson.m_tb IsNot Nothing) AndAlso (clsCompanyPerson.m_tb.Rows.Count > 0) Then
-                For RowCount = 0 To clsCompanyPerson.m_tb.Rows.Count - 1
-                    cmbCompanyids.Items.Add(clsCompanyPerson.m_tb.Rows(RowCount).Item("iId"))
-                    cmbCompanies.Items.Add(clsCompanyPerson.m_tb.Rows(RowCount).Item("chName"))
+                For iRow = 0 To clsCompanyPerson.m_tb.Rows.Count - 1
+                    cmbCompanyids.Items.Add(clsCompanyPerson.m_tb.Rows(iRow).Item("iId"))
+                    cmbCompanies.Items.Add(clsCompanyPerson.m_tb.Rows(iRow).Item("chName"))
                 Next
             End If
 

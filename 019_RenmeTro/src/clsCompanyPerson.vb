@@ -43,30 +43,30 @@ Public Class clsCompanyPerson
             cmd = New SqlCommand(sSQL, cn)
             cmd.Parameters.AddWithValue("@chName", If(chName, ""))
             cmd.Parameters.AddWithValue("@chPFName", If(chPFName, ""))
-            Dim tb As SqlDataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+            Dim dr As SqlDataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
-            If tb.HasRows Then
+            If dr.HasRows Then
                 Return "Z2|"
             End If
-            tb.Close()
+            dr.Close()
             cn = connect.SimpleConnectToDB(m_Connection)
             tr = cn.BeginTransaction(IsolationLevel.Serializable)
             sSQL = "select max(iId)  as M from  tblIMS_CompanyPerson"
             Dim iId As Integer
             cmd = New SqlCommand(sSQL, cn, tr)
-            tb = cmd.ExecuteReader
-            If tb.HasRows Then
-                While tb.Read
-                    If tb("M").GetType Is GetType(System.DBNull) Then
+            dr = cmd.ExecuteReader
+            If dr.HasRows Then
+                While dr.Read
+                    If dr("M").GetType Is GetType(System.DBNull) Then
                         iId = 1
                     Else
-                        iId = tb("M") + 1
+                        iId = dr("M") + 1
                     End If
                 End While
             Else
                 iId = 1
             End If
-            tb.Close()
+            dr.Close()
             sSQL = "select * from tblIMS_CompanyPerson where bDelete =0 "
             cmd = New SqlCommand(sSQL, cn, tr)
             Dim adp As New SqlDataAdapter
@@ -168,11 +168,11 @@ Public Class clsCompanyPerson
             cmd = New SqlCommand(sSQL, cn)
             cmd.Parameters.AddWithValue("@chName", If(chName, ""))
             cmd.Parameters.AddWithValue("@chPFName", If(chPFName, ""))
-            Dim tb As SqlDataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
-            If tb.HasRows Then
+            Dim dr As SqlDataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+            If dr.HasRows Then
                 Return "Z2|"
             End If
-            tb.Close()
+            dr.Close()
             cn = connect.SimpleConnectToDB(m_Connection)
             tr = cn.BeginTransaction
             sSQL = "select * from tblIMS_CompanyPerson where  iId=" & iId
@@ -267,11 +267,11 @@ Public Class clsCompanyPerson
                 sSQL = "select * from tblIMS_CompanyPerson where bDelete =0 and chName=@chFieldValue and iId<>" & iId
                 cmd = New SqlCommand(sSQL, cn)
                 cmd.Parameters.AddWithValue("@chFieldValue", If(chFieldValue, ""))
-                Dim tbd As SqlDataReader = cmd.ExecuteReader()
-                If tbd.HasRows Then
+                Dim dr As SqlDataReader = cmd.ExecuteReader()
+                If dr.HasRows Then
                     Return "Z2"
                 End If
-                tbd.Close()
+                dr.Close()
             End If
             Dim sField As String = New SqlCommandBuilder().QuoteIdentifier(chFieldName)
             sSQL = "update tblIMS_CompanyPerson set " & sField & "=@chFieldValue where iId=" & iId
@@ -293,7 +293,7 @@ Public Class clsCompanyPerson
 
 
     Public Function Load(ByVal sQ As String, Optional ByVal bC As Integer = 2)
-        Dim tb As SqlDataReader
+        Dim dr As SqlDataReader
         Dim sResult As String = ""
         Try
             If bC <> 2 Then
@@ -307,34 +307,34 @@ Public Class clsCompanyPerson
             If bC = 1 Then
                 sSQL = "select iUserId,iId,chName,J.chDes as CJobGroup,iCType,tblIMS_City.chDes as City ,chFax,chMobile,chTel1,chTel2,chTel3,chTel4,chTel5,chTel6,chTel7,chTel8,chTel9,chTel10,chE_Mail,chWeb_Page,chPostalCode,chAddress,chNote,C.iDate as iDate from tblIMS_CompanyPerson as C inner join tblIMS_City  on C.iCityCd=tblIMS_City.iCd inner join tblIMS_CJobGroup as J on J.iCd=C.iCJobGroupCd " & sQ
                 cmd = New SqlCommand(sSQL, cn)
-                tb = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+                dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
-                If tb.HasRows Then
-                    While tb.Read
-                        sResult &= LTrim(RTrim(tb("iUserId"))) & "|" _
-                                    & LTrim(RTrim(tb("iId"))) & "|" _
-                                    & LTrim(RTrim(tb("chName"))) & "|" _
-                                    & LTrim(RTrim(tb("CJobGroup"))) & "|" _
-                                    & LTrim(RTrim(tb("iCType"))) & "|" _
-                                    & LTrim(RTrim(tb("City"))) & "|" _
-                                    & LTrim(RTrim(tb("chFax"))) & "|" _
-                                    & LTrim(RTrim(tb("chMobile"))) & "|" _
-                                    & LTrim(RTrim(tb("chTel1"))) & "," _
-                                    & LTrim(RTrim(tb("chTel2"))) & "," _
-                                    & LTrim(RTrim(tb("chTel3"))) & "," _
-                                    & LTrim(RTrim(tb("chTel4"))) & "," _
-                                    & LTrim(RTrim(tb("chTel5"))) & "," _
-                                    & LTrim(RTrim(tb("chTel6"))) & "," _
-                                    & LTrim(RTrim(tb("chTel7"))) & "," _
-                                    & LTrim(RTrim(tb("chTel8"))) & "," _
-                                    & LTrim(RTrim(tb("chTel9"))) & "," _
-                                    & LTrim(RTrim(tb("chTel10"))) & "|" _
-                                    & LTrim(RTrim(tb("chE_Mail"))) & "|" _
-                                    & LTrim(RTrim(tb("chWeb_Page"))) & "|" _
-                                    & LTrim(RTrim(tb("chPostalCode"))) & "|" _
-                                    & LTrim(RTrim(tb("chAddress"))) & "|" _
-                                    & LTrim(RTrim(tb("chNote"))) & "|" _
-                                    & LTrim(RTrim(tb("iDate"))) & _
+                If dr.HasRows Then
+                    While dr.Read
+                        sResult &= LTrim(RTrim(dr("iUserId"))) & "|" _
+                                    & LTrim(RTrim(dr("iId"))) & "|" _
+                                    & LTrim(RTrim(dr("chName"))) & "|" _
+                                    & LTrim(RTrim(dr("CJobGroup"))) & "|" _
+                                    & LTrim(RTrim(dr("iCType"))) & "|" _
+                                    & LTrim(RTrim(dr("City"))) & "|" _
+                                    & LTrim(RTrim(dr("chFax"))) & "|" _
+                                    & LTrim(RTrim(dr("chMobile"))) & "|" _
+                                    & LTrim(RTrim(dr("chTel1"))) & "," _
+                                    & LTrim(RTrim(dr("chTel2"))) & "," _
+                                    & LTrim(RTrim(dr("chTel3"))) & "," _
+                                    & LTrim(RTrim(dr("chTel4"))) & "," _
+                                    & LTrim(RTrim(dr("chTel5"))) & "," _
+                                    & LTrim(RTrim(dr("chTel6"))) & "," _
+                                    & LTrim(RTrim(dr("chTel7"))) & "," _
+                                    & LTrim(RTrim(dr("chTel8"))) & "," _
+                                    & LTrim(RTrim(dr("chTel9"))) & "," _
+                                    & LTrim(RTrim(dr("chTel10"))) & "|" _
+                                    & LTrim(RTrim(dr("chE_Mail"))) & "|" _
+                                    & LTrim(RTrim(dr("chWeb_Page"))) & "|" _
+                                    & LTrim(RTrim(dr("chPostalCode"))) & "|" _
+                                    & LTrim(RTrim(dr("chAddress"))) & "|" _
+                                    & LTrim(RTrim(dr("chNote"))) & "|" _
+                                    & LTrim(RTrim(dr("iDate"))) & _
                                     "~"
                     End While
                 Else
@@ -344,35 +344,35 @@ Public Class clsCompanyPerson
                 cn = connect.SimpleConnectToDB(m_Connection)
                 sSQL = "select iUserId,iId,chName,chPFName,iPJobTitleCd,tblIMS_City.chDes as City ,chFax,chMobile,chTel1,chTel2,chTel3,chTel4,chTel5,chTel6,chTel7,chTel8,chTel9,chTel10,chE_Mail,chWeb_Page,chPostalCode,chAddress,chNote,C.iDate as iDate,bC,iCId from tblIMS_CompanyPerson as C inner join tblIMS_City  on C.iCityCd=tblIMS_City.iCd " & sQ
                 cmd = New SqlCommand(sSQL, cn)
-                tb = cmd.ExecuteReader(CommandBehavior.CloseConnection)
-                If tb.HasRows Then
-                    While tb.Read
-                        sResult &= LTrim(RTrim(tb("iUserId"))) & "|" _
-                                    & LTrim(RTrim(tb("iId"))) & "|" _
-                                    & LTrim(RTrim(tb("chName"))) & "|" _
-                                    & LTrim(RTrim(tb("chPFName"))) & "|" _
-                                    & LTrim(RTrim(tb("iPJobTitleCd"))) & "|" _
-                                    & LTrim(RTrim(tb("City"))) & "|" _
-                                    & LTrim(RTrim(tb("chFax"))) & "|" _
-                                    & LTrim(RTrim(tb("chMobile"))) & "|" _
-                                    & LTrim(RTrim(tb("chTel1"))) & "," _
-                                    & LTrim(RTrim(tb("chTel2"))) & "," _
-                                    & LTrim(RTrim(tb("chTel3"))) & "," _
-                                    & LTrim(RTrim(tb("chTel4"))) & "," _
-                                    & LTrim(RTrim(tb("chTel5"))) & "," _
-                                    & LTrim(RTrim(tb("chTel6"))) & "," _
-                                    & LTrim(RTrim(tb("chTel7"))) & "," _
-                                    & LTrim(RTrim(tb("chTel8"))) & "," _
-                                    & LTrim(RTrim(tb("chTel9"))) & "," _
-                                    & LTrim(RTrim(tb("chTel10"))) & "|" _
-                                    & LTrim(RTrim(tb("chE_Mail"))) & "|" _
-                                    & LTrim(RTrim(tb("chWeb_Page"))) & "|" _
-                                    & LTrim(RTrim(tb("chPostalCode"))) & "|" _
-                                    & LTrim(RTrim(tb("chAddress"))) & "|" _
-                                    & LTrim(RTrim(tb("chNote"))) & "|" _
-                                    & LTrim(RTrim(tb("iDate"))) & "|" _
-                                    & LTrim(RTrim(tb("bC"))) & "|" _
-                                    & LTrim(RTrim(tb("iCId"))) & _
+                dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+                If dr.HasRows Then
+                    While dr.Read
+                        sResult &= LTrim(RTrim(dr("iUserId"))) & "|" _
+                                    & LTrim(RTrim(dr("iId"))) & "|" _
+                                    & LTrim(RTrim(dr("chName"))) & "|" _
+                                    & LTrim(RTrim(dr("chPFName"))) & "|" _
+                                    & LTrim(RTrim(dr("iPJobTitleCd"))) & "|" _
+                                    & LTrim(RTrim(dr("City"))) & "|" _
+                                    & LTrim(RTrim(dr("chFax"))) & "|" _
+                                    & LTrim(RTrim(dr("chMobile"))) & "|" _
+                                    & LTrim(RTrim(dr("chTel1"))) & "," _
+                                    & LTrim(RTrim(dr("chTel2"))) & "," _
+                                    & LTrim(RTrim(dr("chTel3"))) & "," _
+                                    & LTrim(RTrim(dr("chTel4"))) & "," _
+                                    & LTrim(RTrim(dr("chTel5"))) & "," _
+                                    & LTrim(RTrim(dr("chTel6"))) & "," _
+                                    & LTrim(RTrim(dr("chTel7"))) & "," _
+                                    & LTrim(RTrim(dr("chTel8"))) & "," _
+                                    & LTrim(RTrim(dr("chTel9"))) & "," _
+                                    & LTrim(RTrim(dr("chTel10"))) & "|" _
+                                    & LTrim(RTrim(dr("chE_Mail"))) & "|" _
+                                    & LTrim(RTrim(dr("chWeb_Page"))) & "|" _
+                                    & LTrim(RTrim(dr("chPostalCode"))) & "|" _
+                                    & LTrim(RTrim(dr("chAddress"))) & "|" _
+                                    & LTrim(RTrim(dr("chNote"))) & "|" _
+                                    & LTrim(RTrim(dr("iDate"))) & "|" _
+                                    & LTrim(RTrim(dr("bC"))) & "|" _
+                                    & LTrim(RTrim(dr("iCId"))) & _
                                     "~"
                     End While
                 Else
@@ -389,7 +389,7 @@ Public Class clsCompanyPerson
     End Function
 
     Public Function LoadId(ByVal sQ As String)
-        Dim tb As SqlDataReader
+        Dim dr As SqlDataReader
         Dim sResult, sResult2 As String
 
         sResult = ""
@@ -401,37 +401,37 @@ Public Class clsCompanyPerson
             sSQL = "select iUserId,iId,chName,chPFName,iCJobGroupCd,iCType,iCityCd,chFax,chMobile,chTel1,chTel2,chTel3,chTel4,chTel5,chTel6,chTel7,chTel8,chTel9,chTel10,chE_Mail,chWeb_Page,chPostalCode,chAddress,chNote,iDate,bC,iCId,iPJobTitleCd from tblIMS_CompanyPerson  " & sQ
 
             cmd = New SqlCommand(sSQL, cn)
-            tb = cmd.ExecuteReader(CommandBehavior.CloseConnection)
-            If tb.HasRows Then
-                While tb.Read
-                    sResult &= LTrim(RTrim(tb("iUserId"))) & "|" _
-                                & LTrim(RTrim(tb("iId"))) & "|" _
-                                & LTrim(RTrim(tb("chName"))) & "|" _
-                                & LTrim(RTrim(tb("chPFName"))) & "|" _
-                                & LTrim(RTrim(tb("iCJobGroupCd"))) & "|" _
-                                & LTrim(RTrim(tb("iCType"))) & "|" _
-                                & LTrim(RTrim(tb("iCityCd"))) & "|" _
-                                & LTrim(RTrim(tb("chFax"))) & "|" _
-                                & LTrim(RTrim(tb("chMobile"))) & "|" _
-                                & LTrim(RTrim(tb("chTel1"))) & "," _
-                                & LTrim(RTrim(tb("chTel2"))) & "," _
-                                & LTrim(RTrim(tb("chTel3"))) & "," _
-                                & LTrim(RTrim(tb("chTel4"))) & "," _
-                                & LTrim(RTrim(tb("chTel5"))) & "," _
-                                & LTrim(RTrim(tb("chTel6"))) & "," _
-                                & LTrim(RTrim(tb("chTel7"))) & "," _
-                                & LTrim(RTrim(tb("chTel8"))) & "," _
-                                & LTrim(RTrim(tb("chTel9"))) & "," _
-                                & LTrim(RTrim(tb("chTel10"))) & "|" _
-                                & LTrim(RTrim(tb("chE_Mail"))) & "|" _
-                                & LTrim(RTrim(tb("chWeb_Page"))) & "|" _
-                                & LTrim(RTrim(tb("chPostalCode"))) & "|" _
-                                & LTrim(RTrim(tb("chAddress"))) & "|" _
-                                & LTrim(RTrim(tb("chNote"))) & "|" _
-                                & LTrim(RTrim(tb("iDate"))) & "|" _
-                                & LTrim(RTrim(tb("bC"))) & "|" _
-                                & LTrim(RTrim(tb("iCId"))) & "|" _
-                                & LTrim(RTrim(tb("iPJobTitleCd"))) & _
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+            If dr.HasRows Then
+                While dr.Read
+                    sResult &= LTrim(RTrim(dr("iUserId"))) & "|" _
+                                & LTrim(RTrim(dr("iId"))) & "|" _
+                                & LTrim(RTrim(dr("chName"))) & "|" _
+                                & LTrim(RTrim(dr("chPFName"))) & "|" _
+                                & LTrim(RTrim(dr("iCJobGroupCd"))) & "|" _
+                                & LTrim(RTrim(dr("iCType"))) & "|" _
+                                & LTrim(RTrim(dr("iCityCd"))) & "|" _
+                                & LTrim(RTrim(dr("chFax"))) & "|" _
+                                & LTrim(RTrim(dr("chMobile"))) & "|" _
+                                & LTrim(RTrim(dr("chTel1"))) & "," _
+                                & LTrim(RTrim(dr("chTel2"))) & "," _
+                                & LTrim(RTrim(dr("chTel3"))) & "," _
+                                & LTrim(RTrim(dr("chTel4"))) & "," _
+                                & LTrim(RTrim(dr("chTel5"))) & "," _
+                                & LTrim(RTrim(dr("chTel6"))) & "," _
+                                & LTrim(RTrim(dr("chTel7"))) & "," _
+                                & LTrim(RTrim(dr("chTel8"))) & "," _
+                                & LTrim(RTrim(dr("chTel9"))) & "," _
+                                & LTrim(RTrim(dr("chTel10"))) & "|" _
+                                & LTrim(RTrim(dr("chE_Mail"))) & "|" _
+                                & LTrim(RTrim(dr("chWeb_Page"))) & "|" _
+                                & LTrim(RTrim(dr("chPostalCode"))) & "|" _
+                                & LTrim(RTrim(dr("chAddress"))) & "|" _
+                                & LTrim(RTrim(dr("chNote"))) & "|" _
+                                & LTrim(RTrim(dr("iDate"))) & "|" _
+                                & LTrim(RTrim(dr("bC"))) & "|" _
+                                & LTrim(RTrim(dr("iCId"))) & "|" _
+                                & LTrim(RTrim(dr("iPJobTitleCd"))) & _
                                 "~"
                 End While
             Else
@@ -455,11 +455,11 @@ Public Class clsCompanyPerson
 
 
             cmd = New SqlCommand(sSQL, cn)
-            Dim tb As SqlDataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
-            If tb.HasRows Then
+            Dim dr As SqlDataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+            If dr.HasRows Then
                 Return "Z2"
             End If
-            tb.Close()
+            dr.Close()
             cn = connect.SimpleConnectToDB(m_Connection)
             tr = cn.BeginTransaction
             sSQL = "select * from tblIMS_CompanyPerson where iId=" & iId
@@ -514,7 +514,7 @@ Public Class clsCompanyPerson
 
 
     Public Function Delete_Physical(ByVal iId As Integer, Optional ByVal iDate As Integer = 0)
-        Dim tb As SqlDataReader
+        Dim dr As SqlDataReader
         Dim ua As Integer
         Try
 
@@ -523,11 +523,11 @@ Public Class clsCompanyPerson
 
 
             cmd = New SqlCommand(sSQL, cn)
-            tb = cmd.ExecuteReader(CommandBehavior.CloseConnection)
-            If tb.HasRows Then
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+            If dr.HasRows Then
                 Return "Z2"
             End If
-            tb.Close()
+            dr.Close()
 
             cn = connect.SimpleConnectToDB(m_Connection)
             tr = cn.BeginTransaction
@@ -545,7 +545,7 @@ Public Class clsCompanyPerson
     End Function
 
     Public Function Load_IdName(ByVal sQ As String, ByVal bC As Integer, Optional ByVal bReserve As Boolean = False, Optional ByRef cmp As String = Nothing)
-        Dim tb As SqlDataReader
+        Dim dr As SqlDataReader
         Dim sResult As String = ""
         Dim ua As Integer
         If cmp IsNot Nothing Then sResult = cmp
@@ -558,21 +558,21 @@ Public Class clsCompanyPerson
             cn = connect.SimpleConnectToDB(m_Connection)
             sSQL = "select * from tblIMS_CompanyPerson " & sQ & " and  bDelete=0 "
             cmd = New SqlCommand(sSQL, cn)
-            tb = cmd.ExecuteReader(CommandBehavior.CloseConnection)
-            If tb.HasRows Then
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+            If dr.HasRows Then
                 Select Case bC
                     Case 0
-                        While tb.Read
-                            sResult &= LTrim(RTrim(tb("iId"))) & "|" _
-                                    & LTrim(RTrim(tb("chName"))) & " " _
-                                    & LTrim(RTrim(tb("chPFName"))) & "|" _
-                                    & LTrim(RTrim(tb("iPJobTitleCd"))) & _
+                        While dr.Read
+                            sResult &= LTrim(RTrim(dr("iId"))) & "|" _
+                                    & LTrim(RTrim(dr("chName"))) & " " _
+                                    & LTrim(RTrim(dr("chPFName"))) & "|" _
+                                    & LTrim(RTrim(dr("iPJobTitleCd"))) & _
                                     "~"
                         End While
                     Case 1
-                        While tb.Read
-                            sResult &= LTrim(RTrim(tb("iId"))) & "|" _
-                                    & LTrim(RTrim(tb("chName"))) & _
+                        While dr.Read
+                            sResult &= LTrim(RTrim(dr("iId"))) & "|" _
+                                    & LTrim(RTrim(dr("chName"))) & _
                                     "~"
                         End While
                 End Select
@@ -587,7 +587,7 @@ Public Class clsCompanyPerson
         End Try
     End Function
     Public Function Load_IdNameTable(ByVal sQ As String, ByVal bC As Integer, Optional ByVal bReserve As Boolean = False, Optional ByRef cmp As String = Nothing) As DataTable
-        Dim tb As SqlDataReader
+        Dim dr As SqlDataReader
         Dim sResult As String = ""
         Dim dt As DataTable
         If cmp IsNot Nothing Then sResult = cmp
@@ -600,10 +600,10 @@ Public Class clsCompanyPerson
             cn = connect.SimpleConnectToDB(m_Connection)
             sSQL = "select chName,iId from tblIMS_CompanyPerson " & sQ & " and  bDelete=0 "
             cmd = New SqlCommand(sSQL, cn)
-            tb = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
             dt = New DataTable
-            If tb.HasRows Then
-                dt.Load(tb)
+            If dr.HasRows Then
+                dt.Load(dr)
             Else : dt = Nothing
             End If
             Return dt
@@ -615,7 +615,7 @@ Public Class clsCompanyPerson
     End Function
 
     Public Function Load_IdName2(ByVal sQ As String, ByVal bC As Integer)
-        Dim tb As SqlDataReader
+        Dim dr As SqlDataReader
         Dim sResult As String = ""
         Dim ua As Integer
         Try
@@ -623,22 +623,22 @@ Public Class clsCompanyPerson
             cn = connect.SimpleConnectToDB(m_Connection)
             sSQL = "select * from tblIMS_CompanyPerson " & sQ & " where bDelete=0"
             cmd = New SqlCommand(sSQL, cn)
-            tb = cmd.ExecuteReader(CommandBehavior.CloseConnection)
-            If tb.HasRows Then
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+            If dr.HasRows Then
                 Select Case bC
                     Case 0
-                        While tb.Read
-                            sResult &= LTrim(RTrim(tb("iId"))) & "|" _
-                                    & LTrim(RTrim(tb("chName"))) & " " _
-                                    & LTrim(RTrim(tb("chPFName"))) & "|" _
-                                    & LTrim(RTrim(tb("iPJobTitleCd"))) & _
+                        While dr.Read
+                            sResult &= LTrim(RTrim(dr("iId"))) & "|" _
+                                    & LTrim(RTrim(dr("chName"))) & " " _
+                                    & LTrim(RTrim(dr("chPFName"))) & "|" _
+                                    & LTrim(RTrim(dr("iPJobTitleCd"))) & _
                                     "~"
                         End While
                     Case 1
-                        While tb.Read
-                            sResult &= LTrim(RTrim(tb("iId"))) & "|" _
-                                    & LTrim(RTrim(tb("chName"))) & "|" _
-                                    & LTrim(RTrim(tb("iCJobGroupCd"))) & _
+                        While dr.Read
+                            sResult &= LTrim(RTrim(dr("iId"))) & "|" _
+                                    & LTrim(RTrim(dr("chName"))) & "|" _
+                                    & LTrim(RTrim(dr("iCJobGroupCd"))) & _
                                     "~"
                         End While
                 End Select
@@ -654,7 +654,7 @@ Public Class clsCompanyPerson
     End Function
 
     Public Function Search_LFName(ByVal iUId As Integer) As String
-        Dim tb As SqlDataReader
+        Dim dr As SqlDataReader
         Dim sResult As String = ""
         Dim sResult2 As String = ""
         Try
@@ -662,10 +662,10 @@ Public Class clsCompanyPerson
             cn = connect.SimpleConnectToDB(m_Connection)
             sSQL = "select C.chName as L,C.chPFName as F from tblIMS_CompanyPerson as C where iId=" & iUId
             cmd = New SqlCommand(sSQL, cn)
-            tb = cmd.ExecuteReader(CommandBehavior.CloseConnection)
-            If tb.HasRows Then
-                While tb.Read
-                    sResult = tb("L") & " " & tb("F")
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+            If dr.HasRows Then
+                While dr.Read
+                    sResult = dr("L") & " " & dr("F")
                 End While
             Else
                 sResult = "Z1"

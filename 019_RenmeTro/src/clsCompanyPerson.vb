@@ -390,10 +390,9 @@ Public Class clsCompanyPerson
 
     Public Function LoadId(ByVal sQ As String)
         Dim dr As SqlDataReader
-        Dim sResult, sResult2 As String
+        Dim sResult As String
 
         sResult = ""
-        sResult2 = ""
         Try
 
             cn = connect.SimpleConnectToDB(m_Connection)
@@ -547,7 +546,6 @@ Public Class clsCompanyPerson
     Public Function Load_IdName(ByVal sQ As String, ByVal bC As Integer, Optional ByVal bReserve As Boolean = False, Optional ByRef cmp As String = Nothing)
         Dim dr As SqlDataReader
         Dim sResult As String = ""
-        Dim ua As Integer
         If cmp IsNot Nothing Then sResult = cmp
         Try
             If sQ = "" Then
@@ -617,7 +615,6 @@ Public Class clsCompanyPerson
     Public Function Load_IdName2(ByVal sQ As String, ByVal bC As Integer)
         Dim dr As SqlDataReader
         Dim sResult As String = ""
-        Dim ua As Integer
         Try
 
             cn = connect.SimpleConnectToDB(m_Connection)
@@ -656,7 +653,6 @@ Public Class clsCompanyPerson
     Public Function Search_LFName(ByVal iUId As Integer) As String
         Dim dr As SqlDataReader
         Dim sResult As String = ""
-        Dim sResult2 As String = ""
         Try
 
             cn = connect.SimpleConnectToDB(m_Connection)

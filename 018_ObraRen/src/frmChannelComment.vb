@@ -35,7 +35,7 @@ Public Class frmChannelComment
     Private Function UpdateChannelDBInfo(ByRef nd As TreeNode, ByVal Name As String, ByVal comment As String) As Boolean
 
         If Name Is Nothing OrElse Name.Length = 0 Then
-            MsgBox("Please enter a valid channel name(not empty)!", MsgBoxStyle.Exclamation)
+            MsgBox(ucRecorderStatus.EmptyChannelName, MsgBoxStyle.Exclamation)
             Return (False)
         End If
 
@@ -46,7 +46,7 @@ Public Class frmChannelComment
         ' any other text is shown as the error. The dialog stays open on failure.
         If ret.Length > 0 Then
             If ret = "DUP" Then
-                MsgBox("This channel name is duplicate,please change it!", MsgBoxStyle.Exclamation)
+                MsgBox(ucRecorderStatus.DuplicateChannelName, MsgBoxStyle.Exclamation)
             Else
                 MsgBox(ret, MsgBoxStyle.Exclamation)
             End If

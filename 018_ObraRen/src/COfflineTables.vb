@@ -32,17 +32,17 @@ Public Class COfflineTables
             ds.Clear()
             ds.Tables.Clear()
 
-            Dim dt As DataTable = Nothing
+            Dim dtServers As DataTable = Nothing
 
             m_con = m_sql.SimpleConnectToDB(m_con)
             m_com.Connection = m_con
             ' GROUP BY collapses duplicate server rows.
             m_com.CommandText = "select ServerName,ServerID,IsActive from OfflineRecordServers group by ServerName,ServerID,IsActive having isactive <> 2"
             m_da.SelectCommand = m_com
-            dt = New DataTable("OfflineRecordServers")
-            m_da.Fill(dt)
+            dtServers = New DataTable("OfflineRecordServers")
+            m_da.Fill(dtServers)
 
-            ds.Tables.Add(dt)
+            ds.Tables.Add(dtServers)
 
 
 
@@ -51,9 +51,9 @@ Public Class COfflineTables
 " order by ca.RecordServerID,ca.CardNum"
 
             m_da.SelectCommand = m_com
-            Dim dt2 As New DataTable("OfflineCard")
-            m_da.Fill(dt2)
-            ds.Tables.Add(dt2)
+            Dim dtCards As New DataTable("OfflineCard")
+            m_da.Fill(dtCards)
+            ds.Tables.Add(dtCards)
             'channels
             Dim oldchannels As String = m_user.GetOldChannel
             m_com.CommandText = "SELECT c.[ChannelID],c.[RecordServerID], c.[CardID],c.[ChannelNum],c.[Name],c.[chComment] " & _
@@ -61,9 +61,9 @@ Public Class COfflineTables
                                 "Inner Join OfflineRecordServers srv On Srv.ServerId = c.RecordServerId  " & _
                                 "Where srv.IsActive <> 2 " & IIf(oldchannels.Length > 0, " " & oldchannels, "") & " order by c.RecordServerID,ca.CardNum,c.ChannelNum"
             m_da.SelectCommand = m_com
-            Dim dt3 As New DataTable("OfflineChannel")
-            m_da.Fill(dt3)
-            ds.Tables.Add(dt3)
+            Dim dtChannels As New DataTable("OfflineChannel")
+            m_da.Fill(dtChannels)
+            ds.Tables.Add(dtChannels)
 
             FillDs = ""
         Catch ex As Exception

@@ -440,7 +440,7 @@ Partial Public Class ucRecorderStatus
         Try
             Dim ndChannel As TreeNode = GetChannelNode(sServER, sCardNum, sChannelNum)
             Dim ci As CChannelInfo = Nothing
-            Dim s As String = ""
+            Dim sImageKey As String = ""
             If Not ndChannel Is Nothing Then
                 ci = ndChannel.Tag
                 Select Case tp
@@ -453,20 +453,20 @@ Partial Public Class ucRecorderStatus
                             Case enmChannelType.ChannelData
                                 Select Case ci.m_Hookstate
                                     Case enmHookState.OffHook
-                                        s = Channel_OffHookBig_Recording
+                                        sImageKey = Channel_OffHookBig_Recording
                                     Case enmHookState.OnHook
-                                        s = Channel_OnHookBig_Recording
+                                        sImageKey = Channel_OnHookBig_Recording
                                     Case Else
-                                        s = Channel_Recording
+                                        sImageKey = Channel_Recording
                                 End Select
                             Case enmChannelType.Channel0Sp16
-                                s = Channel_16_Recording
+                                sImageKey = Channel_16_Recording
                             Case enmChannelType.Channel1Sp16
-                                s = Channel_16_Recording
+                                sImageKey = Channel_16_Recording
                             Case enmChannelType.Channel0SpZero
-                                s = Channel_Zero_Recording
+                                sImageKey = Channel_Zero_Recording
                             Case enmChannelType.Channel1SpZero
-                                s = Channel_Zero_Recording
+                                sImageKey = Channel_Zero_Recording
                         End Select
                     Case ObneTorClient.EventType.ChannelCheckMonitoring
                         ci.m_bSaveState = False
@@ -476,46 +476,46 @@ Partial Public Class ucRecorderStatus
                                 Select Case ci.m_Hookstate
                                     Case enmHookState.OffHook
                                         If bDis Then
-                                            s = ChannelDisConnected
+                                            sImageKey = ChannelDisConnected
                                         Else
-                                            s = Channel_OffHookBig
+                                            sImageKey = Channel_OffHookBig
                                         End If
 
                                     Case enmHookState.OnHook
                                         If bDis Then
-                                            s = ChannelDisConnected
+                                            sImageKey = ChannelDisConnected
                                         Else
-                                            s = Channel_OnHookBig
+                                            sImageKey = Channel_OnHookBig
                                         End If
                                     Case Else
-                                        s = Channel_Online
+                                        sImageKey = Channel_Online
                                 End Select
                             Case enmChannelType.Channel0Sp16
-                                s = Channel_16
+                                sImageKey = Channel_16
                             Case enmChannelType.Channel1Sp16
-                                s = Channel_16
+                                sImageKey = Channel_16
                             Case enmChannelType.Channel0SpZero
-                                s = Channel_Zero
+                                sImageKey = Channel_Zero
                             Case enmChannelType.Channel1SpZero
-                                s = Channel_Zero
+                                sImageKey = Channel_Zero
                         End Select
                     Case ObneTorClient.EventType.On_Hook
                         ci.m_Hookstate = enmHookState.OnHook
                         If ci.m_bSaveState Then
-                            s = Channel_OnHookBig_Recording
+                            sImageKey = Channel_OnHookBig_Recording
                         Else
-                            s = Channel_OnHookBig
+                            sImageKey = Channel_OnHookBig
                         End If
                     Case ObneTorClient.EventType.Off_Hook
                         ci.m_Hookstate = enmHookState.OffHook
                         If ci.m_bSaveState Then
-                            s = Channel_OffHookBig_Recording
+                            sImageKey = Channel_OffHookBig_Recording
                         Else
-                            s = Channel_OffHookBig
+                            sImageKey = Channel_OffHookBig
                         End If
                 End Select
-                ndChannel.SelectedImageKey = s
-                ndChannel.ImageKey = s
+                ndChannel.SelectedImageKey = sImageKey
+                ndChannel.ImageKey = sImageKey
             End If
         Catch ex As Exception
         End Try

@@ -531,15 +531,15 @@ Partial Public Class ucRecorderStatus
             ' LF is removed and lines are split on CR, so CRLF and CR input both work. LF-only
             ' input becomes one line, which is skipped as the header.
             Dim sList As String = sInfo.Replace(vbLf, "")
-            Dim axlist() As String = sList.Split(vbCr)
-            Dim ax() As String = Nothing
+            Dim arLines() As String = sList.Split(vbCr)
+            Dim arFields() As String = Nothing
             Dim sServerName As String = ""
-            For i As Integer = 1 To axlist.Length - 1
-                ax = axlist(i).Split(":")
-                sServerName = ax(0).Replace(" ", "").ToUpper
+            For i As Integer = 1 To arLines.Length - 1
+                arFields = arLines(i).Split(":")
+                sServerName = arFields(0).Replace(" ", "").ToUpper
                 For j As Integer = 0 To Tv.Nodes(0).Nodes.Count - 1
                     If Tv.Nodes(0).Nodes(j).Text.ToUpper.Replace(" ", "") = sServerName Then
-                        If axlist(i).Replace(" ", "").ToUpper.Replace(sServerName, "").Contains("CONNECTED") Then
+                        If arLines(i).Replace(" ", "").ToUpper.Replace(sServerName, "").Contains("CONNECTED") Then
                             Tv.Nodes(0).Nodes(j).ImageKey = RunningServer
                             Tv.Nodes(0).Nodes(j).SelectedImageKey = RunningServer
                         Else

@@ -20,9 +20,9 @@ Partial Public Class ucRecorderStatus
             sAnswer = UcObneTorClient1.ServersStatus
             Thread.Sleep(200)
             bwOpenCards.ReportProgress(1, sAnswer)
-            Dim scCards As String() = Nothing
-            Dim sCardSplit As String() = Nothing
-            Dim sCardid As Integer = 0
+            Dim arCardLines As String() = Nothing
+            Dim arCardFields As String() = Nothing
+            Dim nCardId As Integer = 0
 
             For i As Integer = 0 To Tv.Nodes(0).Nodes.Count - 1
                 Dim sAnswerCards As String = UcObneTorClient1.CardsList(Tv.Nodes(0).Nodes(i).Text)
@@ -31,16 +31,16 @@ Partial Public Class ucRecorderStatus
                 ' Channels are queried only for servers whose card list mentions "Usb Index".
                 ' Others get just the progress 3 report.
                 If sAnswerCards.Contains("Usb Index") Then 'A card is on
-                    scCards = sAnswerCards.Split(Chr(13))
-                    For j As Integer = 1 To scCards.Length - 1
-                        sCardSplit = scCards(j).Split(","c)
+                    arCardLines = sAnswerCards.Split(Chr(13))
+                    For j As Integer = 1 To arCardLines.Length - 1
+                        arCardFields = arCardLines(j).Split(","c)
                         ' The card id is the first comma field with spaces and the word CARD
                         ' removed, e.g. "Card 2" becomes "2". A field that does not reduce to
                         ' digits makes CInt throw, and the outer Catch then ends the scan for all
                         ' remaining servers.
-                        sCardid = CInt(sCardSplit(0).ToUpper().Replace(" ", "").Replace("CARD", ""))
-                        Dim sAnswerChannels As String = UcObneTorClient1.AllChannelsStatus(Tv.Nodes(0).Nodes(i).Text, sCardid.ToString)
-                        Dim channelParam As String() = {sAnswerChannels, Tv.Nodes(0).Nodes(i).Text, CStr(sCardid)}
+                        nCardId = CInt(arCardFields(0).ToUpper().Replace(" ", "").Replace("CARD", ""))
+                        Dim sAnswerChannels As String = UcObneTorClient1.AllChannelsStatus(Tv.Nodes(0).Nodes(i).Text, nCardId.ToString)
+                        Dim channelParam As String() = {sAnswerChannels, Tv.Nodes(0).Nodes(i).Text, CStr(nCardId)}
                         bwOpenCards.ReportProgress(4, channelParam)
 
                     Next j

@@ -345,18 +345,18 @@ Partial Public Class ucRecorderStatus
             Dim sRecorder As String = ""
             Dim scard As String = ""
             Dim sChannel As String = ""
-            Dim bDisWatch As String = "1"
+            Dim sDisWatch As String = "1"
             sRecorder = GetNodeServerName(Tv.SelectedNode)
             scard = GetNodeCardNumber(Tv.SelectedNode)
             sChannel = GetNodeChannelNum(Tv.SelectedNode)
             If ChannelDisConnectWatcher.Checked = True Then
-                bDisWatch = "0"
+                sDisWatch = "0"
             Else
-                bDisWatch = "1"
+                sDisWatch = "1"
             End If
             ' The flag is "0" when the item is currently checked and "1" otherwise. This command
             ' ends with LF, not CR.
-            UcObneTorClient1.SendCommand(sRecorder & ":DISWATCHER(" & scard & "," & sChannel & "," & bDisWatch & ")!" & Chr(10))
+            UcObneTorClient1.SendCommand(sRecorder & ":DISWATCHER(" & scard & "," & sChannel & "," & sDisWatch & ")!" & Chr(10))
         Catch ex As Exception
 
         End Try

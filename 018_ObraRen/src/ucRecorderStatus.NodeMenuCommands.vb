@@ -393,11 +393,11 @@ Partial Public Class ucRecorderStatus
     Private Sub DefHoxToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HoxToolStripMenuItem.Click, HookToolStripMenuItem.Click, DefHoxToolStripMenuItem.Click, NoneToolStripMenuItem1.Click
         Try
             Dim mnu As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
-            Dim hoxState As String = mnu.Text
+            Dim sSaveMode As String = mnu.Text
             Dim sCmd As String
             Dim node As TreeNode
             node = Tv.SelectedNode
-            sCmd = GetNodeServerName(node) + ":SAVEMODE(" + GetNodeCardNumber(node) + "," + GetNodeChannelNum(node).ToString + "," + hoxState + ")!" + Chr(13)
+            sCmd = GetNodeServerName(node) + ":SAVEMODE(" + GetNodeCardNumber(node) + "," + GetNodeChannelNum(node).ToString + "," + sSaveMode + ")!" + Chr(13)
             UcObneTorClient1.SendCommand(sCmd)
         Catch ex As Exception
 

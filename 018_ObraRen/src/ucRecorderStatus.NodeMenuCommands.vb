@@ -101,7 +101,7 @@ Partial Public Class ucRecorderStatus
 
     Private Sub ChannelShowSignal_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChannelShowSignal.Click
         Try
-            Dim a16 As Boolean
+            Dim b16 As Boolean
             Dim bZero As Boolean
             Dim ChannelInfo As CChannelInfo = Nothing
             Dim chnode As TreeNode = Nothing
@@ -135,7 +135,7 @@ Partial Public Class ucRecorderStatus
                 End If
             End If
             Tv.SelectedNode.Checked = True
-            a16 = (ChannelInfo.m_type = enmChannelType.Channel0Sp16 Or ChannelInfo.m_type = enmChannelType.Channel1Sp16)
+            b16 = (ChannelInfo.m_type = enmChannelType.Channel0Sp16 Or ChannelInfo.m_type = enmChannelType.Channel1Sp16)
             bZero = (ChannelInfo.m_type = enmChannelType.Channel0SpZero Or ChannelInfo.m_type = enmChannelType.Channel1SpZero)
 
             Dim sPort As String
@@ -159,12 +159,12 @@ Partial Public Class ucRecorderStatus
                 ChannelInfo.SignalForm.m_Purechannels(sPort).m_sCard = scard
                 ChannelInfo.SignalForm.m_Purechannels(sPort).m_sChannel = sChanNum
                 ChannelInfo.SignalForm.m_Purechannels(sPort).m_sServer = sServer
-                ChannelInfo.SignalForm.m_Purechannels(sPort).m_b16 = a16
+                ChannelInfo.SignalForm.m_Purechannels(sPort).m_b16 = b16
                 ChannelInfo.SignalForm.m_Purechannels(sPort).m_node = Tv.SelectedNode
             End If
             ' The first indexer argument is True only for ordinary channels, neither Sp16 nor
             ' SpZero.
-            ChannelInfo.SignalForm.m_Purechannels(sPort)(Not a16 And Not bZero, 0) = True
+            ChannelInfo.SignalForm.m_Purechannels(sPort)(Not b16 And Not bZero, 0) = True
             ChannelInfo.SignalForm.m_Purechannels(sPort).m_bFixed = False
             ChannelInfo.SignalForm.m_Purechannels(sPort).m_bShow = True
             ChannelInfo.SignalForm.m_Purechannels(sPort).m_node = Tv.SelectedNode
@@ -240,9 +240,9 @@ Partial Public Class ucRecorderStatus
                 m_play.m_nPort = Integer.Parse(ChannelInfo.m_sPort)
             End If
             m_play.StopPlay()
-            Dim a16 As Boolean
+            Dim b16 As Boolean
             Dim bZero As Boolean
-            a16 = (ChannelInfo.m_type = enmChannelType.Channel0Sp16 Or ChannelInfo.m_type = enmChannelType.Channel1Sp16)
+            b16 = (ChannelInfo.m_type = enmChannelType.Channel0Sp16 Or ChannelInfo.m_type = enmChannelType.Channel1Sp16)
             bZero = (ChannelInfo.m_type = enmChannelType.Channel0SpZero Or ChannelInfo.m_type = enmChannelType.Channel1SpZero)
 
             Dim sPort As String

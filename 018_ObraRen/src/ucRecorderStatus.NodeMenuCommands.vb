@@ -329,9 +329,9 @@ Partial Public Class ucRecorderStatus
 
             ' Same normalised port key as the signal view, so this removes the entry that view
             ' added.
-            Dim sPorts As String = CStr(CType(ChannelInfo.m_sPort, Integer))
-            If ChannelInfo.SignalForm.m_Purechannels.Contains(sPorts) Then
-                ChannelInfo.SignalForm.m_Purechannels.Remove(sPorts)
+            Dim sPort As String = CStr(CType(ChannelInfo.m_sPort, Integer))
+            If ChannelInfo.SignalForm.m_Purechannels.Contains(sPort) Then
+                ChannelInfo.SignalForm.m_Purechannels.Remove(sPort)
             End If
             OnlinePlayerForm.Close()
         Catch ex As Exception

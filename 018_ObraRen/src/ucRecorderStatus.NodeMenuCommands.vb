@@ -477,14 +477,14 @@ Partial Public Class ucRecorderStatus
             Dim Card As String
             Dim Server As String
             Dim Channel As String
-            Dim AllOline As String()
-            Dim sAllOline As String
+            Dim arOnlineInfo As String()
+            Dim sOnlineInfo As String
             Card = CStr(CType(Tv.SelectedNode.Parent.Tag, CCardInfo).m_nCardNum)
             ' The tree runs server > card > channel, so the grandparent text is the server name.
             Server = Tv.SelectedNode.Parent.Parent.Text
             Channel = CStr(CType(Tv.SelectedNode.Tag, CChannelInfo).m_sChannelNum)
-            sAllOline = UcObneTorClient1.OnlineInfo(Server, Card, Channel)
-            AllOline = sAllOline.Split(Chr(13))
+            sOnlineInfo = UcObneTorClient1.OnlineInfo(Server, Card, Channel)
+            arOnlineInfo = sOnlineInfo.Split(Chr(13))
             InitChannelOnlineInfoMnu(Tv.SelectedNode)
             InfoChannel = CType(Tv.SelectedNode.Tag, CChannelInfo)
             ChannelInfoForm.lblChannelName.Text = Tv.SelectedNode.Text
@@ -498,7 +498,7 @@ Partial Public Class ucRecorderStatus
             Else
                 ChannelInfoForm.lblSaveState.Text = "Not Saving"
             End If
-            MsgBox(sAllOline)
+            MsgBox(sOnlineInfo)
 
         Catch ex As Exception
 

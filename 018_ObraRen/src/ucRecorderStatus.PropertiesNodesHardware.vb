@@ -454,8 +454,8 @@ Partial Public Class ucRecorderStatus
             Dim sChannel As String = GetNodeChannelNum(Tv.SelectedNode)
 
             Dim sSendMode As String = ""
-            Dim ToolStripMenuItem1 As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
-            Select Case ToolStripMenuItem1.Name
+            Dim mnu As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
+            Select Case mnu.Name
                 Case SlienceToolStripMenuItem.Name
                     sSendMode = "SLIENCE"
                 Case IncrementalToolStripMenuItem.Name

@@ -164,7 +164,7 @@ Private Function RefreshServers(ByVal sInfo As String, ByVal sServerName As Stri
 
 End Function
 
-Private Function HasAccess(ByVal sRecordServerName As String, ByVal sCardId As Integer, ByVal sChannelId As Integer) As Boolean
+Private Function HasAccess(ByVal sRecordServerName As String, ByVal nCardNum As Integer, ByVal nChannelNum As Integer) As Boolean
     Try
 
         sRecordServerName = UCase(sRecordServerName)
@@ -172,7 +172,7 @@ Private Function HasAccess(ByVal sRecordServerName As String, ByVal sCardId As I
         For iCh As Integer = 0 To m_sql.m_user.m_UserInfo.arChannels.Count - 1
             cchnl = m_sql.m_user.m_UserInfo.arChannels(iCh)
             If UCase(cchnl.m_sServer) = sRecordServerName AndAlso _
-                                    cchnl.m_nCardNum = sCardId AndAlso cchnl.m_channelnum = sChannelId Then
+                                    cchnl.m_nCardNum = nCardNum AndAlso cchnl.m_channelnum = nChannelNum Then
                 Return cchnl.m_bActive
 
             End If

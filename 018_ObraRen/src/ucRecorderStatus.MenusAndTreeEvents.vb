@@ -53,35 +53,35 @@ Partial Public Class ucRecorderStatus
             ' sInfo is ByRef, so the caller's string also loses its LF characters. Only CR is kept
             ' as the line separator.
             sInfo = sInfo.Replace(ControlChars.Lf, "")
-            Dim st() As String = sInfo.Split(Chr(13))
+            Dim arLines() As String = sInfo.Split(Chr(13))
             Dim ch As CChannelInfo
             ' This length check runs after the split and before any field is read, so a reply
             ' under 5 characters changes nothing on the channel.
             If sInfo.Length < 5 Then Return
-            Dim Temp() As String = Nothing
-            Dim ch16chid As CChannelInfo
+            Dim arFields() As String = Nothing
+            Dim ChannelInfo16 As CChannelInfo
             ch = nd.Tag
             ' Reply lines are "key:value" pairs split on ':'. Indexes up to 11 need at least 12
             ' lines. A shorter reply throws, and the exception is swallowed, so fields set before
             ' that point stay updated and later ones keep their old values.
-            Temp = st(1).Split(Chr(58))
+            arFields = arLines(1).Split(Chr(58))
             ' Either a '1' anywhere in the value or the text TRUE, in any case, counts as saving.
-            ch.m_bSaveState = (Temp(1).Contains("1")) Or (Temp(1).ToUpper.Contains("TRUE"))
-            Temp = st(2).Split(Chr(58))
+            ch.m_bSaveState = (arFields(1).Contains("1")) Or (arFields(1).ToUpper.Contains("TRUE"))
+            arFields = arLines(2).Split(Chr(58))
             ' A value containing '2' leaves m_Hookstate untouched. Any other value must convert
             ' with CInt or the rest of the parse is skipped.
-            If Not Temp(1).Contains("2") Then
-                ch.m_Hookstate = CInt(Temp(1))
+            If Not arFields(1).Contains("2") Then
+                ch.m_Hookstate = CInt(arFields(1))
             End If
-            Temp = st(6).Split(Chr(44))
-            ch16chid = CType(ch.m_ch16.Tag, CChannelInfo).m_ch16.Tag
-            ch16chid.m_sPort = Temp(0).Split(Chr(58))(1)
-            Temp = st(7).Split(Chr(58))
-            ch.m_sPort = CInt(Temp(1))
-            Temp = st(8).Split(Chr(58))
+            arFields = arLines(6).Split(Chr(44))
+            ChannelInfo16 = CType(ch.m_ch16.Tag, CChannelInfo).m_ch16.Tag
+            ChannelInfo16.m_sPort = arFields(0).Split(Chr(58))(1)
+            arFields = arLines(7).Split(Chr(58))
+            ch.m_sPort = CInt(arFields(1))
+            arFields = arLines(8).Split(Chr(58))
             ' The value is upper-cased and stripped of spaces, then matched against the enum
             ' names. A value matching none of them leaves m_Savemode unchanged.
-            Dim strsaveformat As String = Temp(1).ToUpper.Replace(" ", "")
+            Dim strsaveformat As String = arFields(1).ToUpper.Replace(" ", "")
             Select Case strsaveformat
                 Case enmSaveMode.DEFHOX.ToString
                     ch.m_Savemode = enmSaveMode.DEFHOX
@@ -92,12 +92,12 @@ Partial Public Class ucRecorderStatus
                 Case enmSaveMode.NONE.ToString
                     ch.m_Savemode = enmSaveMode.NONE
             End Select
-            Temp = st(9).Split(Chr(58))
-            ch.m_nVoxSensitivity = CInt(Temp(1))
-            Temp = st(10).Split(Chr(58))
-            ch.m_nSlienceTimeOut = CInt(Temp(1))
-            Temp = st(11).Split(Chr(58))
-            ch.m_bDisWtcher = (Temp(1).Contains("1")) Or (Temp(1).ToUpper.Contains("TRUE"))
+            arFields = arLines(9).Split(Chr(58))
+            ch.m_nVoxSensitivity = CInt(arFields(1))
+            arFields = arLines(10).Split(Chr(58))
+            ch.m_nSlienceTimeOut = CInt(arFields(1))
+            arFields = arLines(11).Split(Chr(58))
+            ch.m_bDisWtcher = (arFields(1).Contains("1")) Or (arFields(1).ToUpper.Contains("TRUE"))
         Catch ex As Exception
 
         End Try

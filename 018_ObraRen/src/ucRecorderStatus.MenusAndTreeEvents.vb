@@ -560,9 +560,9 @@ Partial Public Class ucRecorderStatus
             ' label.
             Dim strFarsiCardNumber As String = Tv.SelectedNode.Parent.Text.Replace(" ", "")
             sinfo = Me.UcObneTorClient1.CardInfo(GetNodeServerName(Tv.SelectedNode), GetNodeCardNumber(Tv.SelectedNode))
-            Dim st() As String = sinfo.Split(Chr(13))
-            Dim Temp() As String = st(25).Split(Chr(58))
-            Me.ViewHDLCForm.InitHDLC(CInt(Temp(1)), strFarsiCardNumber, Me, Tv.SelectedNode)
+            Dim arLines() As String = sinfo.Split(Chr(13))
+            Dim arFields() As String = arLines(25).Split(Chr(58))
+            Me.ViewHDLCForm.InitHDLC(CInt(arFields(1)), strFarsiCardNumber, Me, Tv.SelectedNode)
             Me.ViewHDLCForm.Show()
         Catch ex As Exception
         End Try

@@ -142,9 +142,9 @@ Partial Public Class ucRecorderStatus
                 ' long enough. Otherwise CardViewHDLC keeps the visibility ChangeCardMenus(True)
                 ' gave it.
                 If arLines.Length > (6 + 15 + 3) Then  'MFT9
-                    Dim Temp() As String
-                    Temp = arLines(25).Split(Chr(58))
-                    Dim iType As Integer = CInt(Temp(1))
+                    Dim arFields() As String
+                    arFields = arLines(25).Split(Chr(58))
+                    Dim iType As Integer = CInt(arFields(1))
                     ' A card type above 100 offers the HDLC view. CardViewHDLC_Click reads the
                     ' same line-25 value.
                     If (iType > 100) Then

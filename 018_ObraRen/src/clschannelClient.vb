@@ -154,7 +154,7 @@ Public Class clsChannelClient
         Dim bNext As Boolean = False
         Dim nStart As Integer = 0
         Dim count As Integer = 0
-        Dim bbb(2049) As Byte
+        Dim arRead(2049) As Byte
         Dim tmp As String = ""
 
         count = 2048 - m_Count
@@ -164,7 +164,7 @@ Public Class clsChannelClient
         While Me.m_bOnline
             Try
                 Try
-                    bytes = stream.Read(bbb, 0, 2040)
+                    bytes = stream.Read(arRead, 0, 2040)
 
 
                 Catch ex As Exception
@@ -185,7 +185,7 @@ Public Class clsChannelClient
                             ReDim Preserve Onbuffer(Me.Onbuffer.Length + bytes - 1)
 
 
-                            Array.ConstrainedCopy(bbb, 0, Onbuffer, dd, bytes)
+                            Array.ConstrainedCopy(arRead, 0, Onbuffer, dd, bytes)
 
 
                             ' The player's event is set only while more than 24000 bytes (3000 *
@@ -227,7 +227,7 @@ Public Class clsChannelClient
         Dim bNext As Boolean = False
         Dim nStart As Integer = 0
         Dim count As Integer = 0
-        Dim bbb(2049) As Byte
+        Dim arRead(2049) As Byte
         Dim tmp As String = ""
         Dim bRet As Boolean = False
 
@@ -258,14 +258,14 @@ Public Class clsChannelClient
                         End If
                         Try
                             ' An even count is read so that samples stay whole 16-bit pairs.
-                            bytes = stream.Read(bbb, 0, count - count Mod 2)
+                            bytes = stream.Read(arRead, 0, count - count Mod 2)
 
                         Catch ex As Exception
                             Exit While
                         End Try
 
 
-                        Array.ConstrainedCopy(bbb, 0, dataS, m_Count, bytes)
+                        Array.ConstrainedCopy(arRead, 0, dataS, m_Count, bytes)
                         ' After every read the whole 2048-byte dataS is reread as 1024 Int16
                         ' samples in machine byte order, including bytes left from earlier rounds.
                         For i As Integer = 0 To dataS.Length - 2 Step 2
@@ -280,7 +280,7 @@ Public Class clsChannelClient
                             m_arS(i \ 2) = BitConverter.ToInt16(dataS, i)
                         Next
                     End If
-                    Me.CheckOnlinePlay(bbb, bytes)
+                    Me.CheckOnlinePlay(arRead, bytes)
                     If bytes = 0 Then Exit While
 
                     m_Count += bytes

@@ -158,7 +158,7 @@ Public Class clsChannelClient
         Dim tmp As String = ""
 
         count = 2048 - m_Count
-        Dim dd As Integer = 0
+        Dim nOldLength As Integer = 0
 
 
         While Me.m_bOnline
@@ -179,13 +179,13 @@ Public Class clsChannelClient
                     Try
                         If Me.m_bOnline = True Then
 
-                            dd = Onbuffer.Length
+                            nOldLength = Onbuffer.Length
 
 
                             ReDim Preserve Onbuffer(Me.Onbuffer.Length + bytes - 1)
 
 
-                            Array.ConstrainedCopy(arRead, 0, Onbuffer, dd, bytes)
+                            Array.ConstrainedCopy(arRead, 0, Onbuffer, nOldLength, bytes)
 
 
                             ' The player's event is set only while more than 24000 bytes (3000 *

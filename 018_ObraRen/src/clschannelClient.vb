@@ -151,13 +151,8 @@ Public Class clsChannelClient
 
     Public Sub onlineplay(ByRef stream As NetworkStream)
 
-        Dim bNext As Boolean = False
-        Dim nStart As Integer = 0
-        Dim count As Integer = 0
         Dim arRead(2049) As Byte
-        Dim tmp As String = ""
 
-        count = 2048 - m_Count
         Dim nOldLength As Integer = 0
 
 

@@ -219,15 +219,11 @@ Public Class clsChannelClient
     End Sub
     Function pcm2(ByRef stream As NetworkStream) As Boolean
 
-        Dim bNext As Boolean = False
-        Dim nStart As Integer = 0
         Dim count As Integer = 0
         Dim arRead(2049) As Byte
-        Dim tmp As String = ""
         Dim bRet As Boolean = False
 
         count = 2048 - m_Count
-        Dim dd As Integer = 0
 
 
         While True

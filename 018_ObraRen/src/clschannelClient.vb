@@ -739,7 +739,6 @@ Public Class clsChannelClient
     Public Sub HDLC(ByRef stream As NetworkStream)
 
         Dim bNext As Boolean = False
-        Dim nStart As Integer = 0
 
         Dim tmp As String = ""
         While True
@@ -753,7 +752,6 @@ Public Class clsChannelClient
                         Exit While
                     End If
                     Dim bb(bytes) As Byte
-                    tmp = ""
                     tmp = Encoding.Default.GetString(dataS, 0, bytes)
 
                     ' dataS is overwritten by the next Read, while BeginInvoke runs later on the

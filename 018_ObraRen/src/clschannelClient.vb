@@ -740,7 +740,7 @@ Public Class clsChannelClient
 
         Dim bNext As Boolean = False
 
-        Dim tmp As String = ""
+        Dim sMsg As String = ""
         While True
             Try
                 bNext = m_iomutex.WaitOne
@@ -752,14 +752,14 @@ Public Class clsChannelClient
                         Exit While
                     End If
                     Dim bb(bytes) As Byte
-                    tmp = Encoding.Default.GetString(dataS, 0, bytes)
+                    sMsg = Encoding.Default.GetString(dataS, 0, bytes)
 
                     ' dataS is overwritten by the next Read, while BeginInvoke runs later on the
                     ' UI thread, so the handler gets a copy. bb is one byte longer than the data,
                     ' and its last byte stays 0.
                     Array.ConstrainedCopy(dataS, 0, bb, 0, bytes)
 
-                    m_Parent.BeginInvoke(m_Parent._dlgOnHDLC, m_sServer, tmp, bb, Me.port)
+                    m_Parent.BeginInvoke(m_Parent._dlgOnHDLC, m_sServer, sMsg, bb, Me.port)
                     m_Count += bytes
 
                 End If

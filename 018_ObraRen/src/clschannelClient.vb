@@ -687,15 +687,10 @@ Public Class clsChannelClient
             m_client = New TcpClient(m_sServer, port)
             Dim data(1024) As Byte
             Dim stream As NetworkStream = m_client.GetStream()
-            Dim sResult As String = String.Empty
             m_Count = 0
 
-            Dim i As Int32 = 0
             ' Each connection gets a fresh 1025-byte buffer.
             m_ar = data
-
-            Dim sMin As Short = -32768
-            Dim sMax As Short = 32767
 
             ' m_nType 4 is checked first, so online play wins over PCM. Each reader blocks until
             ' the stream ends or fails, and the socket is then closed here.

@@ -304,20 +304,20 @@ Public Class clsChannelClient
         Dim x As Int32
 
 
-        Dim mainform As frmSignal = DirectCast(m_node.Tag, CChannelInfo).m_SignalForm
-        If mainform Is Nothing OrElse mainform.IsDisposed Then
+        Dim SignalForm As frmSignal = DirectCast(m_node.Tag, CChannelInfo).m_SignalForm
+        If SignalForm Is Nothing OrElse SignalForm.IsDisposed Then
 
             Return False
         End If
-        If Not mainform.m_mutex.WaitOne(100, True) Then Return False
+        If Not SignalForm.m_mutex.WaitOne(100, True) Then Return False
         Try
             ' This draws once per Graphics object. Nothing more is drawn until the form hands out
             ' a new m_g.
-            If m_g IsNot mainform.m_g Then
+            If m_g IsNot SignalForm.m_g Then
 
                 p = New Pen(m_color)
 
-                h = mainform.m_bitmap.Height
+                h = SignalForm.m_bitmap.Height
                 Try
 
                     ' A signed 16-bit sample is mapped onto the bitmap. For h = 202, 0 draws at 99
@@ -325,9 +325,9 @@ Public Class clsChannelClient
                     y0 = (h / 2 - 2) - m_arS(0) * (h - 2) / 65534
                     ' m_arS holds 1024 samples. On a wider bitmap, the out-of-range read ends the
                     ' trace through the catch.
-                    For x = 1 To mainform.m_bitmap.Width - 1
+                    For x = 1 To SignalForm.m_bitmap.Width - 1
                         y = (h / 2 - 2) - m_arS(x) * (h - 2) / 65534
-                        mainform.m_g.DrawLine(p, x - 1, y0, x, y)
+                        SignalForm.m_g.DrawLine(p, x - 1, y0, x, y)
 
 
                         y0 = y
@@ -338,7 +338,7 @@ Public Class clsChannelClient
                 End Try
 
                 p.Dispose()
-                m_g = mainform.m_g
+                m_g = SignalForm.m_g
 
 
             End If
@@ -346,7 +346,7 @@ Public Class clsChannelClient
 
 
         End Try
-        mainform.m_mutex.ReleaseMutex()
+        SignalForm.m_mutex.ReleaseMutex()
 
     End Function
     Public Sub CheckOnlinePlay(ByRef b() As Byte, ilength As Int32)
@@ -448,18 +448,18 @@ Public Class clsChannelClient
     Private Function Show16Signal() As Boolean
 
         Try
-            Dim mainform As frmSignal = DirectCast(m_node.Tag, CChannelInfo).m_SignalForm
-            If mainform Is Nothing OrElse mainform.IsDisposed Then Return False
-            mainform.m_mutex.WaitOne()
-            If m_g IsNot mainform.m_g Then
+            Dim SignalForm As frmSignal = DirectCast(m_node.Tag, CChannelInfo).m_SignalForm
+            If SignalForm Is Nothing OrElse SignalForm.IsDisposed Then Return False
+            SignalForm.m_mutex.WaitOne()
+            If m_g IsNot SignalForm.m_g Then
                 Dim p As New Pen(m_color)
-                Dim h As Int32 = mainform.m_bitmap.Height
+                Dim h As Int32 = SignalForm.m_bitmap.Height
                 Dim y0 As Int32
                 Dim y As Int32
                 Dim x As Int32
                 Try
                     y0 = (h / 2 - 2) - 1 * (h - 2) / 65534
-                    For x = 1 To mainform.m_bitmap.Width - 1
+                    For x = 1 To SignalForm.m_bitmap.Width - 1
                         ' The loop stops once the index passes 126, so x never goes past 251.
                         If (x \ 2) + 1 > 126 Then Exit For
                         ' Even x draws a rising reference ((x \ 2) + 1) and odd x draws the
@@ -470,7 +470,7 @@ Public Class clsChannelClient
                             y = h - 2 - (Me.m_arS((x \ 2) + 1) * (h - 2)) / 255
                         End If
 
-                        mainform.m_g.DrawLine(p, x - 1, y0, x, y)
+                        SignalForm.m_g.DrawLine(p, x - 1, y0, x, y)
 
 
                         y0 = y
@@ -480,10 +480,10 @@ Public Class clsChannelClient
 
                 End Try
 
-                m_g = mainform.m_g
+                m_g = SignalForm.m_g
             End If
 
-            mainform.m_mutex.ReleaseMutex()
+            SignalForm.m_mutex.ReleaseMutex()
         Catch ex As Exception
 
         End Try

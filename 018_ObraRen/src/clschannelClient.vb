@@ -884,7 +884,7 @@ Public Class clsChannelClient
 
                 If m_gDC IsNot .m_g Then
                     Dim index As Integer = 0
-                    Dim nLast2 As Integer = 0
+                    Dim nSample As Integer = 0
                     Dim p As New Pen(m_color)
                     ' The bottom 30 px are kept free. Math.Min clamps only at the bottom.
                     Dim h As Int32 = .m_bitmap.Height - 30
@@ -899,18 +899,18 @@ Public Class clsChannelClient
                         For i As Integer = 0 To m_pureChannels.Count - 1
                             ' Channel numbers in m_pureChannels are 1-based.
                             index = m_pureChannels(i) - 1
-                            nLast2 = m_arS(index)
+                            nSample = m_arS(index)
                             ' The first point uses the raw value at the channel's slot. Later
                             ' points step by m_nch through m_arS; for example, m_nch = 30 and
                             ' channel 3 read indices 2, 32, 62 and so on.
-                            y0 = Math.Min(h - 2 - nLast2 * (h - 2) / 65534, h - 2)
+                            y0 = Math.Min(h - 2 - nSample * (h - 2) / 65534, h - 2)
                             index += m_nch
                             x = n
                             For x2 As Integer = n To .m_bitmap.Width - 1 Step n
                                 ' The mu-law code is converted to linear, scaled by 16 and centred
                                 ' on 32767. A table value of 0 draws at (h - 2) / 2.
-                                nLast2 = UShort.MaxValue \ 2 + DCSearchEngine.CDC.g_pMulawToLinearTable(m_arS(index)) * 16
-                                y = Math.Min(h - 2 - nLast2 * (h - 2) / 65534, h - 2)
+                                nSample = UShort.MaxValue \ 2 + DCSearchEngine.CDC.g_pMulawToLinearTable(m_arS(index)) * 16
+                                y = Math.Min(h - 2 - nSample * (h - 2) / 65534, h - 2)
                                 ' A drop of more than 200 px is drawn without its vertical
                                 ' segment.
                                 If y - y0 > 200 Then y0 = y

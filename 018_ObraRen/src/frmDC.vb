@@ -17,7 +17,7 @@ Public Class frmDC
     ''' Cancelling the close keeps the form for reuse. Each channel's flags are reset before the
     ''' lists are cleared, because after Clear those items can no longer be reached.
     ''' </summary>
-    Private Sub frmSignal_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmDC_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         e.Cancel = True
 
         For i As Integer = 0 To m_Ch16channels.Count - 1
@@ -42,7 +42,7 @@ Public Class frmDC
     End Function
 
 
-    Private Sub frmSignal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmDC_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' 32-bpp RGB: Mono's GDI+ makes no drawing surface for 16-bpp 555 bitmaps.
         m_bitmap = New System.Drawing.Bitmap(Me.Width, Me.Height, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
         m_g = Graphics.FromImage(m_bitmap)

@@ -54,7 +54,6 @@ Partial Public Class ucRecorderStatus
     Public _dlgOnHDLC As dlgOnHDLC
     Public m_sql As COfflineTables
     Public Event ConnetionChanged As ConnetionChangedEventHandler
-    Private m_ar As System.Drawing.Color
     Private m_ConnectionString As String
     ''' <summary>
     ''' Shared fields hold one form reference for the whole application domain, not one per control.

@@ -193,8 +193,7 @@ Public Class clsRenmeTro
 
         Try
             con.Open()
-            Dim sArc As String = "Select ServerName From OfflineGeneralSetting"
-            Dim cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand(sArc, con)
+            Dim cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand("Select ServerName From OfflineGeneralSetting", con)
             Dim res As Object = cmd.ExecuteScalar()
             Dim sServerName As String = ""
             Try

@@ -251,9 +251,9 @@ Public Class frmFileInfo
             Return
         End If
 
-        Dim oClient As New clsSQLConnection()
+        Dim oSql As New clsSQLConnection()
         ' SimpleConnectToDB may give no connection; in that case the click does nothing.
-        Dim oCmd As New SqlClient.SqlCommand("", oClient.SimpleConnectToDB(Nothing))
+        Dim oCmd As New SqlClient.SqlCommand("", oSql.SimpleConnectToDB(Nothing))
         If oCmd.Connection Is Nothing Then
             Exit Sub
         End If

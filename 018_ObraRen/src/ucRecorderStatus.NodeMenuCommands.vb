@@ -180,7 +180,6 @@ Partial Public Class ucRecorderStatus
         Try
             Dim bNew As Boolean = False
             Dim chDc As clsChannelClient
-            Dim index As Integer
             Dim channel As String
             Dim Card As String
             Dim Server As String
@@ -217,7 +216,6 @@ Partial Public Class ucRecorderStatus
             chDc(False, 0) = True
 
             If bNew Then bNew = False
-            index = 0
             DCForm.Show()
         Catch ex As Exception
 

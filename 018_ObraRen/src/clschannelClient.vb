@@ -983,7 +983,7 @@ Public Class clsChannelClient
     ''' <summary>
     ''' The thread is created here but not started; EnableConnection starts it.
     ''' </summary>
-    Public Sub New(ByVal nPort As Int32, ByVal sServer As String, ByVal b16 As Boolean, ByVal Card As String, ByVal Channel As String, ByVal nChannel As Int32, ByRef nd As TreeNode)
+    Public Sub New(ByVal nPort As Int32, ByVal sServer As String, ByVal b16 As Boolean, ByVal Card As String, ByVal Channel As String, ByVal nChannelCount As Int32, ByRef nd As TreeNode)
         port = nPort
         m_ar = Nothing
 
@@ -998,7 +998,7 @@ Public Class clsChannelClient
         m_b16 = b16
         m_sCard = Card
         m_sChannel = Channel
-        m_nch = nChannel
+        m_nch = nChannelCount
         m_node = nd
 
     End Sub

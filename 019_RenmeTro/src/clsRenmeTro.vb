@@ -550,10 +550,10 @@ Public Class clsRenmeTro
     ''' Replaces the last three characters. Every extension the record query produces has three
     ''' letters, so ".WAV" becomes ".tif".
     ''' </summary>
-    Private Function GetTiffPath(ByVal s As String) As String
-        s = s.Remove(s.Length - 3, 3)
-        s += "tif"
-        Return s
+    Private Function GetTiffPath(ByVal sPath As String) As String
+        sPath = sPath.Remove(sPath.Length - 3, 3)
+        sPath += "tif"
+        Return sPath
 
     End Function
 

@@ -634,7 +634,7 @@ Public Class clsChannelClient
     End Sub
 
     Private Shared Function Find46(ByVal b As Byte) As Boolean
-        Return If(b = &H2E, True, False)
+        Return b = &H2E
     End Function
     Public Sub Alow(ByRef stream As NetworkStream)
         Dim bNext As Boolean = False

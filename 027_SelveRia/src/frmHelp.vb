@@ -207,18 +207,18 @@ Public Class frmHelp
         End If
         Dim lblp As LinkLabel = sender
         ' Names are upper-cased and stripped of spaces, so " srv 01" becomes "SRV01".
-        Dim sSver As String = cmbNORDAREX.Text.ToUpper.Replace(" ", "")
-        Dim sSrvName As String = NorvivexHW
+        Dim sServer As String = cmbNORDAREX.Text.ToUpper.Replace(" ", "")
+        Dim sServiceName As String = NorvivexHW
         ' The action is chosen by link text, so the Start, Stop and Restart labels must keep
         ' distinct texts.
         Select Case lblp.Text
             ' Omitting the status argument means Restart.
             Case lblNORDAREXRestart.Text
-                Me.StartService(sSver, sSrvName, True)
+                Me.StartService(sServer, sServiceName, True)
             Case Me.lblNORDAREXStart.Text
-                Me.StartService(sSver, sSrvName, True, enmServiceTargetStatus.Start)
+                Me.StartService(sServer, sServiceName, True, enmServiceTargetStatus.Start)
             Case Me.lblNORDAREXStop.Text
-                Me.StartService(sSver, sSrvName, True, enmServiceTargetStatus.Stop)
+                Me.StartService(sServer, sServiceName, True, enmServiceTargetStatus.Stop)
         End Select
         lblp.LinkVisited = True
     End Sub
@@ -230,16 +230,16 @@ Public Class frmHelp
             Exit Sub
         End If
         Dim lblp As LinkLabel = sender
-        Dim sSver As String = cmbArchive.Text.ToUpper.Replace(" ", "")
-        Dim sSrvName As String = SynoVio
+        Dim sServer As String = cmbArchive.Text.ToUpper.Replace(" ", "")
+        Dim sServiceName As String = SynoVio
         Select Case lblp.Text
             Case lblArchiveReStart.Text
-                Me.StartService(sSver, sSrvName, True)
+                Me.StartService(sServer, sServiceName, True)
 
             Case Me.lblArchiveStart.Text
-                Me.StartService(sSver, sSrvName, True, enmServiceTargetStatus.Start)
+                Me.StartService(sServer, sServiceName, True, enmServiceTargetStatus.Start)
             Case Me.lblArchiveStop.Text
-                Me.StartService(sSver, sSrvName, True, enmServiceTargetStatus.Stop)
+                Me.StartService(sServer, sServiceName, True, enmServiceTargetStatus.Stop)
         End Select
         lblp.LinkVisited = True
     End Sub
@@ -251,16 +251,16 @@ Public Class frmHelp
             Exit Sub
         End If
         Dim lblp As LinkLabel = sender
-        Dim sSver As String = cmbCentralizer.Text.ToUpper.Replace(" ", "")
-        Dim sSrvName As String = ObneTor
+        Dim sServer As String = cmbCentralizer.Text.ToUpper.Replace(" ", "")
+        Dim sServiceName As String = ObneTor
         Select Case lblp.Text
             Case lblCentralizerReStart.Text
-                Me.StartService(sSver, sSrvName, True)
+                Me.StartService(sServer, sServiceName, True)
 
             Case Me.lblCentralizerStart.Text
-                Me.StartService(sSver, sSrvName, True, enmServiceTargetStatus.Start)
+                Me.StartService(sServer, sServiceName, True, enmServiceTargetStatus.Start)
             Case Me.lblCentralizerStop.Text
-                Me.StartService(sSver, sSrvName, True, enmServiceTargetStatus.Stop)
+                Me.StartService(sServer, sServiceName, True, enmServiceTargetStatus.Stop)
         End Select
         lblp.LinkVisited = True
     End Sub
@@ -272,16 +272,16 @@ Public Class frmHelp
             Exit Sub
         End If
         Dim lblp As LinkLabel = sender
-        Dim sSver As String = cmbOfflineProcess.Text.ToUpper.Replace(" ", "")
-        Dim sSrvName As String = JalbeRix
+        Dim sServer As String = cmbOfflineProcess.Text.ToUpper.Replace(" ", "")
+        Dim sServiceName As String = JalbeRix
         Select Case lblp.Text
             Case lblOfflineProcessReStart.Text
-                Me.StartService(sSver, sSrvName, True)
+                Me.StartService(sServer, sServiceName, True)
 
             Case Me.lblOfflineProcessStart.Text
-                Me.StartService(sSver, sSrvName, True, enmServiceTargetStatus.Start)
+                Me.StartService(sServer, sServiceName, True, enmServiceTargetStatus.Start)
             Case Me.lblOfflineProcessStop.Text
-                Me.StartService(sSver, sSrvName, True, enmServiceTargetStatus.Stop)
+                Me.StartService(sServer, sServiceName, True, enmServiceTargetStatus.Stop)
         End Select
         lblp.LinkVisited = True
     End Sub

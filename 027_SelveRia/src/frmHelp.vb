@@ -196,7 +196,7 @@ Public Class frmHelp
                 Dim oNetUtil As New NorvivexNetUtils.clsNorvivexNetUtils
                 ' On an access error, the connection is attempted with the "\\" prefix added to
                 ' the machine name.
-                oNetUtil.ConnectToServer(0, "\\" + sMachineName)
+                oNetUtil.ConnectToServer(NorvivexNetUtils.NetCommand.connect, "\\" + sMachineName)
             End If
         End Try
     End Sub
@@ -457,7 +457,7 @@ Public Class frmHelp
                     ' as "LOG IN" still matches. ACCESS is matched as written.
                     If sEx.Contains("ACCESS") OrElse sEx.Replace(" ", "").Contains("LOGIN") OrElse sEx.Replace(" ", "").Contains("PRIVILAGE") Then
                         Dim oNetUtil As New NorvivexNetUtils.clsNorvivexNetUtils
-                        If oNetUtil.ConnectToServer(0, sServerName) = 0 Then
+                        If oNetUtil.ConnectToServer(NorvivexNetUtils.NetCommand.connect, sServerName) = 0 Then
                             ' A successful reconnect goes round the loop again with no retry
                             ' limit. The loop ends only on success, a failed reconnect, or the
                             ' user declining to retry.
@@ -487,7 +487,7 @@ Public Class frmHelp
         Catch ex As Exception
             Try
                 Dim oNetUtil As New NorvivexNetUtils.clsNorvivexNetUtils
-                oNetUtil.ConnectToServer(0, sServer)
+                oNetUtil.ConnectToServer(NorvivexNetUtils.NetCommand.connect, sServer)
             Catch exc As Exception
 
             End Try
@@ -528,7 +528,7 @@ ReAdmin:
                 ' nothing is shown. Any other output is displayed to the user.
                 If sOut.Contains("Unrecognized command") Then
                     Dim oNetUtil As New NorvivexNetUtils.clsNorvivexNetUtils
-                    If oNetUtil.ConnectToServer(0, "\\" + sServer) = 0 Then
+                    If oNetUtil.ConnectToServer(NorvivexNetUtils.NetCommand.connect, "\\" + sServer) = 0 Then
                         GoTo ReAdmin
 
                     End If

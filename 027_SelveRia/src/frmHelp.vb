@@ -362,9 +362,9 @@ Public Class frmHelp
 
     Private Sub bwInit_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwInit.DoWork
         Try
-            Dim sQL As clsSQLConnection = New clsSQLConnection
+            Dim oSql As clsSQLConnection = New clsSQLConnection
             Dim con As SqlClient.SqlConnection = Nothing
-            con = sQL.SimpleConnectToDB(con, "NorvivexCo")
+            con = oSql.SimpleConnectToDB(con, "NorvivexCo")
 
             Dim sq As SqlClient.SqlDataAdapter = New SqlClient.SqlDataAdapter
             Dim dt As DataTable = New DataTable

@@ -328,9 +328,9 @@ Public Class frmHelp
             Exit Sub
         End Try
         If sServerName.Length > 0 Then
-            Dim fmap As frmTelnet = New frmTelnet
-            fmap.InitPorts(sServerName, sPortNumber)
-            fmap.Show()
+            Dim fTelnet As frmTelnet = New frmTelnet
+            fTelnet.InitPorts(sServerName, sPortNumber)
+            fTelnet.Show()
         Else
             MsgBox("لطفا نام سرور را مشخص کنید")
 
@@ -626,11 +626,11 @@ ReAdmin:
 
     Private Sub btnTHWUDP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTHWUDP.Click, Button3.Click, Button2.Click, Button6.Click
         Try
-            Dim fmap As New NorvivexUDPWatcher.frmMain
+            Dim fWatcher As New NorvivexUDPWatcher.frmMain
             ' Tag holds the port, so Button3 opens the watcher on 2022.
-            fmap.PortNumber = CInt(CType(sender, Button).Tag)
-            fmap.Show()
-            fmap.Activate()
+            fWatcher.PortNumber = CInt(CType(sender, Button).Tag)
+            fWatcher.Show()
+            fWatcher.Activate()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

@@ -466,11 +466,10 @@ Public Class frmHelp
                             Return 1
                         End If
                     End If
-                    Dim smsg As String = "Do you want to retry?"
                     ' OkCancel (1) plus YesNo (4) gives RetryCancel (5), and Critical (16) plus
                     ' Question (32) gives Exclamation (48). The box therefore shows Retry and
                     ' Cancel, which is why the result is compared with Retry.
-                    If MsgBox(smsg, MsgBoxStyle.OkCancel + MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Retry Then
+                    If MsgBox("Do you want to retry?", MsgBoxStyle.OkCancel + MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Retry Then
                         Continue Do
                     End If
                 End If

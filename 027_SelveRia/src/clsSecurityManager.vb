@@ -176,7 +176,7 @@ Public Class clsSecurityManager
     Private Sub FillChannels(ByVal iUserId As String, ByVal uChannelAccess As String, ByVal uf As TUserInfo, ByVal sc As clsSecurityObjects)
         uf.arChannels.Clear()
         Dim isSendChid As Boolean = False
-        Dim sTemp As String = ""
+        Dim sChannelList As String = ""
         For Each sChannel As String In uChannelAccess.Split("|"c)
             Dim schannels() As String = sChannel.Split("~"c)
             If schannels.Length < 4 Then Continue For
@@ -191,12 +191,12 @@ Public Class clsSecurityManager
                 isSendChid = True
                 Ch.m_nChannelId = GetChannelID(Ch.m_sServer, Ch.m_nCardNum, Ch.m_channelnum)
             End If
-            If sTemp.Length > 0 Then sTemp &= "|"
-            sTemp &= Ch.m_sServer & "~" & Ch.m_nCardNum & "~" & Ch.m_channelnum & "~" & Ch.m_bActive.ToString() & "~" & Ch.m_nChannelId.ToString
+            If sChannelList.Length > 0 Then sChannelList &= "|"
+            sChannelList &= Ch.m_sServer & "~" & Ch.m_nCardNum & "~" & Ch.m_channelnum & "~" & Ch.m_bActive.ToString() & "~" & Ch.m_nChannelId.ToString
             uf.arChannels.Add(Ch)
         Next
-        If isSendChid AndAlso sTemp.Length > 0 Then
-            sc.Save("CHANNELS", 4, iUserId, sTemp, 0, "TelsacontactManager", 0)
+        If isSendChid AndAlso sChannelList.Length > 0 Then
+            sc.Save("CHANNELS", 4, iUserId, sChannelList, 0, "TelsacontactManager", 0)
         End If
         Dim tb As New DataTable
         If sc.GetChannelIdAccess(iUserId, tb) AndAlso tb.Rows.Count > 0 Then

@@ -36,8 +36,8 @@ Public Class clsSecurityManager
         Return u.GetAccessLevel(iId)
     End Function
     Public Shared Function IsAccessedToSearch(ByRef sc As clsSecurityObjects, ByVal iUserId As Integer, ByVal ObjName As String) As Boolean
-        Dim adv As String = sc.GetAdvAccess(iUserId, ObjName)
-        If adv.Length > 0 Then   'only one type of acess is permited!
+        Dim sAdvAccess As String = sc.GetAdvAccess(iUserId, ObjName)
+        If sAdvAccess.Length > 0 Then   'only one type of acess is permited!
             Return False
         End If
         Return True

@@ -254,7 +254,6 @@ Public Class clsSecurityObjects
         End If
         Dim command As New SqlClient.SqlCommand("Select chAdv from tblSecurityObjects where iUserId = @iUserId and chObjectName = 'CHANNELS' and chProject = 'TelsacontactManager'", m_cn)
         command.Parameters.AddWithValue("@iUserId", sUserId)
-        Dim res As Integer = 0
         Try
             Dim obj As Object = command.ExecuteScalar
             If IsDBNull(obj) OrElse obj Is Nothing Then
@@ -305,7 +304,6 @@ Public Class clsSecurityObjects
         End If
         Dim command As New SqlClient.SqlCommand("Select chAdv from tblSecurityObjects where iUserId = @iUserId and chObjectName = 'CARTABLS' and chProject = 'TelsacontactManager'", m_cn)
         command.Parameters.AddWithValue("@iUserId", sUserId)
-        Dim res As Integer = 0
         Try
             Dim obj As Object = command.ExecuteScalar
             If IsDBNull(obj) OrElse obj Is Nothing Then
@@ -327,7 +325,6 @@ Public Class clsSecurityObjects
             End If
             Dim command As New SqlClient.SqlCommand("Select chAdv from tblSecurityObjects where iUserId = @iUserId and chObjectName = 'CARTABLS' and chProject = 'TelsacontactManager'", m_cn)
             command.Parameters.AddWithValue("@iUserId", sUserId)
-            Dim res As Integer = 0
             Try
                 Dim obj As Object = command.ExecuteScalar
                 If IsDBNull(obj) Then
@@ -364,7 +361,6 @@ Public Class clsSecurityObjects
         Dim command As New SqlClient.SqlCommand("Select iId from tblSecurityObjects where iUserId = @iUserId and chObjectName = @chObjectName and chProject = 'TelsacontactManager' " & IIf(iObjectId > 0, "And iObjectId = " & iObjectId.ToString, ""), m_cn)
         command.Parameters.AddWithValue("@iUserId", sUserId)
         command.Parameters.AddWithValue("@chObjectName", sObjName)
-        Dim res As Integer = 0
         Try
             ' A missing row makes ExecuteScalar return Nothing, which converts to 0 on return, and
             ' Save reads 0 as "insert a new row". Only a query failure or no connection gives -2.

@@ -135,7 +135,6 @@ Public Class clsUsers
         chUserName = LTrim(RTrim(UCase(chUserName)))
         Dim myReader As SqlClient.SqlDataReader = Nothing
             Dim chfind As String = ""
-            Dim ret As Object
 
 
             If m_cn Is Nothing Then Return "no Connection"
@@ -167,7 +166,6 @@ Public Class clsUsers
         m_cn = m_sql.SimpleConnectToDB(m_cn)
         Dim cmd As SqlClient.SqlCommand
         Dim adpt As SqlClient.SqlDataAdapter
-        Dim chfind As String = ""
 
 
         If m_cn Is Nothing Then Return False
@@ -182,13 +180,9 @@ Public Class clsUsers
         ' because the caller's own row cannot be Id 1 when iUser is not 1.
         If iUser <> 1 Then cmd.CommandText &= " And [Id] <>  1 "
         cmd.CommandText &= " Order by NickName "
-        Dim ret As Object
-        Dim msg As String
-        Dim myReader As SqlClient.SqlDataReader
 
 
 
-        chfind = ""
 
         adpt = New SqlClient.SqlDataAdapter
         adpt.SelectCommand = cmd
@@ -212,7 +206,6 @@ Public Class clsUsers
         m_cn = m_sql.SimpleConnectToDB(m_cn)
         Dim cmd As SqlClient.SqlCommand
         Dim adpt As SqlClient.SqlDataAdapter
-        Dim chfind As String = ""
 
 
         If m_cn Is Nothing Then Return False
@@ -225,12 +218,8 @@ Public Class clsUsers
 
         If iUser <> 1 Then cmd.CommandText &= " And [Id] <>  1 "
         cmd.CommandText &= " Order by NickName "
-        Dim ret As Object
-        Dim msg As String
-        Dim myReader As SqlClient.SqlDataReader
 
 
-        chfind = ""
 
         adpt = New SqlClient.SqlDataAdapter
 
@@ -251,16 +240,12 @@ Public Class clsUsers
     Public Function FirstLevelUsers(ByRef tb As System.Data.DataTable) As Boolean
         m_cn = m_sql.SimpleConnectToDB(m_cn)
         Dim cmd As SqlClient.SqlCommand
-        Dim msg As String
         Dim adpt As SqlClient.SqlDataAdapter
-        Dim chfind As String = ""
-        Dim ret As Object
 
         If m_cn Is Nothing Then Return False
         cmd = New SqlClient.SqlCommand _
         (" SELECT [Id], [NickName],[iLevel] " & _
         " FROM [User] Order by [NickName] ", m_cn)
-        chfind = ""
 
         adpt = New SqlClient.SqlDataAdapter
         adpt.SelectCommand = cmd
@@ -282,7 +267,6 @@ Public Class clsUsers
     Public Function AllRegisteredChannels(Optional ByVal bInMainThread As Boolean = False) As DataSet
         Try
             Dim cmd As SqlClient.SqlCommand
-            Dim msg As String
             Dim adpt As SqlClient.SqlDataAdapter
             Dim tbRSData, tbChData, tbCardData As DataTable
             Dim tbData As DataSet
@@ -351,7 +335,6 @@ Public Class clsUsers
     Public Function AllChannels(ByVal bWithInActive As Boolean, Optional ByVal bInMainThread As Boolean = False) As DataSet
         Try
             Dim cmd As SqlClient.SqlCommand
-            Dim msg As String
             Dim adpt As SqlClient.SqlDataAdapter
             Dim tbRSData, tbChData, tbCardData As DataTable
             Dim tbData As DataSet
@@ -423,7 +406,6 @@ Public Class clsUsers
 
         Try
             Dim cmd As SqlClient.SqlCommand
-            Dim msg As String
             Dim adpt As SqlClient.SqlDataAdapter
             Dim tbRSData, tbChData, tbCardData As DataTable
             Dim tbData As DataSet

@@ -12,7 +12,6 @@ Public Class clsSecurityObjects
         ' way, so lookups match what was saved.
         chObjName = UCase(LTrim(RTrim(chObjName)))
 
-        If idate = 0 Then idate = 0
         Dim idExt As Integer = Find(iUserId, chObjName, iObjectId)
         If idExt < 0 Then
             MsgBox("An Error " + vbCrLf + " Please, try again later!")

@@ -729,54 +729,54 @@ LabelXXX:
         End Function
 
         Private Function CheckArchiveServerAnswers(ByVal sServer As String, ByVal scommand As String, ByVal sanswer As String) As Boolean
-            Dim str As String = ""
+            Dim strPreAnsw As String = ""
 
             Dim sTmpCommand As String = UCase(Trim(scommand)).Replace(" ", "")
             Select Case sTmpCommand
                 Case "TIME?"
-                    str = "TIME"
+                    strPreAnsw = "TIME"
 
 
                 Case "CLIENTSLIST?"
-                    str = "CLIENTS LIST"
+                    strPreAnsw = "CLIENTS LIST"
 
                 Case "ERRORS?"
-                    str = "ERRORS"
+                    strPreAnsw = "ERRORS"
 
                 Case "LOGOUT!"
-                    str = ""
+                    strPreAnsw = ""
 
                 Case "ABOUT?"
-                    str = "version"
+                    strPreAnsw = "version"
 
                 Case "SERVERSSTATUS?"
-                    str = "SERVERS STATUS"
+                    strPreAnsw = "SERVERS STATUS"
 
 
                 Case "TIMEADJUSTING?"
-                    str = " Archive Server :"
+                    strPreAnsw = " Archive Server :"
                 Case "SERVERSTATUS?"
-                    str = "status of TVSServer"
+                    strPreAnsw = "status of TVSServer"
 
                 Case Else
                     If scommand.Contains("ONLINEINFO(") Then
-                        str = "PhoneNumber"
+                        strPreAnsw = "PhoneNumber"
                     ElseIf scommand.Contains("CARDINFO(") Then
-                        str = "CARD INFO"
+                        strPreAnsw = "CARD INFO"
                     ElseIf scommand.Contains("SARTONLINEPLAY(") Then
-                        str = "SARTONLINEPLAY"
+                        strPreAnsw = "SARTONLINEPLAY"
                     ElseIf scommand.Contains("SETSAVEMODE(") Then
-                        str = "save mode"
+                        strPreAnsw = "save mode"
                     ElseIf scommand.Contains("GETSAVEMODE(") Then
-                        str = "GETSAVEMODE"
+                        strPreAnsw = "GETSAVEMODE"
                     ElseIf scommand.Contains("GETLOGS(") Then
-                        str = "GETLOGS"
+                        strPreAnsw = "GETLOGS"
                     Else
                         Return False
                     End If
 
             End Select
-            If UCase(sanswer).Contains(UCase(str)) Then
+            If UCase(sanswer).Contains(UCase(strPreAnsw)) Then
                 Return True
             Else
                 Return False

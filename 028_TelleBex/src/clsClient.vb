@@ -702,15 +702,15 @@ LabelXXX:
         Private m_timerTimeOut As Threading.Timer
 
         Public Function AddCommand(ByVal Command As String) As clsCommand
-            Dim cea As clsCommand = Nothing
+            Dim cmd As clsCommand = Nothing
             SyncLock Me
                 Try
-                    cea = New clsCommand(Command)
-                    Me.Add(cea)
+                    cmd = New clsCommand(Command)
+                    Me.Add(cmd)
                 Catch ex As Exception
                 End Try
             End SyncLock
-            Return cea
+            Return cmd
         End Function
 
         Public Function CheckCommand(ByVal sCommand As String) As Boolean

@@ -393,7 +393,7 @@ Public Class clsClient
                 If sMsg.Length < 1 Then Continue For
 
                 If sMsg.StartsWith("**") Then
-LabelXXX:
+PackAsEvent:
                     sMsg = sMsg.Remove(0, 2)
                     sMsg = sMsg.Replace("***", "")
                     mType = enmMsgType.Event
@@ -502,7 +502,7 @@ LabelXXX:
                         If sMsg.Contains("**") Then
                             Dim pos As Integer = sMsg.IndexOf("*")
                             sMsg = sMsg.Remove(0, pos)
-                            GoTo LabelXXX
+                            GoTo PackAsEvent
                         Else
                             PackAnswer(sServer, sMsg)
                             mType = enmMsgType.Report
@@ -963,14 +963,14 @@ LabelXXX:
                 SyncLock Me
                     Try
 
-LabelX:
+ScanAgain:
                         For i As Integer = 0 To Me.Count - 1
                             If Me.Item(i).Command = sCommand Then
                                 Me.Item(i).Canceled = True
                                 Me.Item(i).WaitHandle.Set()
 
                                 Me.RemoveAt(i)
-                                GoTo LabelX
+                                GoTo ScanAgain
                             End If
                         Next
                     Catch ex As Exception

@@ -36,7 +36,6 @@ Public Class clsFindLoginServer
     Sub tr_finder(ByRef bw As System.ComponentModel.BackgroundWorker)
         Dim dpv4Remot As New IPEndPoint(IPAddress.Any, 2029)
 
-        Dim nameded = False
         Dim packeData() As Byte = Nothing
         Dim s As String = ""
         Dim sTemp() As String = Nothing
@@ -63,7 +62,6 @@ Public Class clsFindLoginServer
                 End If
                 packeData = m_udpFinder.Receive(dpv4Remot)
 
-                s = ""
                 s = Encoding.GetEncoding(1256).GetString(packeData)
                 If s.Contains(":") AndAlso s.Contains("Log") Then
                     sTemp = s.Split(":", 2, StringSplitOptions.RemoveEmptyEntries)

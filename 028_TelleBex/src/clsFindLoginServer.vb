@@ -34,11 +34,11 @@ Public Class clsFindLoginServer
     End Property
 
     Sub tr_finder(ByRef bw As System.ComponentModel.BackgroundWorker)
-        Dim dpv4Remot As New IPEndPoint(IPAddress.Any, 2029)
+        Dim epSender As New IPEndPoint(IPAddress.Any, 2029)
 
-        Dim packeData() As Byte = Nothing
+        Dim packetData() As Byte = Nothing
         Dim s As String = ""
-        Dim sTemp() As String = Nothing
+        Dim sParts() As String = Nothing
         Try
             If Not My.Computer.Network.IsAvailable Then
                 SyncLock bw
@@ -60,18 +60,18 @@ Public Class clsFindLoginServer
                 If m_udpFinder Is Nothing Then
                     m_udpFinder = New UdpClient(2029)
                 End If
-                packeData = m_udpFinder.Receive(dpv4Remot)
+                packetData = m_udpFinder.Receive(epSender)
 
-                s = Encoding.GetEncoding(1256).GetString(packeData)
+                s = Encoding.GetEncoding(1256).GetString(packetData)
                 If s.Contains(":") AndAlso s.Contains("Log") Then
-                    sTemp = s.Split(":", 2, StringSplitOptions.RemoveEmptyEntries)
-                    If sTemp.Length = 2 Then
-                        sTemp(1) = sTemp(1).Replace(".", "")
+                    sParts = s.Split(":", 2, StringSplitOptions.RemoveEmptyEntries)
+                    If sParts.Length = 2 Then
+                        sParts(1) = sParts(1).Replace(".", "")
 
                         SyncLock bw
-                            If Not m_tcs.Contains(UCase(sTemp(1))) Then
-                                m_tcs.Add(UCase(sTemp(1)))
-                                bw.ReportProgress(20, sTemp(1))
+                            If Not m_tcs.Contains(UCase(sParts(1))) Then
+                                m_tcs.Add(UCase(sParts(1)))
+                                bw.ReportProgress(20, sParts(1))
                             End If
                             If m_bSearch = False Then
                                 m_bActive = False

@@ -101,7 +101,7 @@ Public Class ExportWizard
             mwab = New WabManager()
             mwab.LogFilePath = LogFilepath
 
-            ImportWizard_Resize(Nothing, Nothing)
+            ExportWizard_Resize(Nothing, Nothing)
             Timer1.Enabled = True
             Try
                 btnNext.Enabled = False
@@ -128,7 +128,7 @@ Public Class ExportWizard
         Me.Height = chkDetail.Bottom + chkDetail.Height * 2 + 100
     End Sub
 
-    Private Sub ImportWizard_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ExportWizard_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         pnlArray.Item(0).visible = True
         pnlArray.Item(1).visible = False
         pnlArray.Item(2).visible = False
@@ -231,7 +231,7 @@ Public Class ExportWizard
         bkwExport.CancelAsync()
     End Sub
 
-    Private Sub ImportWizard_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub ExportWizard_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Keeps the button strip 60 px above the form bottom; at height 288 it sits at 288 - 35 -
         ' 60 = 193.
         flpnl.Top = Me.Height - flpnl.Height - 60

@@ -201,7 +201,6 @@ L0: Return False
             Dim chPFName As String
             Dim SPlitedPart() As String
             Dim pc As Short
-            Dim SreportE As System.Exception
             Dim icID As Long
 
             ' Cancellation is checked once per contact. It jumps to L1 so the WAB file is still
@@ -444,16 +443,15 @@ TelArPI(7), TelArPI(8), TelArPI(9), rep, 1, 0, -1)
                 Catch SreportEx As Exception
                     ' Any other exception fails only this contact, and the loop goes on with the
                     ' next one.
-                    SreportE = SreportEx
                     Dim rp As New ImportReport
-                    rp.Description = "An exception : " + SreportE.Message
+                    rp.Description = "An exception : " + SreportEx.Message
                     rp.Contact = cn
 
 
                     rp.Status = False
                     rp.index = B
                     mproccessed.Enqueue(rp)
-                    Addlog(SreportE.Message, LogState.Errors)
+                    Addlog(SreportEx.Message, LogState.Errors)
 
                 End Try
 

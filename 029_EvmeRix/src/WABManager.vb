@@ -182,8 +182,8 @@ L0: Return False
             Dim cp As clstblCompantPerson = New clstblCompantPerson(con, Me)
             ' Both arrays have eleven slots, but only indices 0 to 9 are reset and passed to Save,
             ' matching the ten phone columns.
-            Dim TelArPI(10) As String
-            Dim TelEnPI(10) As String
+            Dim CompanyTels(10) As String
+            Dim HomeTels(10) As String
             Dim i As Int16 = 0
 
             Dim CompanyTel As String = ""
@@ -244,11 +244,11 @@ L0: Return False
                     ' Cleared for each contact so that numbers from the previous contact are not
                     ' saved again.
                     For pc = 0 To 9
-                        TelArPI(pc) = ""
-                        TelEnPI(pc) = ""
+                        CompanyTels(pc) = ""
+                        HomeTels(pc) = ""
                     Next
                     CompanyTel = cn.BussinessTelephoneNumber
-                    ' The home telephone number ends up in TelEnPI, which fills the phone columns
+                    ' The home telephone number ends up in HomeTels, which fills the phone columns
                     ' of every person row saved below.
                     HomeTel = cn.HomeTelephoneNumber
                     Comments = cn.Comment
@@ -259,10 +259,10 @@ L0: Return False
                     For pc = LBound(SPlitedPart) To UBound(SPlitedPart)
                         ' Only the first ten parts, each under 20 characters after trimming, fill
                         ' the phone columns. Every other part is appended to Comments. Example:
-                        ' "111, 222" gives TelArPI(0) = "111" and TelArPI(1) = "222", while an
+                        ' "111, 222" gives CompanyTels(0) = "111" and CompanyTels(1) = "222", while an
                         ' eleventh number goes into Comments as " BusinessNumber : ...".
                         If pc < 10 And Trim(SPlitedPart(pc)).Length < 20 Then
-                            TelArPI(pc) = Trim(SPlitedPart(pc))
+                            CompanyTels(pc) = Trim(SPlitedPart(pc))
 
                         Else
                             Comments += ControlChars.CrLf + " BusinessNumber : " + Trim(SPlitedPart(pc))
@@ -274,7 +274,7 @@ L0: Return False
 
                     For pc = LBound(SPlitedPart) To UBound(SPlitedPart)
                         If pc < 10 And Trim(SPlitedPart(pc)).Length < 20 Then
-                            TelEnPI(pc) = Trim(SPlitedPart(pc))
+                            HomeTels(pc) = Trim(SPlitedPart(pc))
                         Else
                             Comments += ControlChars.CrLf + " HomeNumber: " + Trim(SPlitedPart(pc))
                         End If
@@ -336,9 +336,9 @@ L0: Return False
                         End If
                         iUid = cp.Save(mUserId, chName, chPFName, -1, -1, icityPID,
                                        cn.HomeFaxNumber, HomeMobile, cn.E_Mail, cn.PersonalHomePage, cn.HomePostalCode,
-                                       cn.HomeAddress, Comments, mPersianDate, TelEnPI(0),
-                                       TelEnPI(1), TelEnPI(2), TelEnPI(3), TelEnPI(4), TelEnPI(5), TelEnPI(6),
-                                       TelEnPI(7), TelEnPI(8), TelEnPI(9), rep, 0, 0, pid)
+                                       cn.HomeAddress, Comments, mPersianDate, HomeTels(0),
+                                       HomeTels(1), HomeTels(2), HomeTels(3), HomeTels(4), HomeTels(5), HomeTels(6),
+                                       HomeTels(7), HomeTels(8), HomeTels(9), rep, 0, 0, pid)
                         ' A negative id means the save failed. -1 means the error went to the log,
                         ' and any other negative value is reported as already in the database.
                         If iUid < 0 Then
@@ -362,9 +362,9 @@ L0: Return False
 
                         iUid = cp.Save(mUserId, cn.CompanyName, "", iCOJobid, -1, ioID,
 cn.BussinessFaxNumber, HomeMobile, cn.E_Mail, cn.BusinessHomePage, cn.BusinessPostalCode,
-cn.BusinessAddress, Comments, mPersianDate, TelArPI(0),
-TelArPI(1), TelArPI(2), TelArPI(3), TelArPI(4), TelArPI(5), TelArPI(6),
-TelArPI(7), TelArPI(8), TelArPI(9), rep, 1, 0, -1)
+cn.BusinessAddress, Comments, mPersianDate, CompanyTels(0),
+CompanyTels(1), CompanyTels(2), CompanyTels(3), CompanyTels(4), CompanyTels(5), CompanyTels(6),
+CompanyTels(7), CompanyTels(8), CompanyTels(9), rep, 1, 0, -1)
 
 
                         Dim rp As ImportReport
@@ -417,9 +417,9 @@ TelArPI(7), TelArPI(8), TelArPI(9), rep, 1, 0, -1)
                             rp.dispalyName = cn.DisplayName
                             icID = cp.Save(mUserId, chName, chPFName, iCOJobid, -1, icityPID,
                                                                       cn.HomeFaxNumber, HomeMobile, cn.E_Mail, cn.PersonalHomePage, cn.HomePostalCode,
-                                                                      cn.HomeAddress, Comments, mPersianDate, TelEnPI(0),
-                                                                      TelEnPI(1), TelEnPI(2), TelEnPI(3), TelEnPI(4), TelEnPI(5), TelEnPI(6),
-                                                                      TelEnPI(7), TelEnPI(8), TelEnPI(9), rep, 0, iUid, pid)
+                                                                      cn.HomeAddress, Comments, mPersianDate, HomeTels(0),
+                                                                      HomeTels(1), HomeTels(2), HomeTels(3), HomeTels(4), HomeTels(5), HomeTels(6),
+                                                                      HomeTels(7), HomeTels(8), HomeTels(9), rep, 0, iUid, pid)
                             If icID < 0 Then
 
                                 rp.Description = IIf(iUid = -1, "The error is saved in log file", " Alreay added to the database")

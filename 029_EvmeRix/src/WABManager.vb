@@ -190,12 +190,12 @@ L0: Return False
             Dim HomeTel As String = ""
             Dim Comments As String = ""
             Dim HomeMobile As String = ""
-            Dim ioID As Integer = -1
-            Dim icityPID As Integer = -1
+            Dim iCompanyCityCd As Integer = -1
+            Dim iHomeCityCd As Integer = -1
             Dim iUid As Long
             Dim iUjob As Integer = -1
-            Dim pid As Integer = -1
-            Dim iCOJobid As Integer = -1
+            Dim iPJobTitleCd As Integer = -1
+            Dim iCJobGroupCd As Integer = -1
             Dim cd_des As cls_iCdDes = New cls_iCdDes(con, Me)
             Dim chName As String
             Dim chPFName As String
@@ -296,13 +296,13 @@ L0: Return False
                         End If
                     Next
                     'AddVal in  iCODE table
-                    ioID = cd_des.Save("tblIMS_City", cn.BusinessCity)
+                    iCompanyCityCd = cd_des.Save("tblIMS_City", cn.BusinessCity)
 
-                    icityPID = cd_des.Save("tblIMS_City", cn.HomeCity)
+                    iHomeCityCd = cd_des.Save("tblIMS_City", cn.HomeCity)
 
-                    pid = cd_des.Save("tblIMS_PJobTitle", cn.JobTitle)
+                    iPJobTitleCd = cd_des.Save("tblIMS_PJobTitle", cn.JobTitle)
 
-                    iCOJobid = cd_des.Save("tblIMS_CJobGroup", cn.JobTitle)
+                    iCJobGroupCd = cd_des.Save("tblIMS_CJobGroup", cn.JobTitle)
                     Addlog("Proccess the contact information successfully", LogState.All)
 
                     ' A company name of at most one character means the contact is saved as a
@@ -334,11 +334,11 @@ L0: Return False
                             MsgBox("some Information may be currupt because the comment is too large for table", MsgBoxStyle.Critical)
                             Comments = Comments.Remove(255, Comments.Length - 255)
                         End If
-                        iUid = cp.Save(mUserId, chName, chPFName, -1, -1, icityPID,
+                        iUid = cp.Save(mUserId, chName, chPFName, -1, -1, iHomeCityCd,
                                        cn.HomeFaxNumber, HomeMobile, cn.E_Mail, cn.PersonalHomePage, cn.HomePostalCode,
                                        cn.HomeAddress, Comments, mPersianDate, HomeTels(0),
                                        HomeTels(1), HomeTels(2), HomeTels(3), HomeTels(4), HomeTels(5), HomeTels(6),
-                                       HomeTels(7), HomeTels(8), HomeTels(9), rep, 0, 0, pid)
+                                       HomeTels(7), HomeTels(8), HomeTels(9), rep, 0, 0, iPJobTitleCd)
                         ' A negative id means the save failed. -1 means the error went to the log,
                         ' and any other negative value is reported as already in the database.
                         If iUid < 0 Then
@@ -360,7 +360,7 @@ L0: Return False
 
                         'Import tblIMSCompanyPerson..
 
-                        iUid = cp.Save(mUserId, cn.CompanyName, "", iCOJobid, -1, ioID,
+                        iUid = cp.Save(mUserId, cn.CompanyName, "", iCJobGroupCd, -1, iCompanyCityCd,
 cn.BussinessFaxNumber, HomeMobile, cn.E_Mail, cn.BusinessHomePage, cn.BusinessPostalCode,
 cn.BusinessAddress, Comments, mPersianDate, CompanyTels(0),
 CompanyTels(1), CompanyTels(2), CompanyTels(3), CompanyTels(4), CompanyTels(5), CompanyTels(6),
@@ -415,11 +415,11 @@ CompanyTels(7), CompanyTels(8), CompanyTels(9), rep, 1, 0, -1)
                                 chName = cn.DisplayName
                             End If
                             rp.dispalyName = cn.DisplayName
-                            icID = cp.Save(mUserId, chName, chPFName, iCOJobid, -1, icityPID,
+                            icID = cp.Save(mUserId, chName, chPFName, iCJobGroupCd, -1, iHomeCityCd,
                                                                       cn.HomeFaxNumber, HomeMobile, cn.E_Mail, cn.PersonalHomePage, cn.HomePostalCode,
                                                                       cn.HomeAddress, Comments, mPersianDate, HomeTels(0),
                                                                       HomeTels(1), HomeTels(2), HomeTels(3), HomeTels(4), HomeTels(5), HomeTels(6),
-                                                                      HomeTels(7), HomeTels(8), HomeTels(9), rep, 0, iUid, pid)
+                                                                      HomeTels(7), HomeTels(8), HomeTels(9), rep, 0, iUid, iPJobTitleCd)
                             If icID < 0 Then
 
                                 rp.Description = IIf(iUid = -1, "The error is saved in log file", " Alreay added to the database")

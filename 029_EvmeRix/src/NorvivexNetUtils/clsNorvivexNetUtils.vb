@@ -226,19 +226,19 @@ Public Class clsNorvivexNetUtils
         Dim uServer As HostServer
         Dim arrSQLServers As Collections.ArrayList
         arrSQLServers = EnumSQLServers()
-        Dim Retrun_arrServers As New Collections.ArrayList
+        Dim arrServersWithSQL As New Collections.ArrayList
         If Not arrSQLServers Is Nothing Then
             For i = 0 To arrServers.Count - 1
                 For n = 0 To arrSQLServers.Count - 1
                     uServer = arrServers.Item(i)
                     If arrSQLServers.Item(n) = uServer.Name Then
                         uServer.HaveSQLServer = True
-                        Retrun_arrServers.Add(uServer)
+                        arrServersWithSQL.Add(uServer)
                     End If
                 Next
             Next
         End If
-        Return Retrun_arrServers
+        Return arrServersWithSQL
     End Function
     ''' <summary>
     ''' Returns the Win32 result of WNetUseConnection: 0 (NO_ERROR) on success, 1223

@@ -141,10 +141,10 @@ Public Class clsWapWrapper
                 Else
                     ' Elements are 1-based.
                     m_contact = m_element.Item(index + 1)
-                    Dim cClass As New clsContact(nGlobalIndex)
-                    DumpProperties(cClass, m_contact.Properties)
-                    m_Cache.Add(cClass)
-                    Return cClass
+                    Dim oContact As New clsContact(nGlobalIndex)
+                    DumpProperties(oContact, m_contact.Properties)
+                    m_Cache.Add(oContact)
+                    Return oContact
                 End If
             Next
             Throw New Exception("Index was out of range")

@@ -112,11 +112,11 @@ Public Class clsMainManager
         Dim screenRectangle As Rectangle = Windows.Forms.Screen.GetWorkingArea(New Point(0, 0))
         m_iscreenHeight = screenRectangle.Height
         m_iscreenwidth = screenRectangle.Width
-        Dim x As New frmIconwindow
+        Dim frmSample As New frmIconwindow
         ' This is the number of windows in the first column, two fewer than fit the work area at
         ' the form's default height. Example: 1040 / 80 - 2 = 11. CInt rounds a fractional result
         ' to the nearest even integer, so 10.5 becomes 10.
-        m_iNumIcon = CInt(m_iscreenHeight / x.Height - 2)
+        m_iNumIcon = CInt(m_iscreenHeight / frmSample.Height - 2)
     End Sub
     Sub tr_MsgManager()
         ' This blocks until no other thread holds m_mutexMsg, then setup starts.

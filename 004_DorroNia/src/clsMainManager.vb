@@ -409,12 +409,10 @@ E1:
         ss.wSecond = ArchiveDateTimeUtc.Second
 
         ss.wMilliseconds = 0
-        Dim x As Long
 
         ' SetSystemTime takes UTC, which is why the fields come from the converted value. It
         ' returns 0 on failure.
-        x = SetSystemTime(ss)
-        If x = 0 Then GoTo E1
+        If SetSystemTime(ss) = 0 Then GoTo E1
         Exit Sub
 E1:
     End Sub

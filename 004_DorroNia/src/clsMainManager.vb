@@ -1348,8 +1348,8 @@ E1:
     ''' </summary>
     Sub ChecksyncAlarm()
         Try
-            Dim clm As New clsEventManager
-            If Me.Count > 0 Then clm.AddMessage(enmEventType.SyncAllAlarm, "", "", "", "", Nothing, "", "")
+            Dim evnt As New clsEventManager
+            If Me.Count > 0 Then evnt.AddMessage(enmEventType.SyncAllAlarm, "", "", "", "", Nothing, "", "")
         Catch ex As Exception
 
         End Try

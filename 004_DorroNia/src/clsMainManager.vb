@@ -656,36 +656,36 @@ EE:
     ''' every other type the caller-ID colors.
     ''' </summary>
     Private Sub SyncAllAlarm()
-        Dim Alramd As Boolean = False
+        Dim bAlarmed As Boolean = False
         Try
             Dim i As Integer = 0
             For i = 0 To Me.Count - 1
-                Dim uciw = Me.Item(i)
-                If uciw.m_bAlaram Then
-                    Alramd = True
-                    If uciw.m_enmType = enmIconType.Call Then
+                Dim frmIconWin = Me.Item(i)
+                If frmIconWin.m_bAlaram Then
+                    bAlarmed = True
+                    If frmIconWin.m_enmType = enmIconType.Call Then
                         If m_bInAlarmedColor Then
-                            uciw.pnl.BackColor = m_clDarkDIALBackColor
+                            frmIconWin.pnl.BackColor = m_clDarkDIALBackColor
                         Else
-                            uciw.pnl.BackColor = m_clDIALBackColor
+                            frmIconWin.pnl.BackColor = m_clDIALBackColor
                         End If
-                    ElseIf uciw.m_enmType = enmIconType.Scheduling Then
+                    ElseIf frmIconWin.m_enmType = enmIconType.Scheduling Then
                         If m_bInAlarmedColor Then
-                            uciw.pnl.BackColor = m_clDarkSchBackColor
+                            frmIconWin.pnl.BackColor = m_clDarkSchBackColor
                         Else
-                            uciw.pnl.BackColor = m_clSchBackColor
+                            frmIconWin.pnl.BackColor = m_clSchBackColor
                         End If
                     Else
                         If m_bInAlarmedColor Then
-                            uciw.pnl.BackColor = m_clDarkCIDBackColor
+                            frmIconWin.pnl.BackColor = m_clDarkCIDBackColor
                         Else
-                            uciw.pnl.BackColor = m_clCIDBackColor
+                            frmIconWin.pnl.BackColor = m_clCIDBackColor
                         End If
                     End If
                 End If
             Next
             ' The phase flips only while at least one window is alarmed.
-            If Alramd Then m_bInAlarmedColor = Not m_bInAlarmedColor
+            If bAlarmed Then m_bInAlarmedColor = Not m_bInAlarmedColor
         Catch ex As Exception
 
         End Try

@@ -1002,7 +1002,6 @@ E1:
             m_com.Parameters.AddWithValue("@ServerName", sServer)
             m_com.Parameters.AddWithValue("@CardNum", card)
             m_com.Parameters.AddWithValue("@ChannelNum", channel)
-            sfname = chn
             sfname = m_com.ExecuteScalar
             Try
                 m_con.Close()

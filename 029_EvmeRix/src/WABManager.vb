@@ -175,8 +175,8 @@ L0: Return False
             wabclient = New clsWapWrapper
             Dim pass As String = ""
             wabclient.Open(FileName, pass, False)
-            Dim L As Long = wabclient.ContactCount()
-            mTotleRows = L
+            Dim iContactCount As Long = wabclient.ContactCount()
+            mTotleRows = iContactCount
             Dim rep As Long = 0
             Dim cn As clsContact = Nothing
             Dim cp As clstblCompantPerson = New clstblCompantPerson(con, Me)
@@ -205,7 +205,7 @@ L0: Return False
 
             ' Cancellation is checked once per contact. It jumps to L1 so the WAB file is still
             ' closed.
-            For B As Long = 0 To L - 1
+            For iContact As Long = 0 To iContactCount - 1
 
 
                 ' Import reads the cancel flag of the background worker on mdlMain.mainImport, so
@@ -218,7 +218,7 @@ L0: Return False
                     Try
                         ' A failure to read a contact ends the whole import. The file is closed
                         ' here, because Exit Sub skips L1.
-                        cn = wabclient(B)
+                        cn = wabclient(iContact)
                     Catch ee As Exception
                         MsgBox(ee.Message + "So the Import Can not be go on...")
                         Addlog(ee.Message, LogState.Errors)
@@ -236,7 +236,7 @@ L0: Return False
                         rprt.Contact = cn
                         rprt.Description = "Groups not imported"
                         rprt.Status = False
-                        rprt.index = B
+                        rprt.index = iContact
                         mproccessed.Enqueue(rprt)
 
                         Continue For
@@ -352,7 +352,7 @@ L0: Return False
 
                         End If
                         rp.Status = (iUid >= 0)
-                        rp.index = B
+                        rp.index = iContact
                         mproccessed.Enqueue(rp)
                         Addlog("insert " + cn.DisplayName + "in the company successfully.", LogState.All)
 
@@ -376,7 +376,7 @@ CompanyTels(7), CompanyTels(8), CompanyTels(9), rep, 1, 0, -1)
                         If iUid < 0 Then
                             rp.Description = IIf(iUid = -1, "The error is saved in log file", " Alreay added to the database")
                             rp.Status = False
-                            rp.index = B
+                            rp.index = iContact
                             mproccessed.Enqueue(rp)
 
                             ' On -2 the company is still reported as failed, but iUid takes the id
@@ -388,7 +388,7 @@ CompanyTels(7), CompanyTels(8), CompanyTels(9), rep, 1, 0, -1)
                         Else
                             rp.Description = "Succeed"
                             rp.Status = True
-                            rp.index = B
+                            rp.index = iContact
                             mproccessed.Enqueue(rp)
                         End If
                         ' CompanyTel is reused to hold the display name. Brackets, spaces and
@@ -425,13 +425,13 @@ CompanyTels(7), CompanyTels(8), CompanyTels(9), rep, 1, 0, -1)
                                 rp.Description = IIf(iUid = -1, "The error is saved in log file", " Alreay added to the database")
                                 Addlog(cn.DisplayName + " " + cn.CompanyName, LogState.Errors)
                                 rp.Status = False
-                                rp.index = B
+                                rp.index = iContact
                                 mproccessed.Enqueue(rp)
 
                             Else
                                 rp.Description = "succeed"
                                 rp.Status = True
-                                rp.index = B
+                                rp.index = iContact
                                 mproccessed.Enqueue(rp)
                             End If
                         Else
@@ -449,7 +449,7 @@ CompanyTels(7), CompanyTels(8), CompanyTels(9), rep, 1, 0, -1)
 
 
                     rp.Status = False
-                    rp.index = B
+                    rp.index = iContact
                     mproccessed.Enqueue(rp)
                     Addlog(SreportEx.Message, LogState.Errors)
 

@@ -469,7 +469,7 @@ L1:
     ''' cancellation or on any error, and Export then stops.
     ''' </summary>
     Private Function GetCompanies() As ArrayList
-        Dim pInfo As CompanyInfo
+        Dim comInfo As CompanyInfo
         Dim comInfos As New ArrayList
         Dim r As SqlDataReader
 
@@ -531,10 +531,10 @@ L1:
                     cn.FirstName = ""
                     cn.MoblieTelephoneNumber = IIf(IsDBNull(r("chmobile")), "", r("chmobile"))
                     cn.PersonalHomePage = ""
-                    pInfo = New CompanyInfo
-                    pInfo.Company = cn
-                    pInfo.iId = r("iId")
-                    comInfos.Add(pInfo)
+                    comInfo = New CompanyInfo
+                    comInfo.Company = cn
+                    comInfo.iId = r("iId")
+                    comInfos.Add(comInfo)
                 Loop
             End If
             r.Close()

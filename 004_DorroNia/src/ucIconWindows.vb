@@ -62,7 +62,6 @@ Partial Public Class ucIconWindows
     Private Sub cb_dlgWantOnlinePlay(ByVal sServer As String, ByVal iCard As Integer, ByVal iChannel As Integer, ByVal iPort As Integer, ByVal bStart As Boolean)
         Dim sMsg As String
         Dim sRet() As String
-        Dim iItem As Integer
         Try
             ' A start request with no usable port (zero or negative) asks the server for the port
             ' first. Stop requests never query the server.
@@ -74,7 +73,6 @@ Partial Public Class ucIconWindows
                     ' With fewer than eight lines, iPort keeps the caller's value and the request
                     ' is refused below.
                     If sRet.Length > 7 Then
-                        iItem = -1
                         sRet = sRet(7).Split(":")
                         ' TryParse sets iPort to 0 when the text is not a number.
                         If Integer.TryParse(sRet(1), iPort) Then

@@ -590,9 +590,7 @@ EE:
     End Sub
     Private Sub Cid(ByVal msg As clsRecMessage, ByVal isFSK As Boolean, ByVal savestate As Boolean)
         Try
-            Dim strmsg As String = "Not Find!"
             Dim frmicomwin As frmIconwindow = FindIconWindow(msg.Server, msg.sCardNumOrName, msg.sChannelNumOrCompany)
-            Dim idxCid As Integer = -1
 
             If isFSK Then
                 msg.sChannelNumOrCompany = Decodefsk(msg.sChannelNumOrCompany)
@@ -781,7 +779,6 @@ EE:
     ''' </summary>
     Private Sub FindContact(ByVal msgr As clsRecMessage)
         Try
-            Dim strmsg As String = "Not Find!"
             Dim frmicomwin As frmIconwindow = FindIconWindow(msgr.Server, msgr.sCardNumOrName, msgr.sChannelNumOrCompany)
             If Not frmicomwin Is Nothing Then
                 Dim info As clsPhoneInfo
@@ -865,8 +862,6 @@ EE:
     Private Sub Number(ByVal msg As clsRecMessage, Optional ByVal bUserDTMF As Boolean = False)
 
         Try
-            Dim idxcid As Integer = -1
-            Dim strmsg As String = "Not Find!"
             Dim frmicomwin As frmIconwindow = FindIconWindow(msg.Server, msg.sCardNumOrName, msg.sChannelNumOrCompany)
 
             If Not frmicomwin Is Nothing Then
@@ -923,7 +918,6 @@ E1:
     Private Function DecodeContactInfo(ByVal s As String) As clsPhoneInfo
         Dim p() As String
         Dim info As clsPhoneInfo
-        Dim st As String = ""
         info = New clsPhoneInfo
         info.sChName = s
 

@@ -59,8 +59,7 @@ Public Class AD_Group
         If username = "" Or username = Nothing Then
             rezult = "Invalid Signature"
         Else
-            Dim domain_name As String = DomainNameValue
-            Dim dom_path As String = "LDAP://" & domain_name
+            Dim dom_path As String = "LDAP://" & DomainNameValue
             Using objDom As New DirectoryEntry(dom_path)
             Using objSearcher As New DirectorySearcher(objDom)
             objSearcher.Filter = "(anr=" & EscapeLdapFilter(username) & ")"

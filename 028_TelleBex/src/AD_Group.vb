@@ -54,10 +54,10 @@ Public Class AD_Group
         End Using
     End Sub
     Public Function GetUserInfo(ByVal username As String) As String
-        Dim rezult As String = ""
+        Dim result As String = ""
         ' An empty or Nothing name returns this text without searching.
         If username = "" Or username = Nothing Then
-            rezult = "Invalid Signature"
+            result = "Invalid Signature"
         Else
             Dim dom_path As String = "LDAP://" & DomainNameValue
             Using objDom As New DirectoryEntry(dom_path)
@@ -66,12 +66,12 @@ Public Class AD_Group
             Dim myResult As SearchResult = objSearcher.FindOne
             ' No match leaves the result as an empty string.
             If Not IsNothing(myResult) Then
-                rezult = If(myResult.Properties("givenName").Count > 0, myResult.Properties("givenName")(0).ToString(), "") & " " & If(myResult.Properties("sn").Count > 0, myResult.Properties("sn")(0).ToString(), "")
+                result = If(myResult.Properties("givenName").Count > 0, myResult.Properties("givenName")(0).ToString(), "") & " " & If(myResult.Properties("sn").Count > 0, myResult.Properties("sn")(0).ToString(), "")
             End If
             End Using
             End Using
         End If
-        Return rezult
+        Return result
     End Function
     Private Shared Function EscapeLdapFilter(ByVal value As String) As String
         ' Backslash is escaped first so the backslashes added by later replacements are not

@@ -10,8 +10,8 @@ Public Class WabManager
     Private FileName As String
     Private con As SqlConnection
     Private mLogPath As String
-    Private mAfffectedrows As Integer = 0
-    Private mTotleRows As Integer = 0
+    Private mAffectedRows As Integer = 0
+    Private mTotalRows As Integer = 0
     ''' <summary>
     ''' Stays 1 when the parameterless constructor is used.
     ''' </summary>
@@ -42,21 +42,21 @@ Public Class WabManager
     End Property
     Public Property AffectedRows() As Integer
         Get
-            Return mAfffectedrows
+            Return mAffectedRows
 
         End Get
         Set(ByVal Value As Integer)
-            mAfffectedrows = Value
+            mAffectedRows = Value
 
         End Set
     End Property
     Public Property Totalrows() As Integer
         Get
-            Return mTotleRows
+            Return mTotalRows
 
         End Get
         Set(ByVal Value As Integer)
-            mTotleRows = Value
+            mTotalRows = Value
 
         End Set
     End Property
@@ -176,7 +176,7 @@ L0: Return False
             Dim pass As String = ""
             wabclient.Open(FileName, pass, False)
             Dim iContactCount As Long = wabclient.ContactCount()
-            mTotleRows = iContactCount
+            mTotalRows = iContactCount
             Dim rep As Long = 0
             Dim cn As clsContact = Nothing
             Dim cp As clstblCompantPerson = New clstblCompantPerson(con, Me)

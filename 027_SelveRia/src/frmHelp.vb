@@ -29,8 +29,7 @@ Public Class frmHelp
 
     Private Sub lblphelper_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblpNORDAREX.LinkClicked, lblpArchive.LinkClicked, lblpCentralizer.LinkClicked, lblpOfflineProcess.LinkClicked
         Try
-            Dim lblp As LinkLabel
-            lblp = sender
+            Dim lblp As LinkLabel = sender
             If ChooseServer.ShowDialog() = DialogResult.OK Then
                 ' Server and port go in one quoted argument, taken from the label Tag. For
                 ' example, lblpArchive gives "SRV1 2021".

@@ -137,7 +137,7 @@ namespace DataConversion
                 // The fmt chunk is 18 bytes: 16 standard bytes plus a 2-byte extension size, which
                 // is why the fact chunk starts at 38.
                 Buffer.BlockCopy(BitConverter.GetBytes(18), 0, headNew, 16, 4);
-                Buffer.BlockCopy(BitConverter.GetBytes(Convert.ToInt16(6)), 0, headNew, 20, 2);
+                Buffer.BlockCopy(BitConverter.GetBytes((short)WaveFormatEncoding.ALaw), 0, headNew, 20, 2);
                 Buffer.BlockCopy(BitConverter.GetBytes(Convert.ToInt16(channelCount)), 0, headNew, 22, 2);
                 Buffer.BlockCopy(BitConverter.GetBytes(8000), 0, headNew, 24, 4);
                 Buffer.BlockCopy(BitConverter.GetBytes(byterate), 0, headNew, 28, 4);

@@ -10,9 +10,8 @@ namespace TelsaMDCDetectionWrapper
 		{
 			try
 			{
-				var encoding = System.Text.Encoding.ASCII;
 				// ASCII encoding turns non-ASCII characters into '?'.
-				Byte[] encodedBytes = encoding.GetBytes(fileName + "\0");
+				Byte[] encodedBytes = System.Text.Encoding.ASCII.GetBytes(fileName + "\0");
 				var detection = new TelsaMDC.TelsaMDCDetection();
 				// Eight bytes always give 16 lowercase hex characters.
 				var mdc = new Byte[8];
@@ -20,9 +19,7 @@ namespace TelsaMDCDetectionWrapper
 				// pointers.
 				fixed (Byte* pEncodedBytes = encodedBytes, pMdc = mdc)
 				{
-					var name = (SByte*)(pEncodedBytes);
-					var writableMdc = (SByte*)(pMdc);
-					detection.GetMDC(name, writableMdc);
+					detection.GetMDC((SByte*)pEncodedBytes, (SByte*)pMdc);
 				}
 				mdcStr = ByteArrayToString(mdc);
 				return true;

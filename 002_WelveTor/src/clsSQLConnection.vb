@@ -101,12 +101,12 @@ TRY_AGAIN1:
         ' -1 grants every mode.
         If ac = -1 Then Return True
         Dim iMode As Integer = mode
-        Dim sAC As String = ac.ToString, sMode As String = iMode.ToString, sC As String
-        If sAC.Length < sMode.Length Then Return False
+        Dim sAccess As String = ac.ToString, sMode As String = iMode.ToString, sTail As String
+        If sAccess.Length < sMode.Length Then Return False
         ' Compares the trailing digits of the access code as text. For example, access 1302
         ' against a mode value of 2 compares "2" with "2", which grants access.
-        sC = sAC.Substring(sAC.Length - sMode.Length)
-        If sC >= sMode Then
+        sTail = sAccess.Substring(sAccess.Length - sMode.Length)
+        If sTail >= sMode Then
             Return True
         Else
             Return False

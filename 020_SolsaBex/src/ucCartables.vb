@@ -169,15 +169,15 @@ Public Class ucCartables
             If dgv.SelectedRows.Count > 0 Then
                 btnFDel.Enabled = False
                 Dim sc As New SyvaTix.clsSecurityCartabls
-                Dim sCa As String = sc.GetOneCartable(dgv.SelectedRows(0).Cells(0).Value.ToString)
-                Dim A As String() = sCa.Split(New Char() {"|"})
-                Dim sColor As String = A(2)
+                Dim sCartable As String = sc.GetOneCartable(dgv.SelectedRows(0).Cells(0).Value.ToString)
+                Dim arFields As String() = sCartable.Split(New Char() {"|"})
+                Dim sColor As String = arFields(2)
                 Try
                     txtFColor.ForeColor = Color.FromArgb(Integer.Parse(sColor.Replace("#", ""), Globalization.NumberStyles.HexNumber))
                 Catch ex As Exception
                 End Try
-                txtFCartableName.Text = A(1)
-                txtFComment.Text = A(3)
+                txtFCartableName.Text = arFields(1)
+                txtFComment.Text = arFields(3)
                 btnFNewOrEdit.Tag = dgv.SelectedRows(0).Cells(0).Value.ToString
                 btnFDel.Enabled = True
                 btnFNewOrEdit.Text = "ویرایش"

@@ -661,12 +661,12 @@ Public Class ucCartables
                 ' Otherwise the value looks like "|3|7|", the form InitCartable splits when it
                 ' pre-checks rows.
                 If sCartable.Length = 1 Then sCartable = ""
-                Dim m_playedlog As New SyvaTix.clsPlayedLog
-                Dim m_clsOffline As New SyvaTix.clsOfflineCallInfo
+                Dim oPlayedLog As New SyvaTix.clsPlayedLog
+                Dim oOfflineCallInfo As New SyvaTix.clsOfflineCallInfo
 
                 For index = 0 To m_Calldb.Rows.Count - 1
-                    m_playedlog.AddLog(clsSolsaBex.m_uc.m_UserInfo.iId, m_Calldb.Rows(index)(1).ToString, False, SyvaTix.clsPlayedLog.CallInfoActionType.Stored, Nothing)
-                    m_clsOffline.SetFiled(m_Calldb.Rows(index)(1).ToString, SyvaTix.clsOfflineCallInfo.ColumnName.CartablID, "1", False, "")
+                    oPlayedLog.AddLog(clsSolsaBex.m_uc.m_UserInfo.iId, m_Calldb.Rows(index)(1).ToString, False, SyvaTix.clsPlayedLog.CallInfoActionType.Stored, Nothing)
+                    oOfflineCallInfo.SetFiled(m_Calldb.Rows(index)(1).ToString, SyvaTix.clsOfflineCallInfo.ColumnName.CartablID, "1", False, "")
                 Next
                 ' OnClose is raised only when the bulk update succeeds. The per-call log entries
                 ' and flags above are written before it either way.

@@ -588,9 +588,9 @@ Public Class ucCartables
         Try
             If dgvDTMF.Columns.Contains(colCondition) Then
                 If e.ColumnIndex = colCondition.Index Then
-                    Dim strText As Object = dgvDTMF.Rows(e.RowIndex).Cells(5).Value
-                    If IsDBNull(strText) = False AndAlso strText IsNot Nothing Then
-                        e.Value = strText.ToString & "%"
+                    Dim oPercent As Object = dgvDTMF.Rows(e.RowIndex).Cells(5).Value
+                    If IsDBNull(oPercent) = False AndAlso oPercent IsNot Nothing Then
+                        e.Value = oPercent.ToString & "%"
                     Else
                         e.Value = "50%"
                     End If

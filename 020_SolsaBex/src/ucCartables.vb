@@ -84,11 +84,11 @@ Public Class ucCartables
                     ' Only values containing "|" pre-check rows. "|3|7|" splits into "", "3", "7"
                     ' and "", and the empty parts match no row.
                     If oSecurityCartablId.ToString.Replace(" ", "").Contains("|") Then
-                        Dim s As String() = oSecurityCartablId.ToString.Split(New Char() {"|"})
-                        For i As Integer = 0 To s.Length - 1
-                            If s.Length > 0 Then
+                        Dim arCartableIds As String() = oSecurityCartablId.ToString.Split(New Char() {"|"})
+                        For i As Integer = 0 To arCartableIds.Length - 1
+                            If arCartableIds.Length > 0 Then
                                 For j As Integer = 0 To dgv.Rows.Count - 1
-                                    If dgv.Rows(j).Cells(0).Value.ToString = s(i) Then
+                                    If dgv.Rows(j).Cells(0).Value.ToString = arCartableIds(i) Then
                                         dgv.Rows(j).Cells(1).Value = True
                                     End If
                                 Next

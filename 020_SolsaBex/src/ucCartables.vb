@@ -264,7 +264,6 @@ Public Class ucCartables
                             Dim sDTMF As String = ""
                             Dim nCondi As Integer = 0
                             Dim index As Integer
-                            Dim sCartable As String
                             For index = 0 To dgvDTMF.Rows.Count - 1
                                 If IsDBNull(dgvDTMF.Rows(index).Cells(0).Value) Then
                                     sDTMF = ""

@@ -238,7 +238,7 @@ Public Class ucCartables
                 ' ToArgb gives AARRGGBB, and the alpha pair is removed. Color.Red gives
                 ' "#FFFF0000", which becomes "#FF0000". "#FFFFF" is kept only if the conversion
                 ' throws.
-                sColor = "#" + Hex(txtFColor.ForeColor.ToArgb).ToString()
+                sColor = "#" + Hex(txtFColor.ForeColor.ToArgb)
                 If sColor.Length > 7 Then sColor = sColor.Remove(1, 2)
             Catch ex As Exception
 

@@ -16,16 +16,16 @@ Public Class CRecorders
 
     Public Sub RefreshItem(ByVal Name As String, ByVal sinfo As String)
         Try
-            Dim tmp As Recorder = Nothing
+            Dim oRecorder As Recorder = Nothing
 
             ' Lookup is case-sensitive, so Name must already be upper case with spaces removed.
             If Me.Contains(Name) Then
-                tmp = Me.Item(Name)
+                oRecorder = Me.Item(Name)
             Else
                 Exit Sub
             End If
 
-            tmp.RefreshState(sinfo, -1)
+            oRecorder.RefreshState(sinfo, -1)
 
         Catch ex As Exception
             System.Diagnostics.Trace.TraceError("RefreshItem(" & Name & ") failed: " & ex.ToString())
@@ -36,19 +36,19 @@ Public Class CRecorders
 
     Public Sub RefreshChannelItem(ByVal Name As String, ByVal Card As Integer, ByVal Channel As Integer, ByVal state As EventType, Optional ByVal sInfo As String = "")
         Try
-            Dim tmp As Recorder = Nothing
+            Dim oRecorder As Recorder = Nothing
 
             If Me.Contains(Name) Then
-                tmp = Me.Item(Name)
+                oRecorder = Me.Item(Name)
             Else
                 Exit Sub
             End If
 
             ' A negative channel sends the state to the whole card.
             If Channel >= 0 Then
-                tmp.RefreshChannelItem(Card, Channel, state, sInfo)
+                oRecorder.RefreshChannelItem(Card, Channel, state, sInfo)
             Else
-                tmp.RefreshCardItem(Card, state)
+                oRecorder.RefreshCardItem(Card, state)
             End If
 
 

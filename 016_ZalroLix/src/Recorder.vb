@@ -4,7 +4,7 @@ Imports ZalroLix.NorvivexCoDataSet
 Public Class Recorder
     Public serverid As Integer = 0
     Private arcard As New CCards
-    Private heght As Integer = 26
+    Private _CardsHeight As Integer = 26
     Public Info As OfflineRecordServersRow
     ''' <summary>
     ''' Shared by all recorder panels.
@@ -38,9 +38,9 @@ Public Class Recorder
         ' Card names must be unique. A duplicate name returns Nothing instead of a card.
         If Not arcard.Contains(card.lblCardNum.Text) Then
             arcard.Add(card)
-            ' heght grows only when a card is actually added. RemoveCard subtracts the same
+            ' _CardsHeight grows only when a card is actually added. RemoveCard subtracts the same
             ' amount, so the two stay in step.
-            heght += (card.ExpandablePanel1.Height + 2)
+            _CardsHeight += (card.ExpandablePanel1.Height + 2)
             card.Expanded = False
             Return card
         Else
@@ -51,7 +51,7 @@ Public Class Recorder
     Public Sub RemoveCard(ByVal card As Card)
         If arcard.Contains(card) Then
             arcard.Remove(card)
-            heght -= (card.ExpandablePanel1.Height + 2)
+            _CardsHeight -= (card.ExpandablePanel1.Height + 2)
             Try
                 If card.Parent IsNot Nothing Then card.Parent.Controls.Remove(card)
                 card.Dispose()
@@ -87,14 +87,14 @@ Public Class Recorder
     End Function
     ''' <summary>
     ''' Recomputes the height from scratch with 2 pixels per card gap. For three cards of height 40:
-    ''' heght = 126 and Me.Height = 25 + 126 + 10 = 161.
+    ''' _CardsHeight = 126 and Me.Height = 25 + 126 + 10 = 161.
     ''' </summary>
     Public Sub ChangeSize()
-        heght = 0
+        _CardsHeight = 0
         For i = 0 To arcard.Count - 1
-            heght += (arcard(i).Height + 2)
+            _CardsHeight += (arcard(i).Height + 2)
         Next
-        Me.Height = ExpandablePanel1.Height + heght + 10
+        Me.Height = ExpandablePanel1.Height + _CardsHeight + 10
     End Sub
     Dim _Expand As Boolean = False
     Public Property Expand() As Boolean
@@ -117,7 +117,7 @@ Public Class Recorder
                 Catch ex As Exception
 
                 End Try
-                Me.Height = heght + ExpandablePanel1.Height + 10
+                Me.Height = _CardsHeight + ExpandablePanel1.Height + 10
                 picExpand.Image = My.Resources.collapse_all
             Else
                 picExpand.Image = My.Resources.expand

@@ -8,7 +8,7 @@ Partial Public Class Card
     Public Channel16_0 As Channel = Nothing
     Private Channel16_1 As Channel = Nothing
     Private _gap As Integer = 50
-    Private heght As Integer = 46
+    Private _ChannelsHeight As Integer = 46
     Public Event changeSize()
     Public Event OnSelect(ByRef ctrl As Control)
     Public Expanded As Boolean = False
@@ -37,9 +37,9 @@ Partial Public Class Card
         End If
 
         ch.Card = Me
-        ' heght here ends up holding only this channel's height. OnChangeSize rebuilds the full
-        ' sum.
-        heght = 0
+        ' _ChannelsHeight here ends up holding only this channel's height. OnChangeSize rebuilds
+        ' the full sum.
+        _ChannelsHeight = 0
 
         ' A row whose ChannelID is already in the collection gives Nothing back. Its handlers were
         ' attached above all the same.
@@ -47,7 +47,7 @@ Partial Public Class Card
             'insert the channel to collection
             arChannels.Insert(nInsert, ch)
             If Not channel Is Nothing Then ch.lblChannelName.Text = ch.info.Name
-            heght += ch.Height
+            _ChannelsHeight += ch.Height
             Return ch
         End If
         Return Nothing
@@ -281,7 +281,7 @@ Partial Public Class Card
                 ChannelZero0.channelid = 1000
                 ChannelZero0.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.ChannelZero)
                 arChannels.Add(ChannelZero0)
-                heght += ChannelZero0.Height
+                _ChannelsHeight += ChannelZero0.Height
             End If
             ' The count already includes ChannelZero0. The second zero and 16 channels are created
             ' only once the list reaches 30, and then the first ones are renamed with "- 1".
@@ -296,7 +296,7 @@ Partial Public Class Card
                     ChannelZero1.channelid = 1001
                     ChannelZero1.Dock = DockStyle.Top
                     arChannels.Add(ChannelZero1)
-                    heght += ChannelZero1.Height
+                    _ChannelsHeight += ChannelZero1.Height
                 End If
             End If
             If Channel16_0 Is Nothing Then
@@ -308,7 +308,7 @@ Partial Public Class Card
                 Channel16_0.lblChannelName.Text = "Channel 16"
                 Channel16_0.channelid = 16000
                 arChannels.Add(Channel16_0)
-                heght += Channel16_0.Height
+                _ChannelsHeight += Channel16_0.Height
             End If
             If arChannels.Count >= 30 Then
                 If Channel16_1 Is Nothing Then
@@ -321,7 +321,7 @@ Partial Public Class Card
                     Channel16_1.channelid = 16001
                     Channel16_1.Dock = DockStyle.Top
                     arChannels.Add(Channel16_1)
-                    heght += Channel16_1.Height
+                    _ChannelsHeight += Channel16_1.Height
                 End If
             End If
         Catch ex As Exception
@@ -330,12 +330,12 @@ Partial Public Class Card
     End Sub
 
     Public Sub OnChangeSize()
-        heght = 0
+        _ChannelsHeight = 0
         For i As Integer = 0 To arChannels.Count - 1
-            heght += arChannels(i).Height
+            _ChannelsHeight += arChannels(i).Height
         Next
         ' The card height is the sum of all channel heights plus the 50 pixel gap.
-        ExpandablePanel1.Height = heght + _gap
+        ExpandablePanel1.Height = _ChannelsHeight + _gap
         Me.Height = ExpandablePanel1.Height
         RaiseEvent changeSize()
     End Sub
@@ -381,9 +381,9 @@ Partial Public Class Card
                                 ' first, so the channels show top to bottom in arChannels order.
                                 pnlChannels.Controls.SetChildIndex(arChannels.Item(i), 0)
                             Next
-                            heght = 0
+                            _ChannelsHeight = 0
                             For i As Integer = 0 To arChannels.Count - 1
-                                heght += arChannels.Item(i).Height
+                                _ChannelsHeight += arChannels.Item(i).Height
                             Next
                             If Not pnlChannels.Controls.Contains(ChannelZero0) Then
                                 pnlChannels.Controls.Add(ChannelZero0)
@@ -395,7 +395,7 @@ Partial Public Class Card
 
 
                 picExpand.Image = My.Resources.collapse_all
-                Me.Height = heght + _gap + ExpandablePanel1.Height
+                Me.Height = _ChannelsHeight + _gap + ExpandablePanel1.Height
             Else
                 picExpand.Image = My.Resources.expand
                 ' When collapsed, only the 26 pixel header shows.

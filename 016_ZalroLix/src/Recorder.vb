@@ -354,10 +354,10 @@ Public Class Recorder
     End Sub
     Private Sub btnRecSetting_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRecSetting.Click
         Try
-            Dim freset As New frmRecorderSetting
-            freset.m_sRecorderName = txtServerName.Text
-            freset.btnRefresh_Click(Me, Nothing)
-            freset.Show()
+            Dim fSetting As New frmRecorderSetting
+            fSetting.m_sRecorderName = txtServerName.Text
+            fSetting.btnRefresh_Click(Me, Nothing)
+            fSetting.Show()
         Catch ex As Exception
 
         End Try

@@ -435,34 +435,34 @@ Partial Public Class Card
             Dim sAns As String = frmMain.this.UcObneTorClient1.CardInfo(Me.Recorder.txtServerName.Text, Me.lblCardNum.Text.ToUpper.Replace("CARD", ""))
             ' Lines are read by fixed position up to index 25. A reply with fewer than 26 lines
             ' throws, and the catch shows no form.
-            Dim la() As String = sAns.Replace(Chr(10), "").Split(Chr(13))
+            Dim arLines() As String = sAns.Replace(Chr(10), "").Split(Chr(13))
             Dim feature As String = ""
-            If la.Length > 5 Then
+            If arLines.Length > 5 Then
                 ' The feature list is split on "|". Pieces of two characters or fewer are dropped,
                 ' and the rest are joined with CRLF.
-                Dim f() As String = la(12).Replace("feature: ", "").Split("|")
-                For i As Integer = 0 To f.Length - 1
-                    If f(i).Length > 2 Then
+                Dim arFeatures() As String = arLines(12).Replace("feature: ", "").Split("|")
+                For i As Integer = 0 To arFeatures.Length - 1
+                    If arFeatures(i).Length > 2 Then
                         If feature.Length > 1 Then
                             feature &= Chr(13) & Chr(10)
                         End If
-                        feature &= f(i)
+                        feature &= arFeatures(i)
                     End If
                 Next
-                la(1) = la(1).Replace("Jumber ID:", "")
-                la(2) = la(2).Replace("Model: ", "")
-                la(3) = la(3).Replace("CardSignallingType: ", "")
-                la(4) = la(4).Replace("SampleCoding: ", "")
-                la(5) = la(5).Replace("CardDspType: ", "")
-                la(6) = la(6).Replace("Usb Index: ", "")
-                la(7) = la(7).Replace("AvailableIoModes: ", "")
-                la(8) = la(8).Replace("DataChannel Count: ", "")
-                la(9) = la(9).Replace("E1 Chip Type 0: ", "")
-                la(10) = la(10).Replace("E1 Chip Type 1: ", "")
-                la(19) = la(19).Replace("Channel Special0: ", "")
-                la(20) = la(20).Replace("Channel Special16 Count: ", "")
-                la(25) = la(25).Replace("HDLC Port: ", "")
-                CardInfoForm.Init(la(1), la(2), la(3), la(4), la(5), la(6), la(7), la(8), la(9), la(10), feature, la(16), la(19), la(20), la(25))
+                arLines(1) = arLines(1).Replace("Jumber ID:", "")
+                arLines(2) = arLines(2).Replace("Model: ", "")
+                arLines(3) = arLines(3).Replace("CardSignallingType: ", "")
+                arLines(4) = arLines(4).Replace("SampleCoding: ", "")
+                arLines(5) = arLines(5).Replace("CardDspType: ", "")
+                arLines(6) = arLines(6).Replace("Usb Index: ", "")
+                arLines(7) = arLines(7).Replace("AvailableIoModes: ", "")
+                arLines(8) = arLines(8).Replace("DataChannel Count: ", "")
+                arLines(9) = arLines(9).Replace("E1 Chip Type 0: ", "")
+                arLines(10) = arLines(10).Replace("E1 Chip Type 1: ", "")
+                arLines(19) = arLines(19).Replace("Channel Special0: ", "")
+                arLines(20) = arLines(20).Replace("Channel Special16 Count: ", "")
+                arLines(25) = arLines(25).Replace("HDLC Port: ", "")
+                CardInfoForm.Init(arLines(1), arLines(2), arLines(3), arLines(4), arLines(5), arLines(6), arLines(7), arLines(8), arLines(9), arLines(10), feature, arLines(16), arLines(19), arLines(20), arLines(25))
                 CardInfoForm.Show()
             End If
         Catch ex As Exception

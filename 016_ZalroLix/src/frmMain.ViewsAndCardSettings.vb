@@ -374,39 +374,39 @@ Partial Public Class frmMain
             ' The card number is taken from the label after upper-casing and removing "CARD", so
             ' "Card3" gives "3".
             Dim cardinfo As String = frmMain.this.UcObneTorClient1.CardInfo(_ActiveCard.Recorder.txtServerName.Text, _ActiveCard.lblCardNum.Text.ToUpper.Replace("CARD", ""))
-            Dim l1 As String() = cardinfo.Replace(vbLf, "").Split(Chr(13))
+            Dim arLines As String() = cardinfo.Replace(vbLf, "").Split(Chr(13))
             Dim features As String = ""
             ' Indices up to 25 are read below. A reply with fewer lines ends in the Catch and no
             ' form is shown.
-            If l1.Length > 5 Then
+            If arLines.Length > 5 Then
 
                 ' Features are separated by "|", and entries of two characters or fewer are
                 ' dropped. "feature: A|Fax|Mdc" gives "Fax" and "Mdc" on separate lines.
-                Dim Fall As String() = l1(12).Replace("feature: ", "").Split("|")
-                For i = 0 To Fall.Length - 1
-                    If Fall(i).Length > 2 Then
+                Dim arFeatures As String() = arLines(12).Replace("feature: ", "").Split("|")
+                For i = 0 To arFeatures.Length - 1
+                    If arFeatures(i).Length > 2 Then
                         ' The newline goes before every entry except the first.
                         If features.Length > 1 Then
                             features = features & vbNewLine
                         End If
-                        features = features & Fall(i)
+                        features = features & arFeatures(i)
                     End If
                 Next
-                l1(1) = l1(1).Replace("Jumber ID:", "")
-                l1(2) = l1(2).Replace("Model: ", "")
-                l1(3) = l1(3).Replace("CardSignallingType: ", "")
-                l1(4) = l1(4).Replace("SampleCoding: ", "")
-                l1(5) = l1(5).Replace("CardDspType: ", "")
-                l1(6) = l1(6).Replace("Usb Index: ", "")
-                l1(7) = l1(7).Replace("AvailableIoModes: ", "")
-                l1(8) = l1(8).Replace("DataChannel Count: ", "")
-                l1(9) = l1(9).Replace("E1 Chip Type 0: ", "")
-                l1(10) = l1(10).Replace("E1 Chip Type 1: ", "")
-                l1(19) = l1(19).Replace("Channel Special0: ", "")
-                l1(20) = l1(20).Replace("Channel Special16 Count: ", "")
-                l1(25) = l1(25).Replace("HDLC Port: ", "")
+                arLines(1) = arLines(1).Replace("Jumber ID:", "")
+                arLines(2) = arLines(2).Replace("Model: ", "")
+                arLines(3) = arLines(3).Replace("CardSignallingType: ", "")
+                arLines(4) = arLines(4).Replace("SampleCoding: ", "")
+                arLines(5) = arLines(5).Replace("CardDspType: ", "")
+                arLines(6) = arLines(6).Replace("Usb Index: ", "")
+                arLines(7) = arLines(7).Replace("AvailableIoModes: ", "")
+                arLines(8) = arLines(8).Replace("DataChannel Count: ", "")
+                arLines(9) = arLines(9).Replace("E1 Chip Type 0: ", "")
+                arLines(10) = arLines(10).Replace("E1 Chip Type 1: ", "")
+                arLines(19) = arLines(19).Replace("Channel Special0: ", "")
+                arLines(20) = arLines(20).Replace("Channel Special16 Count: ", "")
+                arLines(25) = arLines(25).Replace("HDLC Port: ", "")
 
-                CardInfoForm.Init(l1(1), l1(2), l1(3), l1(4), l1(5), l1(6), l1(7), l1(8), l1(9), l1(10), features, l1(16), l1(19), l1(20), l1(25))
+                CardInfoForm.Init(arLines(1), arLines(2), arLines(3), arLines(4), arLines(5), arLines(6), arLines(7), arLines(8), arLines(9), arLines(10), features, arLines(16), arLines(19), arLines(20), arLines(25))
                 CardInfoForm.Show()
             End If
         Catch ex As Exception

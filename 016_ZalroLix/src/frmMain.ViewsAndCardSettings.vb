@@ -343,9 +343,9 @@ Partial Public Class frmMain
 
             Dim cardinfo = frmMain.this.UcObneTorClient1.CardInfo(_ActiveCard.Recorder.txtServerName.Text, _ActiveCard.Cardnum.ToString)
 
-            Dim l1 As String() = cardinfo.Split(Chr(13))
-            Dim l2 As String() = l1(25).Split(":")
-            frmMain.this.ViewHDLCForm.InitHDLC(CInt(l2(1)), _ActiveCard.Recorder.txtServerName.Text)
+            Dim arLines As String() = cardinfo.Split(Chr(13))
+            Dim arHDLCPort As String() = arLines(25).Split(":")
+            frmMain.this.ViewHDLCForm.InitHDLC(CInt(arHDLCPort(1)), _ActiveCard.Recorder.txtServerName.Text)
             frmMain.this.ViewHDLCForm.Show()
         Catch ex As Exception
 

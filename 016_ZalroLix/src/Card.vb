@@ -544,10 +544,10 @@ Partial Public Class Card
                             '02	设置储存方式2
 
 
-                            Dim es As enmSaveMode = CInt(sInfo)
+                            Dim eSaveMode As enmSaveMode = CInt(sInfo)
                             ' A non-numeric sInfo throws and leaves savemode unchanged. Numbers
                             ' that are not listed give "None".
-                            Select Case es
+                            Select Case eSaveMode
                                 Case enmSaveMode.DefHox
                                     ch.savemode = "DefHox"
                                 Case enmSaveMode.Hook

@@ -367,9 +367,8 @@ Partial Public Class Card
             RaiseEvent OnSelect(Me)
             If value Then
                 Try
-                    Dim ccount As Integer = arChannels.Count
                     Dim ctrl As Control = Nothing
-                    If ccount > 0 Then
+                    If arChannels.Count > 0 Then
                         ctrl = arChannels.Item(0)
                         ' Channels are put on the panel only on the first expand, which is
                         ' detected by the first channel not being there yet.
@@ -474,10 +473,9 @@ Partial Public Class Card
     Public Sub RefreshState(ByVal channelnum As Integer, ByVal state As ObneTorClient.EventType, _
          Optional ByVal sInfo As String = "")
         Try
-            Dim count As Integer = arChannels.Count
             ' channelnum is 1-based. A value of 0 or less gives index -1, which throws and is
             ' swallowed, so the event is ignored.
-            If count >= channelnum Then
+            If arChannels.Count >= channelnum Then
                 '数组索引从0开始
                 channelnum = channelnum - 1
                 Dim ch As Channel = arChannels.Item(channelnum)

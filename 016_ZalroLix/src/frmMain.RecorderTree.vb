@@ -173,16 +173,16 @@ Partial Public Class frmMain
         For r As Integer = 0 To Me.NorvivexCoDataSet.OfflineRecordServers.Rows.Count - 1
             Try
 
-                Dim m As NorvivexCoDataSet.OfflineRecordServersRow = DirectCast(Me.NorvivexCoDataSet.OfflineRecordServers.Rows(r), NorvivexCoDataSet.OfflineRecordServersRow)
+                Dim serverRow As NorvivexCoDataSet.OfflineRecordServersRow = DirectCast(Me.NorvivexCoDataSet.OfflineRecordServers.Rows(r), NorvivexCoDataSet.OfflineRecordServersRow)
 
                 ' Servers whose name is entirely numeric are skipped and get no recorder control.
-                If IsNumeric(m.ServerName) = False Then
+                If IsNumeric(serverRow.ServerName) = False Then
                     Dim recorder As New Recorder
-                    recorder.txtServerName.Text = m.ServerName
+                    recorder.txtServerName.Text = serverRow.ServerName
                     recorder.lblRecCount.Text = "رکوردر" & (r + 1).ToString
 
                     recorderNum += 1
-                    recorder.Info = m
+                    recorder.Info = serverRow
                     recorder.picState.Image = ImgRecorders.Images(enmNORDAREXObjects.ConnectedServer)
                     recorder.serverid = 0
                     Try
@@ -190,12 +190,12 @@ Partial Public Class frmMain
                     Catch ex As Exception
 
                     End Try
-                    recorder.serverid = m.ServerID
+                    recorder.serverid = serverRow.ServerID
 
                     recorder.Dock = DockStyle.Top
                     AddHandler recorder.OnSelect, AddressOf OnSelect
 
-                    offlineCard = Me.NorvivexCoDataSet.OfflineCard.Select("RecordServerId = " & m.ServerID.ToString)
+                    offlineCard = Me.NorvivexCoDataSet.OfflineCard.Select("RecordServerId = " & serverRow.ServerID.ToString)
                     For c As Integer = 0 To offlineCard.Length - 1
 
                         _EditCards = True

@@ -513,16 +513,16 @@ Partial Public Class frmMain
                 End If
 
             Else
-                Dim crt As Recorder = DirectCast(rec, Recorder)
-                lblObjName.Text = crt.txtServerName.Text
-                txtPassword.Text = crt.Info.Password
-                txtUserName.Text = crt.Info.UserName
-                txtNORDAREXPath.Text = crt.Info.NORDAREXPath
-                serverid = crt.Info.ServerID
+                Dim oRecorder As Recorder = DirectCast(rec, Recorder)
+                lblObjName.Text = oRecorder.txtServerName.Text
+                txtPassword.Text = oRecorder.Info.Password
+                txtUserName.Text = oRecorder.Info.UserName
+                txtNORDAREXPath.Text = oRecorder.Info.NORDAREXPath
+                serverid = oRecorder.Info.ServerID
 
                 ' IsActive 0, 1 and 2 each have their own index and icon. Any other value is shown
                 ' the same as 2.
-                Select Case crt.Info.IsActive
+                Select Case oRecorder.Info.IsActive
                     Case 2
                         cmbIsActive.SelectedIndex = 2
                         picIsActive.Image = My.Resources.Cancel_16x16

@@ -36,7 +36,7 @@ Partial Public Class frmMain
             Catch ex As Exception
                 If ex.Message.Contains("privileges") AndAlso Not bNetUseConnected Then
                     Dim clsconn As New clsNorvivexNetUtils
-                    clsconn.ConnectToServer(0, "\\" & ServiceControllerChange.MachineName)
+                    clsconn.ConnectToServer(NetCommand.connect, "\\" & ServiceControllerChange.MachineName)
                     bNetUseConnected = True
                     Continue Do
                 Else

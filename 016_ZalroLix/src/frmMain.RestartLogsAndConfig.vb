@@ -35,8 +35,8 @@ Partial Public Class frmMain
                 End If
             Catch ex As Exception
                 If ex.Message.Contains("privileges") AndAlso Not bNetUseConnected Then
-                    Dim clsconn As New clsNorvivexNetUtils
-                    clsconn.ConnectToServer(NetCommand.connect, "\\" & ServiceControllerChange.MachineName)
+                    Dim oNetUtil As New clsNorvivexNetUtils
+                    oNetUtil.ConnectToServer(NetCommand.connect, "\\" & ServiceControllerChange.MachineName)
                     bNetUseConnected = True
                     Continue Do
                 Else

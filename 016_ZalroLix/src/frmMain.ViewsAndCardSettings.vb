@@ -543,17 +543,17 @@ Partial Public Class frmMain
 
         Try
             ' File type codes are 2, 4 and 6. Any other index keeps 2.
-            Dim type = 2
+            Dim type = enmFileSaveType.Wave8
             Dim typename = ""
             Select Case cmbFileType.SelectedIndex
                 Case 0
-                    type = 2
+                    type = enmFileSaveType.Wave8
                     typename = "Wave8"
                 Case 1
-                    type = 4
+                    type = enmFileSaveType.Wave24
                     typename = "Wave24"
                 Case 2
-                    type = 6
+                    type = enmFileSaveType.Mp3
                     typename = "Mp3"
             End Select
             Dim res = Recorder.m_db.ChangeCardFileSaveType(_ActiveCard.CardId, type)

@@ -9,23 +9,23 @@ Partial Public Class frmMain
         Try
             Dim strState As String
             strState = frmMain.this.UcObneTorClient1.OnlineInfo(selchannel.Card.Recorder.txtServerName.Text, CStr(selchannel.Card.Cardnum), CStr(selchannel.info.ChannelNum))
-            Dim strArr() As String
-            Dim strArr1() As String
+            Dim strLines() As String
+            Dim strLineParts() As String
 
             ' Only a reply containing "HookState" is parsed. Any other reply leaves the display
             ' unchanged.
             If strState.Contains("HookState") Then
 
                 strState = strState.Replace(vbLf, "")
-                strArr = strState.Split(Chr(13))
-                strArr1 = strArr(1).Split(":")
+                strLines = strState.Split(Chr(13))
+                strLineParts = strLines(1).Split(":")
                 ' Each field has its own Try, so a short or malformed reply skips only that field
                 ' and later fields are still applied.
                 Try
 
                     ' A value of 0 means not saving, which sends re and clears binsave. Any other
                     ' integer sends rs and sets binsave.
-                    If CInt(strArr1(1)) = 0 Then
+                    If CInt(strLineParts(1)) = 0 Then
                         selchannel.Card.RefreshState(selchannel.info.ChannelNum, ObneTorClient.EventType.re, "")
                         selchannel.binsave = False
                     Else
@@ -36,8 +36,8 @@ Partial Public Class frmMain
 
                 End Try
                 Try
-                    strArr1 = strArr(2).Split(":")
-                    Dim HookState As enmHookState = CInt(strArr1(1))
+                    strLineParts = strLines(2).Split(":")
+                    Dim HookState As enmHookState = CInt(strLineParts(1))
                     ' Hook values outside these three cases raise no event.
                     Select Case HookState
 
@@ -55,23 +55,23 @@ Partial Public Class frmMain
 
                 End Try
                 Try
-                    strArr1 = strArr(6).Split(":")
+                    strLineParts = strLines(6).Split(":")
                     ' Only the first comma-separated value is kept, so "x: 5,7" gives Port16 = 5.
-                    selchannel.Port16 = CInt(strArr1(1).Split(",")(0))
+                    selchannel.Port16 = CInt(strLineParts(1).Split(",")(0))
 
                 Catch ex As Exception
 
                 End Try
                 Try
-                    strArr1 = strArr(7).Split(":")
-                    selchannel.Port = CInt(strArr1(1))
+                    strLineParts = strLines(7).Split(":")
+                    selchannel.Port = CInt(strLineParts(1))
 
                 Catch ex As Exception
 
                 End Try
                 Try
-                    strArr1 = strArr(11).Split(":")
-                    If CInt(strArr1(1)) = 0 Then
+                    strLineParts = strLines(11).Split(":")
+                    If CInt(strLineParts(1)) = 0 Then
                         Me.chkchCheckDisConnected.Checked = False
                     Else
                         Me.chkchCheckDisConnected.Checked = True
@@ -81,11 +81,11 @@ Partial Public Class frmMain
 
                 End Try
                 Try
-                    strArr1 = strArr(8).Split(":")
+                    strLineParts = strLines(8).Split(":")
                     ' Spaces, LF and CR are stripped and the text is upper-cased, so " hox"
                     ' matches "HOX". An unknown mode leaves the combo as it was. The indices match
                     ' the order used in cmbSaveMode_SelectedIndexChanged.
-                    Dim SaveMode = strArr1(1).Replace(" ", "").Replace(vbLf, "").Replace(Chr(13), "").ToUpper()
+                    Dim SaveMode = strLineParts(1).Replace(" ", "").Replace(vbLf, "").Replace(Chr(13), "").ToUpper()
                     Select Case SaveMode
                         Case "DEFHOX"
                             Me.cmbchsavetype.SelectedIndex = 0

@@ -314,7 +314,7 @@ Partial Public Class frmMain
     ''' The fixed seed gives the same sequence of extra colours on every run. Next(0, 255) excludes
     ''' its upper bound, so each channel is 0 to 254.
     ''' </summary>
-    Dim r As New Random(255)
+    Dim m_rndColor As New Random(255)
     Dim ncolcounter As Integer = -1
     Public ReadOnly Property LastColors() As Pen
         Get
@@ -327,7 +327,7 @@ Partial Public Class frmMain
             Else
 
 
-                Dim newcolor As Color = Color.FromArgb(r.Next(0, 255), r.Next(0, 255), r.Next(0, 255))
+                Dim newcolor As Color = Color.FromArgb(m_rndColor.Next(0, 255), m_rndColor.Next(0, 255), m_rndColor.Next(0, 255))
 
                 ' The extra pen takes its width from the first stock pen in the list.
                 Dim newPen As New System.Drawing.Pen(newcolor, m_colors(0).Width)

@@ -692,19 +692,19 @@ Public Class clsChannelClient
 
     Public Function GetDCPath() As String
         Try
-            Dim sDir As String = Application.StartupPath(), sTmp As String
-            Dim s2 As String
+            Dim sDir As String = Application.StartupPath(), sFolder As String
+            Dim sFile As String
             If Not My.Computer.FileSystem.DirectoryExists(Application.StartupPath + "\DC") Then
                 My.Computer.FileSystem.CreateDirectory(Application.StartupPath + "\DC")
             End If
             ' The folder is named yyyyMMdd and the file HHmmss.DC, so two calls in the same second
             ' return the same path.
-            sTmp = CStr(Now.Year) + Now.Month.ToString("00") + Now.Day.ToString("00")
-            If Not My.Computer.FileSystem.DirectoryExists(Application.StartupPath + "\DC\" + sTmp) Then
-                My.Computer.FileSystem.CreateDirectory(Application.StartupPath + "\DC\" + sTmp)
+            sFolder = CStr(Now.Year) + Now.Month.ToString("00") + Now.Day.ToString("00")
+            If Not My.Computer.FileSystem.DirectoryExists(Application.StartupPath + "\DC\" + sFolder) Then
+                My.Computer.FileSystem.CreateDirectory(Application.StartupPath + "\DC\" + sFolder)
             End If
-            s2 = Now.Hour.ToString("00") + Now.Minute.ToString("00") + Now.Second.ToString("00")
-            GetDCPath = Application.StartupPath + "\DC\" + sTmp + "\" + s2 + ".DC"
+            sFile = Now.Hour.ToString("00") + Now.Minute.ToString("00") + Now.Second.ToString("00")
+            GetDCPath = Application.StartupPath + "\DC\" + sFolder + "\" + sFile + ".DC"
         Catch ex As Exception
             ' An empty string signals that a folder could not be created.
             GetDCPath = ""

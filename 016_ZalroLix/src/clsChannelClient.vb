@@ -648,7 +648,7 @@ Public Class clsChannelClient
                         ' at index m_nch-1 of that channel and steps by this client's m_nch. The
                         ' table value is scaled by 16 and shifted by 32767, so a table value of 0
                         ' lands at mid-height, (H-2)/2.
-                        nDC = g_pMulawToLinearTable(CInt(m_arS(ic))) * 16 + 32767 'I added 32767
+                        nDC = g_pMulawToLinearTable(m_arS(ic)) * 16 + 32767 'I added 32767
                         y0 = CInt(Math.Min(H - 2 - nDC * (H - 2) / 65534#, (H - 2)))  'I added 32767
                         ic += m_nch
                         xsync = Syncstep
@@ -658,7 +658,7 @@ Public Class clsChannelClient
                             ' A zero entry draws no step, but xsync still advances, so the trace
                             ' leaves a gap there.
                             If m_arS(ic) Then
-                                nDC = g_pMulawToLinearTable(CInt(m_arS(ic))) * 16 + 32767 'I added   32767
+                                nDC = g_pMulawToLinearTable(m_arS(ic)) * 16 + 32767 'I added   32767
                                 y = CInt(Math.Min(H - 2 - nDC * (H - 2) / 65534#, (H - 2))) 'I added   32767
                                 ' When the new point is more than 200 px below the previous one,
                                 ' y0 is moved to it and no vertical connector is drawn.

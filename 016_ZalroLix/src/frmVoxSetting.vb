@@ -142,10 +142,10 @@ Public Class frmVoxSetting
     Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnApply.Click
         Me.Cursor = Cursors.WaitCursor
         Dim sReply As String = "SUCCESS"
-        Dim sToneRep As String = ""
+        Dim sTimeOutReply As String = ""
         Try
             frmMain.this.UcObneTorClient1.SetVoxSensitivity(m_sRecorder, m_sCard, m_sChannel, nudVariance.Value.ToString, nudAverage.Value.ToString)
-            sToneRep = frmMain.this.UcObneTorClient1.SetSlienceTimeOut(m_sRecorder, m_sCard, m_sChannel, CStr(nudSlienceTimeOut.Value))
+            sTimeOutReply = frmMain.this.UcObneTorClient1.SetSlienceTimeOut(m_sRecorder, m_sCard, m_sChannel, CStr(nudSlienceTimeOut.Value))
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -153,7 +153,7 @@ Public Class frmVoxSetting
         Try
             ' Only the silence timeout reply decides whether the form closes. After an exception
             ' it stays empty and the form stays open.
-            If (sToneRep.ToUpper.Contains("SUCCESS") AndAlso sReply.ToUpper.Contains("SUCCESS")) Then
+            If (sTimeOutReply.ToUpper.Contains("SUCCESS") AndAlso sReply.ToUpper.Contains("SUCCESS")) Then
 
                 Me.Close()
             End If

@@ -114,10 +114,9 @@ Partial Public Class frmMain
         InitComboBox()
         Globals.g_main = Me
         Try
-            Dim bld As System.Data.SqlClient.SqlConnectionStringBuilder
             ' The recorder-server name given to the centralizer client is the Data Source part of
             ' the shared connection string.
-            bld = New System.Data.SqlClient.SqlConnectionStringBuilder(g_connectionstring)
+            Dim bld As New System.Data.SqlClient.SqlConnectionStringBuilder(g_connectionstring)
             Dim dbServerName As String = bld.DataSource
             UcObneTorClient1.ServerName = dbServerName
             statuspic.Text = "FindServer:" & dbServerName
@@ -304,8 +303,7 @@ Partial Public Class frmMain
         ' The title shows how long building the tree took, not how long the database fill took.
         Me.Text = "Refresh time: " & span.TotalMilliseconds.ToString & " milliseconds"
         Try
-            Dim bld As System.Data.SqlClient.SqlConnectionStringBuilder
-            bld = New System.Data.SqlClient.SqlConnectionStringBuilder(g_connectionstring)
+            Dim bld As New System.Data.SqlClient.SqlConnectionStringBuilder(g_connectionstring)
             Dim dbServerName As String = bld.DataSource
             UcObneTorClient1.ServerName = dbServerName
             UcObneTorClient1.IsConnected = True

@@ -7,8 +7,7 @@ Partial Public Class frmMain
     Public Sub RefreshOnlineInfo()
 
         Try
-            Dim strState As String
-            strState = frmMain.this.UcObneTorClient1.OnlineInfo(selchannel.Card.Recorder.txtServerName.Text, CStr(selchannel.Card.Cardnum), CStr(selchannel.info.ChannelNum))
+            Dim strState As String = frmMain.this.UcObneTorClient1.OnlineInfo(selchannel.Card.Recorder.txtServerName.Text, CStr(selchannel.Card.Cardnum), CStr(selchannel.info.ChannelNum))
             Dim strLines() As String
             Dim strLineParts() As String
 

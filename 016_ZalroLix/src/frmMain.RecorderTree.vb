@@ -298,8 +298,7 @@ Partial Public Class frmMain
         _EditCards = False
 
 
-        Dim d2 As DateTime = Now
-        Dim span As TimeSpan = d2.Subtract(dt)
+        Dim span As TimeSpan = Now.Subtract(dt)
         ' The title shows how long building the tree took, not how long the database fill took.
         Me.Text = "Refresh time: " & span.TotalMilliseconds.ToString & " milliseconds"
         Try

@@ -162,21 +162,21 @@ Partial Public Class frmMain
         End If
         Dim boolnewchannelclient As Boolean = False
         If selchannel.ChannelClient Is Nothing Then
-            Dim i As Integer = 0
+            Dim nChannel As Integer = 0
 
 
             If selchannel.info IsNot Nothing Then
-                i = selchannel.info.ChannelNum
+                nChannel = selchannel.info.ChannelNum
             Else
                 ' Without info, the index falls back to the card's active channel count.
-                i = selchannel.Card.ActivechannelsCount
+                nChannel = selchannel.Card.ActivechannelsCount
             End If
             strChname = selchannel.lblChannelName.Text
 
             If selchannel.info IsNot Nothing Then
                 strChname = selchannel.info.Name
             End If
-            selchannel.ChannelClient = New clsChannelClient(selchannel.Port, Nothing, selchannel.Card.Recorder.txtServerName.Text, selchannel.IsChannel16, selchannel.Card.Cardnum.ToString, strChname, i)
+            selchannel.ChannelClient = New clsChannelClient(selchannel.Port, Nothing, selchannel.Card.Recorder.txtServerName.Text, selchannel.IsChannel16, selchannel.Card.Cardnum.ToString, strChname, nChannel)
             boolnewchannelclient = True
         End If
 

@@ -127,12 +127,12 @@ Public Class frmHelp
             SQLConnection = Nothing
             SQLConnection = oSql.SimpleConnectToDB(SQLConnection, "NorvivexCo")
             SQLAdapter = New SqlDataAdapter
-            Dim _ServerDatatable As DataTable = New DataTable
+            Dim dtServers As DataTable = New DataTable
             ' Rows with ISACTIVE = 2 are left out. On any failure the result is Nothing instead of
             ' a table.
             SQLAdapter.SelectCommand = New SqlCommand("SELECT * FROM OFFLINERECORDSERVERs WHERE ISACTIVE <> 2", SQLConnection)
-            SQLAdapter.Fill(_ServerDatatable)
-            e.Result = _ServerDatatable
+            SQLAdapter.Fill(dtServers)
+            e.Result = dtServers
         Catch ex As Exception
             e.Result = Nothing
         End Try

@@ -61,18 +61,18 @@ Public Class SolsaBexTests
     <Fact>
     Public Sub Ok_FilesTheQueriedCallIntoTheCheckedCartable()
         Dim sId As String = NewCartable("F" & Guid.NewGuid.ToString("N").Substring(0, 10))
-        Dim g As String = TestDb.AddCall()
-        Dim uc = NewControl("CallId = '" & g & "'")
+        Dim sCallId As String = TestDb.AddCall()
+        Dim uc = NewControl("CallId = '" & sCallId & "'")
         uc.InitCartable()
         RowOf(uc, sId).Cells(1).Value = True
 
         Click(uc, "btnOk_Click")
 
-        Assert.Equal("|" & sId & "|", TestDb.Scalar("SELECT SecurityCartablID FROM OfflineCallInfo WHERE CallID = @p0", g).ToString)
+        Assert.Equal("|" & sId & "|", TestDb.Scalar("SELECT SecurityCartablID FROM OfflineCallInfo WHERE CallID = @p0", sCallId).ToString)
         Assert.Equal(CInt(SyvaTix.clsPlayedLog.CallInfoActionType.Stored),
-                     CInt(TestDb.Scalar("SELECT MAX(iType) FROM tblPlayLog WHERE CallId = @p0", g)))
+                     CInt(TestDb.Scalar("SELECT MAX(iType) FROM tblPlayLog WHERE CallId = @p0", sCallId)))
         ' Opened again for this call, the cartables list shows it filed (its cartable checked).
-        Dim again = NewControl("CallId = '" & g & "'")
+        Dim again = NewControl("CallId = '" & sCallId & "'")
         again.InitCartable()
         Assert.True(CBool(RowOf(again, sId).Cells(1).Value))
     End Sub
@@ -97,9 +97,9 @@ Public Class SolsaBexTests
     <Fact>
     Public Sub DeleteCartable_RemovesItAndUnfilesItsCalls()
         Dim sId As String = NewCartable("X" & Guid.NewGuid.ToString("N").Substring(0, 10))
-        Dim g As String = TestDb.AddCall()
+        Dim sCallId As String = TestDb.AddCall()
         Using con = TestDb.Open()
-            TestDb.Exec(con, "UPDATE OfflineCallInfo SET SecurityCartablID = @p0 WHERE CallID = @p1", "|" & sId & "|999|", g)
+            TestDb.Exec(con, "UPDATE OfflineCallInfo SET SecurityCartablID = @p0 WHERE CallID = @p1", "|" & sId & "|999|", sCallId)
         End Using
         Dim uc = NewControl("")
         uc.InitCartable()
@@ -113,6 +113,6 @@ Public Class SolsaBexTests
 
         Assert.Equal(0, CInt(TestDb.Scalar("SELECT COUNT(*) FROM SecurityCartable WHERE ID = @p0", CInt(sId))))
         Assert.Null(RowOf(uc, sId))
-        Assert.Equal("|999|", TestDb.Scalar("SELECT SecurityCartablID FROM OfflineCallInfo WHERE CallID = @p0", g).ToString)
+        Assert.Equal("|999|", TestDb.Scalar("SELECT SecurityCartablID FROM OfflineCallInfo WHERE CallID = @p0", sCallId).ToString)
     End Sub
 End Class

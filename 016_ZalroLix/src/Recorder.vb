@@ -235,22 +235,22 @@ Public Class Recorder
                     ' "Card3,...,...,...,DataChannel=5", field 0 gives card 3 and field 4 gives
                     ' channel 5.
                     Dim arinfo As String() = sInfo.Split(Chr(13))
-                    Dim sNamedCard As String() = Nothing
+                    Dim sCardFields As String() = Nothing
                     Dim numcard As Integer = 0
                     Dim numchannel As Integer = 0
                     For i = 0 To arinfo.Length - 1
                         If arinfo(i).Contains("Usb Index") Then
-                            sNamedCard = arinfo(i).Split(",")
+                            sCardFields = arinfo(i).Split(",")
                             Application.DoEvents()
                             ' At least five fields are needed so that index 4 exists; shorter
                             ' lines are skipped.
-                            If sNamedCard.Length > 4 Then
+                            If sCardFields.Length > 4 Then
                                 Try
                                     ' The text left after removing "Card" is converted to Integer
                                     ' implicitly. Non-numeric text throws, and the inner Try skips
                                     ' only that line.
-                                    numcard = sNamedCard(0).Replace("Card", "")
-                                    numchannel = sNamedCard(4).Replace("DataChannel", "").Replace("=", "")
+                                    numcard = sCardFields(0).Replace("Card", "")
+                                    numchannel = sCardFields(4).Replace("DataChannel", "").Replace("=", "")
                                     card = FindCard(numcard.ToString)
                                     If Not card Is Nothing Then
                                         card.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.CardOnline)
@@ -326,18 +326,18 @@ Public Class Recorder
             If sInfo.Length > 0 Then
                 sInfo = sInfo.Replace(Chr(10), "")
                 Dim arinfo As String() = sInfo.Split(Chr(13))
-                Dim sNamedCard As String() = Nothing
+                Dim sCardFields As String() = Nothing
                 Dim numchannel As Integer = 0
                 For i = 0 To arinfo.Length - 1
                     If arinfo(i).Contains("Usb Index") Then
-                        sNamedCard = arinfo(i).Split(",")
+                        sCardFields = arinfo(i).Split(",")
 
-                        If sNamedCard.Length > 4 Then
+                        If sCardFields.Length > 4 Then
                             Try
                                 ' A card number with no matching card throws at the next use of
                                 ' card, and the inner Try skips only that line.
-                                cardnum = sNamedCard(0).Replace("Card", "")
-                                numchannel = sNamedCard(4).Replace("DataChannel", "").Replace("=", "")
+                                cardnum = sCardFields(0).Replace("Card", "")
+                                numchannel = sCardFields(4).Replace("DataChannel", "").Replace("=", "")
                                 card = FindCard(cardnum.ToString)
                                 card.picState.Image = frmMain.this.ImgRecorders.Images(enmNORDAREXObjects.CardOnline)
                                 card.RefreshState(numchannel)

@@ -36,10 +36,10 @@ Public Class ucCartables
         dgv.Rows.Clear()
         Dim sError As String
         Dim dt As New DataTable
-        sError = ms.GetCardtabls(dt, clsSolsaBex.m_uc)
+        sError = m_securityCartabls.GetCardtabls(dt, clsSolsaBex.m_uc)
         Dim Index As Integer
         For Index = 0 To dt.Rows.Count - 1
-            dgv.Rows.Add(dt.Rows(Index)("ID").ToString, False, ms.GetUTF8(dt.Rows(Index)(1)), "███████", "", dt.Rows(Index)("Comment"))
+            dgv.Rows.Add(dt.Rows(Index)("ID").ToString, False, m_securityCartabls.GetUTF8(dt.Rows(Index)(1)), "███████", "", dt.Rows(Index)("Comment"))
             ' The delete handlers read the ID from the Tag.
             dgv.Rows(Index).Tag = dt.Rows(Index)("ID").ToString
             Try
@@ -277,7 +277,7 @@ Public Class ucCartables
 
                                 End Try
 
-                                If sDTMF.Length > 0 Then ms.AddInBL(CInt(sID), sDTMF, "", nCondi, clsSolsaBex.m_uc.m_UserInfo.iId)
+                                If sDTMF.Length > 0 Then m_securityCartabls.AddInBL(CInt(sID), sDTMF, "", nCondi, clsSolsaBex.m_uc.m_UserInfo.iId)
                             Next
                         Catch ex As Exception
 
@@ -394,7 +394,7 @@ Public Class ucCartables
     ''' </summary>
     Private Sub dgvDTMF_UserDeletingRow(sender As System.Object, e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgvDTMF.UserDeletingRow
         If e.Row.Cells(0).Value IsNot Nothing AndAlso IsDBNull(e.Row.Cells(0).Value) = False Then
-            If ms.RemoveInBL(CInt(e.Row.Cells(0).Value)) = False Then
+            If m_securityCartabls.RemoveInBL(CInt(e.Row.Cells(0).Value)) = False Then
                 e.Cancel = True
             Else
                 RaiseEvent OnChange()
@@ -423,7 +423,7 @@ Public Class ucCartables
                 Exit Sub
             End If
             ' Cell 5 holds the percentage. Any "%" is removed, so "80%" becomes "80".
-            If ms.UpdateInBL(dgvDTMF.Rows(e.RowIndex).Cells(0).Value, sDTMF, sCondi, dgvDTMF.Rows(e.RowIndex).Cells(5).Value.ToString.Replace("%", ""), clsSolsaBex.m_uc.m_UserInfo.iId) = False Then
+            If m_securityCartabls.UpdateInBL(dgvDTMF.Rows(e.RowIndex).Cells(0).Value, sDTMF, sCondi, dgvDTMF.Rows(e.RowIndex).Cells(5).Value.ToString.Replace("%", ""), clsSolsaBex.m_uc.m_UserInfo.iId) = False Then
                 InitCartable()
             End If
 
@@ -443,11 +443,11 @@ Public Class ucCartables
 
                 End Try
 
-                If ms.AddInBL(btnFNewOrEdit.Tag, sDTMF, sCondi, nCondi, clsSolsaBex.m_uc.m_UserInfo.iId) = False Then
+                If m_securityCartabls.AddInBL(btnFNewOrEdit.Tag, sDTMF, sCondi, nCondi, clsSolsaBex.m_uc.m_UserInfo.iId) = False Then
                 End If
                 Try
                     Dim dt As New DataTable
-                    ms.GetDTMFDetections(dt, btnFNewOrEdit.Tag)
+                    m_securityCartabls.GetDTMFDetections(dt, btnFNewOrEdit.Tag)
                     dgvDTMF.DataSource = dt
                 Catch ex As Exception
 
@@ -498,14 +498,14 @@ Public Class ucCartables
 
                     If btnNewDTMF.Tag Is Nothing Then
 
-                        If ms.AddInBL(btnFNewOrEdit.Tag, txtDTMFCode.Text, "", nCondi, clsSolsaBex.m_uc.m_UserInfo.iId) = True Then
+                        If m_securityCartabls.AddInBL(btnFNewOrEdit.Tag, txtDTMFCode.Text, "", nCondi, clsSolsaBex.m_uc.m_UserInfo.iId) = True Then
                             btnRefreshDTMF_Click(Nothing, Nothing)
                             txtDTMFCode.Text = ""
                             txtDTMFCode.Focus()
                         End If
                     Else
 
-                        If ms.UpdateInBL(btnNewDTMF.Tag, txtDTMFCode.Text, "", nCondi, clsSolsaBex.m_uc.m_UserInfo.iId) = False Then
+                        If m_securityCartabls.UpdateInBL(btnNewDTMF.Tag, txtDTMFCode.Text, "", nCondi, clsSolsaBex.m_uc.m_UserInfo.iId) = False Then
                             InitCartable()
                         Else
                             btnRefreshDTMF_Click(Me, Nothing)
@@ -541,7 +541,7 @@ Public Class ucCartables
             For index = 0 To dgvDTMF.SelectedRows.Count - 1
                 Try
                     If dgvDTMF.SelectedRows(index).Cells(0).Value IsNot Nothing AndAlso IsDBNull(dgvDTMF.SelectedRows(index).Cells(0).Value) = False Then
-                        ms.RemoveInBL(dgvDTMF.SelectedRows(index).Cells(0).Value)
+                        m_securityCartabls.RemoveInBL(dgvDTMF.SelectedRows(index).Cells(0).Value)
                     End If
                 Catch ex As Exception
 
@@ -616,7 +616,7 @@ Public Class ucCartables
     ''' </summary>
     Event OnChange()
     Event OnClose()
-    Public ms As New SyvaTix.clsSecurityCartabls
+    Public m_securityCartabls As New SyvaTix.clsSecurityCartabls
     Public m_db As SyvaTix.clsOfflineCallInfo
     Public m_Cartables As New DataTable
     Public m_Calldb As New DataTable
@@ -634,7 +634,7 @@ Public Class ucCartables
                 Dim i As Integer
                 For i = 0 To dgv.Rows.Count - 1
                     If dgv.Rows(i).Cells(1).Value IsNot Nothing AndAlso dgv.Rows(i).Cells(1).Value = True Then
-                        If ms.GetDTMFDetections(dtDTMFs, dgv.Rows(i).Cells(0).Value) Then
+                        If m_securityCartabls.GetDTMFDetections(dtDTMFs, dgv.Rows(i).Cells(0).Value) Then
                             If dtDTMFs.Rows.Count > 0 Then
                                 ' Only the first detection row of each checked cartable is used.
                                 If IsDBNull(dtDTMFs.Rows(0)(1)) = False AndAlso dtDTMFs.Rows(0)(1) IsNot Nothing Then

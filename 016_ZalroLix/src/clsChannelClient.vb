@@ -460,14 +460,14 @@ Public Class clsChannelClient
 
             If port = 0 Then Exit Sub
             m_client = New TcpClient(m_sServer, port)
-            Dim bytes(1024) As Byte
+            Dim arBuffer(1024) As Byte
             Dim stream As NetworkStream = m_client.GetStream()
             Dim s As String = String.Empty
             m_Count = 0
 
             Dim i As Integer = 0
 
-            m_ar = bytes
+            m_ar = arBuffer
             Dim mint16 As Int16 = Int16.MinValue 'int is replaced to shortn and it's MinValue is -32768
             Dim maxnT16 As Int16 = Int16.MaxValue 'and its MaxValue is 32767
 

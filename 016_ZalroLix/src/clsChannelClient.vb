@@ -386,7 +386,7 @@ Public Class clsChannelClient
         End Select
 
     End Sub
-    Private Shared Function Find46(Byval b As Byte) As Boolean
+    Private Shared Function IsDot(Byval b As Byte) As Boolean
         Return (b = 46)
     End Function
     Sub Alow(ByRef stream As NetworkStream)
@@ -407,7 +407,7 @@ Public Class clsChannelClient
                     If m_bShow Then
                         ' The first byte equal to 46 in the buffer is where the trace starts, or 0
                         ' when there is none.
-                        i = Array.FindIndex (of Byte) (m_ar, addressof Find46)
+                        i = Array.FindIndex (of Byte) (m_ar, addressof IsDot)
                         ShowAlawSignal(IIf(i >= 0, i, 0), False)
                     End If
                     m_Count += bytes

@@ -273,7 +273,7 @@ Public Class clsChannelClient
         End SyncLock
     End Function
 
-    Private Shared Function Find46(b As Byte) As Boolean
+    Private Shared Function IsDot(b As Byte) As Boolean
         Return b = 46
     End Function
 
@@ -297,7 +297,7 @@ Public Class clsChannelClient
                     If bytes = 0 Then Return
 
                     If m_bShow Then
-                        nCount = Array.FindIndex(m_ar, AddressOf Find46)
+                        nCount = Array.FindIndex(m_ar, AddressOf IsDot)
                     End If
                     m_Count += bytes
                 End If

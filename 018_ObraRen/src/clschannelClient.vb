@@ -633,7 +633,7 @@ Public Class clsChannelClient
         End Select
     End Sub
 
-    Private Shared Function Find46(ByVal b As Byte) As Boolean
+    Private Shared Function IsDot(ByVal b As Byte) As Boolean
         Return b = &H2E
     End Function
     Public Sub Alow(ByRef stream As NetworkStream)
@@ -658,7 +658,7 @@ Public Class clsChannelClient
 
                     If m_bShow Then
                         ' Drawing starts at the first 0x2E byte, or at 0 if there is none.
-                        nRet = Array.FindIndex(m_ar, AddressOf Find46)
+                        nRet = Array.FindIndex(m_ar, AddressOf IsDot)
 
 
                         ShowAlawSignal(IIf(nRet >= 0, nRet, 0))

@@ -63,14 +63,14 @@ Public Class frmEnterpriseSetting
         End If
         ' These indices assume the same top-level node order as enmpnl; the WebSetting node, index
         ' 9, keeps its text.
-        Me.tv.Nodes(8).Text = "Alarms"
-        Me.tv.Nodes(5).Text = "Archive Server"
-        Me.tv.Nodes(7).Text = "connection Status"
-        Me.tv.Nodes(0).Text = "General"
-        Me.tv.Nodes(1).Text = "Icon Windows"
-        Me.tv.Nodes(2).Text = "Log Files"
-        Me.tv.Nodes(6).Text = "Online Logs"
-        Me.tv.Nodes(4).Text = "Record Servers"
-        Me.tv.Nodes(3).Text = "Security"
+        Me.tv.Nodes(enmpnl.Alarms).Text = "Alarms"
+        Me.tv.Nodes(enmpnl.ArchiveServer).Text = "Archive Server"
+        Me.tv.Nodes(enmpnl.Connectionstatus).Text = "connection Status"
+        Me.tv.Nodes(enmpnl.General).Text = "General"
+        Me.tv.Nodes(enmpnl.IconWindow).Text = "Icon Windows"
+        Me.tv.Nodes(enmpnl.LogFile).Text = "Log Files"
+        Me.tv.Nodes(enmpnl.OnlineLogs).Text = "Online Logs"
+        Me.tv.Nodes(enmpnl.RecordServers).Text = "Record Servers"
+        Me.tv.Nodes(enmpnl.Security).Text = "Security"
     End Sub
 End Class

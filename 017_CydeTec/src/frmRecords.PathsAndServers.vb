@@ -573,7 +573,7 @@ Partial Public Class frmRecords
                     End Try
                     ' The search grid's path is read from column 23 by position, and only while
                     ' the grid is visible.
-                    If dgvSearch.Visible Then Return IIf(IsDBNull(dgvSearch.SelectedRows(index).Cells(23).Value), "", dgvSearch.SelectedRows(index).Cells(23).Value) Else Return ""
+                    If dgvSearch.Visible Then Return IIf(IsDBNull(dgvSearch.SelectedRows(index).Cells(enmDgvAllRecords.Path).Value), "", dgvSearch.SelectedRows(index).Cells(enmDgvAllRecords.Path).Value) Else Return ""
 
 
                 Case enmRecordListTabs.Unknown
@@ -612,7 +612,7 @@ Partial Public Class frmRecords
 
                         End Try
                         If dgvSearch.Visible Then
-                            Return IIf(IsDBNull(dgvSearch.SelectedRows(index).Cells(23).Value), "", dgvSearch.SelectedRows(index).Cells(23).Value)
+                            Return IIf(IsDBNull(dgvSearch.SelectedRows(index).Cells(enmDgvAllRecords.Path).Value), "", dgvSearch.SelectedRows(index).Cells(enmDgvAllRecords.Path).Value)
                         Else
                             Return ""
                         End If

@@ -334,7 +334,7 @@ Partial Public Class frmRecords
             End If
 
             sText = ""
-            Dim m_frm As NorvivexDatabaseMangUI.FMain
+            Dim frmQuery As NorvivexDatabaseMangUI.FMain
             For i As Integer = 0 To GetActiveDGV(nTab).SelectedRows.Count - 1
 
 
@@ -353,9 +353,9 @@ Partial Public Class frmRecords
 
             Next
             ' The dialog opens modally in Add mode with the combined CallID filter.
-            m_frm = New NorvivexDatabaseMangUI.FMain(gConnectionString.g_strConnectionString, sText, eType.Add)
+            frmQuery = New NorvivexDatabaseMangUI.FMain(gConnectionString.g_strConnectionString, sText, eType.Add)
 
-            m_frm.ShowDialog()
+            frmQuery.ShowDialog()
         Catch ex As Exception
 
         End Try
@@ -397,25 +397,25 @@ Partial Public Class frmRecords
                 Exit Sub
             End If
             sText = ""
-            Dim m_frm As NorvivexDatabaseMangUI.FMain
+            Dim frmQuery As NorvivexDatabaseMangUI.FMain
             For i As Integer = 0 To dgvSearchCC.SelectedRows.Count - 1
 
 
                 Dim row As DataGridViewRow = dgvSearchCC.SelectedRows(i)
                 ' Column 1 of the call-center search row is used as the MessageId. It is placed in
                 ' the filter without quotes, so it must be numeric.
-                Dim a As Object = m_arSearchCC(row.Index)(1)
+                Dim oMessageId As Object = m_arSearchCC(row.Index)(1)
 
                 If sText.Length > 0 Then
                     sText = sText & " or "
                 End If
-                sText = sText & " MessageId = " & a.ToString
+                sText = sText & " MessageId = " & oMessageId.ToString
 
             Next
             ' The dialog opens modally in Message mode with the combined MessageId filter.
-            m_frm = New NorvivexDatabaseMangUI.FMain(gConnectionString.g_strConnectionString, sText, eType.Message)
+            frmQuery = New NorvivexDatabaseMangUI.FMain(gConnectionString.g_strConnectionString, sText, eType.Message)
 
-            m_frm.ShowDialog()
+            frmQuery.ShowDialog()
         Catch ex As Exception
 
         End Try

@@ -220,10 +220,10 @@ Partial Public Class frmRecords
                         ' segments newPath stays "", and the exception from GetDirectoryName is
                         ' caught by the inner Try.
                         Dim newPath As String = Path.GetDirectoryName(sPath)
-                        Dim tmps() As String = newPath.Split("\")
+                        Dim arrFolders() As String = newPath.Split("\")
                         newPath = ""
-                        For index As Integer = 0 To tmps.Length - 3
-                            newPath &= tmps(index) & "\"
+                        For index As Integer = 0 To arrFolders.Length - 3
+                            newPath &= arrFolders(index) & "\"
                         Next
                         ePermission = clsFileInfo.CheckAccessibility(Path.GetDirectoryName(newPath))
                         If ePermission = enmFileInfo.NoProblem Then

@@ -102,19 +102,19 @@ Public Class frmMapper
                 Dim strCCTime As String = dr("chCCTime")
                 Dim strTVSTime As String = dr("chTVSTime")
                 dr.Close()
-                Dim c() As String = strCCTime.Split(":")
-                Dim s() As String = strTVSTime.Split(":")
-                Dim th As Integer = Integer.Parse(s(0))
-                Dim tm As Integer = Integer.Parse(s(1))
-                Dim ts As Integer = Integer.Parse(s(2))
-                Dim ch As Integer = Integer.Parse(c(0))
-                Dim cm As Integer = Integer.Parse(c(1))
-                Dim cs As Integer = Integer.Parse(c(2))
+                Dim arrCCTime() As String = strCCTime.Split(":")
+                Dim arrTVSTime() As String = strTVSTime.Split(":")
+                Dim th As Integer = Integer.Parse(arrTVSTime(0))
+                Dim tm As Integer = Integer.Parse(arrTVSTime(1))
+                Dim ts As Integer = Integer.Parse(arrTVSTime(2))
+                Dim ch As Integer = Integer.Parse(arrCCTime(0))
+                Dim cm As Integer = Integer.Parse(arrCCTime(1))
+                Dim cs As Integer = Integer.Parse(arrCCTime(2))
                 ' Both times are placed on today's date, so a pair on opposite sides of midnight
                 ' yields nearly a whole day.
                 Dim objTVS As New Date(Now.Year, Now.Month, Now.Day, th, tm, ts)
-                Dim objCal As New Date(Now.Year, Now.Month, Now.Day, ch, cm, cs)
-                Dim ts1 = objCal - objTVS
+                Dim objCC As New Date(Now.Year, Now.Month, Now.Day, ch, cm, cs)
+                Dim ts1 = objCC - objTVS
                 Return CInt(Math.Abs(ts1.TotalSeconds))
             End If
         Catch ex As Exception

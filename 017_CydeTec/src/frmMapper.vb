@@ -360,8 +360,6 @@ Public Class frmMapper
             Q = Q & m_sTime
             m_bTime = True
         End If
-        Dim t As Integer = 0
-        Dim b As Boolean = False
         m_vc.All(GetTableName(), Q)
     End Sub
 
@@ -602,7 +600,6 @@ Public Class frmMapper
             If s.Length > 3 Then
                 Dim sChannelId As String = s(1)
                 Dim str As String = s(0)
-                Dim chCCTime As String = s(2)
                 If MsgBox(str, MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRight) = MsgBoxResult.Yes Then
                     updateCo(sChannelId, m_TCallCenterMassages.m_sCo)
                     AddSubToTimeShiftting(m_TCallCenterMassages.m_sStartTime, s(3))
@@ -1104,7 +1101,6 @@ Public Class frmMapper
             Dim fullname As String = GetRealPath()
             Dim Records As New frmRecords
             Dim strpath As String = Records.K_Get_Record_FilePath(fullname)
-            Dim bnet As Boolean = False
             If g_main.Mdi.Records.CheckFile(strpath) Then
                 Try
                     If m_bEncrypt Then

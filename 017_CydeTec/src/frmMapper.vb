@@ -1012,14 +1012,14 @@ Public Class frmMapper
         End If
         If dgv.SelectedRows.Count < 1 Then Exit Sub
         If fdlg.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Dim strDirection = fdlg.SelectedPath
+            Dim strTargetFolder = fdlg.SelectedPath
             Dim FileCounter As Integer = 0
             Try
                 For i As Integer = 0 To dgv.SelectedRows.Count - 1
                     Dim fullname As String = GetRowRealPath(dgv.SelectedRows(i))
                     If g_main.Mdi.Records.CheckFile(fullname) Then
-                        Dim x() As String = fullname.Split("\")
-                        My.Computer.FileSystem.CopyFile(fullname, strDirection + "\" + x(x.Length - 1), True)
+                        Dim arrPathParts() As String = fullname.Split("\")
+                        My.Computer.FileSystem.CopyFile(fullname, strTargetFolder + "\" + arrPathParts(arrPathParts.Length - 1), True)
                         FileCounter += 1
                     Else
                         Exit Sub

@@ -671,8 +671,7 @@ Public Class frmMapper
     ''' </summary>
     Private Sub AddSubToCallInfo(ByVal gid As Guid, ByVal subscriber As String)
         Dim cnn As New clsSQLConnection
-        Dim sql As String = ""
-        Dim cm As SqlClient.SqlCommand = New SqlClient.SqlCommand(sql, cnn.SimpleConnectToDB(Nothing, "NorvivexCo"))
+        Dim cm As SqlClient.SqlCommand = New SqlClient.SqlCommand("", cnn.SimpleConnectToDB(Nothing, "NorvivexCo"))
         If cm.Connection Is Nothing Then Exit Sub
         cm.CommandText = "Update dbo." & g_main.Setting.strCallInfoTable & " set CallCenterSubscriber = @Subscriber Where CallId  = @CallId"
         cm.Parameters.AddWithValue("@Subscriber", If(subscriber, ""))
@@ -691,8 +690,7 @@ Public Class frmMapper
     ''' </summary>
     Private Sub updateCo(ByVal channelId As String, ByVal Co As String)
         Dim cnn As New clsSQLConnection
-        Dim sql As String = ""
-        Dim cm As SqlClient.SqlCommand = New SqlClient.SqlCommand(sql, cnn.SimpleConnectToDB(Nothing, "NorvivexCo"))
+        Dim cm As SqlClient.SqlCommand = New SqlClient.SqlCommand("", cnn.SimpleConnectToDB(Nothing, "NorvivexCo"))
         If cm.Connection Is Nothing Then Exit Sub
         cm.CommandText = "Update dbo.OfflineChannel set CallCenterCo = @Co Where ChannelId  = @ChannelId"
         cm.Parameters.AddWithValue("@Co", If(Co, ""))
@@ -712,8 +710,7 @@ Public Class frmMapper
     ''' </summary>
     Private Sub AddSubToTimeShiftting(ByVal chCCTime As String, ByVal chTVSTime As String)
         Dim cnn As New clsSQLConnection
-        Dim sql As String = ""
-        Dim cm As SqlClient.SqlCommand = New SqlClient.SqlCommand(sql, cnn.SimpleConnectToDB(Nothing, "NorvivexCo"))
+        Dim cm As SqlClient.SqlCommand = New SqlClient.SqlCommand("", cnn.SimpleConnectToDB(Nothing, "NorvivexCo"))
         If cm.Connection Is Nothing Then Exit Sub
         chCCTime = chCCTime.Insert(2, ":")
         chCCTime = chCCTime.Insert(5, ":")
@@ -732,8 +729,7 @@ Public Class frmMapper
     End Sub
     Private Function AddCoToChannel(ByVal ChannelId As String, sCard As String, sChannel As String, TVSTime As String, Co As String, Num As String, cid As String) As String
         Dim cnn As New clsSQLConnection
-        Dim sql As String = ""
-        Dim cm As SqlClient.SqlCommand = New SqlClient.SqlCommand(sql, cnn.SimpleConnectToDB(Nothing, "NorvivexCo"))
+        Dim cm As SqlClient.SqlCommand = New SqlClient.SqlCommand("", cnn.SimpleConnectToDB(Nothing, "NorvivexCo"))
         If cm.Connection Is Nothing Then Return ""
         Dim bid As Boolean = False
         Dim bnum As Boolean = False

@@ -731,10 +731,8 @@ Public Class frmMapper
         Dim cnn As New clsSQLConnection
         Dim cm As SqlClient.SqlCommand = New SqlClient.SqlCommand("", cnn.SimpleConnectToDB(Nothing, "NorvivexCo"))
         If cm.Connection Is Nothing Then Return ""
-        Dim bid As Boolean = False
-        Dim bnum As Boolean = False
-        bid = m_vc.IsUniqueCallerId(cid)
-        bnum = m_vc.IsUniqueCallNumbers(Num)
+        Dim bid As Boolean = m_vc.IsUniqueCallerId(cid)
+        Dim bnum As Boolean = m_vc.IsUniqueCallNumbers(Num)
         cm.Connection.Close()
         Dim chId As Integer = -1
         If Not Integer.TryParse(ChannelId, chId) Then Return ""

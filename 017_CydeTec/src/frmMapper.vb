@@ -171,7 +171,6 @@ Public Class frmMapper
     ''' </summary>
     Private Function ShiftTime(Optional ByVal bAdd As Boolean = True) As String
         Try
-            Dim time As String
             Dim strhh As String
             Dim strmin As String
             Dim strss As String
@@ -193,8 +192,7 @@ Public Class frmMapper
             Else
                 objTime = objTime.AddSeconds(-g_main.Setting.iCallCenterShift)
             End If
-            time = objTime.Hour.ToString("00") & objTime.Minute.ToString("00") & objTime.Second.ToString("00")
-            Return time
+            Return objTime.Hour.ToString("00") & objTime.Minute.ToString("00") & objTime.Second.ToString("00")
         Catch ex As Exception
         End Try
         Return ""
@@ -202,7 +200,6 @@ Public Class frmMapper
 
     Private Function ShiftTimeWidth(Optional ByVal bAdd As Boolean = True) As String
         Try
-            Dim time As String
             Dim strhh As String
             Dim strmin As String
             Dim strss As String
@@ -224,8 +221,7 @@ Public Class frmMapper
             Else
                 objTime = objTime.AddSeconds(-g_main.Setting.iCallCenterShift)
             End If
-            time = objTime.Hour.ToString("00") & objTime.Minute.ToString("00") & objTime.Second.ToString("00")
-            Return time
+            Return objTime.Hour.ToString("00") & objTime.Minute.ToString("00") & objTime.Second.ToString("00")
         Catch ex As Exception
         End Try
         Return ""

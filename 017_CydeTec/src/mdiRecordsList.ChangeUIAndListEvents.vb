@@ -551,28 +551,28 @@ Partial Public Class mdiRecordsList
 
     Private Sub tsbtnUp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbtnUp.Click
         ' This moves back one page. For example, start 40 with count 20 gives 20.
-        Dim m_iStart As Integer = Records.s_Vch.m_iStart - Records.s_Vch.m_iCount
+        Dim iStart As Integer = Records.s_Vch.m_iStart - Records.s_Vch.m_iCount
         ' A negative start is clamped to 0. With start 10 and count 20, the first page is shown.
-        If m_iStart < 0 Then m_iStart = 0
-        RefreshRecords(m_iStart)
+        If iStart < 0 Then iStart = 0
+        RefreshRecords(iStart)
     End Sub
 
     Private Sub tsbtnLast_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbtnLast.Click
         ' This jumps to the last full page. For example, 95 records with count 20 gives start 75.
         ' If there are no more records than the page count, it uses 0.
-        Dim m_iStart As Integer = Records.s_Vch.RecordsCount() - Records.s_Vch.m_iCount
-        If m_iStart > 0 Then
-            RefreshRecords(m_iStart)
+        Dim iStart As Integer = Records.s_Vch.RecordsCount() - Records.s_Vch.m_iCount
+        If iStart > 0 Then
+            RefreshRecords(iStart)
         Else
             RefreshRecords(0)
         End If
     End Sub
 
     Private Sub tsbtnDown_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbtnDown.Click
-        Dim m_iStart As Integer = Records.s_Vch.m_iStart + Records.s_Vch.m_iCount
+        Dim iStart As Integer = Records.s_Vch.m_iStart + Records.s_Vch.m_iCount
         ' This moves forward only while the new start is below m_Records.m_count.
-        If m_iStart < m_Records.m_count Then
-            RefreshRecords(m_iStart)
+        If iStart < m_Records.m_count Then
+            RefreshRecords(iStart)
         End If
     End Sub
 

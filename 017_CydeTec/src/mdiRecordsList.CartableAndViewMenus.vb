@@ -530,10 +530,10 @@ Partial Public Class mdiRecordsList
                 ' This inner Try keeps a failure while widening columns from skipping the database
                 ' refresh and the saving of the new size.
                 Try
-                    Dim ar As DataGridView = .GetActiveDGV(enmRecordListTabs.Unknown)
-                    For k As Integer = 0 To ar.Columns.Count - 1
-                        If ar.Columns(k).Visible = True Then
-                            With ar.Columns(k)
+                    Dim dgvActive As DataGridView = .GetActiveDGV(enmRecordListTabs.Unknown)
+                    For k As Integer = 0 To dgvActive.Columns.Count - 1
+                        If dgvActive.Columns(k).Visible = True Then
+                            With dgvActive.Columns(k)
                                 ' Only the visible columns of the active grid are widened. Other
                                 ' grids keep their widths.
                                 .Width = .Width + 10
@@ -582,19 +582,19 @@ Partial Public Class mdiRecordsList
                 .dgvSearchCC.DefaultCellStyle.Font = newFont
                 .dgvSearchCC.RowsDefaultCellStyle.Font = newFont
                 Try
-                    Dim ar As DataGridView = .GetActiveDGV(enmRecordListTabs.Unknown)
-                    For k As Integer = 0 To ar.Columns.Count - 1
-                        If ar.Columns(k).Visible = True Then
+                    Dim dgvActive As DataGridView = .GetActiveDGV(enmRecordListTabs.Unknown)
+                    For k As Integer = 0 To dgvActive.Columns.Count - 1
+                        If dgvActive.Columns(k).Visible = True Then
                             ' Columns of 40 pixels or less are not narrowed, so a width never
                             ' drops below 31. For example, 45 becomes 35 and then stays.
-                            If ar.Columns(k).Width > 40 Then
-                                With ar.Columns(k)
+                            If dgvActive.Columns(k).Width > 40 Then
+                                With dgvActive.Columns(k)
                                     .Width = .Width - 10
                                 End With
                             End If
                         End If
                     Next
-                    If .dgvCartabls.Name = ar.Name Then
+                    If .dgvCartabls.Name = dgvActive.Name Then
                         ' For the cartable grid, the row style is reapplied from the default style
                         ' and repainted, so rows pick up the smaller font.
                         .dgvCartabls.RowsDefaultCellStyle.ApplyStyle(.dgvCartabls.DefaultCellStyle)

@@ -232,36 +232,36 @@ Public Class frmClock
     ''' name (as clsASClient's GetEventType names them), with the number or text as lr and Obj.
     ''' </summary>
     Private Sub m_TCentralizer_OnEvent(ByVal eventType As ObneTorClient.EventType, ByVal ServerName As String, ByVal nCardNum As Short, ByVal nChannelNum As Short, ByVal ChannelName As String, ByVal sInfo As String, ByVal sAdditionalInfo As String, ByVal sOthers As String)
-        Dim t As MsgType
+        Dim eMsgType As MsgType
         Select Case eventType
-            Case ObneTorClient.EventType.OffHook : t = MsgType.OffHook
-            Case ObneTorClient.EventType.OnHook : t = MsgType.OnHook
-            Case ObneTorClient.EventType.RING : t = MsgType.Ringing
-            Case ObneTorClient.EventType.CID : t = MsgType.Cid
-            Case ObneTorClient.EventType.NUMBER : t = MsgType.Dialling
-            Case ObneTorClient.EventType.SubDetect : t = MsgType.SubscriberDetect
-            Case ObneTorClient.EventType.UserDTMF : t = MsgType.UserDTMF
-            Case ObneTorClient.EventType.RecordStarted : t = If(Array.IndexOf(New String() {"BYRING", "BYCID", "BYTIME"}, UCase(sAdditionalInfo).Replace(" ", "")) >= 0, MsgType.RingSave, MsgType.StartSave)
-            Case ObneTorClient.EventType.RecordStopped : t = MsgType.StopSave
-            Case ObneTorClient.EventType.ExchgeInfoWithArchive : t = MsgType.FindContact
-            Case ObneTorClient.EventType.ServerDisconnected : t = MsgType.DestroyAll
+            Case ObneTorClient.EventType.OffHook : eMsgType = MsgType.OffHook
+            Case ObneTorClient.EventType.OnHook : eMsgType = MsgType.OnHook
+            Case ObneTorClient.EventType.RING : eMsgType = MsgType.Ringing
+            Case ObneTorClient.EventType.CID : eMsgType = MsgType.Cid
+            Case ObneTorClient.EventType.NUMBER : eMsgType = MsgType.Dialling
+            Case ObneTorClient.EventType.SubDetect : eMsgType = MsgType.SubscriberDetect
+            Case ObneTorClient.EventType.UserDTMF : eMsgType = MsgType.UserDTMF
+            Case ObneTorClient.EventType.RecordStarted : eMsgType = If(Array.IndexOf(New String() {"BYRING", "BYCID", "BYTIME"}, UCase(sAdditionalInfo).Replace(" ", "")) >= 0, MsgType.RingSave, MsgType.StartSave)
+            Case ObneTorClient.EventType.RecordStopped : eMsgType = MsgType.StopSave
+            Case ObneTorClient.EventType.ExchgeInfoWithArchive : eMsgType = MsgType.FindContact
+            Case ObneTorClient.EventType.ServerDisconnected : eMsgType = MsgType.DestroyAll
             Case Else : Exit Sub
         End Select
-        Call New clsEventManager().AddMessage(t, ServerName, nCardNum.ToString, nChannelNum.ToString, sAdditionalInfo, sAdditionalInfo, ChannelName, sOthers)
+        Call New clsEventManager().AddMessage(eMsgType, ServerName, nCardNum.ToString, nChannelNum.ToString, sAdditionalInfo, sAdditionalInfo, ChannelName, sOthers)
     End Sub
 
     ''' <summary>A pop-up's (004's frmIconwindow) request, for the pop-up manager that owns it.</summary>
     Private Sub IconWindow_OnMessage(ByVal mtype As ObneTorClient.EventType, ByVal server As String, ByVal lm As String, ByVal lp As String, ByVal lr As String, ByVal obj As Object, ByVal sChn As String, ByVal sRef As String)
-        Dim t As MsgType
+        Dim eMsgType As MsgType
         Select Case mtype
-            Case ObneTorClient.EventType.EventStartOnlinePlay : t = MsgType.StartOnlinePlay
-            Case ObneTorClient.EventType.EventStopOnlinePlay : t = MsgType.StopOnlinePlay
-            Case ObneTorClient.EventType.Hide : t = MsgType.Hide
-            Case ObneTorClient.EventType.UnregisterMe : t = MsgType.Destroy
-            Case ObneTorClient.EventType.ShowLongtimeAlarm : t = MsgType.Show
+            Case ObneTorClient.EventType.EventStartOnlinePlay : eMsgType = MsgType.StartOnlinePlay
+            Case ObneTorClient.EventType.EventStopOnlinePlay : eMsgType = MsgType.StopOnlinePlay
+            Case ObneTorClient.EventType.Hide : eMsgType = MsgType.Hide
+            Case ObneTorClient.EventType.UnregisterMe : eMsgType = MsgType.Destroy
+            Case ObneTorClient.EventType.ShowLongtimeAlarm : eMsgType = MsgType.Show
             Case Else : Exit Sub
         End Select
-        Call New clsEventManager().AddMessage(t, server, lm, lp, lr, obj, sChn, sRef)
+        Call New clsEventManager().AddMessage(eMsgType, server, lm, lp, lr, obj, sChn, sRef)
     End Sub
 
     Private Sub OnSqlConnectionStateChanged(ByVal sServer As String, ByVal state As enmConnectionState)

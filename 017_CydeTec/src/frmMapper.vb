@@ -595,8 +595,8 @@ Public Class frmMapper
             Dim s() As String = e.Result.ToString.Split("|")
             If s.Length > 3 Then
                 Dim sChannelId As String = s(1)
-                Dim str As String = s(0)
-                If MsgBox(str, MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRight) = MsgBoxResult.Yes Then
+                Dim sMessage As String = s(0)
+                If MsgBox(sMessage, MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRight) = MsgBoxResult.Yes Then
                     updateCo(sChannelId, m_TCallCenterMassages.m_sCo)
                     AddSubToTimeShiftting(m_TCallCenterMassages.m_sStartTime, s(3))
                 End If

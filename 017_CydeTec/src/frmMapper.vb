@@ -55,15 +55,15 @@ Public Class frmMapper
 
                 Dim strDay As String = strDateTime.Substring(6, 2)
 
-                Dim M As New Date(System.Convert.ToInt32(strYear), System.Convert.ToInt32(strmonth), System.Convert.ToInt32(strDay))
+                Dim objCallDate As New Date(System.Convert.ToInt32(strYear), System.Convert.ToInt32(strmonth), System.Convert.ToInt32(strDay))
                 Dim objCalendar As New System.Globalization.PersianCalendar
 
                 Dim nTimeNow As Date = Now
                 Dim objPerCalendar As New System.Globalization.PersianCalendar
 
-                Dim nYear = objCalendar.GetYear(M)
-                Dim nMonth = objCalendar.GetMonth(M)
-                Dim nDayOfMonth = objCalendar.GetDayOfMonth(M)
+                Dim nYear = objCalendar.GetYear(objCallDate)
+                Dim nMonth = objCalendar.GetMonth(objCallDate)
+                Dim nDayOfMonth = objCalendar.GetDayOfMonth(objCallDate)
 
                 Dim nNOWYear = objPerCalendar.GetYear(nTimeNow)
                 Dim nNOWMonth = objPerCalendar.GetMonth(nTimeNow)

@@ -82,15 +82,15 @@ Partial Public Class mdiRecordsList
                     ' Rows with no SecurityCartablId belong to no cartable: the play log is
                     ' written first, and the record is marked deleted only if that log succeeds.
                     If IsDBNull(Records.m_arCartabls(arSelectedItem.Item(i))("SecurityCartablId")) Then
-                        strLastCartableName = CType(Me.Records.m_arCartabls(arSelectedItem.Item(i)), DataRow).Item("CallId").ToString
+                        strLastCartableName = Me.Records.m_arCartabls(arSelectedItem.Item(i)).Item("CallId").ToString
 
                         If m_Playedlogs.AddPlayedLogs(strLastCartableName, False, enmCallInfoActionType.Delete, "") = True Then
                             'deleted in playlog
 
                             If bStayInRecords Then
-                                If Delete(CType(Me.Records.m_arCartabls(arSelectedItem.Item(i)), DataRow).Item("CallId"), "") Then  'Delete from Records 
+                                If Delete(Me.Records.m_arCartabls(arSelectedItem.Item(i)).Item("CallId"), "") Then  'Delete from Records 
                                     'DeleteFromTableAccessibility
-                                    g_main.Mdi.Records.UpdateRows(CType(Me.Records.m_arCartabls(arSelectedItem.Item(i)), DataRow).Item("CallId"), "", "")
+                                    g_main.Mdi.Records.UpdateRows(Me.Records.m_arCartabls(arSelectedItem.Item(i)).Item("CallId"), "", "")
 
                                 End If
                             End If
@@ -151,7 +151,7 @@ Partial Public Class mdiRecordsList
                             sPath = clsFileInfo.GetFilePath(sPath)
                             ' Removes only this cartable id from the record's list; the path is
                             ' passed on for the cartable path cleanup.
-                            If DeleteFromCartabl(CType(Me.Records.m_arCartabls(arSelectedItem.Item(i)), DataRow).Item("CallId"), arLastCartableName(iCartablIndex), sPath) Then ' Delete from Cartable List 
+                            If DeleteFromCartabl(Me.Records.m_arCartabls(arSelectedItem.Item(i)).Item("CallId"), arLastCartableName(iCartablIndex), sPath) Then ' Delete from Cartable List 
                                 If bStayInRecords Then
                                     'Delete from Records 
                                     strLastCartableName = Me.Records.m_arCartabls(arSelectedItem.Item(i)).Item("SecurityCartablId")

@@ -474,31 +474,31 @@ Partial Public Class mdiRecordsList
     ''' Removes one cartable id from the record's pipe list, e.g. "|5|" with id 5 becomes "", and
     ''' "|5|9|" with id 5 becomes "|9|".
     ''' </summary>
-    Private Function DeleteFromCartabl(ByRef g As Guid, ByVal sCardtablId As String, ByVal path As String) As Boolean
+    Private Function DeleteFromCartabl(ByRef g As Guid, ByVal sCartableId As String, ByVal path As String) As Boolean
         Dim objcon As New MSIDatabase.clsSQLConnection
         Dim cmd As New SqlCommand("", objcon.SimpleConnectToDB(Nothing, "NorvivexCo"))
         If (cmd.Connection Is Nothing) Then
             Exit Function
         End If
         Dim obSecurityCartabls As New clsSecurityCartabls
-        Dim strCartableName As String = obSecurityCartabls.GetLastCartableSetting(g.ToString())
+        Dim strCartableIds As String = obSecurityCartabls.GetLastCartableSetting(g.ToString())
         ' A list holding only this id is cleared to an empty string.
-        If strCartableName = "|" & sCardtablId & "|" Then
-            strCartableName = ""
+        If strCartableIds = "|" & sCartableId & "|" Then
+            strCartableIds = ""
         Else
-            strCartableName = strCartableName.Replace(sCardtablId & "|", "")
+            strCartableIds = strCartableIds.Replace(sCartableId & "|", "")
         End If
         Dim strsql As String = "UPDATE " + g_main.Setting.strCallInfoTable + " SET " + g_main.Setting.strCallInfoTable + ".SecurityCartablID = @SecurityCartablID " _
                                & " Where CallId = '" & g.ToString() & "'"
 
         cmd.CommandText = strsql
-        cmd.Parameters.AddWithValue("@SecurityCartablID", strCartableName)
+        cmd.Parameters.AddWithValue("@SecurityCartablID", strCartableIds)
         Try
             cmd.ExecuteNonQuery()
             ' Clears the parameters because the same command object is handed to
             ' DeleteFromCartablePath.
             cmd.Parameters.Clear()
-            DeleteFromCartablePath(g.ToString(), sCardtablId, path, cmd)
+            DeleteFromCartablePath(g.ToString(), sCartableId, path, cmd)
 
             ' True once both the list update and the path cleanup return without throwing.
             DeleteFromCartabl = True

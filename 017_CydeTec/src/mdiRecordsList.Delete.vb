@@ -517,7 +517,7 @@ Partial Public Class mdiRecordsList
     ''' Soft-deletes one call-center message by id. Returns False when there is no connection or the
     ''' update throws, and shows the error in the second case.
     ''' </summary>
-    Private Function DeleteCC(ByRef g As Integer) As Boolean
+    Private Function DeleteCC(ByRef iMessageId As Integer) As Boolean
         DeleteCC = False
         Dim objcon As New MSIDatabase.clsSQLConnection
         Dim cmd As New SqlCommand("", objcon.SimpleConnectToDB(Nothing, "NorvivexCo"))
@@ -526,7 +526,7 @@ Partial Public Class mdiRecordsList
         End If
 
         Dim sql As String = "Update " + g_main.Setting.strCallCenterTable + " set IsDeleted = 1 " _
-                               & " Where MessageID = " & g.ToString()
+                               & " Where MessageID = " & iMessageId.ToString()
 
         cmd.CommandText = sql
         Try

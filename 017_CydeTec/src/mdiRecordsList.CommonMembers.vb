@@ -144,8 +144,8 @@ Partial Public Class mdiRecordsList
     Private Sub tsbFindCC(ByVal sender As Object, ByVal e As EventArgs)
         Dim s As String = ""
         If tstxt.Text.Length > 0 AndAlso tstxt.Text <> "واژه جستجو" Then
-            Dim t As String = "'%" & tstxt.Text.Replace("'", "''") & "%'"
-            s = " ( CallNumber Like " & t & " or CallerID Like " & t & " or Ext Like " & t & " or Co Like " & t & " or PhoneBookName Like " & t & " ) "
+            Dim sSearchTerm As String = "'%" & tstxt.Text.Replace("'", "''") & "%'"
+            s = " ( CallNumber Like " & sSearchTerm & " or CallerID Like " & sSearchTerm & " or Ext Like " & sSearchTerm & " or Co Like " & sSearchTerm & " or PhoneBookName Like " & sSearchTerm & " ) "
         End If
         If Not Records.bwSearchCC.IsBusy Then Records.bwSearchCC.RunWorkerAsync(s)
         Records.tcMain.SelectedTab = Records.tbSearchResult

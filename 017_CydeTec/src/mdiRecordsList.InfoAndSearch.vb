@@ -212,8 +212,8 @@ Partial Public Class mdiRecordsList
                     "        ,[CallCenterSubscriber]" & _
                     "   from " & g_main.Setting.strCallInfoTable & " where CallId='" & strCallId.Replace("'", "''") & "'"
             Dim dt As New DataTable
-            Dim pattern As String = ""
-            If clsGeneralTools.FillDataTable(clsSQLConnection.sConnectionString, sql, dt, pattern, "") Then
+            Dim sErr As String = ""
+            If clsGeneralTools.FillDataTable(clsSQLConnection.sConnectionString, sql, dt, sErr, "") Then
                 Dim arrNumbers As New List(Of String)
                 If dt.Rows.Count = 1 Then
                     If IsDBNull(dt.Rows(0).Item("CallNumbers")) = False Then arrNumbers.Add(dt.Rows(0).Item("CallNumbers"))

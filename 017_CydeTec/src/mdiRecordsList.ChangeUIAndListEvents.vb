@@ -350,7 +350,7 @@ Partial Public Class mdiRecordsList
 
         End Try
     End Sub
-    Private Sub m_Records_OnCartablCountChanged(iCount As Long, iTotalCount As Long) Handles m_Records.OnFaxCountChanged
+    Private Sub m_Records_OnFaxCountChanged(iCount As Long, iTotalCount As Long) Handles m_Records.OnFaxCountChanged
         Records.tbgFax.Text = IIf(g_main.Setting.iLanguage = EnumMdl.enmLanguage.English_US, "Fax :", "فکسها :") & iCount.ToString
         ' Rows are only ever added here. A smaller count leaves the grid as it is.
         If Records.dgvFax.RowCount < iCount Then

@@ -2,8 +2,8 @@ Option Compare Text
 Partial Public Class frmRecords
     Inherits Form
 
-    Private Shared Function Update_Played(s As DataRow) As Boolean
-        Return s(0).ToString = m_PlayedGuid
+    Private Shared Function Update_Played(row As DataRow) As Boolean
+        Return row(0).ToString = m_PlayedGuid
     End Function
     Public Sub UpdateCache(sGuid As String, tab As enmRecordListTabs, sFiled As String, Optional nVal As Int32 = 1, Optional sVal As String = "")
         m_PlayedGuid = sGuid

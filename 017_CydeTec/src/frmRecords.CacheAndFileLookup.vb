@@ -129,8 +129,7 @@ Partial Public Class frmRecords
             End If
 
             ' Read as UTF-8. On any error the message is shown and Nothing is returned.
-            Dim content As String = IO.File.ReadAllText(sPath, System.Text.Encoding.UTF8)
-            Return content
+            Return IO.File.ReadAllText(sPath, System.Text.Encoding.UTF8)
 
         Catch ex As Exception
             ShowError(ex.Message, "نمایش تحليل هوش مصنوعي", enmLogState.Mediume)

@@ -31,8 +31,8 @@ Public Class frmTelnet
 
     Private Sub frmTelnet_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         m_Client = New clsGeneralClient(g_main.p_LogMgr, m_sServer, Me, m_iPort)
-        Dim s As String = m_Client.Connect(m_sServer)
-        If s.Length > 0 Then OnAddlog(m_sServer, s, enmMsgType.Comment)
+        Dim sErr As String = m_Client.Connect(m_sServer)
+        If sErr.Length > 0 Then OnAddlog(m_sServer, sErr, enmMsgType.Comment)
     End Sub
 
     Private Sub frmTelnet_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed

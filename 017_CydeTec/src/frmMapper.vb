@@ -6,7 +6,7 @@ Option Compare Text
 Public Class frmMapper
 #Region "Global Variable"
     Private m_bEncrypt As Boolean
-    Private m_TCallCenterMassages As TCallCenterMessage
+    Private m_TCallCenterMessage As TCallCenterMessage
     Private m_dt As DataTable
     Private m_da As SqlClient.SqlDataAdapter
     Private m_cm As SqlClient.SqlCommand
@@ -177,9 +177,9 @@ Public Class frmMapper
             Dim hh As Integer
             Dim mm As Integer
             Dim ss As Integer = hh
-            strhh = m_TCallCenterMassages.m_sStartTime.Substring(0, 2)
-            strmin = m_TCallCenterMassages.m_sStartTime.Substring(2, 2)
-            strss = m_TCallCenterMassages.m_sStartTime.Substring(4, 2)
+            strhh = m_TCallCenterMessage.m_sStartTime.Substring(0, 2)
+            strmin = m_TCallCenterMessage.m_sStartTime.Substring(2, 2)
+            strss = m_TCallCenterMessage.m_sStartTime.Substring(4, 2)
             hh = Integer.Parse(strhh)
             mm = Integer.Parse(strmin)
             ss = Integer.Parse(strss)
@@ -206,9 +206,9 @@ Public Class frmMapper
             Dim hh As Integer
             Dim mm As Integer
             Dim ss As Integer = hh
-            strhh = m_TCallCenterMassages.m_sStartTime.Substring(0, 2)
-            strmin = m_TCallCenterMassages.m_sStartTime.Substring(2, 2)
-            strss = m_TCallCenterMassages.m_sStartTime.Substring(4, 2)
+            strhh = m_TCallCenterMessage.m_sStartTime.Substring(0, 2)
+            strmin = m_TCallCenterMessage.m_sStartTime.Substring(2, 2)
+            strss = m_TCallCenterMessage.m_sStartTime.Substring(4, 2)
             hh = Integer.Parse(strhh)
             mm = Integer.Parse(strmin)
             ss = Integer.Parse(strss)
@@ -233,36 +233,36 @@ Public Class frmMapper
         ' selects the Missed variant. CallType holds the codes GetCallType names (16 MissedCall,
         ' 17 Incoming, 32 Outgoing; an unanswered outgoing call is still 32). Every fragment
         ' starts with AND, so fragments can follow m_sDate in any order.
-        If m_TCallCenterMassages.m_iDirection = 0 Then
-            If m_TCallCenterMassages.m_bIsNotanswered Then
+        If m_TCallCenterMessage.m_iDirection = 0 Then
+            If m_TCallCenterMessage.m_bIsNotanswered Then
                 m_sCallType += " AND i.CallType = 16 "
             Else
                 m_sCallType += " AND i.CallType = 17 "
             End If
         Else
-            If m_TCallCenterMassages.m_bIsNotanswered Then
+            If m_TCallCenterMessage.m_bIsNotanswered Then
                 m_sCallType += " AND i.CallType = 32 "
             Else
                 m_sCallType += " AND i.CallType = 32 "
             End If
         End If
 
-        If m_TCallCenterMassages.m_sCallNumber.Length > 0 AndAlso m_TCallCenterMassages.m_iDirection = 1 Then
+        If m_TCallCenterMessage.m_sCallNumber.Length > 0 AndAlso m_TCallCenterMessage.m_iDirection = 1 Then
             ' Only the five digits before the last one are matched, so a differing prefix or final
             ' digit still matches. Example: 02112345678 gives '%34567%'. The number is used only
             ' for outgoing calls and the caller id only for incoming ones, so at most one of the
             ' two fragments is non-empty.
-            m_sCallNumber = " And i.CallNumbers Like '%" & Replace(Strings.Left(Strings.Right(m_TCallCenterMassages.m_sCallNumber, 6), 5), "'", "''") & "%' "
+            m_sCallNumber = " And i.CallNumbers Like '%" & Replace(Strings.Left(Strings.Right(m_TCallCenterMessage.m_sCallNumber, 6), 5), "'", "''") & "%' "
         Else : m_sCallNumber = ""
         End If
-        If m_TCallCenterMassages.m_sCid.Length > 0 AndAlso m_TCallCenterMassages.m_iDirection = 0 Then
-            m_sCid = " And i.CallerID Like '%" & Replace(Strings.Left(Strings.Right(m_TCallCenterMassages.m_sCid, 6), 5), "'", "''") & "%' "
+        If m_TCallCenterMessage.m_sCid.Length > 0 AndAlso m_TCallCenterMessage.m_iDirection = 0 Then
+            m_sCid = " And i.CallerID Like '%" & Replace(Strings.Left(Strings.Right(m_TCallCenterMessage.m_sCid, 6), 5), "'", "''") & "%' "
         Else : m_sCid = ""
         End If
 
         ' Quotes are doubled because the trunk line is placed inside a SQL literal. The filter
         ' refers to alias c.
-        m_sCo = " and c.callcenterco = '" & Replace(m_TCallCenterMassages.m_sCo, "'", "''") & "' "
+        m_sCo = " and c.callcenterco = '" & Replace(m_TCallCenterMessage.m_sCo, "'", "''") & "' "
 
         ' A recording qualifies when it starts before the call-center start plus the offset and
         ' ends after the call-center end minus the offset. The ends are compared in seconds since
@@ -270,10 +270,10 @@ Public Class frmMapper
         ' startsavetime < 103130, and the recording must end after 36630 + 60 = 36690 s, which is
         ' 10:11:30.
         m_sTime = " and i.startsavetime <  " & ShiftTime() & _
-        vbNewLine & " and dbo.getccstop(i.startsavetime,i.duration) > dbo.getccstop(" & ShiftTime(False) & "," & m_TCallCenterMassages.m_iDuration.ToString() & ") " & vbNewLine
+        vbNewLine & " and dbo.getccstop(i.startsavetime,i.duration) > dbo.getccstop(" & ShiftTime(False) & "," & m_TCallCenterMessage.m_iDuration.ToString() & ") " & vbNewLine
         ' m_sDate has no leading AND; callers put it first, after " And ". Long.Parse throws on a
         ' date that is not all digits, and that ends the background search.
-        m_sDate = "  i.startsavedatagregorian = " & Long.Parse(m_TCallCenterMassages.m_sStartDate.ToString(), System.Globalization.CultureInfo.InvariantCulture).ToString(System.Globalization.CultureInfo.InvariantCulture)
+        m_sDate = "  i.startsavedatagregorian = " & Long.Parse(m_TCallCenterMessage.m_sStartDate.ToString(), System.Globalization.CultureInfo.InvariantCulture).ToString(System.Globalization.CultureInfo.InvariantCulture)
     End Sub
 
     ''' <summary>
@@ -292,7 +292,7 @@ Public Class frmMapper
             For i As Integer = 0 To s.Length - 1
                 callcentermsg.m_sCallNumber = callcentermsg.m_sCallNumber.Replace(s(i), "")
             Next
-            m_TCallCenterMassages = callcentermsg
+            m_TCallCenterMessage = callcentermsg
             m_bAuto = True
             m_sExt = callcentermsg.m_sExt
             ' Automatic mode ignores these boxes; the completion handler overwrites them with the
@@ -376,7 +376,7 @@ Public Class frmMapper
     Private Function WidespreadSearch() As String
         Dim Q As String = m_vc.SelectQuery(GetTableName())
         m_sTime = " and i.startsavetime <  " & ShiftTimeWidth() & _
-        vbNewLine & " and dbo.getccstop(i.startsavetime,i.duration) > dbo.getccstop(" & ShiftTimeWidth(False) & "," & m_TCallCenterMassages.m_iDuration.ToString() & ") " & vbNewLine
+        vbNewLine & " and dbo.getccstop(i.startsavetime,i.duration) > dbo.getccstop(" & ShiftTimeWidth(False) & "," & m_TCallCenterMessage.m_iDuration.ToString() & ") " & vbNewLine
         Q = Q & " And " & m_sDate & m_sCallType & m_sTime
         ResetcheckBoxes()
         m_bDate = True
@@ -436,7 +436,7 @@ Public Class frmMapper
     Private Function UseNumberWidth() As String
         Dim Q As String = m_vc.SelectQuery(GetTableName())
         m_sTime = " and i.startsavetime <  " & ShiftTimeWidth(True) & _
-           vbNewLine & " and dbo.getccstop(i.startsavetime,i.duration) > dbo.getccstop(" & ShiftTimeWidth(False) & "," & m_TCallCenterMassages.m_iDuration.ToString() & ") " & vbNewLine
+           vbNewLine & " and dbo.getccstop(i.startsavetime,i.duration) > dbo.getccstop(" & ShiftTimeWidth(False) & "," & m_TCallCenterMessage.m_iDuration.ToString() & ") " & vbNewLine
         Q = Q & " And " & m_sDate & m_sCallType & m_sTime & m_sCallNumber & m_sCid
         ResetcheckBoxes()
         m_bDate = True
@@ -552,7 +552,7 @@ Public Class frmMapper
                 ' Only a single candidate leads to a trunk-line suggestion; bw_RunWorkerCompleted
                 ' reads the result string.
                 If m_ar.Length = 1 Then
-                    Dim r As String = AddCoToChannel(m_ar(0)("ChId").ToString, m_ar(0)("CardId").ToString, m_ar(0)("ChannelId").ToString, m_ar(0)("SaveTime").ToString, m_TCallCenterMassages.m_sCo, m_TCallCenterMassages.m_sCallNumber, m_TCallCenterMassages.m_sCid)
+                    Dim r As String = AddCoToChannel(m_ar(0)("ChId").ToString, m_ar(0)("CardId").ToString, m_ar(0)("ChannelId").ToString, m_ar(0)("SaveTime").ToString, m_TCallCenterMessage.m_sCo, m_TCallCenterMessage.m_sCallNumber, m_TCallCenterMessage.m_sCid)
                     If Not r.Length = 0 Then
                         e.Result = r
                     Else
@@ -597,8 +597,8 @@ Public Class frmMapper
                 Dim sChannelId As String = s(1)
                 Dim sMessage As String = s(0)
                 If MsgBox(sMessage, MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRight) = MsgBoxResult.Yes Then
-                    updateCo(sChannelId, m_TCallCenterMassages.m_sCo)
-                    AddSubToTimeShiftting(m_TCallCenterMassages.m_sStartTime, s(3))
+                    updateCo(sChannelId, m_TCallCenterMessage.m_sCo)
+                    AddSubToTimeShiftting(m_TCallCenterMessage.m_sStartTime, s(3))
                 End If
             End If
         End If
@@ -1143,8 +1143,8 @@ Public Class frmMapper
             Dim sChannel As String = m_ar(Row).Item("ChannelId").ToString
             ' updateCo matches ChId, not ChannelId, against OfflineChannel.
             Dim ChannelId As String = m_ar(Row).Item("ChId").ToString
-            If MsgBox("آیا مطمئن هستید که خط" + m_TCallCenterMassages.m_sCo + " سانترال به کارت " + sCard + " کانال " + sChannel + " متصل می باشد؟", MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRight) = MsgBoxResult.Yes Then
-                updateCo(ChannelId, m_TCallCenterMassages.m_sCo)
+            If MsgBox("آیا مطمئن هستید که خط" + m_TCallCenterMessage.m_sCo + " سانترال به کارت " + sCard + " کانال " + sChannel + " متصل می باشد؟", MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRight) = MsgBoxResult.Yes Then
+                updateCo(ChannelId, m_TCallCenterMessage.m_sCo)
                 MsgBox("بروز رسانی خطوط با موفقیت انجام شد")
             End If
         Catch ex As Exception
@@ -1156,10 +1156,10 @@ Public Class frmMapper
         Try
             If Not dgv.SelectedRows.Count > 0 Then Exit Sub
             Dim Row As Integer = dgv.SelectedRows(0).Index
-            If MsgBox(" زمان آرشیو سرور : " + m_TCallCenterMassages.m_sStartTime.Insert(2, ":").Insert(5, ":") + " و زمان سانترال : " + m_ar(Row).Item("SaveTime").ToString.PadLeft(6, "0"c).Insert(2, ":").Insert(5, ":") + " می باشد " + vbCr + "آیا میخواهید این اطلاعات ذخیره و در تخمینهای بعدی مورد استفاده قرار گیرد؟", MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRight) = MsgBoxResult.Yes Then
+            If MsgBox(" زمان آرشیو سرور : " + m_TCallCenterMessage.m_sStartTime.Insert(2, ":").Insert(5, ":") + " و زمان سانترال : " + m_ar(Row).Item("SaveTime").ToString.PadLeft(6, "0"c).Insert(2, ":").Insert(5, ":") + " می باشد " + vbCr + "آیا میخواهید این اطلاعات ذخیره و در تخمینهای بعدی مورد استفاده قرار گیرد؟", MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRight) = MsgBoxResult.Yes Then
                 ' Saves the call-center start and the row's SaveTime as the newest offset sample;
                 ' the next search computes its window from it.
-                AddSubToTimeShiftting(m_TCallCenterMassages.m_sStartTime, m_ar(Row).Item("SaveTime").ToString.PadLeft(6, "0"c))
+                AddSubToTimeShiftting(m_TCallCenterMessage.m_sStartTime, m_ar(Row).Item("SaveTime").ToString.PadLeft(6, "0"c))
             End If
 
         Catch ex As Exception

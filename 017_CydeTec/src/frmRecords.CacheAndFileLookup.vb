@@ -80,24 +80,24 @@ Partial Public Class frmRecords
         ' previous value for the next check.
         sPath = ConstructPath(sPath, "Mp3_or_Wave")
         Try
-            Dim fis As New IO.FileInfo(sPath)
-            If fis.Exists = True Then
+            Dim fiConstructed As New IO.FileInfo(sPath)
+            If fiConstructed.Exists = True Then
                 Return sPath
             End If
             sPath = IO.Path.ChangeExtension(sPath, ".mp3")
         Catch ex As Exception
         End Try
         Try
-            Dim fis2 As New IO.FileInfo(sPath)
-            If fis2.Exists = True Then
+            Dim fiMp3 As New IO.FileInfo(sPath)
+            If fiMp3.Exists = True Then
                 Return sPath
             End If
             sPath = IO.Path.ChangeExtension(sPath, ".Wav")
         Catch ex As Exception
         End Try
         Try
-            Dim fis1 As New IO.FileInfo(sPath)
-            If fis1.Exists = False Then
+            Dim fiWav As New IO.FileInfo(sPath)
+            If fiWav.Exists = False Then
                 MsgBox("فایل مکالمه یافت نشد" & vbNewLine & sPath)
                 ' Empty string means no candidate exists. An exception in this last check makes
                 ' the function return Nothing instead.

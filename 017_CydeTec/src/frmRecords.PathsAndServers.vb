@@ -363,8 +363,8 @@ Partial Public Class frmRecords
                 "where c.CallID='" & Replace(sCallID, "'", "''") & "'")
 
         Dim k_Table = New DataTable
-        Dim erroInformasion As String = ""
-        MSISQL.clsGeneralTools.FillDataTable(g_strConnectionString, strQuery, k_Table, erroInformasion, "")
+        Dim strError As String = ""
+        MSISQL.clsGeneralTools.FillDataTable(g_strConnectionString, strQuery, k_Table, strError, "")
 
         Return k_Table
     End Function

@@ -114,8 +114,8 @@ Public Class frmMapper
                 ' yields nearly a whole day.
                 Dim objTVS As New Date(Now.Year, Now.Month, Now.Day, th, tm, ts)
                 Dim objCC As New Date(Now.Year, Now.Month, Now.Day, ch, cm, cs)
-                Dim ts1 = objCC - objTVS
-                Return CInt(Math.Abs(ts1.TotalSeconds))
+                Dim tsShift = objCC - objTVS
+                Return CInt(Math.Abs(tsShift.TotalSeconds))
             End If
         Catch ex As Exception
         Finally

@@ -288,9 +288,9 @@ Public Class frmMapper
             callcentermsg.m_sStartDate = callcentermsg.m_sStartDate.Replace("/", "")
             ' Punctuation is stripped so that the digit slice taken in InitQuery lines up with the
             ' real digits.
-            Dim s() As String = {"-", "_", "~", "`", "!", "#", "$", "%", "'", ".", ",", ";", ":", """", "^"}
-            For i As Integer = 0 To s.Length - 1
-                callcentermsg.m_sCallNumber = callcentermsg.m_sCallNumber.Replace(s(i), "")
+            Dim arrPunctuation() As String = {"-", "_", "~", "`", "!", "#", "$", "%", "'", ".", ",", ";", ":", """", "^"}
+            For i As Integer = 0 To arrPunctuation.Length - 1
+                callcentermsg.m_sCallNumber = callcentermsg.m_sCallNumber.Replace(arrPunctuation(i), "")
             Next
             m_TCallCenterMessage = callcentermsg
             m_bAuto = True

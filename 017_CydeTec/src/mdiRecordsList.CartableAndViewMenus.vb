@@ -300,17 +300,17 @@ Partial Public Class mdiRecordsList
                 Return
             End If
             Dim strDocCallId As String = ""
-            Dim sFileDictory As String = Records.GetRealPath(strDocCallId, 0, True, enmRecordListTabs.Unknown, True)
+            Dim sFaxPath As String = Records.GetRealPath(strDocCallId, 0, True, enmRecordListTabs.Unknown, True)
             Dim frm As New frmRecords
-            sFileDictory = frm.K_Get_Record_FilePath(sFileDictory)
+            sFaxPath = frm.K_Get_Record_FilePath(sFaxPath)
             ' If the tiff path does not exist, the same name with a ".tiff" extension is tried
             ' without a further check. A missing file then makes Process.Start throw, and
             ' ShowError reports it.
-            sFileDictory = GetTiffPath(sFileDictory)
-            If My.Computer.FileSystem.FileExists(sFileDictory) = False Then
-                sFileDictory = System.IO.Path.ChangeExtension(sFileDictory, "tiff")
+            sFaxPath = GetTiffPath(sFaxPath)
+            If My.Computer.FileSystem.FileExists(sFaxPath) = False Then
+                sFaxPath = System.IO.Path.ChangeExtension(sFaxPath, "tiff")
             End If
-            System.Diagnostics.Process.Start(sFileDictory)
+            System.Diagnostics.Process.Start(sFaxPath)
             ' The played flag in the cache is set only when the action log was written.
             If m_Playedlogs.AddPlayedLogs(strDocCallId, False, enmCallInfoActionType.ViewFax, "") Then
                 Records.UpdateCache(strDocCallId, enmRecordListTabs.Unknown, "played", 1, "")

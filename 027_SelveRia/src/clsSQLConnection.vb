@@ -86,7 +86,7 @@ Public Class clsSQLConnection
             Dim ac As Integer = clsSec.GetAccess(iUserId, RECORDSLIST)
             bGetAccessToRR = clsSQLConnection.IsAccessed(ac, enmSecurityAccessMod.Read)
         Catch ex As Exception
-            Return True
+            Return False
         End Try
 
     End Function
@@ -109,7 +109,7 @@ Public Class clsSQLConnection
             Dim ac As Integer = clsSec.GetAccess(iUserId, SERVICEMONITORING)
             bGetAccessToServiceMonitoring = clsSQLConnection.IsAccessed(ac, enmSecurityAccessMod.Read)
         Catch ex As Exception
-            Return True
+            Return False
         End Try
 
     End Function

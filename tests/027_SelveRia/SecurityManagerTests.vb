@@ -43,4 +43,17 @@ Public Class SecurityManagerTests
         Assert.True(clsHSA.VerifyHash("new-pass", "SHA256", sStored))
         Assert.False(clsHSA.VerifyHash("old-pass", "SHA256", sStored))
     End Sub
+
+    <Fact>
+    Public Sub AccessChecks_DenyWhenTheLookupThrows()
+        Dim sSaved As String = clsSQLConnection.sConnectionString
+        clsSQLConnection.sConnectionString = "Data Sorce=127.0.0.1"
+        Try
+            Dim sql As New clsSQLConnection
+            Assert.False(sql.bGetAccessToRR())
+            Assert.False(sql.bGetAccessToServiceMonitoring())
+        Finally
+            clsSQLConnection.sConnectionString = sSaved
+        End Try
+    End Sub
 End Class

@@ -179,6 +179,7 @@ Public Class clsCCPrint
                 NewPage = True
                 nPageNo = nPageNo + 1
                 e.HasMorePages = True
+                nHeight = NRowHeight
                 Exit Sub
             Else
                 ' The title sits above the top margin, raised by its measured height plus 13.

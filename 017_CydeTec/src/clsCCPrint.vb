@@ -276,8 +276,7 @@ Public Class clsCCPrint
                     If m_dgv.Columns(oCell.ColumnIndex).Visible = False Then
                     ElseIf (m_tab <> EnumMdl.enmRecordListTabs.CallCenter AndAlso _
                             m_tab <> EnumMdl.enmRecordListTabs.CallCentersSearchResult) AndAlso (m_dgv.Columns(oCell.ColumnIndex).HeaderText = m_dgv.Columns(25).HeaderText) Then
-                    ElseIf oColumnTypes.Item(nCellCount) Is GetType(DataGridViewTextBoxColumn) OrElse _
-                                oColumnTypes.Item(nCellCount) Is GetType(DataGridViewLinkColumn) Then
+                    ElseIf oColumnTypes.Item(nCellCount) Is GetType(DataGridViewTextBoxColumn) Then
 
                         If bFlag <> 0 AndAlso nCellCount = 25 Then
                         Else

@@ -288,7 +288,7 @@ Public Class clsPrint
                         If m_dgv.Columns(oCell.ColumnIndex).Visible AndAlso
                                 (m_dgv.Columns.Count <= 25 OrElse m_dgv.Columns(oCell.ColumnIndex).HeaderText <> m_dgv.Columns(25).HeaderText) Then
 
-                            If arrColumnType(iCount) Is GetType(DataGridViewTextBoxColumn) OrElse arrColumnType(iCount) Is GetType(DataGridViewLinkColumn) Then
+                            If arrColumnType(iCount) Is GetType(DataGridViewTextBoxColumn) Then
 
                                 ' Column 25 is never drawn as a cell of a row that has notes.
                                 If Not (intFlag <> 0 AndAlso iCount = 25) Then

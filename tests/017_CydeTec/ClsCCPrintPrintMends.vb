@@ -55,4 +55,16 @@ Public Class ClsCCPrintPrintMends
             End Sub)
     End Sub
 
+    ''' <summary>A call-center grid with a link column among its text columns prints its page.</summary>
+    <Fact>
+    Public Sub LinkColumn_ThePagePrints()
+        MainWindow.Run(
+            Sub(main)
+                Dim dgv As DataGridView = Grid(Enumerable.Repeat("x", 26).ToArray)
+                dgv.Columns.Insert(1, New DataGridViewLinkColumn With {.HeaderText = "l"})
+                Dim p As New CydeTec.clsCCPrint With {.DataGridView = dgv, .m_tab = CydeTec.EnumMdl.enmRecordListTabs.CallCenter}
+                Assert.Equal(1, PrintPages(p.PrintDocument, New Rectangle(50, 50, 1000, 1000)))
+            End Sub)
+    End Sub
+
 End Class

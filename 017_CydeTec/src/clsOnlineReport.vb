@@ -197,7 +197,9 @@ Public Class clsOnlineReport
     Dim reader As SqlClient.SqlDataReader = Nothing
     ' The table is emptied on every poll, so it holds rows only when the latest poll found new
     ' calls.
-    m_tb.Clear()
+    SyncLock m_obj
+      m_tb.Clear()
+    End SyncLock
     Try
       reader = cmd.ExecuteReader()
       If reader.HasRows Then
@@ -212,7 +214,9 @@ Public Class clsOnlineReport
         g_main.p_LogMgr.Addlog("In prepare online report", EnumMdl.enmLogState.high)
         If m_iCount = 0 Then
           'first time
-          m_iCount = iCount
+          SyncLock m_obj
+            m_iCount = iCount
+          End SyncLock
 
         Else
           'n-1 time
@@ -225,10 +229,12 @@ Public Class clsOnlineReport
             cmd.CommandText = SelectQuery(False).Replace("SELECT", "SELECT Top " & (iCount - m_iCount + 1).ToString & " ")
 
             m_da.SelectCommand = cmd
-            m_tb.Clear()
-            m_da.Fill(m_tb)
+            SyncLock m_obj
+              m_tb.Clear()
+              m_da.Fill(m_tb)
 
-            m_iCount = iCount
+              m_iCount = iCount
+            End SyncLock
 
           End If
         End If

@@ -136,7 +136,9 @@ Public Class clsOnlineReportFax
 
         ' The table is emptied on every call, so Report returns an empty table unless this call
         ' found new rows.
-        m_tb.Clear()
+        SyncLock (m_obj)
+            m_tb.Clear()
+        End SyncLock
         Try
             reader = cm.ExecuteReader()
             If reader.HasRows Then
@@ -146,7 +148,9 @@ Public Class clsOnlineReportFax
                 ' The first nonzero count only sets the baseline; no rows are loaded until a later
                 ' call sees the count grow.
                 If m_iCount = 0 Then
-                    m_iCount = iCount
+                    SyncLock (m_obj)
+                        m_iCount = iCount
+                    End SyncLock
                 Else
                     If iCount > m_iCount Then
                         reader.Close()
@@ -156,9 +160,11 @@ Public Class clsOnlineReportFax
                         ' case-sensitive and acts on every "SELECT" in the text.
                         cm.CommandText = SelectQuery().Replace("SELECT", "SELECT Top " & (iCount - m_iCount + 1).ToString & " ")
                         m_da.SelectCommand = cm
-                        m_tb.Clear()
-                        m_da.Fill(m_tb)
-                        m_iCount = iCount
+                        SyncLock (m_obj)
+                            m_tb.Clear()
+                            m_da.Fill(m_tb)
+                            m_iCount = iCount
+                        End SyncLock
                     End If
                 End If
             End If

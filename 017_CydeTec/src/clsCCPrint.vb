@@ -75,10 +75,9 @@ Public Class clsCCPrint
             If oColumn.Visible Then
                 If oColumn.GetType Is GetType(DataGridViewTextBoxColumn) Then
                     ' On tabs other than CallCenter and CallCentersSearchResult, any column whose
-                    ' header matches column 25 is left out, since it prints as its own row. The
-                    ' grid needs at least 26 columns.
+                    ' header matches column 25 is left out, since it prints as its own row.
                     If Not (m_tab <> EnumMdl.enmRecordListTabs.CallCenter AndAlso _
-                        m_tab <> EnumMdl.enmRecordListTabs.CallCentersSearchResult) OrElse Not oColumn.HeaderText = m_dgv.Columns(25).HeaderText Then
+                        m_tab <> EnumMdl.enmRecordListTabs.CallCentersSearchResult) OrElse m_dgv.Columns.Count <= 25 OrElse Not oColumn.HeaderText = m_dgv.Columns(25).HeaderText Then
                         nTotalWidth += oColumn.Width
                     End If
                 End If
@@ -123,7 +122,7 @@ Public Class clsCCPrint
                 If oColumn.Visible Then
                     If oColumn.GetType Is GetType(DataGridViewTextBoxColumn) Then
                         If Not (m_tab <> EnumMdl.enmRecordListTabs.CallCenter AndAlso _
-                            m_tab <> EnumMdl.enmRecordListTabs.CallCentersSearchResult) OrElse Not oColumn.HeaderText = m_dgv.Columns(25).HeaderText Then
+                            m_tab <> EnumMdl.enmRecordListTabs.CallCentersSearchResult) OrElse m_dgv.Columns.Count <= 25 OrElse Not oColumn.HeaderText = m_dgv.Columns(25).HeaderText Then
 
                             ' The width expression reduces to Width * MarginBounds.Width /
                             ' nTotalWidth, so printed columns fill the margin in grid proportions.
@@ -131,7 +130,7 @@ Public Class clsCCPrint
                             ' Int(162.5) = 162.
                             newWidth = Int(oColumn.Width / nTotalWidth * nTotalWidth * (e.MarginBounds.Width / nTotalWidth))
                             If m_tab <> EnumMdl.enmRecordListTabs.CallCenter AndAlso _
-                                m_tab <> EnumMdl.enmRecordListTabs.CallCentersSearchResult AndAlso oColumn.HeaderText = m_dgv.Columns(25).HeaderText Then
+                                m_tab <> EnumMdl.enmRecordListTabs.CallCentersSearchResult AndAlso m_dgv.Columns.Count > 25 AndAlso oColumn.HeaderText = m_dgv.Columns(25).HeaderText Then
                                 nHeight = e.Graphics.MeasureString(oColumn.HeaderText, Inherited(oColumn.InheritedStyle, m_dgv).Font, newWidth).Height + 11
                                 rowIndexArray = oColumnWidths.Count
                             Else
@@ -199,7 +198,7 @@ Public Class clsCCPrint
 
                             ' On these tabs the message column gets no header cell.
                             If m_tab <> EnumMdl.enmRecordListTabs.CallCenter AndAlso _
-                                 m_tab <> EnumMdl.enmRecordListTabs.CallCentersSearchResult AndAlso oColumn.HeaderText = m_dgv.Columns(25).HeaderText Then
+                                 m_tab <> EnumMdl.enmRecordListTabs.CallCentersSearchResult AndAlso m_dgv.Columns.Count > 25 AndAlso oColumn.HeaderText = m_dgv.Columns(25).HeaderText Then
                             Else
                                 e.Graphics.FillRectangle(Brushes.LightGray, _
                                           New Rectangle(oColumnLefts(nColumnCount), nTop, _
@@ -238,7 +237,7 @@ Public Class clsCCPrint
             ' follow, and 2 when the message row itself is drawn now.
             If (m_tab <> EnumMdl.enmRecordListTabs.CallCenter AndAlso _
                         m_tab <> EnumMdl.enmRecordListTabs.CallCentersSearchResult) Then
-                If workingRow.Cells(25).DataGridView.Columns(25).Visible = True Then
+                If m_dgv.Columns.Count > 25 AndAlso workingRow.Cells(25).DataGridView.Columns(25).Visible = True Then
                     NRowHeight = nHeight
                     strval = IIf(IsDBNull(workingRow.Cells(25).Value), "", workingRow.Cells(25).Value)
                     If (strval).Length > 0 Then
@@ -275,7 +274,7 @@ Public Class clsCCPrint
 
                     If m_dgv.Columns(oCell.ColumnIndex).Visible = False Then
                     ElseIf (m_tab <> EnumMdl.enmRecordListTabs.CallCenter AndAlso _
-                            m_tab <> EnumMdl.enmRecordListTabs.CallCentersSearchResult) AndAlso (m_dgv.Columns(oCell.ColumnIndex).HeaderText = m_dgv.Columns(25).HeaderText) Then
+                            m_tab <> EnumMdl.enmRecordListTabs.CallCentersSearchResult) AndAlso m_dgv.Columns.Count > 25 AndAlso (m_dgv.Columns(oCell.ColumnIndex).HeaderText = m_dgv.Columns(25).HeaderText) Then
                     ElseIf oColumnTypes.Item(nCellCount) Is GetType(DataGridViewTextBoxColumn) Then
 
                         If bFlag <> 0 AndAlso nCellCount = 25 Then

@@ -67,4 +67,18 @@ Public Class ClsCCPrintPrintMends
             End Sub)
     End Sub
 
+    ''' <summary>The cartable's call-center grid (19 columns, no message column) prints its page.</summary>
+    <Fact>
+    Public Sub CartableGridOf19Columns_ThePagePrints()
+        MainWindow.Run(
+            Sub(main)
+                Dim dgv As DataGridView = Grid(Enumerable.Repeat("x", 26).ToArray)
+                While dgv.Columns.Count > 19
+                    dgv.Columns.RemoveAt(19)
+                End While
+                Dim p As New CydeTec.clsCCPrint With {.DataGridView = dgv, .m_tab = CydeTec.EnumMdl.enmRecordListTabs.CartablesCallCenter}
+                Assert.Equal(1, PrintPages(p.PrintDocument, New Rectangle(50, 50, 1000, 1000)))
+            End Sub)
+    End Sub
+
 End Class

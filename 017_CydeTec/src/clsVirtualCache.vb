@@ -415,10 +415,11 @@ RET:
     End Sub
 
     ''' <summary>
-    ''' Reuses the caller's command and overwrites its CommandText, so afterwards it no longer holds
-    ''' the original query. In Top30 and All this same object is also m_da.SelectCommand.
+    ''' Runs on a copy of the caller's command, so the caller's query (in Top30 and All also
+    ''' m_da.SelectCommand) is kept for a retry.
     ''' </summary>
-    Public Sub ValidateCallinfo(ByRef cmd As SqlCommand)
+    Public Sub ValidateCallinfo(ByVal cmd As SqlCommand)
+        cmd = cmd.Clone()
         cmd.CommandText = "select count(*) as T from " & g_main.Setting.strCallInfoTable
         Dim o As Object = cmd.ExecuteScalar
         If IsDBNull(o) = False Then

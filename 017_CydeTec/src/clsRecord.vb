@@ -92,7 +92,9 @@ Public Class clsRecord
                 ' parameter being left without a value.
                 cpcmd.Parameters.AddWithValue("@PhoneBookPercent", If(sPercent, CType(DBNull.Value, Object)))
             End If
+            cpcmd.Connection = New clsSQLConnection().SimpleConnectToDB(Nothing, "NorvivexCo")
             cpcmd.ExecuteNonQuery()
+            cpcmd.Connection.Close()
         Catch ex As Exception
             g_main.p_LogMgr.Addlog(ex.Message, enmLogState.Mediume)
             Return False

@@ -561,11 +561,11 @@ Public Class clsArchiveServerHelper
                     daOfflineChannel.Fill(ds)
                 Case enmSettingTableType.OfflineServiceScheduler_Archive
                     daOfflineServiceScheduler = New SqlDataAdapter(str, m_con)
-                    cmbOfflineServiceScheduler = New SqlCommandBuilder(daOfflineChannel)
+                    cmbOfflineServiceScheduler = New SqlCommandBuilder(daOfflineServiceScheduler)
                     daOfflineServiceScheduler.Fill(ds)
                 Case enmSettingTableType.OfflineServiceScheduler_Offline
                     daOfflineServiceScheduler = New SqlDataAdapter(str, m_con)
-                    cmbOfflineServiceScheduler = New SqlCommandBuilder(daOfflineChannel)
+                    cmbOfflineServiceScheduler = New SqlCommandBuilder(daOfflineServiceScheduler)
                     daOfflineServiceScheduler.Fill(ds)
                 Case Else
                     daOfflineRecordServer = New SqlDataAdapter(str, m_con)

@@ -989,7 +989,6 @@ ENDT:
             'Smart Mapping in NORDAREX
             CallInfoV.strPath = m_NorvivexCo.MakePath(CallInfoV.guidLocationID, CallInfoV.sServer, CallInfoV.strFileName, CallInfoV.nSaveType)
             CallInfoV.strSecuritySecurityCartablID = m_NorvivexCo.GetCartableId(CallInfoV.strDTMFCode)
-            nTry = 0
 
             If (CallInfoV.nCardID = 0) Or (CallInfoV.nRecordServerID = 0) Or _
                (CallInfoV.nChannelID = 0) Or (CallInfoV.guidLocationID = Nothing) Or _
@@ -1000,6 +999,7 @@ ENDT:
                     GoTo 1500
                 End If
             End If
+            nTry = 0
 
 
             Return (SynoVio.NORDAREX.TProcessFileResult.Success)

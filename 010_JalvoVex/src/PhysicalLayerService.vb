@@ -199,6 +199,7 @@ Public Class PhysicalLayerService
                     ' On the first pass nothing was compared, so the port is always configured and
                     ' opened.
                     If m_bFirstConnection = True Or bIsAllPropertyAreEqual = False Then
+                        m_bFirstConnection = True
                         If g_SerialPort.IsOpen Then
                             g_SerialPort.ClosePort()
                             g_LogManager.AddReportLog("Close serial port", 1)

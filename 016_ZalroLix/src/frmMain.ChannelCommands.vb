@@ -14,17 +14,23 @@ Partial Public Class frmMain
             MsgBox(ex.Message)
         End Try
     End Sub
+    ''' <summary>The channel the shared player was last started on.</summary>
+    Private m_OnlinePlayChannel As Channel
     Private Sub picOnlinePlay_Click(ByVal sender As Object, ByVal e As EventArgs) Handles picOnlinePlay.Click
         Try
 
             ' Play state is kept per channel in _Onlineplay. The picture shows the action the next
             ' click takes, so Voise_Off shows while playing.
             If Not selchannel._Onlineplay Then
+                ' The player plays one channel at a time, so the channel it played is stopped first.
+                If m_OnlinePlayChannel IsNot Nothing Then m_OnlinePlayChannel._Onlineplay = False
+                g_main.UcOnlinePlayer1.StopOnlinePlay()
                 g_main.UcOnlinePlayer1.m_Client = New NorvivexOnlinePlayer.clsChannelClient(selchannel.Port, selchannel.Card.Recorder.txtServerName.Text, selchannel.Card.Cardnum.ToString, selchannel.info.ChannelNum)
                 g_main.UcOnlinePlayer1.m_Client.m_bOnlinePlay = True
                 g_main.UcOnlinePlayer1.m_Client.m_bPCM = True
                 g_main.UcOnlinePlayer1.StartOnlinePlay(selchannel.Card.Recorder.txtServerName.Text, selchannel.Port, selchannel.Card.Cardnum, selchannel.info.ChannelNum)
                 selchannel._Onlineplay = True
+                m_OnlinePlayChannel = selchannel
                 picOnlinePlay.Image = My.Resources.Resources.Voise_Off
             Else
                 g_main.UcOnlinePlayer1.StopOnlinePlay()

@@ -332,6 +332,7 @@ Partial Public Class frmMain
                 ' The extra pen takes its width from the first stock pen in the list.
                 Dim newPen As New System.Drawing.Pen(newcolor, m_colors(0).Width)
                 m_colors.Add(newPen)
+                ncolcounter += 1
                 Return newPen
             End If
 

@@ -120,6 +120,7 @@ Public Class cls_iCdDes
     End Function
 
     Public Function Load(ByVal tblIMS_Name As String, Optional ByVal bt As Boolean = False)
+        sResult = ""
         Try
 
 

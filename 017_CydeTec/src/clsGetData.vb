@@ -66,12 +66,14 @@ L1:
             SyncLock m_buffobj
                 Try
                     If m_bOnline = True Then
+                        Dim dist(m_rcvData.Length * 2 - 1) As Byte
+                        g711audio.MuLawDecoder.MuLawDecode(m_rcvData, dist)
                         If Onbuffer Is Nothing Then
-                            Onbuffer = m_rcvData
+                            Onbuffer = dist
                         Else
                             Dim nOldLength = Onbuffer.Length
-                            ReDim Preserve Onbuffer(Onbuffer.Length + m_rcvData.Length - 1)
-                            Array.ConstrainedCopy(m_rcvData, 0, Onbuffer, nOldLength, m_rcvData.Length)
+                            ReDim Preserve Onbuffer(Onbuffer.Length + dist.Length - 1)
+                            Array.ConstrainedCopy(dist, 0, Onbuffer, nOldLength, dist.Length)
                             If Onbuffer.Length > 24000 Then
                                 m_evt.Set()
                             End If

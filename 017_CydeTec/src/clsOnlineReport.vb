@@ -207,8 +207,8 @@ Public Class clsOnlineReport
 
         reader.Read()
         ' If a poll returns 0, m_iCount stays 0 and the next non-zero count becomes the baseline
-        ' with no rows loaded. A count lower than m_iCount changes nothing until the count passes
-        ' the old value again.
+        ' with no rows loaded. A count lower than m_iCount (calls deleted) becomes the new
+        ' baseline, so the calls that arrive after it are loaded.
         Dim iCount As Long = reader("M")
 
         g_main.p_LogMgr.Addlog("In prepare online report", EnumMdl.enmLogState.high)
@@ -236,6 +236,10 @@ Public Class clsOnlineReport
               m_iCount = iCount
             End SyncLock
 
+          ElseIf iCount < m_iCount Then
+            SyncLock m_obj
+              m_iCount = iCount
+            End SyncLock
           End If
         End If
 

@@ -146,7 +146,7 @@ Public Class clsOnlineReportFax
                 Dim iCount As Long = CLng(reader("M"))
                 g_main.p_LogMgr.Addlog("In prepare online report", enmLogState.high)
                 ' The first nonzero count only sets the baseline; no rows are loaded until a later
-                ' call sees the count grow.
+                ' call sees the count grow. A lower count (records deleted) becomes the new baseline.
                 If m_iCount = 0 Then
                     SyncLock (m_obj)
                         m_iCount = iCount
@@ -163,6 +163,10 @@ Public Class clsOnlineReportFax
                         SyncLock (m_obj)
                             m_tb.Clear()
                             m_da.Fill(m_tb)
+                            m_iCount = iCount
+                        End SyncLock
+                    ElseIf iCount < m_iCount Then
+                        SyncLock (m_obj)
                             m_iCount = iCount
                         End SyncLock
                     End If

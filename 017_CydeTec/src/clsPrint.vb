@@ -31,6 +31,7 @@ Public Class clsPrint
     Dim nRowPos As Int16
     Dim NewPage As Boolean
     Dim nPageNo As Int16
+    Dim nFirstPageRows As Int16
     Dim sHeader As String = "Records List On "
     Dim sUserName As String = " NorvivexContactManager"
 
@@ -326,8 +327,7 @@ Public Class clsPrint
                 End If
 
 
-                ' Counts the lines drawn on this page, notes lines included. The footer uses it
-                ' for the page total.
+                ' Counts the lines drawn on this page, notes lines included.
                 RowsPerPage += 1
             End While
 
@@ -348,9 +348,10 @@ Public Class clsPrint
 
     End Sub
     Private Sub DrawFooter(ByRef dgv As DataGridView, ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal RowsPerPage As Int32)
-        ' The total is RowCount divided by this page's line count, rounded up. For example, 95
-        ' rows with 40 lines on the page gives "1 of 3".
-        Dim sPageNo As String = nPageNo.ToString + " of " + Math.Ceiling(dgv.RowCount / RowsPerPage).ToString
+        ' The total is RowCount divided by the rows finished on page 1, rounded up. For example,
+        ' 95 rows with 40 finished on page 1 gives "1 of 3".
+        If nPageNo = 1 Then nFirstPageRows = nRowPos
+        Dim sPageNo As String = nPageNo.ToString + " of " + Math.Ceiling(dgv.RowCount / nFirstPageRows).ToString
 
         ' Add page info to the report footer.
         e.Graphics.DrawString(sUserName, dgv.Font, Brushes.Black, e.MarginBounds.Left - 200 + (e.MarginBounds.Width - e.Graphics.MeasureString(sPageNo, dgv.Font, _

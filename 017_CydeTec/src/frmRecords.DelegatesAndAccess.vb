@@ -398,13 +398,15 @@ Partial Public Class frmRecords
             End If
             sText = ""
             Dim frmQuery As NorvivexDatabaseMangUI.FMain
-            For i As Integer = 0 To dgvSearchCC.SelectedRows.Count - 1
+            Dim arr() As DataRow = Nothing
+            GetActiveArray(nTab, arr)
+            For i As Integer = 0 To GetActiveDGV(nTab).SelectedRows.Count - 1
 
 
-                Dim row As DataGridViewRow = dgvSearchCC.SelectedRows(i)
-                ' Column 1 of the call-center search row is used as the MessageId. It is placed in
+                Dim row As DataGridViewRow = GetActiveDGV(nTab).SelectedRows(i)
+                ' Column 1 of the active call-center row is used as the MessageId. It is placed in
                 ' the filter without quotes, so it must be numeric.
-                Dim oMessageId As Object = m_arSearchCC(row.Index)(1)
+                Dim oMessageId As Object = arr(row.Index)(1)
 
                 If sText.Length > 0 Then
                     sText = sText & " or "

@@ -46,13 +46,13 @@ Partial Public Class ucRecorderStatus
     End Sub
     Private Sub CardResetE1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CardResetE1.Click
         Try
-            UcObneTorClient1.SendCommand(GetNodeServerName(Tv.SelectedNode) + ":" + "RESETE1" + "(" + GetNodeCardNumber(Tv.SelectedNode) + "!")
+            UcObneTorClient1.SendCommand(GetNodeServerName(Tv.SelectedNode) + ":" + "RESETE1" + "(" + GetNodeCardNumber(Tv.SelectedNode) + ")!")
         Catch ex As Exception
         End Try
     End Sub
     Private Sub CardResetMSP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CardResetMSP.Click
         Try
-            UcObneTorClient1.SendCommand(GetNodeServerName(Tv.SelectedNode) + ":" + "RESETMSP" + "(" + GetNodeCardNumber(Tv.SelectedNode) + "!")
+            UcObneTorClient1.SendCommand(GetNodeServerName(Tv.SelectedNode) + ":" + "RESETMSP" + "(" + GetNodeCardNumber(Tv.SelectedNode) + ")!")
         Catch ex As Exception
         End Try
     End Sub

@@ -190,7 +190,7 @@ Private Function IsChannelExist(ByRef cardnode As TreeNode, ByVal nChannelNum As
     Try
         Dim ChannelInfo As New CChannelInfo(0, "0", "")
         Dim sType As String = TypeName(ChannelInfo)
-        For j As Integer = 0 To cardnode.Nodes.Count - 2
+        For j As Integer = 0 To cardnode.Nodes.Count - 1
             If TypeName(cardnode.Nodes(j).Tag) = sType Then
                 ChannelInfo = cardnode.Nodes(j).Tag
                 If ChannelInfo.m_sChannelNum = nChannelNum Then Return True

@@ -17,3 +17,30 @@ Partial Public Class PlugInTests
         End Try
     End Sub
 End Class
+
+''' <summary>The recorder's channel status (bwOpenCards' progress 4) applied to a card's channel nodes.</summary>
+Public Class CardRefreshMends55
+
+    Private Shared Function CardOf(ByVal st As ObraRen.ucRecorderStatus, ByVal ParamArray nums() As Integer) As TreeNode
+        Dim tv As TreeView = st.Controls.Find("Tv", True).OfType(Of TreeView)().First()
+        Dim card As TreeNode = tv.Nodes(0).Nodes.Add("SRV").Nodes.Add("Card0")
+        card.Tag = New ObraRen.CCardInfo
+        For Each n As Integer In nums
+            card.Nodes.Add("Line" & n).Tag = New ObraRen.CChannelInfo(0, n.ToString, "")
+        Next
+        Return card
+    End Function
+
+    Private Shared Sub Refresh(ByVal st As ObraRen.ucRecorderStatus, ByVal sInfo As String)
+        GetType(ObraRen.ucRecorderStatus).GetMethod("RefreshCards", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(st, New Object() {sInfo, "SRV", "0"})
+    End Sub
+
+    <Fact>
+    Public Sub ChannelInTheCardsLastNodeIsNotAddedAgain()
+        Using st As New ObraRen.ucRecorderStatus()
+            Dim card As TreeNode = CardOf(st, 1, 2)
+            Refresh(st, "2,0,2,0,0,90,0")
+            Assert.Equal(2, card.Nodes.Count)
+        End Using
+    End Sub
+End Class

@@ -186,14 +186,17 @@ Private Function HasAccess(ByVal sRecordServerName As String, ByVal nCardNum As 
     End Try
 End Function
 
-Private Function IsChannelExist(ByRef cardnode As TreeNode, ByVal nChannelNum As Integer)
+Private Function IsChannelExist(ByRef cardnode As TreeNode, ByVal nChannelNum As Integer, Optional ByRef ndFound As TreeNode = Nothing)
     Try
         Dim ChannelInfo As New CChannelInfo(0, "0", "")
         Dim sType As String = TypeName(ChannelInfo)
         For j As Integer = 0 To cardnode.Nodes.Count - 1
             If TypeName(cardnode.Nodes(j).Tag) = sType Then
                 ChannelInfo = cardnode.Nodes(j).Tag
-                If ChannelInfo.m_sChannelNum = nChannelNum Then Return True
+                If ChannelInfo.m_sChannelNum = nChannelNum Then
+                    ndFound = cardnode.Nodes(j)
+                    Return True
+                End If
             End If
         Next
     Catch ex As Exception
@@ -258,34 +261,34 @@ Private Function RefreshCards(ByVal sInfo As String, ByVal sServerName As String
             arInfo = arLines(iLine).Split(",")
             nChannelnum = arInfo(0).Replace(" ", "").ToUpper.Replace("=", "").Replace("DATACHANNEL", "")
             CType(ndCard.Tag, CCardInfo).m_nChannelNum = nChannelnum
-            If IsChannelExist(ndCard, nChannelnum) Then
+            If IsChannelExist(ndCard, nChannelnum, ndChannel) Then
                 bRecording = Not arInfo(1) = "0"
                 nRecordStatus = arInfo(2)
                 If bRecording = True Then
                     Select Case nRecordStatus
                         Case 1
-                            ndCard.Nodes(nChannelnum - 1).ImageKey = Channel_OnHookBig_Recording
+                            ndChannel.ImageKey = Channel_OnHookBig_Recording
                         Case 0
-                            ndCard.Nodes(nChannelnum - 1).ImageKey = Channel_OffHookBig_Recording
+                            ndChannel.ImageKey = Channel_OffHookBig_Recording
                         Case 2
-                            ndCard.Nodes(nChannelnum - 1).ImageKey = Channel_Recording
+                            ndChannel.ImageKey = Channel_Recording
                         Case 4
-                            ndCard.Nodes(nChannelnum - 1).ImageKey = ChannelDisConnected
+                            ndChannel.ImageKey = ChannelDisConnected
                     End Select
                 Else
                     Select Case nRecordStatus
                         Case 1
-                            ndCard.Nodes(nChannelnum - 1).ImageKey = Channel_OnHookBig
+                            ndChannel.ImageKey = Channel_OnHookBig
                         Case 0
-                            ndCard.Nodes(nChannelnum - 1).ImageKey = Channel_OffHookBig
+                            ndChannel.ImageKey = Channel_OffHookBig
                         Case 2
-                            ndCard.Nodes(nChannelnum - 1).ImageKey = Channel_Online
+                            ndChannel.ImageKey = Channel_Online
                         Case 4
-                            ndCard.Nodes(nChannelnum - 1).ImageKey = ChannelDisConnected
+                            ndChannel.ImageKey = ChannelDisConnected
 
                     End Select
                 End If
-                ndCard.Nodes(nChannelnum - 1).SelectedImageKey = ndCard.Nodes(nChannelnum - 1).ImageKey
+                ndChannel.SelectedImageKey = ndChannel.ImageKey
 
             Else
                 If Not HasAccess(ndServer.Text, sCardName, nChannelnum) Then

@@ -43,4 +43,15 @@ Public Class CardRefreshMends55
             Assert.Equal(2, card.Nodes.Count)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub StatusGoesToTheChannelsOwnNode()
+        Using st As New ObraRen.ucRecorderStatus()
+            ' channel 1 is not on the card (no access), the signalling node follows the data channels
+            Dim card As TreeNode = CardOf(st, 2, 3, 16001)
+            Refresh(st, "3,1,2,0,0,90,0")
+            Assert.Equal("Channel-Recording.png", card.Nodes(1).ImageKey)
+            Assert.Equal("", card.Nodes(2).ImageKey)
+        End Using
+    End Sub
 End Class

@@ -390,10 +390,11 @@ Public Class ucCartables
     End Sub
 
     ''' <summary>
-    ''' A row with an empty first cell is dropped from the grid without a database call.
+    ''' A row with an empty first cell, or a phone number of the one-column create-mode grid, is
+    ''' dropped from the grid without a database call.
     ''' </summary>
     Private Sub dgvDTMF_UserDeletingRow(sender As System.Object, e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgvDTMF.UserDeletingRow
-        If e.Row.Cells(0).Value IsNot Nothing AndAlso IsDBNull(e.Row.Cells(0).Value) = False Then
+        If dgvDTMF.Columns.Count > 1 AndAlso e.Row.Cells(0).Value IsNot Nothing AndAlso IsDBNull(e.Row.Cells(0).Value) = False Then
             If m_securityCartabls.RemoveInBL(CInt(e.Row.Cells(0).Value)) = False Then
                 e.Cancel = True
             Else
@@ -540,7 +541,7 @@ Public Class ucCartables
             Dim index As Integer
             For index = 0 To dgvDTMF.SelectedRows.Count - 1
                 Try
-                    If dgvDTMF.SelectedRows(index).Cells(0).Value IsNot Nothing AndAlso IsDBNull(dgvDTMF.SelectedRows(index).Cells(0).Value) = False Then
+                    If dgvDTMF.Columns.Count > 1 AndAlso dgvDTMF.SelectedRows(index).Cells(0).Value IsNot Nothing AndAlso IsDBNull(dgvDTMF.SelectedRows(index).Cells(0).Value) = False Then
                         m_securityCartabls.RemoveInBL(dgvDTMF.SelectedRows(index).Cells(0).Value)
                     End If
                 Catch ex As Exception

@@ -90,7 +90,7 @@ Partial Class frmImportArchved
         Me.btnStopArchive.TabIndex = 10
         Me.btnStopArchive.Text = "Cancel"
         Me.btnStopArchive.UseVisualStyleBackColor = True
-        Me.btnStopArchive.Visible = False
+        Me.btnStopArchive.Enabled = False
         '
         'btnArchive
         '

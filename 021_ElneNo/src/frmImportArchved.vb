@@ -32,6 +32,7 @@ Public Class frmImportArchved
                 ' While an import is running RunWorkerAsync throws, and the Catch shows its message, so
                 ' further clicks start nothing.
                 Me.bwImport.RunWorkerAsync()
+                Me.btnStopArchive.Enabled = True
                 ' ProgressChanged runs on this thread after the handler returns, so this path is
                 ' soon replaced by the record count.
                 Me.lblInfo.Text = Me.txtPath.Text

@@ -144,6 +144,7 @@ Public Class AddPhoneBookUC
                 btnEdit.Tag = sResultParts(1)
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 

@@ -13,7 +13,7 @@ Public Class RenmeTroTests
     End Function
 
     ''' <summary>A call recorded on a new server (card 1, channel 2); returns its CallID.</summary>
-    Private Shared Function AddCall(ByVal sCallerId As String, Optional ByVal sComment As String = Nothing) As String
+    Friend Shared Function AddCall(ByVal sCallerId As String, Optional ByVal sComment As String = Nothing) As String
         Dim sServer As String = "S" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Dim sCall As String = Guid.NewGuid.ToString
         Dim sLocation As String = Guid.NewGuid.ToString
@@ -36,7 +36,7 @@ Public Class RenmeTroTests
         Return TestDb.Ctl(Of Object)(o, sName)
     End Function
 
-    Private Shared Function Open(ByVal sCall As String, Optional ByVal iUser As Integer = -1) As clsRenmeTro
+    Friend Shared Function Open(ByVal sCall As String, Optional ByVal iUser As Integer = -1) As clsRenmeTro
         TestDb.CloseMessageBoxes()
         Dim r As New clsRenmeTro
         r.Init(TestDb.ConnectionString, If(iUser = -1, AdminId, iUser), "", sCall & "|OfflineCallInfo")

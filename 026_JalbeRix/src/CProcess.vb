@@ -827,7 +827,7 @@ retry:
 
             ' Duration is recomputed from the final file's size and type, so it reflects the MP3
             ' or tls produced above.
-            If (eDeleteMode = TDeleteMode.NotDeleted Or eDeleteMode = TDeleteMode.DeleteFile) Then
+            If (eDeleteMode = TDeleteMode.NotDeleted Or eDeleteMode = TDeleteMode.DeleteFile Or eDeleteMode = TDeleteMode.VirtualDeleted) Then
 
                 callinfov.nDuration = CheckDuration(callinfov.strPath, callinfov.nSaveType)
                 nMinCallDurationSetting = GVal.g_SettingMng.GetDeleteMinCall()

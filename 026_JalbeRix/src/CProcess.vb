@@ -2550,8 +2550,8 @@ retry:
     End Function
 
     ''' <summary>
-    ''' Gives the duration in whole seconds from the file size: MP3 bytes / 1000, A-law bytes / 8000
-    ''' (one byte per sample at 8 kHz), and 24-bit 48 kHz bytes / 144000. For example, 1,440,000
+    ''' Gives the duration in whole seconds from the file size: MP3 or tls bytes / 1000, A-law bytes /
+    ''' 8000 (one byte per sample at 8 kHz), and 24-bit 48 kHz bytes / 144000. For example, 1,440,000
     ''' bytes of 24-bit audio give 10. Types not listed, and a missing file, give 0.
     ''' </summary>
     Private Function CheckDuration(ByVal strPath As String, ByVal nSaveType As TFileType) As Integer
@@ -2561,7 +2561,7 @@ retry:
             lInfo = My.Computer.FileSystem.GetFileInfo(strPath).Length
 
             Select Case nSaveType
-                Case TFileType.mp3
+                Case TFileType.mp3, TFileType.tls
                     Return Math.Floor(lInfo / 1000)
                 Case TFileType.wavAlaw_8000HZ
                     Return Math.Floor(lInfo / 8000)

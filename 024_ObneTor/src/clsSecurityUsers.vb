@@ -163,7 +163,7 @@ Public Class clsSecurityUsers
                             datareader.Item("chUserName") & "~" & _
                             datareader.Item("iLevel") & "~" & _
                             datareader.Item("chdes") & "~" & _
-                            datareader.Item("chCreator") & _
+                            datareader.Item("chCreator") & "~" & _
                             datareader.Item("istartDate") & "~" & _
                             datareader.Item("iEndDate") & "~" & _
                             datareader.Item("bActive") & "~" & _
@@ -210,7 +210,7 @@ Public Class clsSecurityUsers
                             datareader.Item("chUserName") & "~" & _
                             datareader.Item("iLevel") & "~" & _
                             datareader.Item("chdes") & "~" & _
-                            datareader.Item("chCreator") & _
+                            datareader.Item("chCreator") & "~" & _
                             datareader.Item("istartDate") & "~" & _
                             datareader.Item("iEndDate") & "~" & _
                             datareader.Item("bActive") & "~" & _

@@ -623,12 +623,14 @@ L1:
                             End If
 
                             Try
+                                rpp = New ExportReport
+                                rpp.dispalyName = r("chName")
                                 'Aggregation of company infoMation And Personal infoMation 
                                 'In exporting
 
                                 If com.Company.E_Mail.Length < 1 Then
 
-                                    com.Company.E_Mail = r("chE_Mail")
+                                    com.Company.E_Mail = IIf(IsDBNull(r("chE_Mail")), "", r("chE_Mail"))
                                 Else
 
 
@@ -648,15 +650,13 @@ L1:
                                 com.Company.MoblieTelephoneNumber = IIf(IsDBNull(r("chMobile")), "", r("chMobile"))
                                 com.Company.PersonalHomePage = IIf(IsDBNull(r("chWeb_page")), "", r("chWeb_page"))
 
-                                rpp = New ExportReport
-                                rpp.dispalyName = r("chName")
                                 rpp.Contact = com.Company
                             Catch ex2 As Exception
                                 rpp.Description = "contact already added in Address book" + ex2.Message
                                 rpp.Status = False
                                 rpp.index = com.iId
                                 mproccessed.Enqueue(rpp)
-
+                                Continue Do
                             End Try
                             Try
                                 wabclient.AddContact(com.Company, rpp.Description)
@@ -719,7 +719,7 @@ L1:
                 Dim cn As clsContact
                 Do While r.Read()
                     Try
-
+                        rpp = New ExportReport
 
                         If mdlMain.mainExport.bkwExport.CancellationPending Then
                             r.Close()
@@ -763,7 +763,6 @@ L1:
                         cn.FirstName = r("chPFName")
                         cn.MoblieTelephoneNumber = r("chmobile").ToString
                         cn.PersonalHomePage = IIf(IsDBNull(r("chWeb_Page")), "", r("chWeb_Page"))
-                        rpp = New ExportReport
                         rpp.Contact = cn
                         wabclient.AddContact(cn, rpp.Description)
                         rpp.Description = "Success"

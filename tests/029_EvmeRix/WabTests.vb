@@ -31,13 +31,13 @@ Public Class WabTests
         End Using
     End Sub
 
-    Private Shared Function Db() As SqlConnection
+    Friend Shared Function Db() As SqlConnection
         Dim cn As New SqlConnection("Data Source=" & Server & ";Initial Catalog=NorvivexCo;User ID=sa;Password=NorvivexSa2026")
         cn.Open()
         Return cn
     End Function
 
-    Private Shared Sub Run(ByVal cn As SqlConnection, ByVal sql As String)
+    Friend Shared Sub Run(ByVal cn As SqlConnection, ByVal sql As String)
         Using cmd As New SqlCommand(sql, cn)
             cmd.ExecuteNonQuery()
         End Using

@@ -1,0 +1,38 @@
+Imports System.IO
+Imports Xunit
+
+' Export of companies with their people to a .wab file, and e-mail through the address book.
+Public Class WabExportMends55
+    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "EvmeRixTests")
+
+    ' Exports the table's rows (WabTests' constructor makes the table and empties it) after sql.
+    Private Function Export(ByVal file As String, ByVal sql As String) As WabManager
+        Dim setup As New WabTests()
+        Using cn = WabTests.Db()
+            WabTests.Run(cn, "insert into tblIMS_CompanyPerson(iUserId,iId,chName,chPFName,chE_Mail,chNote,iCityCd,iCJobGroupCd,iPJobTitleCd,bC,iCId,bDelete) values " & sql)
+        End Using
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Dim wizard As New ExportWizard(dir, Environment.MachineName)
+        Dim m As New WabManager()
+        m.LogFilePath = dir
+        Assert.True(m.ConnectToSqlServer(Environment.MachineName))
+        m.Export(file)
+        m.closeSqlConnection()
+        wizard.Dispose()
+        Return m
+    End Function
+
+    ' A linked person with no e-mail is exported and reported once; a lone person whose city is
+    ' null fails with a report of its own. No earlier report is altered or queued again.
+    <Fact>
+    Public Sub EachPersonGetsOneReportOfItsOwn()
+        Dim m = Export(Path.Combine(dir, "fail.wab"),
+                       "(1,1,'Acme','','','',-1,-1,-1,1,0,0), (1,2,'Rezaei','Ali',NULL,'',-1,-1,-1,0,1,0), " &
+                       "(1,3,'Ahmadi','Sara','sara@acme','',-1,-1,-1,0,1,0), (1,4,'Karimi','Reza','',NULL,NULL,-1,-1,0,0,0)")
+        Dim got As New List(Of String)
+        For Each rp As ExportReport In m.mproccessed
+            got.Add(rp.dispalyName & "|" & rp.Status)
+        Next
+        Assert.Equal({"Rezaei|True", "Ahmadi|True", "Reza Karimi|False"}, got.ToArray())
+    End Sub
+End Class

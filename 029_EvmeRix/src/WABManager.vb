@@ -609,6 +609,8 @@ L1:
 
                 End If
                 com = comInfos.Item(i)
+                ' Each person starts again from the company's own e-mail and note.
+                Dim coMail As String = com.Company.E_Mail, coNote As String = com.Company.Comment
                 'First Export Person Containing This company...
                 cmd.CommandText = "Select * From tblIMS_companyPerson Where bDelete = 0 AND bC = 0 And iCid = " + com.iId.ToString()
                 r = cmd.ExecuteReader
@@ -628,13 +630,13 @@ L1:
                                 'Aggregation of company infoMation And Personal infoMation 
                                 'In exporting
 
-                                If com.Company.E_Mail.Length < 1 Then
+                                If coMail.Length < 1 Then
 
                                     com.Company.E_Mail = IIf(IsDBNull(r("chE_Mail")), "", r("chE_Mail"))
                                 Else
 
 
-                                    com.Company.Comment += ControlChars.CrLf + "Email : " + r("chE_Mail")
+                                    com.Company.Comment = coNote + ControlChars.CrLf + "Email : " + r("chE_Mail")
 
                                 End If
                                 ' Display name has the form "First Last _Company".

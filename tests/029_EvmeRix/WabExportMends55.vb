@@ -35,4 +35,19 @@ Public Class WabExportMends55
         Next
         Assert.Equal({"Rezaei|True", "Ahmadi|True", "Reza Karimi|False"}, got.ToArray())
     End Sub
+
+    ' Each person of a company carries the company's note and only its own e-mail.
+    <Fact>
+    Public Sub EachPersonCarriesOnlyItsOwnEmail()
+        Dim file As String = Path.Combine(dir, "mails.wab")
+        Export(file, "(1,1,'Acme','','info@acme','',-1,-1,-1,1,0,0), (1,2,'Rezaei','Ali','ali@acme','',-1,-1,-1,0,1,0), " &
+                     "(1,3,'Ahmadi','Sara','sara@acme','',-1,-1,-1,0,1,0)")
+        Dim wab As New clsWapWrapper
+        Assert.True(wab.Open(file, ""))
+        Dim sara As clsContact = wab(1)
+        wab.Close()
+        Assert.Equal("Sara Ahmadi _Acme", sara.DisplayName)
+        Assert.Contains("sara@acme", sara.Comment)
+        Assert.DoesNotContain("ali@acme", sara.Comment)
+    End Sub
 End Class

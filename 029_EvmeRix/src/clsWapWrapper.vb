@@ -177,6 +177,7 @@ Public Class clsWapWrapper
         objProps.Add(974192671, c.LastName) 'Nume
         objProps.Add(974913567, c.MoblieTelephoneNumber) 'Nr celular
         objProps.Add(978321439, c.PersonalHomePage)
+        objProps.Add(805503007, c.E_Mail) 'E-mail
 
     End Sub
 
@@ -232,6 +233,8 @@ Public Class clsWapWrapper
                     c.MoblieTelephoneNumber = p.Value.ToString
                 Case 978321439
                     c.PersonalHomePage = p.Value.ToString
+                Case 805503007 'E-mail
+                    c.E_Mail = p.Value.ToString
 
             End Select
             ' Logs every property, listed or not, and only in Debug builds.

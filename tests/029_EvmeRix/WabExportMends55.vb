@@ -50,4 +50,23 @@ Public Class WabExportMends55
         Assert.Contains("sara@acme", sara.Comment)
         Assert.DoesNotContain("ali@acme", sara.Comment)
     End Sub
+
+    ' A contact's e-mail is written to the address book and read back.
+    <Fact>
+    Public Sub EmailIsKeptInTheAddressBook()
+        Dim file As String = Path.Combine(dir, "mail.wab")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Directory.CreateDirectory(dir)
+        Dim wab As New clsWapWrapper
+        Assert.True(wab.Open(file, ""))
+        Dim c As New clsContact(0)
+        c.DisplayName = "Ali Rezaei"
+        c.E_Mail = "ali@acme"
+        Assert.True(wab.AddContact(c, ""))
+        wab.Close()
+        wab = New clsWapWrapper
+        Assert.True(wab.Open(file, ""))
+        Assert.Equal("ali@acme", wab(0).E_Mail)
+        wab.Close()
+    End Sub
 End Class

@@ -377,9 +377,9 @@ Partial Public Class frmMain
         Dim sDatasource As String = "."
         Try
             Dim bld As New SqlConnectionStringBuilder(g_connectionstring)
-            sDatasource = bld.DataSource
+            sDatasource = clsProtocol.HostOf(bld.DataSource)
             ' Start, stop and restart act on the database host named in the connection string, not
-            ' on this machine.
+            ' on this machine: the Data Source without its "tcp:" prefix, instance name or port.
             ServiceControllerChange.MachineName = sDatasource
         Catch ex As Exception
 

@@ -16,11 +16,9 @@ Partial Public Class PlugInTests
             m_fx.Status.m_sUserName = sUser
         End Try
     End Sub
-End Class
 
-''' <summary>The recorder's channel status (bwOpenCards' progress 4) applied to a card's channel nodes.</summary>
-Public Class CardRefreshMends55
-
+    ' The recorder's channel status (bwOpenCards' progress 4) applied to a card's channel nodes, on a second
+    ' control made on the plug-in's UI thread.
     Private Shared Function CardOf(ByVal st As ObraRen.ucRecorderStatus, ByVal ParamArray nums() As Integer) As TreeNode
         Dim tv As TreeView = st.Controls.Find("Tv", True).OfType(Of TreeView)().First()
         Dim card As TreeNode = tv.Nodes(0).Nodes.Add("SRV").Nodes.Add("Card0")
@@ -37,21 +35,24 @@ Public Class CardRefreshMends55
 
     <Fact>
     Public Sub ChannelInTheCardsLastNodeIsNotAddedAgain()
-        Using st As New ObraRen.ucRecorderStatus()
-            Dim card As TreeNode = CardOf(st, 1, 2)
-            Refresh(st, "2,0,2,0,0,90,0")
-            Assert.Equal(2, card.Nodes.Count)
-        End Using
+        Assert.Equal(2, m_fx.OnUi(Function()
+                                      Using st As New ObraRen.ucRecorderStatus()
+                                          Dim card As TreeNode = CardOf(st, 1, 2)
+                                          Refresh(st, "2,0,2,0,0,90,0")
+                                          Return card.Nodes.Count
+                                      End Using
+                                  End Function))
     End Sub
 
     <Fact>
     Public Sub StatusGoesToTheChannelsOwnNode()
-        Using st As New ObraRen.ucRecorderStatus()
-            ' channel 1 is not on the card (no access), the signalling node follows the data channels
-            Dim card As TreeNode = CardOf(st, 2, 3, 16001)
-            Refresh(st, "3,1,2,0,0,90,0")
-            Assert.Equal("Channel-Recording.png", card.Nodes(1).ImageKey)
-            Assert.Equal("", card.Nodes(2).ImageKey)
-        End Using
+        ' channel 1 is not on the card (no access), the signalling node follows the data channels
+        Assert.Equal("Channel-Recording.png|", m_fx.OnUi(Function()
+                                                            Using st As New ObraRen.ucRecorderStatus()
+                                                                Dim card As TreeNode = CardOf(st, 2, 3, 16001)
+                                                                Refresh(st, "3,1,2,0,0,90,0")
+                                                                Return card.Nodes(1).ImageKey & "|" & card.Nodes(2).ImageKey
+                                                            End Using
+                                                        End Function))
     End Sub
 End Class

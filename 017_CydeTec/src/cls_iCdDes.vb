@@ -206,7 +206,7 @@ Public Class cls_iCdDes
             tr.Commit()
             Return i
         Catch ex As Exception
-            tr.Rollback()
+            If tr IsNot Nothing AndAlso tr.Connection IsNot Nothing Then tr.Rollback()
             Return "Error"
         Finally
             If cn.State = ConnectionState.Open Then
@@ -263,7 +263,7 @@ Public Class cls_iCdDes
             tr.Commit()
             Return "Z"
         Catch ex As Exception
-            tr.Rollback()
+            If tr IsNot Nothing AndAlso tr.Connection IsNot Nothing Then tr.Rollback()
             Return "Error"
         Finally
             If cn.State = ConnectionState.Open Then

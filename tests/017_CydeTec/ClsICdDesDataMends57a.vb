@@ -1,0 +1,29 @@
+Imports Xunit
+
+''' <summary>cls_iCdDes saving and updating on code tables of its own.</summary>
+Public Class ClsICdDesDataMends57a
+    ''' <summary>A save whose first query fails (no such table) returns "Error".</summary>
+    <Fact>
+    Public Sub Save_OnAMissingTable_ReturnsError()
+        MainWindow.Run(Sub(main) Assert.Equal("Error", New CydeTec.cls_iCdDes().Save("tblIMS_None" & New Random().Next(100000, 999999), "a")))
+    End Sub
+
+    ''' <summary>After an update, a second update whose dependency check fails returns "Error".</summary>
+    <Fact>
+    Public Sub Update_AfterAnUpdate_FailingCheckReturnsError()
+        Dim sTable As String = "tblIMS_City" & New Random().Next(100000, 999999)
+        MainWindow.Exec("CREATE TABLE [" & sTable & "] LIKE tblIMS_City")
+        Try
+            MainWindow.Exec("INSERT INTO [" & sTable & "] (iCd, chDes) VALUES (1, 'a')")
+            MainWindow.Run(
+                Sub(main)
+                    Dim c As New CydeTec.cls_iCdDes
+                    Assert.Equal("Z", c.Update(sTable, "", "", 1, "b"))
+                    Assert.Equal("Error", c.Update(sTable, sTable & "None|", "iCd", 1, "c"))
+                End Sub)
+        Finally
+            MainWindow.Exec("DROP TABLE [" & sTable & "]")
+        End Try
+    End Sub
+
+End Class

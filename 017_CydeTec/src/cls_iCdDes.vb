@@ -225,7 +225,7 @@ Public Class cls_iCdDes
                 For chZ3 = 0 To UBound(sZ3) - 1
                     sSQL = "select * from " & sZ3(chZ3) & " where " & sCdNameIntblIMS_Z3 & " =" & iCd
                     cmd = New SqlCommand(sSQL, cn, tr)
-                    Dim dr2 As SqlDataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+                    Dim dr2 As SqlDataReader = cmd.ExecuteReader()
                     If dr2.HasRows Then
                         dr2.Close()
                         Return "Z3"

@@ -26,4 +26,21 @@ Public Class ClsICdDesDataMends57a
         End Try
     End Sub
 
+    ''' <summary>An update checked against two dependent tables that hold no row of it is made.</summary>
+    <Fact>
+    Public Sub Update_WithTwoFreeDependentTables_Updates()
+        Dim sTable As String = "tblIMS_City" & New Random().Next(100000, 999999)
+        For Each s As String In {"", "A", "B"}
+            MainWindow.Exec("CREATE TABLE [" & sTable & s & "] LIKE tblIMS_City")
+        Next
+        Try
+            MainWindow.Exec("INSERT INTO [" & sTable & "] (iCd, chDes) VALUES (1, 'a')")
+            MainWindow.Run(Sub(main) Assert.Equal("Z", New CydeTec.cls_iCdDes().Update(sTable, sTable & "A|" & sTable & "B|", "iCd", 1, "b")))
+            Assert.Equal("b", MainWindow.Scalar("SELECT chDes FROM [" & sTable & "] WHERE iCd = 1").ToString)
+        Finally
+            For Each s As String In {"", "A", "B"}
+                MainWindow.Exec("DROP TABLE [" & sTable & s & "]")
+            Next
+        End Try
+    End Sub
 End Class

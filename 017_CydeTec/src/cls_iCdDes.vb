@@ -233,6 +233,7 @@ Public Class cls_iCdDes
                     dr2.Close()
                 Next
             End If
+            cn.Close()
             cn = mdlNorvivexMIS.connect.SimpleConnectToDB(clsCompanyPerson.m_Connection, "NorvivexCo")
             sSQL = "select * from " & tblIMS_Name & " where chDes=@chDes and iCd<>" & iCd
             cmd = New SqlCommand(sSQL, cn)
@@ -244,6 +245,7 @@ Public Class cls_iCdDes
             If ds.Tables(0).Rows.Count <> 0 Then
                 Return "Z2"
             End If
+            cn.Close()
             cn = mdlNorvivexMIS.connect.SimpleConnectToDB(clsCompanyPerson.m_Connection, "NorvivexCo")
             tr = cn.BeginTransaction()
             sSQL = "select * from " & tblIMS_Name & " where iCd=" & iCd

@@ -43,4 +43,34 @@ Public Class ClsICdDesDataMends57a
             Next
         End Try
     End Sub
+
+    <Runtime.InteropServices.DllImport("libc")>
+    Private Shared Function readlink(ByVal path As String, ByVal buf As Byte(), ByVal size As IntPtr) As IntPtr
+    End Function
+
+    ''' <summary>The sockets this process holds open.</summary>
+    Private Shared Function Sockets() As Integer
+        Dim buf(255) As Byte
+        Return IO.Directory.GetFileSystemEntries("/proc/self/fd").Count(Function(f) readlink(f, buf, New IntPtr(256)).ToInt64 > 7 AndAlso Text.Encoding.ASCII.GetString(buf, 0, 7) = "socket:")
+    End Function
+
+    ''' <summary>Updates leave no connection of theirs open.</summary>
+    <Fact>
+    Public Sub Update_LeavesNoConnectionOpen()
+        Dim sTable As String = "tblIMS_City" & New Random().Next(100000, 999999)
+        MainWindow.Exec("CREATE TABLE [" & sTable & "] LIKE tblIMS_City")
+        Try
+            MainWindow.Exec("INSERT INTO [" & sTable & "] (iCd, chDes) VALUES (1, 'a')")
+            MainWindow.Run(
+                Sub(main)
+                    Dim n As Integer = Sockets()
+                    For i As Integer = 1 To 5
+                        Assert.Equal("Z", New CydeTec.cls_iCdDes().Update(sTable, "", "", 1, "b" & i))
+                    Next
+                    Assert.InRange(Sockets() - n, -5, 4)
+                End Sub)
+        Finally
+            MainWindow.Exec("DROP TABLE [" & sTable & "]")
+        End Try
+    End Sub
 End Class

@@ -82,7 +82,7 @@ Partial Public Class mdiRecordsList
                     tcm.m_sPersianStartDate = .Cells(4).Value
                     tcm.m_sStartTime = .Cells(5).Value
                     tcm.m_sStartDate = .Cells(3).Value
-                    tcm.m_iMessageId = Records.m_arCC(.Index).Item(1)
+                    tcm.m_iMessageId = Records.m_arCartabls(.Index).Item("MessageId")
                     tcm.m_sRawMessage = .Cells(2).Value.ToString.Replace(vbLf, "").Replace(vbCr, "")
                 End With
             End If

@@ -28,7 +28,7 @@ Public Class clsCCPrint
     Private sHeader As String = "Records List On "
     Private sUserName As String = " NorvivexContactManager"
     Private nTotalPageWidth As Int16 = 600
-    Private nFirstPageBands As Int32
+    Private nFirstPageRows As Int32
 
     Public ReadOnly Property PrintDocument() As PrintDocument
         Get
@@ -309,8 +309,7 @@ Public Class clsCCPrint
             End If
 
             System.Diagnostics.Debug.WriteLine("cccccccccccccc " & nRowPos.ToString)
-            ' nBandsOnPage counts the bands drawn on this page, message rows included, and
-            ' DrawFooter uses it as rows per page.
+            ' nBandsOnPage counts the bands drawn on this page, message rows included.
             nBandsOnPage += 1
         End While
 
@@ -324,10 +323,10 @@ Public Class clsCCPrint
     Private Sub DrawFooter(ByRef dgv As System.Windows.Forms.DataGridView, _
                 ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal RowsPerPage As Int32)
 
-        ' The total is RowCount divided by the first page's band count, rounded up. For example,
-        ' 95 rows with 40 bands on page 1 gives "1 of 3".
-        If nPageNo = 1 Then nFirstPageBands = RowsPerPage
-        Dim sPageNo As String = nPageNo.ToString + " of " + Math.Ceiling(dgv.RowCount / nFirstPageBands).ToString
+        ' The total is RowCount divided by the rows finished on page 1, rounded up. For example,
+        ' 95 rows with 40 finished on page 1 gives "1 of 3".
+        If nPageNo = 1 Then nFirstPageRows = nRowPos
+        Dim sPageNo As String = nPageNo.ToString + " of " + Math.Ceiling(dgv.RowCount / nFirstPageRows).ToString
 
         ' Right Align - User Name
         e.Graphics.DrawString(sUserName, dgv.Font, Brushes.Black, _

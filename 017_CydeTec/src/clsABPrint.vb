@@ -20,6 +20,7 @@ Public Class clsABPrint
     Private nRowPos As Short '
     Private NewPage As Boolean  '
     Private nPageNo As Short '
+    Private nFirstPageRows As Short
     Private sHeader As String = "Records List On "
     Private sUserName As String = " NorvivexContactManager"
     Private nTotalPageWidth As Short = 600
@@ -293,9 +294,10 @@ SkipProcessingRemainCells:
     End Sub
 
     Private Sub DrawFooter(ByRef dgv As DataGridView, ByVal e As Printing.PrintPageEventArgs, ByVal RowsPerPage As Integer)
-        ' The total is estimated from the rows drawn on the current page. For example, 95 rows
-        ' with 40 on this page gives Ceiling(2.375) = 3.
-        Dim sPageInd As String = (nPageNo).ToString + " of " + Math.Ceiling(dgv.RowCount / RowsPerPage).ToString
+        ' The total is estimated from the rows finished on page 1. For example, 95 rows with 40
+        ' finished on page 1 gives Ceiling(2.375) = 3.
+        If nPageNo = 1 Then nFirstPageRows = nRowPos
+        Dim sPageInd As String = (nPageNo).ToString + " of " + Math.Ceiling(dgv.RowCount / nFirstPageRows).ToString
 
         ' The user name is drawn 200 units left of the point where a right-aligned page indicator
         ' would start, on the footer line.

@@ -49,4 +49,21 @@ Public Class ClsPrintFooterMends57b
             End Sub)
     End Sub
 
+    ''' <summary>23 address book rows over pages of about 11: the short last page shows "n of n".</summary>
+    <Fact>
+    Public Sub ABPrint_ShortLastPage_ShowsThePageTotal()
+        MainWindow.Run(
+            Sub(main)
+                Dim dgv As New DataGridView With {.AllowUserToAddRows = False}
+                dgv.Columns.Add("a", "a") : dgv.Columns.Add("b", "b")
+                ' Mono's column InheritedStyle has no font from the grid; the columns carry their own
+                dgv.Columns(0).DefaultCellStyle.Font = dgv.Font : dgv.Columns(1).DefaultCellStyle.Font = dgv.Font
+                For i As Integer = 1 To 23
+                    dgv.Rows.Add(i.ToString, "x")
+                Next
+                Dim p As New CydeTec.clsABPrint With {.DataGridView = dgv}
+                AssertLastPageTotal(p.PrintDocument, dgv.Font)
+            End Sub)
+    End Sub
+
 End Class

@@ -626,7 +626,7 @@ BackToA:
 
 
         Try
-            iLastSep = m_sMsg.LastIndexOf(".")
+            iLastSep = m_sMsg.LastIndexOfAny(sep)
             If iLastSep < 0 Then
                 iLastSep = m_sMsg.LastIndexOf("$")
             End If

@@ -263,7 +263,7 @@ Partial Public Class ucRecorderStatus
                             Dim i16 As Integer = tvCard.Nodes.Count / 2
                             i16 = i16 - 1
                             For k As Integer = 0 To i16
-                                CType(tvCard.Nodes(k).Tag, CChannelInfo).m_ch16 = tvChannel
+                                CType(tvCard.Nodes(k).Tag, CChannelInfo).m_ch16 = tvCard.Nodes(tvCard.Nodes.Count - 3)
                             Next
                             For k As Integer = i16 To tvCard.Nodes.Count - 1
                                 CType(tvCard.Nodes(k).Tag, CChannelInfo).m_ch16 = tvChannel

@@ -326,7 +326,7 @@ Private Function RefreshCards(ByVal sInfo As String, ByVal sServerName As String
                 Try
                     If ndCard.Nodes.Count > 2 Then
                         If nChannelnum > 0 Then
-                            ndCard.Nodes.Insert(nChannelnum - 1, ndChannel)
+                            ndCard.Nodes.Insert(Math.Min(nChannelnum - 1, ndCard.Nodes.Count), ndChannel)
                         Else
                             ndCard.Nodes.Insert(0, ndChannel)
                         End If

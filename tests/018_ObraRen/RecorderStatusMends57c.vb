@@ -24,4 +24,15 @@ Partial Public Class PlugInTests
                                                                      End Using
                                                                  End Function))
     End Sub
+
+    <Fact>
+    Public Sub ChannelBeyondTheCardsNodesIsAdded()
+        Assert.Equal("Line1|Line2|Line3|SRV:Card0Channel9", m_fx.OnUi(Function()
+                                                                        Using st As New ObraRen.ucRecorderStatus()
+                                                                            Dim card As TreeNode = CardOf(st, 1, 2, 3)
+                                                                            Refresh(st, "9,0,2,0,0,90,0")
+                                                                            Return String.Join("|", card.Nodes.Cast(Of TreeNode)().Select(Function(nd) nd.Text))
+                                                                        End Using
+                                                                    End Function))
+    End Sub
 End Class

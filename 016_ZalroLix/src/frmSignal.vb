@@ -104,7 +104,11 @@ Public Class frmSignal
     End Sub
 
     Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem.Click
-        m_bitmap.Save("c:\tst.bmp")
+        Try
+            m_bitmap.Save("c:\tst.bmp")
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
     End Sub
 
     ''' <summary>

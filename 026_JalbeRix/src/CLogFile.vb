@@ -73,7 +73,7 @@ Public Class CLogFile
         Try
 
             ' Retries once after one second. If both attempts fail, m_fileStream stays Nothing and
-            ' AddLog will throw.
+            ' AddLog will throw until CheckLogName makes the next day's file.
             If Not MakeFile() Then
                 Threading.Thread.Sleep(1000)
                 MakeFile()
@@ -85,7 +85,7 @@ Public Class CLogFile
 
     End Sub
     Private Sub CheckLogName(ByVal state As Object)
-        m_fileStream.Close()
+        If m_fileStream IsNot Nothing Then m_fileStream.Close()
         Dim strDate() As String = m_strName.Split("_")
         Dim strDateFields() As String = strDate(0).Split(".")
         If Not (Integer.Parse(strDateFields(2)) = Now.Day) Then

@@ -692,7 +692,8 @@ retry:
                                         ' channels, so the "_mono" file is dropped here. Pointing
                                         ' strOutWind at the source also makes the DeleteFile after
                                         ' this block remove the original wave, which the stereo
-                                        ' branch of ConverToMp3 leaves in place.
+                                        ' branch of ConverToMp3 leaves in place, once an MP3
+                                        ' replaces it.
                                         If (callinfov.bStereo) Then
                                             DeleteFile(strOutWind)
                                             strOutWind = callinfov.strPath
@@ -813,8 +814,8 @@ retry:
                 End If
 
                 ' Removes the intermediate file left by every path above; in the stereo MP3 path
-                ' this is the original wave.
-                DeleteFile(strOutWind)
+                ' this is the original wave, kept while strPath still names it (no MP3 was made).
+                If (strOutWind <> callinfov.strPath) Then DeleteFile(strOutWind)
             Else
                 ' Types other than A-law and MP3 are not marked here; they still go through the
                 ' duration check below.

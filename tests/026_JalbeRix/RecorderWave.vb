@@ -3,7 +3,8 @@ Imports System.Text
 
 ''' <summary>
 ''' Writes a call file as the recorders do: an 8 kHz A-law wave with the 58-byte header (fmt of 18
-''' bytes, fact, data) whose data starts with the recorder's text block, then the audio.
+''' bytes, fact, data) whose data starts with the recorder's text block, then the audio. With two
+''' channels the samples are taken as interleaved left and right.
 ''' </summary>
 Public Module RecorderWave
     Public Function Tone(ByVal seconds As Double, ByVal amp As Double, ByVal ParamArray freqs() As Double) As Double()
@@ -30,7 +31,7 @@ Public Module RecorderWave
         Return all.ToArray()
     End Function
 
-    Public Sub Write(ByVal path As String, ByVal text As String, ByVal samples() As Double)
+    Public Sub Write(ByVal path As String, ByVal text As String, ByVal samples() As Double, Optional ByVal channels As Short = 1)
         Dim block(999) As Byte
         For i As Integer = 0 To block.Length - 1
             block(i) = &HD5
@@ -45,8 +46,8 @@ Public Module RecorderWave
         Using w As New BinaryWriter(File.Create(path))
             w.Write(Encoding.ASCII.GetBytes("RIFF")) : w.Write(50 + dataSize)
             w.Write(Encoding.ASCII.GetBytes("WAVEfmt ")) : w.Write(18)
-            w.Write(CShort(6)) : w.Write(CShort(1)) : w.Write(8000) : w.Write(8000)
-            w.Write(CShort(1)) : w.Write(CShort(8)) : w.Write(CShort(0))
+            w.Write(CShort(6)) : w.Write(channels) : w.Write(8000) : w.Write(8000 * channels)
+            w.Write(channels) : w.Write(CShort(8)) : w.Write(CShort(0))
             w.Write(Encoding.ASCII.GetBytes("fact")) : w.Write(4) : w.Write(dataSize)
             w.Write(Encoding.ASCII.GetBytes("data")) : w.Write(dataSize)
             w.Write(block) : w.Write(audio)

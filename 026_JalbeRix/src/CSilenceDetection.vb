@@ -258,8 +258,13 @@ Public Class CSilenceDetection
         End If
         i = 0
         If Not (nESec = 0) Then
+            ' The trailing silent seconds end at the last whole second of the file, so the windows
+            ' of a partial second after them are kept. ReadAllFile leaves out the file's last
+            ' window, so when no whole window follows those seconds the removal starts one window
+            ' earlier, in the second before them.
+            Dim nEIndex As Integer = Min((Floor(New FileInfo(strPcm).Length / 16000) - nBSec - nESec) * (8000 / m_nWinSize), IntArrayList.Count - nESec * (8000 / m_nWinSize))
             While i < nESec * (8000 / m_nWinSize)
-                IntArrayList.RemoveAt(IntArrayList.Count - 1)
+                IntArrayList.RemoveAt(nEIndex)
                 i = i + 1
             End While
         End If

@@ -163,6 +163,7 @@ Public Class ExportWizard
             ' chosen.
             mwab.Export(CStr(e.Argument))
         End If
+        If bkwExport.CancellationPending Then e.Cancel = True
     End Sub
 
     ''' <summary>

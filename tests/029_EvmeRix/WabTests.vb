@@ -159,7 +159,7 @@ Public Class WabTests
         Assert.Contains("Ahmadi", IO.File.ReadAllText(file))
     End Sub
 
-    Private Shared Function Ctl(Of T)(ByVal target As Object, ByVal sName As String) As T
+    Friend Shared Function Ctl(Of T)(ByVal target As Object, ByVal sName As String) As T
         Return CType(target.GetType().GetProperty(sName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(target, Nothing), T)
     End Function
 

@@ -1,0 +1,54 @@
+Imports System.ComponentModel
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+
+' Export stopped by the user, deleted companies on export, and a company that fails to save on import.
+Public Class WabMends57e
+    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "EvmeRixTests")
+
+    ' Stop pressed while the wizard exports: the export is reported as cancelled, not finished.
+    <Fact>
+    Public Sub ExportStoppedIsReportedCancelled()
+        Dim setup As New WabTests()
+        Dim file As String = Path.Combine(dir, "stop.wab")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Dim values As New List(Of String)
+        For i As Integer = 1 To 30
+            values.Add(String.Format("(1,{0},'Co{0}','','','',-1,-1,-1,1,0,0), (1,{1},'P{0}','Ali','','',-1,-1,-1,0,{0},0)", i, i + 100))
+        Next
+        Using cn = WabTests.Db()
+            WabTests.Run(cn, "insert into tblIMS_CompanyPerson(iUserId,iId,chName,chPFName,chE_Mail,chNote,iCityCd,iCJobGroupCd,iPJobTitleCd,bC,iCId,bDelete) values " & String.Join(",", values))
+        End Using
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim wizard As New ExportWizard(dir, Environment.MachineName)
+        wizard.Show()
+        WabTests.Ctl(Of TextBox)(wizard, "txtWabFile").Text = file
+        Dim shown As New List(Of String)
+        Dim done As Boolean = False
+        AddHandler WabTests.Ctl(Of BackgroundWorker)(wizard, "bkwExport").RunWorkerCompleted, Sub() done = True
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If f.GetType().Name.Contains("MessageBox") Then
+                                       Dim fi = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                                       shown.Add(If(fi Is Nothing, f.Text, CStr(fi.GetValue(f))))
+                                       f.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        WabTests.Ctl(Of Button)(wizard, "btnFinish").PerformClick()
+        WabTests.Ctl(Of Button)(wizard, "btnStop").PerformClick()
+        Dim until As Date = Now.AddSeconds(60)
+        While Not done AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        t.Stop()
+        wizard.Close()
+        wizard.Dispose()
+
+        Assert.Equal({"Export canceled!"}, shown.ToArray())
+    End Sub
+End Class

@@ -465,15 +465,15 @@ L1:
 
     End Sub
     ''' <summary>
-    ''' Reads company rows (bC = 1) as contacts with only business fields set. Returns Nothing on
-    ''' cancellation or on any error, and Export then stops.
+    ''' Reads company rows (bC = 1) not marked deleted as contacts with only business fields set.
+    ''' Returns Nothing on cancellation or on any error, and Export then stops.
     ''' </summary>
     Private Function GetCompanies() As ArrayList
         Dim comInfo As CompanyInfo
         Dim comInfos As New ArrayList
         Dim r As SqlDataReader
 
-        Dim cmd As New SqlCommand("Select * From tblIMS_companyPerson Where bC = 1", con)
+        Dim cmd As New SqlCommand("Select * From tblIMS_companyPerson Where bDelete = 0 AND bC = 1", con)
 
         Dim tel As String = ""
         Dim co As cls_iCdDes = New cls_iCdDes(con, Me)

@@ -6,7 +6,7 @@ Public Class WabExportMends55
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "EvmeRixTests")
 
     ' Exports the table's rows (WabTests' constructor makes the table and empties it) after sql.
-    Private Function Export(ByVal file As String, ByVal sql As String) As WabManager
+    Friend Function Export(ByVal file As String, ByVal sql As String) As WabManager
         Dim setup As New WabTests()
         Using cn = WabTests.Db()
             WabTests.Run(cn, "insert into tblIMS_CompanyPerson(iUserId,iId,chName,chPFName,chE_Mail,chNote,iCityCd,iCJobGroupCd,iPJobTitleCd,bC,iCId,bDelete) values " & sql)

@@ -51,4 +51,16 @@ Public Class WabMends57e
 
         Assert.Equal({"Export canceled!"}, shown.ToArray())
     End Sub
+
+    ' A company marked deleted is not exported; a live person is.
+    <Fact>
+    Public Sub DeletedCompanyIsNotExported()
+        Dim m = New WabExportMends55().Export(Path.Combine(dir, "deleted.wab"),
+                       "(1,1,'Gone','','','',-1,-1,-1,1,0,1), (1,2,'Karimi','Reza','','',-1,-1,-1,0,0,0)")
+        Dim got As New List(Of String)
+        For Each rp As ExportReport In m.mproccessed
+            got.Add(rp.dispalyName & "|" & rp.Status)
+        Next
+        Assert.Equal({"Karimi|True"}, got.ToArray())
+    End Sub
 End Class

@@ -381,9 +381,12 @@ CompanyTels(7), CompanyTels(8), CompanyTels(9), rep, 1, 0, -1)
 
                             ' On -2 the company is still reported as failed, but iUid takes the id
                             ' in rep, so the person saved below is linked to that company instead
-                            ' of to a negative id.
+                            ' of to a negative id. On -1 there is no company, so the person is
+                            ' saved with none (0).
                             If iUid = -2 Then
                                 iUid = rep 'Set the company ID
+                            Else
+                                iUid = 0
                             End If
                         Else
                             rp.Description = "Succeed"
@@ -422,7 +425,7 @@ CompanyTels(7), CompanyTels(8), CompanyTels(9), rep, 1, 0, -1)
                                                                       HomeTels(7), HomeTels(8), HomeTels(9), rep, 0, iUid, iPJobTitleCd)
                             If icID < 0 Then
 
-                                rp.Description = IIf(iUid = -1, "The error is saved in log file", " Alreay added to the database")
+                                rp.Description = IIf(icID = -1, "The error is saved in log file", " Alreay added to the database")
                                 Addlog(cn.DisplayName + " " + cn.CompanyName, LogState.Errors)
                                 rp.Status = False
                                 rp.index = iContact

@@ -63,4 +63,29 @@ Public Class WabMends57e
         Next
         Assert.Equal({"Karimi|True"}, got.ToArray())
     End Sub
+
+    ' The server refuses the company of a contact: its person is saved with no company, not with
+    ' the company id -1.
+    <Fact>
+    Public Sub PersonOfACompanyThatFailsToSaveHasNoCompany()
+        Dim setup As New WabTests()
+        Dim file As String = Path.Combine(dir, "refused.wab")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Dim wab As New clsWapWrapper
+        Assert.True(wab.Open(file, ""))
+        Dim c As New clsContact(0)
+        c.DisplayName = "Rezaei"
+        c.CompanyName = "Refused"
+        Assert.True(wab.AddContact(c, ""))
+        wab.Close()
+        Using cn = WabTests.Db()
+            WabTests.Run(cn, "ALTER TABLE tblIMS_CompanyPerson ADD CONSTRAINT ck57e CHECK (chName <> 'Refused')")
+            Try
+                setup.Import(file)
+            Finally
+                WabTests.Run(cn, "ALTER TABLE tblIMS_CompanyPerson DROP CONSTRAINT ck57e")
+            End Try
+            Assert.Equal({"Rezaei||0|0|"}, WabTests.Rows(cn).ToArray())
+        End Using
+    End Sub
 End Class

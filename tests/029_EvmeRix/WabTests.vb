@@ -56,7 +56,7 @@ Public Class WabTests
         End Using
     End Sub
 
-    Private Shared Function Rows(ByVal cn As SqlConnection) As List(Of String)
+    Friend Shared Function Rows(ByVal cn As SqlConnection) As List(Of String)
         Dim l As New List(Of String)
         Using cmd As New SqlCommand("select chName, chPFName, bC, iCId, chTel1 from tblIMS_CompanyPerson order by chName", cn),
               r = cmd.ExecuteReader()
@@ -67,7 +67,7 @@ Public Class WabTests
         Return l
     End Function
 
-    Private Function Import(ByVal file As String) As WabManager
+    Friend Function Import(ByVal file As String) As WabManager
         Dim w As New ImportWizard(dir, Server)
         Dim m As New WabManager()
         m.LogFilePath = dir

@@ -77,15 +77,18 @@ Public Class AddPhoneBookUC
             ct = New clsContact
             ct.bC = rbCompany.Checked
             If ct.bC Then
-                ' -1 marks a company entry and 0 a person with no company. Text typed without a
-                ' list selection leaves the previous tag in place.
+                ' -1 marks a company entry and 0 a person with no company. Text typed over or
+                ' without a list selection takes the id of the listed company it names exactly,
+                ' else 0.
                 cmbCompanies.Tag = -1
             ElseIf cmbCompanies.Text = "" Then
                 cmbCompanies.Tag = 0
-            ElseIf (cmbCompanies.SelectedItem IsNot Nothing) Then
+            ElseIf (cmbCompanies.SelectedItem IsNot Nothing) AndAlso cmbCompanies.Text = cmbCompanies.SelectedItem.ToString Then
                 ' cmbCompanyids holds the ids in the same order as the names in cmbCompanies, so
-                ' the selected index picks the matching id.
+                ' the selected index picks the matching id while the text still names that item.
                 cmbCompanies.Tag = cmbCompanyids.Items(cmbCompanies.SelectedIndex)
+            Else
+                cmbCompanies.Tag = If(cmbCompanies.FindStringExact(cmbCompanies.Text) < 0, 0, cmbCompanyids.Items(cmbCompanies.FindStringExact(cmbCompanies.Text)))
             End If
 
             ct.bDelete = False

@@ -417,7 +417,7 @@ Public Class clsSecurityUsers
         End If
     End Function
 
-    Private Function EnterHash(ByRef s As String) As String
+    Private Function EnterHash(ByVal s As String) As String
         Dim RetValue As Byte()
 
         RetValue = m_cr.ComputeHash(System.Text.Encoding.GetEncoding(1256).GetBytes(s))

@@ -363,6 +363,31 @@ Public Class clsClient
         End Try
 
     End Sub
+    Private Function GetServer(ByRef smsg As String) As String
+
+        Dim res As String = ""
+        Try
+            If smsg.Contains(">") Then
+                Dim arraysmsg() As String = smsg.Split(CType("=", Char()), 2, StringSplitOptions.RemoveEmptyEntries)
+                If arraysmsg.Length = 2 Then
+                    smsg = arraysmsg(1).Replace(">", "")
+                    res = Trim(UCase(arraysmsg(0)).Replace(">", ""))
+                End If
+
+            ElseIf smsg.Contains("<") Then
+                Dim arraysmsg() As String = smsg.Split(CType("-", Char()), 2, StringSplitOptions.RemoveEmptyEntries)
+                If arraysmsg.Length = 2 Then
+                    smsg = arraysmsg(1).Replace("<", "")
+                    res = Trim(UCase(arraysmsg(0)))
+                End If
+            Else
+                res = "Archive Server"
+            End If
+        Catch ex As Exception
+
+        End Try
+        Return res
+    End Function
     Private Sub DecodeMsg(ByVal sM As String)
         Dim mType As enmMsgType = enmMsgType.Unknown
 
@@ -381,6 +406,7 @@ Public Class clsClient
 
             Try
                 sMsg = sMsgs(i)
+                sServer = GetServer(sMsg)
 
                 sMsg = sMsg.Normalize
                 MyNormalize(sMsg)

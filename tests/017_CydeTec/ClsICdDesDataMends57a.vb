@@ -11,19 +11,12 @@ Public Class ClsICdDesDataMends57a
     ''' <summary>After an update, a second update whose dependency check fails returns "Error".</summary>
     <Fact>
     Public Sub Update_AfterAnUpdate_FailingCheckReturnsError()
-        Dim sTable As String = "tblIMS_City" & New Random().Next(100000, 999999)
-        MainWindow.Exec("CREATE TABLE [" & sTable & "] LIKE tblIMS_City")
-        Try
-            MainWindow.Exec("INSERT INTO [" & sTable & "] (iCd, chDes) VALUES (1, 'a')")
-            MainWindow.Run(
-                Sub(main)
-                    Dim c As New CydeTec.cls_iCdDes
-                    Assert.Equal("Z", c.Update(sTable, "", "", 1, "b"))
-                    Assert.Equal("Error", c.Update(sTable, sTable & "None|", "iCd", 1, "c"))
-                End Sub)
-        Finally
-            MainWindow.Exec("DROP TABLE [" & sTable & "]")
-        End Try
+        ClsICdDesDataMends55a.OnCityTable(
+            Sub(sTable)
+                Dim c As New CydeTec.cls_iCdDes
+                Assert.Equal("Z", c.Update(sTable, "", "", 1, "b"))
+                Assert.Equal("Error", c.Update(sTable, sTable & "None|", "iCd", 1, "c"))
+            End Sub)
     End Sub
 
     ''' <summary>An update checked against two dependent tables that hold no row of it is made.</summary>
@@ -57,20 +50,13 @@ Public Class ClsICdDesDataMends57a
     ''' <summary>Updates leave no connection of theirs open.</summary>
     <Fact>
     Public Sub Update_LeavesNoConnectionOpen()
-        Dim sTable As String = "tblIMS_City" & New Random().Next(100000, 999999)
-        MainWindow.Exec("CREATE TABLE [" & sTable & "] LIKE tblIMS_City")
-        Try
-            MainWindow.Exec("INSERT INTO [" & sTable & "] (iCd, chDes) VALUES (1, 'a')")
-            MainWindow.Run(
-                Sub(main)
-                    Dim n As Integer = Sockets()
-                    For i As Integer = 1 To 5
-                        Assert.Equal("Z", New CydeTec.cls_iCdDes().Update(sTable, "", "", 1, "b" & i))
-                    Next
-                    Assert.InRange(Sockets() - n, -5, 4)
-                End Sub)
-        Finally
-            MainWindow.Exec("DROP TABLE [" & sTable & "]")
-        End Try
+        ClsICdDesDataMends55a.OnCityTable(
+            Sub(sTable)
+                Dim n As Integer = Sockets()
+                For i As Integer = 1 To 5
+                    Assert.Equal("Z", New CydeTec.cls_iCdDes().Update(sTable, "", "", 1, "b" & i))
+                Next
+                Assert.InRange(Sockets() - n, -5, 4)
+            End Sub)
     End Sub
 End Class

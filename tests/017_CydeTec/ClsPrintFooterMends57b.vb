@@ -7,7 +7,7 @@ Imports Xunit
 Public Class ClsPrintFooterMends57b
 
     ''' <summary>Prints doc page by page on 1800 x 450 bitmaps; asserts the last one shows "n of n".</summary>
-    Private Shared Sub AssertLastPageTotal(ByVal doc As PrintDocument, ByVal font As Font)
+    Friend Shared Sub AssertLastPageTotal(ByVal doc As PrintDocument, ByVal font As Font)
         Dim margin As New Rectangle(50, 50, 1600, 300)
         Dim t As Type = GetType(PrintDocument)
         t.GetMethod("OnBeginPrint", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(doc, {New PrintEventArgs()})

@@ -1,4 +1,3 @@
-Imports System.ComponentModel
 Imports System.IO
 Imports System.Windows.Forms
 Imports Xunit
@@ -20,36 +19,7 @@ Public Class WabMends57e
         Using cn = WabTests.Db()
             WabTests.Run(cn, "insert into tblIMS_CompanyPerson(iUserId,iId,chName,chPFName,chE_Mail,chNote,iCityCd,iCJobGroupCd,iPJobTitleCd,bC,iCId,bDelete) values " & String.Join(",", values))
         End Using
-        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-        Dim wizard As New ExportWizard(dir, Environment.MachineName)
-        wizard.Show()
-        WabTests.Ctl(Of TextBox)(wizard, "txtWabFile").Text = file
-        Dim shown As New List(Of String)
-        Dim done As Boolean = False
-        AddHandler WabTests.Ctl(Of BackgroundWorker)(wizard, "bkwExport").RunWorkerCompleted, Sub() done = True
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                   If f.GetType().Name.Contains("MessageBox") Then
-                                       Dim fi = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                                       shown.Add(If(fi Is Nothing, f.Text, CStr(fi.GetValue(f))))
-                                       f.Close()
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        WabTests.Ctl(Of Button)(wizard, "btnFinish").PerformClick()
-        WabTests.Ctl(Of Button)(wizard, "btnStop").PerformClick()
-        Dim until As Date = Now.AddSeconds(60)
-        While Not done AndAlso Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-        t.Stop()
-        wizard.Close()
-        wizard.Dispose()
-
-        Assert.Equal({"Export canceled!"}, shown.ToArray())
+        Assert.Equal({"Export canceled!"}, WabTests.ExportByWizard(dir, file, True, Nothing))
     End Sub
 
     ' A company marked deleted is not exported; a live person is.

@@ -125,13 +125,25 @@ Public Class WabTests
         Using cn = Db()
             AddRow(cn, 1, "Ahmadi", "Sara", 0, 0, "0912-1")
         End Using
+        Dim done As Boolean = False
+        Dim shown() As String = ExportByWizard(dir, file, False, done)
+
+        Assert.True(done)
+        Assert.Equal({"Export finished."}, shown)
+        Assert.True(IO.File.Exists(file))
+        Assert.Contains("Ahmadi", IO.File.ReadAllText(file))
+    End Sub
+
+    ''' <summary>Finish on the export wizard (and Stop right after it when bStop) with the path typed
+    ''' in its box; gives the messages it showed, each closed. done tells whether the export ended.</summary>
+    Friend Shared Function ExportByWizard(ByVal dir As String, ByVal file As String, ByVal bStop As Boolean, ByRef done As Boolean) As String()
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim wizard As New ExportWizard(dir, Server)
         wizard.Show()
         Ctl(Of TextBox)(wizard, "txtWabFile").Text = file
         Dim shown As New List(Of String)
-        Dim done As Boolean = False
-        AddHandler Ctl(Of System.ComponentModel.BackgroundWorker)(wizard, "bkwExport").RunWorkerCompleted, Sub() done = True
+        Dim bDone As Boolean = False
+        AddHandler Ctl(Of System.ComponentModel.BackgroundWorker)(wizard, "bkwExport").RunWorkerCompleted, Sub() bDone = True
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
@@ -144,20 +156,18 @@ Public Class WabTests
                            End Sub
         t.Start()
         Ctl(Of Button)(wizard, "btnFinish").PerformClick()
+        If bStop Then Ctl(Of Button)(wizard, "btnStop").PerformClick()
         Dim until As Date = Now.AddSeconds(60)
-        While Not done AndAlso Now < until
+        While Not bDone AndAlso Now < until
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         End While
         t.Stop()
         wizard.Close()
         wizard.Dispose()
-
-        Assert.True(done)
-        Assert.Equal({"Export finished."}, shown.ToArray())
-        Assert.True(IO.File.Exists(file))
-        Assert.Contains("Ahmadi", IO.File.ReadAllText(file))
-    End Sub
+        done = bDone
+        Return shown.ToArray()
+    End Function
 
     Friend Shared Function Ctl(Of T)(ByVal target As Object, ByVal sName As String) As T
         Return CType(target.GetType().GetProperty(sName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(target, Nothing), T)

@@ -765,7 +765,7 @@ L1:
                         cn.HomeTelephoneNumber = tel
                         cn.JobTitle = co.GetchDes("tblIMS_iCJobgroub", r("iCJobGroupCd"))
                         cn.LastName = r("chName")
-                        cn.FirstName = r("chPFName")
+                        cn.FirstName = IIf(IsDBNull(r("chPFName")), "", r("chPFName"))
                         cn.MoblieTelephoneNumber = r("chmobile").ToString
                         cn.PersonalHomePage = IIf(IsDBNull(r("chWeb_Page")), "", r("chWeb_Page"))
                         rpp.Contact = cn

@@ -763,7 +763,7 @@ L1:
 
                         Next
                         cn.HomeTelephoneNumber = tel
-                        cn.JobTitle = co.GetchDes("tblIMS_iCJobgroub", r("iCJobGroupCd"))
+                        cn.JobTitle = co.GetchDes("tblIMS_CJobGroup", r("iCJobGroupCd"))
                         cn.LastName = r("chName")
                         cn.FirstName = IIf(IsDBNull(r("chPFName")), "", r("chPFName"))
                         cn.MoblieTelephoneNumber = r("chmobile").ToString

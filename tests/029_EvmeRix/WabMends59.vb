@@ -15,4 +15,23 @@ Public Class WabMends59
         Next
         Assert.Equal({"Karimi|True"}, got.ToArray())
     End Sub
+
+    ' A person's job, stored as a job group code on import, is exported by its name.
+    <Fact>
+    Public Sub LonePersonKeepsItsJob()
+        Dim file As String = Path.Combine(dir, "job.wab")
+        Using cn = WabTests.Db()
+            ' The table as the project creates it (clsCreateTables).
+            WabTests.Run(cn, " if  not exists (select * from dbo.sysobjects where id = object_id(N'[tblIMS_CJobGroup]') and OBJECTPROPERTY(id, N'IsUserTable') = 1) " &
+                " CREATE TABLE [tblIMS_CJobGroup] ( [iCd] [int] NOT NULL , [chDes] [nvarchar] (100) NULL , " &
+                " CONSTRAINT [PK_tblIMS_CJobGroup] PRIMARY KEY  CLUSTERED  ( [iCd] )  ON [PRIMARY]   ) ON [PRIMARY] ")
+            WabTests.Run(cn, "DELETE FROM tblIMS_CJobGroup; insert into tblIMS_CJobGroup(iCd,chDes) values (3,'Engineer')")
+        End Using
+        Call New WabExportMends55().Export(file, "(1,5,'Karimi','Reza','','',-1,3,-1,0,0,0)")
+        Dim wab As New clsWapWrapper
+        Assert.True(wab.Open(file, ""))
+        Dim reza As clsContact = wab(0)
+        wab.Close()
+        Assert.Equal("Engineer", reza.JobTitle)
+    End Sub
 End Class

@@ -595,6 +595,7 @@ L1:
                 If Not r Is Nothing Then
                     r.Close()
                 End If
+                wabclient.Close()
                 Exit Sub
             End Try
 
@@ -792,6 +793,12 @@ L1:
         Catch e As Exception
             ' Logged at the current level, so it is written whenever the log file is open.
             Addlog(e.Message + "In Exporting one contact", mLogSt)
+            ' The reader and the address book are closed, so the contacts added so far are kept.
+            If Not r Is Nothing Then r.Close()
+            Try
+                wabclient.Close()
+            Catch
+            End Try
         End Try
 
     End Sub

@@ -22,6 +22,15 @@ Public Class WabExportMends55
         Return m
     End Function
 
+    ' The queued reports as "name|status", in order.
+    Friend Shared Function Reports(ByVal m As WabManager) As String()
+        Dim got As New List(Of String)
+        For Each rp As ExportReport In m.mproccessed
+            got.Add(rp.dispalyName & "|" & rp.Status)
+        Next
+        Return got.ToArray()
+    End Function
+
     ' A linked person with no e-mail is exported and reported once; a lone person whose city is
     ' null fails with a report of its own. No earlier report is altered or queued again.
     <Fact>
@@ -29,11 +38,7 @@ Public Class WabExportMends55
         Dim m = Export(Path.Combine(dir, "fail.wab"),
                        "(1,1,'Acme','','','',-1,-1,-1,1,0,0), (1,2,'Rezaei','Ali',NULL,'',-1,-1,-1,0,1,0), " &
                        "(1,3,'Ahmadi','Sara','sara@acme','',-1,-1,-1,0,1,0), (1,4,'Karimi','Reza','',NULL,NULL,-1,-1,0,0,0)")
-        Dim got As New List(Of String)
-        For Each rp As ExportReport In m.mproccessed
-            got.Add(rp.dispalyName & "|" & rp.Status)
-        Next
-        Assert.Equal({"Rezaei|True", "Ahmadi|True", "Reza Karimi|False"}, got.ToArray())
+        Assert.Equal({"Rezaei|True", "Ahmadi|True", "Reza Karimi|False"}, Reports(m))
     End Sub
 
     ' Each person of a company carries the company's note and only its own e-mail.

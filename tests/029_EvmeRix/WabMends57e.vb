@@ -27,11 +27,7 @@ Public Class WabMends57e
     Public Sub DeletedCompanyIsNotExported()
         Dim m = New WabExportMends55().Export(Path.Combine(dir, "deleted.wab"),
                        "(1,1,'Gone','','','',-1,-1,-1,1,0,1), (1,2,'Karimi','Reza','','',-1,-1,-1,0,0,0)")
-        Dim got As New List(Of String)
-        For Each rp As ExportReport In m.mproccessed
-            got.Add(rp.dispalyName & "|" & rp.Status)
-        Next
-        Assert.Equal({"Karimi|True"}, got.ToArray())
+        Assert.Equal({"Karimi|True"}, WabExportMends55.Reports(m))
     End Sub
 
     ' The server refuses the company of a contact: its person is saved with no company, not with

@@ -9,11 +9,7 @@ Public Class WabMends59
     <Fact>
     Public Sub LonePersonWithNoFirstNameIsExported()
         Dim m = New WabExportMends55().Export(Path.Combine(dir, "nofirst.wab"), "(1,5,'Karimi',NULL,'','',-1,-1,-1,0,0,0)")
-        Dim got As New List(Of String)
-        For Each rp As ExportReport In m.mproccessed
-            got.Add(rp.dispalyName & "|" & rp.Status)
-        Next
-        Assert.Equal({"Karimi|True"}, got.ToArray())
+        Assert.Equal({"Karimi|True"}, WabExportMends55.Reports(m))
     End Sub
 
     ' A person's job, stored as a job group code on import, is exported by its name.

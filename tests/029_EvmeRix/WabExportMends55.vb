@@ -47,10 +47,7 @@ Public Class WabExportMends55
         Dim file As String = Path.Combine(dir, "mails.wab")
         Export(file, "(1,1,'Acme','','info@acme','',-1,-1,-1,1,0,0), (1,2,'Rezaei','Ali','ali@acme','',-1,-1,-1,0,1,0), " &
                      "(1,3,'Ahmadi','Sara','sara@acme','',-1,-1,-1,0,1,0)")
-        Dim wab As New clsWapWrapper
-        Assert.True(wab.Open(file, ""))
-        Dim sara As clsContact = wab(1)
-        wab.Close()
+        Dim sara As clsContact = WabTests.ReadContact(file, 1)
         Assert.Equal("Sara Ahmadi _Acme", sara.DisplayName)
         Assert.Contains("sara@acme", sara.Comment)
         Assert.DoesNotContain("ali@acme", sara.Comment)
@@ -60,18 +57,10 @@ Public Class WabExportMends55
     <Fact>
     Public Sub EmailIsKeptInTheAddressBook()
         Dim file As String = Path.Combine(dir, "mail.wab")
-        If IO.File.Exists(file) Then IO.File.Delete(file)
-        Directory.CreateDirectory(dir)
-        Dim wab As New clsWapWrapper
-        Assert.True(wab.Open(file, ""))
         Dim c As New clsContact(0)
         c.DisplayName = "Ali Rezaei"
         c.E_Mail = "ali@acme"
-        Assert.True(wab.AddContact(c, ""))
-        wab.Close()
-        wab = New clsWapWrapper
-        Assert.True(wab.Open(file, ""))
-        Assert.Equal("ali@acme", wab(0).E_Mail)
-        wab.Close()
+        WabTests.SaveContact(file, c)
+        Assert.Equal("ali@acme", WabTests.ReadContact(file, 0).E_Mail)
     End Sub
 End Class

@@ -36,14 +36,10 @@ Public Class WabMends57e
     Public Sub PersonOfACompanyThatFailsToSaveHasNoCompany()
         Dim setup As New WabTests()
         Dim file As String = Path.Combine(dir, "refused.wab")
-        If IO.File.Exists(file) Then IO.File.Delete(file)
-        Dim wab As New clsWapWrapper
-        Assert.True(wab.Open(file, ""))
         Dim c As New clsContact(0)
         c.DisplayName = "Rezaei"
         c.CompanyName = "Refused"
-        Assert.True(wab.AddContact(c, ""))
-        wab.Close()
+        WabTests.SaveContact(file, c)
         Using cn = WabTests.Db()
             WabTests.Run(cn, "ALTER TABLE tblIMS_CompanyPerson ADD CONSTRAINT ck57e CHECK (chName <> 'Refused')")
             Try

@@ -24,10 +24,6 @@ Public Class WabMends59
             WabTests.Run(cn, "DELETE FROM tblIMS_CJobGroup; insert into tblIMS_CJobGroup(iCd,chDes) values (3,'Engineer')")
         End Using
         Call New WabExportMends55().Export(file, "(1,5,'Karimi','Reza','','',-1,3,-1,0,0,0)")
-        Dim wab As New clsWapWrapper
-        Assert.True(wab.Open(file, ""))
-        Dim reza As clsContact = wab(0)
-        wab.Close()
-        Assert.Equal("Engineer", reza.JobTitle)
+        Assert.Equal("Engineer", WabTests.ReadContact(file, 0).JobTitle)
     End Sub
 End Class

@@ -67,6 +67,24 @@ Public Class WabTests
         Return l
     End Function
 
+    ' Writes a new address book file holding only c.
+    Friend Shared Sub SaveContact(ByVal file As String, ByVal c As clsContact)
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Directory.CreateDirectory(Path.GetDirectoryName(file))
+        Dim wab As New clsWapWrapper
+        Assert.True(wab.Open(file, ""))
+        Assert.True(wab.AddContact(c, ""))
+        wab.Close()
+    End Sub
+
+    ' The contact at index in the address book file.
+    Friend Shared Function ReadContact(ByVal file As String, ByVal index As Integer) As clsContact
+        Dim wab As New clsWapWrapper
+        Assert.True(wab.Open(file, ""))
+        ReadContact = wab(index)
+        wab.Close()
+    End Function
+
     Friend Function Import(ByVal file As String) As WabManager
         Dim w As New ImportWizard(dir, Server)
         Dim m As New WabManager()
@@ -178,15 +196,10 @@ Public Class WabTests
     <Fact>
     Public Sub ContactAlreadyThereIsAskedAbout()
         Dim file As String = Path.Combine(dir, "ask.wab")
-        If IO.File.Exists(file) Then IO.File.Delete(file)
-        Dim wab As New clsWapWrapper
-        Dim err As String = ""
-        Assert.True(wab.Open(file, err))
         Dim c As New clsContact(0)
         c.DisplayName = "Rezaei"
         c.CompanyName = ""
-        Assert.True(wab.AddContact(c, err))
-        wab.Close()
+        SaveContact(file, c)
         Using cn = Db()
             AddRow(cn, 1, "Rezaei", "Ali", 0, 0, "")
         End Using
